@@ -1,0 +1,5 @@
+Namespace Database
+Public Class FillControl
+
+End Class
+End Namespace

@@ -1,0 +1,23 @@
+Namespace Database
+	Public Class SearchDirs
+		Inherits BXIOTest.BxSearchDirectories
+
+		Public Sub New()
+			If Bridalio.Shared.Utitilities.BxOSInfo.IsLinuxOrMacOS Then
+				Me.Add(My.Application.Info.DirectoryPath)
+			Else
+				Me.Add(Windows.Forms.Application.CommonAppDataPath)
+			End If
+			Me.Add(Windows.Forms.Application.LocalUserAppDataPath)
+
+			If Not System.IO.File.Exists(Windows.Forms.Application.StartupPath & "\NoBxServer.txt") Then
+				Me.Add(Environment.GetFolderPath(Environment.SpecialFolder.Desktop) & "\Databases")
+				Me.Add(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Databases")
+				Me.Add("X:\Softwareentwicklung\DotNet\Bridalio.Localizer\Database")
+				Me.Add("X:\Softwareentwicklung\DotNet\Prog-Hardware\ChipDb")
+				Me.Add("X:\Softwareentwicklung\DotNet\Prog-Settings\Database")
+			End If
+		End Sub
+	End Class
+
+End Namespace

@@ -1,0 +1,392 @@
+Namespace Hardware
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class BxChipOptions
+    Inherits Bridalio.Windows.Forms.BxCustomForm
+
+    'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Wird vom Windows Form-Designer benötigt.
+    Private components As System.ComponentModel.IContainer
+
+    'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
+    'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
+    'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.BxGroupBox3 = New Bridalio.Windows.Forms.BxGroupBox()
+        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
+        Me.R_Fourth = New Bridalio.Windows.Forms.BxRadioButton()
+        Me.R_Even = New Bridalio.Windows.Forms.BxRadioButton()
+        Me.R_Odd = New Bridalio.Windows.Forms.BxRadioButton()
+        Me.PictureBox2 = New System.Windows.Forms.PictureBox()
+        Me.R_All = New Bridalio.Windows.Forms.BxRadioButton()
+        Me.PictureBox3 = New System.Windows.Forms.PictureBox()
+        Me.R_First = New Bridalio.Windows.Forms.BxRadioButton()
+        Me.R_Third = New Bridalio.Windows.Forms.BxRadioButton()
+        Me.R_Second = New Bridalio.Windows.Forms.BxRadioButton()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.BxWinFormsTabcontrol1 = New Bridalio.Windows.Forms.BxWinFormsTabcontrol()
+        Me.TabPageChipOptions = New Bridalio.Windows.Forms.BxTabPageWinForms()
+        Me.TabPageISP = New Bridalio.Windows.Forms.BxTabPageWinForms()
+        Me.IspChipControl = New Bridalio.Hardware.BxISPControl()
+        Me.TabPageSplit = New Bridalio.Windows.Forms.BxTabPageWinForms()
+        Me.btnAbort = New Bridalio.Windows.Forms.BxGdiButton()
+        Me.btnOK = New Bridalio.Windows.Forms.BxGdiButton()
+        Me.btnReset = New Bridalio.Windows.Forms.BxGdiButton()
+        Me.Panel2 = New Bridalio.Windows.Forms.BxPanel()
+        Me.BxGroupBox3.SuspendLayout()
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.BxWinFormsTabcontrol1.SuspendLayout()
+        Me.TabPageChipOptions.SuspendLayout()
+        Me.TabPageISP.SuspendLayout()
+        Me.TabPageSplit.SuspendLayout()
+        Me.Panel2.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'BxGroupBox3
+        '
+        Me.BxGroupBox3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.BxGroupBox3.BackColor = System.Drawing.SystemColors.Window
+        Me.BxGroupBox3.BorderLineColor1 = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.BxGroupBox3.BorderLineColor2 = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.BxGroupBox3.BorderStyle = Bridalio.Windows.Forms.BxGroupBox.BorderStyleEnum.Standard
+        Me.BxGroupBox3.Controls.Add(Me.PictureBox1)
+        Me.BxGroupBox3.Controls.Add(Me.R_Fourth)
+        Me.BxGroupBox3.Controls.Add(Me.R_Even)
+        Me.BxGroupBox3.Controls.Add(Me.R_Odd)
+        Me.BxGroupBox3.Controls.Add(Me.PictureBox2)
+        Me.BxGroupBox3.Controls.Add(Me.R_All)
+        Me.BxGroupBox3.Controls.Add(Me.PictureBox3)
+        Me.BxGroupBox3.Controls.Add(Me.R_First)
+        Me.BxGroupBox3.Controls.Add(Me.R_Third)
+        Me.BxGroupBox3.Controls.Add(Me.R_Second)
+        Me.BxGroupBox3.Location = New System.Drawing.Point(0, 0)
+        Me.BxGroupBox3.Name = "BxGroupBox3"
+        Me.BxGroupBox3.Size = New System.Drawing.Size(560, 317)
+        Me.BxGroupBox3.TabIndex = 11
+        Me.BxGroupBox3.TabStop = False
+        Me.BxGroupBox3.Text = "Split Optionen"
+        Me.BxGroupBox3.TextStringID = 200
+        Me.BxGroupBox3.TextWithColon = False
+        '
+        'PictureBox1
+        '
+        Me.PictureBox1.Image = My.Resources.Images.Split_All
+        Me.PictureBox1.Location = New System.Drawing.Point(6, 19)
+        Me.PictureBox1.Name = "PictureBox1"
+        Me.PictureBox1.Size = New System.Drawing.Size(108, 71)
+        Me.PictureBox1.TabIndex = 3
+        Me.PictureBox1.TabStop = False
+        '
+        'R_Fourth
+        '
+        Me.R_Fourth.AutoSize = True
+        Me.R_Fourth.Location = New System.Drawing.Point(120, 221)
+        Me.R_Fourth.Name = "R_Fourth"
+        Me.R_Fourth.Size = New System.Drawing.Size(147, 17)
+        Me.R_Fourth.TabIndex = 26
+        Me.R_Fourth.Tag = ""
+        Me.R_Fourth.Text = "Vierte von vier (3, 7, 11...)"
+        Me.R_Fourth.TextStringID = 104
+        Me.R_Fourth.TextWithColon = False
+        Me.R_Fourth.UseVisualStyleBackColor = True
+        '
+        'R_Even
+        '
+        Me.R_Even.AutoSize = True
+        Me.R_Even.Location = New System.Drawing.Point(120, 98)
+        Me.R_Even.Name = "R_Even"
+        Me.R_Even.Size = New System.Drawing.Size(108, 17)
+        Me.R_Even.TabIndex = 21
+        Me.R_Even.Tag = ""
+        Me.R_Even.Text = "Gerade (0, 2, 4...)"
+        Me.R_Even.TextStringID = 100
+        Me.R_Even.TextWithColon = False
+        Me.R_Even.UseVisualStyleBackColor = True
+        '
+        'R_Odd
+        '
+        Me.R_Odd.AutoSize = True
+        Me.R_Odd.Location = New System.Drawing.Point(120, 140)
+        Me.R_Odd.Name = "R_Odd"
+        Me.R_Odd.Size = New System.Drawing.Size(120, 17)
+        Me.R_Odd.TabIndex = 22
+        Me.R_Odd.Tag = ""
+        Me.R_Odd.Text = "Ungerade (1, 3, 5...)"
+        Me.R_Odd.TextStringID = 146
+        Me.R_Odd.TextWithColon = False
+        Me.R_Odd.UseVisualStyleBackColor = True
+        '
+        'PictureBox2
+        '
+        Me.PictureBox2.Image = My.Resources.Images.Split_32Bit
+        Me.PictureBox2.Location = New System.Drawing.Point(6, 173)
+        Me.PictureBox2.Name = "PictureBox2"
+        Me.PictureBox2.Size = New System.Drawing.Size(108, 71)
+        Me.PictureBox2.TabIndex = 4
+        Me.PictureBox2.TabStop = False
+        '
+        'R_All
+        '
+        Me.R_All.AutoSize = True
+        Me.R_All.Checked = True
+        Me.R_All.Location = New System.Drawing.Point(120, 19)
+        Me.R_All.Name = "R_All"
+        Me.R_All.Size = New System.Drawing.Size(131, 17)
+        Me.R_All.TabIndex = 20
+        Me.R_All.TabStop = True
+        Me.R_All.Tag = ""
+        Me.R_All.Text = "Alle Bytes (0, 1, 2, 3...)"
+        Me.R_All.TextStringID = 50
+        Me.R_All.TextWithColon = False
+        Me.R_All.UseVisualStyleBackColor = True
+        '
+        'PictureBox3
+        '
+        Me.PictureBox3.Image = My.Resources.Images.Split_16Bit
+        Me.PictureBox3.Location = New System.Drawing.Point(6, 96)
+        Me.PictureBox3.Name = "PictureBox3"
+        Me.PictureBox3.Size = New System.Drawing.Size(108, 71)
+        Me.PictureBox3.TabIndex = 5
+        Me.PictureBox3.TabStop = False
+        '
+        'R_First
+        '
+        Me.R_First.AutoSize = True
+        Me.R_First.Location = New System.Drawing.Point(120, 173)
+        Me.R_First.Name = "R_First"
+        Me.R_First.Size = New System.Drawing.Size(138, 17)
+        Me.R_First.TabIndex = 23
+        Me.R_First.Tag = ""
+        Me.R_First.Text = "Erste von vier (0, 4, 8...)"
+        Me.R_First.TextStringID = 103
+        Me.R_First.TextWithColon = False
+        Me.R_First.UseVisualStyleBackColor = True
+        '
+        'R_Third
+        '
+        Me.R_Third.AutoSize = True
+        Me.R_Third.Location = New System.Drawing.Point(120, 205)
+        Me.R_Third.Name = "R_Third"
+        Me.R_Third.Size = New System.Drawing.Size(145, 17)
+        Me.R_Third.TabIndex = 25
+        Me.R_Third.Tag = ""
+        Me.R_Third.Text = "Dritte von vier (2, 6, 10...)"
+        Me.R_Third.TextStringID = 207
+        Me.R_Third.TextWithColon = False
+        Me.R_Third.UseVisualStyleBackColor = True
+        '
+        'R_Second
+        '
+        Me.R_Second.AutoSize = True
+        Me.R_Second.Location = New System.Drawing.Point(120, 189)
+        Me.R_Second.Name = "R_Second"
+        Me.R_Second.Size = New System.Drawing.Size(146, 17)
+        Me.R_Second.TabIndex = 24
+        Me.R_Second.Tag = ""
+        Me.R_Second.Text = "Zweite von vier (1, 5, 9...)"
+        Me.R_Second.TextStringID = 186
+        Me.R_Second.TextWithColon = False
+        Me.R_Second.UseVisualStyleBackColor = True
+        '
+        'Panel1
+        '
+        Me.Panel1.AutoScroll = True
+        Me.Panel1.BackColor = System.Drawing.SystemColors.Window
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel1.Location = New System.Drawing.Point(3, 3)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(560, 317)
+        Me.Panel1.TabIndex = 0
+        '
+        'BxWinFormsTabcontrol1
+        '
+        Me.BxWinFormsTabcontrol1.Controls.Add(Me.TabPageChipOptions)
+        Me.BxWinFormsTabcontrol1.Controls.Add(Me.TabPageISP)
+        Me.BxWinFormsTabcontrol1.Controls.Add(Me.TabPageSplit)
+        Me.BxWinFormsTabcontrol1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.BxWinFormsTabcontrol1.Location = New System.Drawing.Point(0, 0)
+        Me.BxWinFormsTabcontrol1.Name = "BxWinFormsTabcontrol1"
+        Me.BxWinFormsTabcontrol1.SelectedIndex = 0
+        Me.BxWinFormsTabcontrol1.Size = New System.Drawing.Size(574, 352)
+        Me.BxWinFormsTabcontrol1.TabIndex = 0
+        '
+        'TabPageChipOptions
+        '
+        Me.TabPageChipOptions.Controls.Add(Me.Panel1)
+        Me.TabPageChipOptions.Location = New System.Drawing.Point(4, 25)
+        Me.TabPageChipOptions.Name = "TabPageChipOptions"
+        Me.TabPageChipOptions.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPageChipOptions.Size = New System.Drawing.Size(566, 323)
+        Me.TabPageChipOptions.TabIndex = 0
+        Me.TabPageChipOptions.Text = "Chip spezifische Optionen"
+        Me.TabPageChipOptions.TextStringID = 1166
+        Me.TabPageChipOptions.UseVisualStyleBackColor = True
+        '
+        'TabPageISP
+        '
+        Me.TabPageISP.Controls.Add(Me.IspChipControl)
+        Me.TabPageISP.Location = New System.Drawing.Point(4, 25)
+        Me.TabPageISP.Name = "TabPageISP"
+        Me.TabPageISP.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPageISP.Size = New System.Drawing.Size(566, 323)
+        Me.TabPageISP.TabIndex = 1
+        Me.TabPageISP.Text = "ISP Optionen"
+        Me.TabPageISP.TextStringID = 1858
+        Me.TabPageISP.UseVisualStyleBackColor = True
+        '
+        'IspChipControl
+        '
+        Me.IspChipControl.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.IspChipControl.Location = New System.Drawing.Point(3, 3)
+        Me.IspChipControl.Name = "IspChipControl"
+        Me.IspChipControl.Size = New System.Drawing.Size(560, 317)
+        Me.IspChipControl.TabIndex = 0
+        '
+        'TabPageSplit
+        '
+        Me.TabPageSplit.Controls.Add(Me.BxGroupBox3)
+        Me.TabPageSplit.Location = New System.Drawing.Point(4, 25)
+        Me.TabPageSplit.Name = "TabPageSplit"
+        Me.TabPageSplit.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPageSplit.Size = New System.Drawing.Size(566, 323)
+        Me.TabPageSplit.TabIndex = 2
+        Me.TabPageSplit.Text = "Split Optionen"
+        Me.TabPageSplit.TextStringID = 200
+        Me.TabPageSplit.UseVisualStyleBackColor = True
+        '
+        'btnAbort
+        '
+        Me.btnAbort.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnAbort.BackColor = System.Drawing.Color.Transparent
+        Me.btnAbort.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnAbort.FakeEnabled = False
+        Me.btnAbort.Image = Nothing
+        Me.btnAbort.Location = New System.Drawing.Point(457, 13)
+        Me.btnAbort.Name = "btnAbort"
+        Me.btnAbort.RaiseClickedOnButtonClicked = False
+        Me.btnAbort.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
+        Me.btnAbort.Size = New System.Drawing.Size(105, 30)
+        Me.btnAbort.TabIndex = 202
+        Me.btnAbort.TextAreaPadding = New System.Windows.Forms.Padding(0)
+        Me.btnAbort.TextStringID = 544
+        Me.btnAbort.TextWithColon = False
+        Me.btnAbort.Title = Nothing
+        Me.btnAbort.TitleColor = System.Drawing.SystemColors.WindowText
+        '
+        'btnOK
+        '
+        Me.btnOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnOK.BackColor = System.Drawing.Color.Transparent
+        Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.btnOK.FakeEnabled = False
+        Me.btnOK.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnOK.Image = Nothing
+        Me.btnOK.Location = New System.Drawing.Point(346, 13)
+        Me.btnOK.Name = "btnOK"
+        Me.btnOK.RaiseClickedOnButtonClicked = False
+        Me.btnOK.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
+        Me.btnOK.Size = New System.Drawing.Size(105, 30)
+        Me.btnOK.TabIndex = 201
+        Me.btnOK.TextAreaPadding = New System.Windows.Forms.Padding(0)
+        Me.btnOK.TextStringID = 148
+        Me.btnOK.TextWithColon = False
+        Me.btnOK.Title = Nothing
+        Me.btnOK.TitleColor = System.Drawing.SystemColors.WindowText
+        '
+        'btnReset
+        '
+        Me.btnReset.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnReset.BackColor = System.Drawing.Color.Transparent
+        Me.btnReset.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.btnReset.FakeEnabled = False
+        Me.btnReset.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnReset.Image = Nothing
+        Me.btnReset.Location = New System.Drawing.Point(12, 13)
+        Me.btnReset.Name = "btnReset"
+        Me.btnReset.RaiseClickedOnButtonClicked = False
+        Me.btnReset.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
+        Me.btnReset.Size = New System.Drawing.Size(105, 30)
+        Me.btnReset.TabIndex = 203
+        Me.btnReset.TextAreaPadding = New System.Windows.Forms.Padding(0)
+        Me.btnReset.TextStringID = 1838
+        Me.btnReset.TextWithColon = False
+        Me.btnReset.Title = Nothing
+        Me.btnReset.TitleColor = System.Drawing.SystemColors.WindowText
+        '
+        'Panel2
+        '
+        Me.Panel2.Controls.Add(Me.btnReset)
+        Me.Panel2.Controls.Add(Me.btnAbort)
+        Me.Panel2.Controls.Add(Me.btnOK)
+        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel2.Location = New System.Drawing.Point(0, 352)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.PaintBackgroundGradient = False
+        Me.Panel2.PaintTopBorder = True
+        Me.Panel2.Size = New System.Drawing.Size(574, 55)
+        Me.Panel2.TabIndex = 0
+        '
+        'BxChipOptions
+        '
+        Me.AcceptButton = Me.btnOK
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.btnAbort
+        Me.ClientSize = New System.Drawing.Size(574, 407)
+        Me.Controls.Add(Me.BxWinFormsTabcontrol1)
+        Me.Controls.Add(Me.Panel2)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "BxChipOptions"
+        Me.ShowIcon = False
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Chip Options"
+        Me.BxGroupBox3.ResumeLayout(False)
+        Me.BxGroupBox3.PerformLayout()
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.BxWinFormsTabcontrol1.ResumeLayout(False)
+        Me.TabPageChipOptions.ResumeLayout(False)
+        Me.TabPageISP.ResumeLayout(False)
+        Me.TabPageSplit.ResumeLayout(False)
+        Me.Panel2.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents BxGroupBox3 As Bridalio.Windows.Forms.BxGroupBox
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Private WithEvents R_Fourth As Bridalio.Windows.Forms.BxRadioButton
+    Private WithEvents R_Even As Bridalio.Windows.Forms.BxRadioButton
+    Private WithEvents R_Odd As Bridalio.Windows.Forms.BxRadioButton
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Private WithEvents R_All As Bridalio.Windows.Forms.BxRadioButton
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Private WithEvents R_First As Bridalio.Windows.Forms.BxRadioButton
+    Private WithEvents R_Third As Bridalio.Windows.Forms.BxRadioButton
+    Private WithEvents R_Second As Bridalio.Windows.Forms.BxRadioButton
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents btnAbort As Bridalio.Windows.Forms.BxGdiButton
+    Friend WithEvents btnOK As Bridalio.Windows.Forms.BxGdiButton
+    Friend WithEvents btnReset As Bridalio.Windows.Forms.BxGdiButton
+    Friend WithEvents IspChipControl As BxISPControl
+    Friend WithEvents Panel2 As Bridalio.Windows.Forms.BxPanel
+    Friend WithEvents BxWinFormsTabcontrol1 As Bridalio.Windows.Forms.BxWinFormsTabcontrol
+    Friend WithEvents TabPageChipOptions As Bridalio.Windows.Forms.BxTabPageWinForms
+    Friend WithEvents TabPageISP As Bridalio.Windows.Forms.BxTabPageWinForms
+    Friend WithEvents TabPageSplit As Bridalio.Windows.Forms.BxTabPageWinForms
+End Class
+End Namespace

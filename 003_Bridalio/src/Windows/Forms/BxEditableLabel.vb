@@ -1,0 +1,124 @@
+Imports System.ComponentModel
+Imports System.Runtime.InteropServices
+
+Namespace Windows.Forms
+    <System.ComponentModel.Designer(GetType(BxEditableLabelDesigner))> _
+    <System.Runtime.InteropServices.ComVisible(True)> _
+    Public Class BxEditableLabel
+
+        Public Event LabelClicked As EventHandler
+        Public Event LabelTextChanged As EventHandler
+        Private myEditFlag As Boolean
+
+        Public ReadOnly Property IsEditing() As Boolean
+            Get
+                Return myEditFlag
+            End Get
+        End Property
+
+        Private Sub Label1_SizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label1.SizeChanged
+            ' The label's top offset is repeated as a bottom margin. For example, Y 3 and height
+            ' 13 give a height of 19.
+            Me.Height = Label1.Height + 2 * Label1.Location.Y
+        End Sub
+
+        ''' <summary>
+        ''' Text reads and writes the label, not the hidden text box.
+        ''' </summary>
+        Public Shadows Property Text() As String
+            Get
+                Return Label1.Text
+            End Get
+            Set(ByVal value As String)
+                Label1.Text = value
+            End Set
+        End Property
+
+        Private Sub Label1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label1.DoubleClick
+            BeginEdit()
+        End Sub
+
+        ''' <summary>
+        ''' Calling this while already editing does nothing, so text typed in the box is not
+        ''' overwritten.
+        ''' </summary>
+        Public Sub BeginEdit()
+            If Not myEditFlag Then
+                Label1.Visible = False
+                TextBox1.Text = Label1.Text
+                TextBox1.Visible = True
+                TextBox1.Focus()
+                myEditFlag = True
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' LabelTextChanged is raised on every accepted edit, even if the text is unchanged.
+        ''' </summary>
+        Public Sub AcceptChanges()
+            If myEditFlag Then
+                Label1.Text = TextBox1.Text
+                TextBox1.Visible = False
+                Label1.Visible = True
+                myEditFlag = False
+                RaiseEvent LabelTextChanged(Me, EventArgs.Empty)
+            End If
+        End Sub
+
+        Public Sub CancelEdit()
+            If myEditFlag Then
+                TextBox1.Visible = False
+                Label1.Visible = True
+                myEditFlag = False
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Moving focus away from the box commits the edit.
+        ''' </summary>
+        Private Sub TextBox1_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.Leave
+            AcceptChanges()
+        End Sub
+
+        ''' <summary>
+        ''' Enter commits the edit and Escape discards it.
+        ''' </summary>
+        Private Sub TextBox1_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyUp
+            If e.KeyCode = Keys.Enter Then
+                AcceptChanges()
+            ElseIf e.KeyCode = Keys.Escape Then
+                CancelEdit()
+            End If
+        End Sub
+
+        Private Sub Label1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label1.Click
+            RaiseEvent LabelClicked(Me, e)
+        End Sub
+
+        Public Sub New()
+            MyBase.New()
+
+            InitializeComponent()
+            ' This gives 13 + 3 = 16 with no bottom margin, unlike the SizeChanged formula.
+            Me.Height = Label1.Height + Label1.Location.Y
+        End Sub
+
+    End Class
+
+    <System.Runtime.InteropServices.ComVisible(True)> _
+    Public Class BxEditableLabelDesigner
+        Inherits System.Windows.Forms.Design.ControlDesigner
+
+        Public Sub New()
+
+        End Sub
+
+        Public Overrides ReadOnly Property SelectionRules() As System.Windows.Forms.Design.SelectionRules
+            Get
+                ' Height follows the label's size, so the designer does not offer bottom resizing.
+                Return MyBase.SelectionRules And Not System.Windows.Forms.Design.SelectionRules.BottomSizeable
+            End Get
+        End Property
+    End Class
+
+End Namespace

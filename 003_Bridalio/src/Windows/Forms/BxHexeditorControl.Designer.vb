@@ -1,0 +1,301 @@
+Imports Bridalio.Shared.BX_CORE_DLL
+Imports Bridalio.Shared.BxTypes
+Imports SOLNOZO.SandBar
+Imports System.ComponentModel
+Imports Bridalio.Shared
+
+Namespace Windows.Forms
+    Partial Class BxHexeditorControl
+        Inherits System.Windows.Forms.UserControl
+
+        'UserControl overrides dispose to clean up the component list.
+        <System.Diagnostics.DebuggerNonUserCode()> _
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            Try
+                If disposing Then
+                    If Not (components Is Nothing) Then
+                        components.Dispose()
+                    End If
+                End If
+            Finally
+                MyBase.Dispose(disposing)
+            End Try
+        End Sub
+
+        'Required by the Windows Form Designer
+        Private components As System.ComponentModel.IContainer
+
+        'NOTE: The following procedure is required by the Windows Form Designer
+        'It can be modified using the Windows Form Designer.  
+        'Do not modify it using the code editor.
+        <System.Diagnostics.DebuggerStepThrough()> _
+        Private Sub InitializeComponent()
+            Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(BxHexeditorControl))
+            Me.BxBinaryDocument1 = New Bridalio.Shared.BXIO.BxBinaryDocument
+            Me.ToolBar1 = New SOLNOZO.SandBar.ToolBar
+            Me.DecreaseWidthButton = New SOLNOZO.SandBar.ButtonItem
+            Me.IncreaseWidthButton = New SOLNOZO.SandBar.ButtonItem
+            Me.Block8BitButton = New SOLNOZO.SandBar.ButtonItem
+            Me.Block16BitButton = New SOLNOZO.SandBar.ButtonItem
+            Me.Block32BitButton = New SOLNOZO.SandBar.ButtonItem
+            Me.Block64BitButton = New SOLNOZO.SandBar.ButtonItem
+            Me.ByteOrderButton = New SOLNOZO.SandBar.ButtonItem
+            Me.DecreaseLineIndentButton = New SOLNOZO.SandBar.ButtonItem
+            Me.IncreaseLineIndentButton = New SOLNOZO.SandBar.ButtonItem
+            Me.DropDownMenuItem1 = New SOLNOZO.SandBar.DropDownMenuItem
+            Me.LeftViewHexButton = New SOLNOZO.SandBar.MenuButtonItem
+            Me.LeftViewDecButton = New SOLNOZO.SandBar.MenuButtonItem
+            Me.LeftViewTextButton = New SOLNOZO.SandBar.MenuButtonItem
+            Me.LeftViewBarsButton = New SOLNOZO.SandBar.MenuButtonItem
+            Me.LeftViewProcentButton = New SOLNOZO.SandBar.MenuButtonItem
+            Me.LeftViewDeltaButton = New SOLNOZO.SandBar.MenuButtonItem
+            Me.DropDownMenuItem2 = New SOLNOZO.SandBar.DropDownMenuItem
+            Me.RightViewHexButton = New SOLNOZO.SandBar.MenuButtonItem
+            Me.RightViewDecButton = New SOLNOZO.SandBar.MenuButtonItem
+            Me.RightViewTextButton = New SOLNOZO.SandBar.MenuButtonItem
+            Me.RightViewBarsButton = New SOLNOZO.SandBar.MenuButtonItem
+            Me.RightViewProcentButton = New SOLNOZO.SandBar.MenuButtonItem
+            Me.RightViewDeltaButton = New SOLNOZO.SandBar.MenuButtonItem
+            Me.ShowLeadingZeros = New SOLNOZO.SandBar.ButtonItem
+            Me.GotoFirstNotFFByteButton = New SOLNOZO.SandBar.ButtonItem
+            Me.GotoPreviousNotFFButton = New SOLNOZO.SandBar.ButtonItem
+            Me.GotoNextNotFFByteButton = New SOLNOZO.SandBar.ButtonItem
+            Me.GotoLastNotFFByteButton = New SOLNOZO.SandBar.ButtonItem
+            Me.Dasm51Button = New SOLNOZO.SandBar.ButtonItem
+            Me.ButtonItem1 = New SOLNOZO.SandBar.ButtonItem
+            Me.BxHexeditor1 = New BxHexeditor
+            Me.SuspendLayout()
+            '
+            'BxBinaryDocument1
+            '
+            Me.BxBinaryDocument1.FillValue = 255
+            Me.BxBinaryDocument1.Position = 0
+            '
+            'ToolBar1
+            '
+            Me.ToolBar1.Guid = New System.Guid("74bb183d-a509-4f58-ae2c-38425e20ec05")
+            Me.ToolBar1.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.DecreaseWidthButton, Me.IncreaseWidthButton, Me.Block8BitButton, Me.Block16BitButton, Me.Block32BitButton, Me.Block64BitButton, Me.ByteOrderButton, Me.DecreaseLineIndentButton, Me.IncreaseLineIndentButton, Me.DropDownMenuItem1, Me.DropDownMenuItem2, Me.ShowLeadingZeros, Me.GotoFirstNotFFByteButton, Me.GotoPreviousNotFFButton, Me.GotoNextNotFFByteButton, Me.GotoLastNotFFByteButton, Me.Dasm51Button, Me.ButtonItem1})
+            Me.ToolBar1.Location = New System.Drawing.Point(0, 0)
+            Me.ToolBar1.Name = "ToolBar1"
+            Me.ToolBar1.Size = New System.Drawing.Size(663, 24)
+            Me.ToolBar1.TabIndex = 1
+            Me.ToolBar1.Text = "ToolBar1"
+            '
+            'DecreaseWidthButton
+            '
+            Me.DecreaseWidthButton.Image = My.Resources.Resources.Indent_Dec16
+            '
+            'IncreaseWidthButton
+            '
+            Me.IncreaseWidthButton.Image = My.Resources.Resources.Indent_Inc16
+            '
+            'Block8BitButton
+            '
+            Me.Block8BitButton.BeginGroup = True
+            Me.Block8BitButton.Checked = True
+            Me.Block8BitButton.Image = My.Resources.Resources.Block_Byte16
+            '
+            'Block16BitButton
+            '
+            Me.Block16BitButton.Image = My.Resources.Resources.Block_Word16
+            '
+            'Block32BitButton
+            '
+            Me.Block32BitButton.Image = My.Resources.Resources.Block_DWord16
+            '
+            'Block64BitButton
+            '
+            Me.Block64BitButton.Image = My.Resources.Resources.Block_QWord16
+            '
+            'ByteOrderButton
+            '
+            Me.ByteOrderButton.BeginGroup = True
+            Me.ByteOrderButton.Image = My.Resources.Resources.byteorder_greyed
+            '
+            'DecreaseLineIndentButton
+            '
+            Me.DecreaseLineIndentButton.BeginGroup = True
+            Me.DecreaseLineIndentButton.Image = My.Resources.Resources.offset_dedent
+            '
+            'IncreaseLineIndentButton
+            '
+            Me.IncreaseLineIndentButton.Image = My.Resources.Resources.offset_indent
+            '
+            'DropDownMenuItem1
+            '
+            Me.DropDownMenuItem1.Image = My.Resources.Resources.Text_Left_Side
+            Me.DropDownMenuItem1.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.LeftViewHexButton, Me.LeftViewDecButton, Me.LeftViewTextButton, Me.LeftViewBarsButton, Me.LeftViewProcentButton, Me.LeftViewDeltaButton})
+            '
+            'LeftViewHexButton
+            '
+            Me.LeftViewHexButton.Image = My.Resources.Resources.view_hex
+            Me.LeftViewHexButton.Text = "Hex"
+            '
+            'LeftViewDecButton
+            '
+            Me.LeftViewDecButton.Image = My.Resources.Resources.view_dec
+            Me.LeftViewDecButton.Text = "Dez"
+            '
+            'LeftViewTextButton
+            '
+            Me.LeftViewTextButton.Image = My.Resources.Resources.text
+            Me.LeftViewTextButton.Text = "Text"
+            '
+            'LeftViewBarsButton
+            '
+            Me.LeftViewBarsButton.Image = My.Resources.Resources.View_Bars
+            Me.LeftViewBarsButton.Text = "Bars"
+            '
+            'LeftViewProcentButton
+            '
+            Me.LeftViewProcentButton.Image = My.Resources.Resources.view_procent
+            Me.LeftViewProcentButton.Text = "Prozent"
+            '
+            'LeftViewDeltaButton
+            '
+            Me.LeftViewDeltaButton.Image = My.Resources.Resources.view_delta
+            Me.LeftViewDeltaButton.Text = "Delta"
+            '
+            'DropDownMenuItem2
+            '
+            Me.DropDownMenuItem2.Image = My.Resources.Resources.Text_Right_Side
+            Me.DropDownMenuItem2.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.RightViewHexButton, Me.RightViewDecButton, Me.RightViewTextButton, Me.RightViewBarsButton, Me.RightViewProcentButton, Me.RightViewDeltaButton})
+            '
+            'RightViewHexButton
+            '
+            Me.RightViewHexButton.Image = My.Resources.Resources.view_hex
+            Me.RightViewHexButton.Text = "Hex"
+            '
+            'RightViewDecButton
+            '
+            Me.RightViewDecButton.Image = My.Resources.Resources.view_dec
+            Me.RightViewDecButton.Text = "Dec"
+            '
+            'RightViewTextButton
+            '
+            Me.RightViewTextButton.Image = My.Resources.Resources.text
+            Me.RightViewTextButton.Text = "Text"
+            '
+            'RightViewBarsButton
+            '
+            Me.RightViewBarsButton.Image = My.Resources.Resources.View_Bars
+            Me.RightViewBarsButton.Text = "Bars"
+            '
+            'RightViewProcentButton
+            '
+            Me.RightViewProcentButton.Image = My.Resources.Resources.view_procent
+            Me.RightViewProcentButton.Text = "Procent"
+            '
+            'RightViewDeltaButton
+            '
+            Me.RightViewDeltaButton.Image = My.Resources.Resources.view_delta
+            Me.RightViewDeltaButton.Text = "Delta"
+            '
+            'ShowLeadingZeros
+            '
+            Me.ShowLeadingZeros.Image = My.Resources.Resources.Text_Show_Leading_Zeros
+            '
+            'GotoFirstNotFFByteButton
+            '
+            Me.GotoFirstNotFFByteButton.BeginGroup = True
+            Me.GotoFirstNotFFByteButton.Image = My.Resources.Resources.first_not_ff_16x16
+            '
+            'GotoPreviousNotFFButton
+            '
+            Me.GotoPreviousNotFFButton.Image = My.Resources.Resources.previous_not_ff_16x16
+            '
+            'GotoNextNotFFByteButton
+            '
+            Me.GotoNextNotFFByteButton.Image = CType(resources.GetObject("GotoNextNotFFByteButton.Image"), System.Drawing.Image)
+            '
+            'GotoLastNotFFByteButton
+            '
+            Me.GotoLastNotFFByteButton.Image = My.Resources.Resources.last_not_ff_16x16
+            '
+            'Dasm51Button
+            '
+            Me.Dasm51Button.BeginGroup = True
+            Me.Dasm51Button.Enabled = False
+            Me.Dasm51Button.Image = My.Resources.Resources.asm_16x16
+            Me.Dasm51Button.Visible = False
+            '
+            'ButtonItem1
+            '
+            Me.ButtonItem1.Text = "Content"
+            Me.ButtonItem1.Visible = False
+            '
+            'BxHexeditor1
+            '
+            Me.BxHexeditor1.ByteOrder = Bridalio.Shared.BxTypes.BxByteOrder.BigEndian
+            Me.BxHexeditor1.Cursor = System.Windows.Forms.Cursors.Default
+            Me.BxHexeditor1.DisplayAddressesAsHexnumbers = True
+            Me.BxHexeditor1.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.BxHexeditor1.Font = New System.Drawing.Font("Courier New", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+            Me.BxHexeditor1.LeftEditorType = Bridalio.Shared.UIViewType.ByteEdit
+            Me.BxHexeditor1.Location = New System.Drawing.Point(0, 24)
+            Me.BxHexeditor1.MaximumBarValue = 255
+            Me.BxHexeditor1.MinimumBarValue = 0
+            Me.BxHexeditor1.Mode = Bridalio.Shared.HexeditorMode.Normal
+            Me.BxHexeditor1.ModificationBackcolor = System.Drawing.Color.Transparent
+            Me.BxHexeditor1.ModificationForecolor = System.Drawing.Color.DarkRed
+            Me.BxHexeditor1.Name = "BxHexeditor1"
+            Me.BxHexeditor1.PaintContentAreas = False
+            Me.BxHexeditor1.Readonly = False
+            Me.BxHexeditor1.RightEditorType = Bridalio.Shared.UIViewType.TextByte
+            Me.BxHexeditor1.SelectedText = ""
+            Me.BxHexeditor1.ShowLeadingZeros = True
+            Me.BxHexeditor1.ShowOffsetInsteadOfAddresses = False
+            Me.BxHexeditor1.Size = New System.Drawing.Size(663, 341)
+            Me.BxHexeditor1.TabIndex = 0
+            Me.BxHexeditor1.Text = ""
+            Me.BxHexeditor1.TopLine = 0
+            Me.BxHexeditor1.WordsPerLine = 16
+            '
+            'BxHexeditorControl
+            '
+            Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+            Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+            Me.Controls.Add(Me.BxHexeditor1)
+            Me.Controls.Add(Me.ToolBar1)
+            Me.Name = "BxHexeditorControl"
+            Me.Size = New System.Drawing.Size(663, 365)
+            Me.ResumeLayout(False)
+
+        End Sub
+
+        Friend WithEvents BxHexeditor1 As BxHexeditor
+        Friend WithEvents ToolBar1 As SOLNOZO.SandBar.ToolBar
+        Friend WithEvents DecreaseWidthButton As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents Block32BitButton As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents Block8BitButton As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents Block64BitButton As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents Block16BitButton As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents IncreaseWidthButton As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents ByteOrderButton As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents DecreaseLineIndentButton As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents IncreaseLineIndentButton As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents DropDownMenuItem1 As SOLNOZO.SandBar.DropDownMenuItem
+        Friend WithEvents LeftViewHexButton As SOLNOZO.SandBar.MenuButtonItem
+        Friend WithEvents LeftViewDecButton As SOLNOZO.SandBar.MenuButtonItem
+        Friend WithEvents LeftViewTextButton As SOLNOZO.SandBar.MenuButtonItem
+        Friend WithEvents LeftViewProcentButton As SOLNOZO.SandBar.MenuButtonItem
+        Friend WithEvents LeftViewDeltaButton As SOLNOZO.SandBar.MenuButtonItem
+        Friend WithEvents DropDownMenuItem2 As SOLNOZO.SandBar.DropDownMenuItem
+        Friend WithEvents RightViewHexButton As SOLNOZO.SandBar.MenuButtonItem
+        Friend WithEvents RightViewDecButton As SOLNOZO.SandBar.MenuButtonItem
+        Friend WithEvents RightViewTextButton As SOLNOZO.SandBar.MenuButtonItem
+        Friend WithEvents RightViewProcentButton As SOLNOZO.SandBar.MenuButtonItem
+        Friend WithEvents RightViewDeltaButton As SOLNOZO.SandBar.MenuButtonItem
+        Friend WithEvents LeftViewBarsButton As SOLNOZO.SandBar.MenuButtonItem
+        Friend WithEvents RightViewBarsButton As SOLNOZO.SandBar.MenuButtonItem
+        Friend WithEvents ShowLeadingZeros As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents GotoFirstNotFFByteButton As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents GotoNextNotFFByteButton As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents GotoLastNotFFByteButton As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents GotoPreviousNotFFButton As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents Dasm51Button As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents ButtonItem1 As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents BxBinaryDocument1 As Bridalio.Shared.BXIO.BxBinaryDocument
+
+    End Class
+End Namespace

@@ -1,0 +1,195 @@
+Namespace Windows.Forms
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class BxHexeditorInsertBytesDialog
+    Inherits BxCustomForm
+
+    'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Wird vom Windows Form-Designer benötigt.
+    Private components As System.ComponentModel.IContainer
+
+    'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
+    'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
+    'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.BxLabel3 = New BxLabel()
+        Me.QuantityNumber = New BxNumberBox()
+        Me.BxLabel2 = New BxLabel()
+        Me.ValueNumber = New BxNumberBox()
+        Me.BxLabel1 = New BxLabel()
+        Me.DescriptionLabel = New BxLabel()
+        Me.BxGdiButton1 = New BxGdiButton()
+        Me.BxGdiButton2 = New BxGdiButton()
+        Me.SuspendLayout()
+        '
+        'BxLabel3
+        '
+        Me.BxLabel3.AutoSize = True
+        Me.BxLabel3.Location = New System.Drawing.Point(12, 76)
+        Me.BxLabel3.Name = "BxLabel3"
+        Me.BxLabel3.Size = New System.Drawing.Size(45, 13)
+        Me.BxLabel3.SkipEvents = False
+        Me.BxLabel3.TabIndex = 5
+        Me.BxLabel3.Text = "Anzahl: "
+        Me.BxLabel3.TextStringID = 1542
+        Me.BxLabel3.TextWithColon = True
+        '
+        'QuantityNumber
+        '
+        Me.QuantityNumber.AllowMinus = False
+        Me.QuantityNumber.BackColor = System.Drawing.SystemColors.Window
+        Me.QuantityNumber.CurrentBase = BxAllowedNumberBase.Decimal
+        Me.QuantityNumber.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.QuantityNumber.IntegerValue = 1024
+        Me.QuantityNumber.Location = New System.Drawing.Point(15, 92)
+        Me.QuantityNumber.LongValue = CType(1024, Long)
+        Me.QuantityNumber.Maximum = CType(68719476736, ULong)
+        Me.QuantityNumber.MaximumSize = New System.Drawing.Size(5000, 20)
+        Me.QuantityNumber.Minimum = CType(-2147483648, Long)
+        Me.QuantityNumber.MinimumIsNegative = True
+        Me.QuantityNumber.MinimumSize = New System.Drawing.Size(100, 20)
+        Me.QuantityNumber.Name = "QuantityNumber"
+        Me.QuantityNumber.NumberText = "1024"
+        Me.QuantityNumber.SelectionLength = 0
+        Me.QuantityNumber.SelectionStart = 0
+        Me.QuantityNumber.Size = New System.Drawing.Size(285, 20)
+        Me.QuantityNumber.TabIndex = 4
+        Me.QuantityNumber.Value = CType(1024, ULong)
+        '
+        'BxLabel2
+        '
+        Me.BxLabel2.AutoSize = True
+        Me.BxLabel2.Location = New System.Drawing.Point(12, 120)
+        Me.BxLabel2.Name = "BxLabel2"
+        Me.BxLabel2.Size = New System.Drawing.Size(30, 13)
+        Me.BxLabel2.SkipEvents = False
+        Me.BxLabel2.TabIndex = 3
+        Me.BxLabel2.Text = "Wert"
+        Me.BxLabel2.TextStringID = 1002
+        '
+        'ValueNumber
+        '
+        Me.ValueNumber.AllowMinus = False
+        Me.ValueNumber.BackColor = System.Drawing.SystemColors.Window
+        Me.ValueNumber.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.ValueNumber.IntegerValue = 255
+        Me.ValueNumber.Location = New System.Drawing.Point(15, 136)
+        Me.ValueNumber.LongValue = CType(255, Long)
+        Me.ValueNumber.Maximum = CType(255, ULong)
+        Me.ValueNumber.MaximumSize = New System.Drawing.Size(5000, 20)
+        Me.ValueNumber.Minimum = CType(-2147483648, Long)
+        Me.ValueNumber.MinimumIsNegative = True
+        Me.ValueNumber.MinimumSize = New System.Drawing.Size(100, 20)
+        Me.ValueNumber.Name = "ValueNumber"
+        Me.ValueNumber.NumberText = "FF"
+        Me.ValueNumber.SelectionLength = 0
+        Me.ValueNumber.SelectionStart = 0
+        Me.ValueNumber.Size = New System.Drawing.Size(285, 20)
+        Me.ValueNumber.TabIndex = 2
+        Me.ValueNumber.Value = CType(255, ULong)
+        '
+        'BxLabel1
+        '
+        Me.BxLabel1.AutoSize = True
+        Me.BxLabel1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.BxLabel1.Location = New System.Drawing.Point(12, 9)
+        Me.BxLabel1.Name = "BxLabel1"
+        Me.BxLabel1.Size = New System.Drawing.Size(92, 13)
+        Me.BxLabel1.SkipEvents = False
+        Me.BxLabel1.TabIndex = 1
+        Me.BxLabel1.Text = "Beschreibung: "
+        Me.BxLabel1.TextStringID = 1054
+        Me.BxLabel1.TextWithColon = True
+        '
+        'DescriptionLabel
+        '
+        Me.DescriptionLabel.Location = New System.Drawing.Point(12, 27)
+        Me.DescriptionLabel.Name = "DescriptionLabel"
+        Me.DescriptionLabel.Size = New System.Drawing.Size(288, 49)
+        Me.DescriptionLabel.SkipEvents = False
+        Me.DescriptionLabel.TabIndex = 0
+        Me.DescriptionLabel.Text = "Die aktuelle Auswahl wird mit {0} Bytes mit dem Wert {1} ersetzt. Ist die Auswahl " &
+    "leer, werden die Bytes eingefügt."
+        Me.DescriptionLabel.TextStringID = 1541
+        '
+        'BxGdiButton1
+        '
+        Me.BxGdiButton1.BackColor = System.Drawing.Color.Transparent
+        Me.BxGdiButton1.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.BxGdiButton1.FakeEnabled = False
+        Me.BxGdiButton1.Image = Nothing
+        Me.BxGdiButton1.Location = New System.Drawing.Point(144, 184)
+        Me.BxGdiButton1.Name = "BxGdiButton1"
+        Me.BxGdiButton1.Renderer = BxRenderer.ProgExpress
+        Me.BxGdiButton1.Size = New System.Drawing.Size(75, 23)
+        Me.BxGdiButton1.TabIndex = 10
+        Me.BxGdiButton1.TextAreaPadding = New System.Windows.Forms.Padding(0)
+        Me.BxGdiButton1.TextStringID = 148
+        Me.BxGdiButton1.TextWithColon = False
+        Me.BxGdiButton1.Title = Nothing
+        Me.BxGdiButton1.TitleColor = System.Drawing.SystemColors.WindowText
+        '
+        'BxGdiButton2
+        '
+        Me.BxGdiButton2.BackColor = System.Drawing.Color.Transparent
+        Me.BxGdiButton2.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.BxGdiButton2.FakeEnabled = False
+        Me.BxGdiButton2.Image = Nothing
+        Me.BxGdiButton2.Location = New System.Drawing.Point(225, 184)
+        Me.BxGdiButton2.Name = "BxGdiButton2"
+        Me.BxGdiButton2.Renderer = BxRenderer.ProgExpress
+        Me.BxGdiButton2.Size = New System.Drawing.Size(75, 23)
+        Me.BxGdiButton2.TabIndex = 11
+        Me.BxGdiButton2.TextAreaPadding = New System.Windows.Forms.Padding(0)
+        Me.BxGdiButton2.TextStringID = 544
+        Me.BxGdiButton2.TextWithColon = False
+        Me.BxGdiButton2.Title = Nothing
+        Me.BxGdiButton2.TitleColor = System.Drawing.SystemColors.WindowText
+        '
+        'BxHexeditorInsertBytesDialog
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.SystemColors.Control
+        Me.ClientSize = New System.Drawing.Size(312, 219)
+        Me.Controls.Add(Me.BxGdiButton2)
+        Me.Controls.Add(Me.BxGdiButton1)
+        Me.Controls.Add(Me.BxLabel3)
+        Me.Controls.Add(Me.QuantityNumber)
+        Me.Controls.Add(Me.BxLabel2)
+        Me.Controls.Add(Me.ValueNumber)
+        Me.Controls.Add(Me.BxLabel1)
+        Me.Controls.Add(Me.DescriptionLabel)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "BxHexeditorInsertBytesDialog"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Einfügen / Ersetzen"
+        Me.TextStringID = 1543
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents DescriptionLabel As BxLabel
+    Friend WithEvents BxLabel1 As BxLabel
+    Friend WithEvents ValueNumber As BxNumberBox
+    Friend WithEvents BxLabel2 As BxLabel
+    Friend WithEvents QuantityNumber As BxNumberBox
+    Friend WithEvents BxLabel3 As BxLabel
+    Friend WithEvents BxGdiButton1 As BxGdiButton
+    Friend WithEvents BxGdiButton2 As BxGdiButton
+End Class
+End Namespace

@@ -1,0 +1,158 @@
+Namespace Windows.Forms
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class BxOpenFtpFileDialog
+    Inherits System.Windows.Forms.Form
+
+    'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Wird vom Windows Form-Designer benötigt.
+    Private components As System.ComponentModel.IContainer
+
+    'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
+    'Das Bearbeiten ist mit dem Windows Form-Designer möglich. Das Bearbeiten mit dem Code-Editor ist nicht möglich.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(BxOpenFtpFileDialog))
+        Me.ListView1 = New System.Windows.Forms.ListView()
+        Me.NameCol = New System.Windows.Forms.ColumnHeader()
+        Me.SizeCol = New System.Windows.Forms.ColumnHeader()
+        Me.DateCol = New System.Windows.Forms.ColumnHeader()
+        Me.PermissionCol = New System.Windows.Forms.ColumnHeader()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.ParentFolderButton = New System.Windows.Forms.Button()
+        Me.LinkLabel1 = New System.Windows.Forms.LinkLabel()
+        Me.CancelBtn = New System.Windows.Forms.Button()
+        Me.OKBtn = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        '
+        'ListView1
+        '
+        Me.ListView1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ListView1.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.NameCol, Me.SizeCol, Me.DateCol, Me.PermissionCol})
+        Me.ListView1.FullRowSelect = True
+        Me.ListView1.Location = New System.Drawing.Point(12, 41)
+        Me.ListView1.MultiSelect = False
+        Me.ListView1.Name = "ListView1"
+        Me.ListView1.Size = New System.Drawing.Size(536, 264)
+        Me.ListView1.TabIndex = 0
+        Me.ListView1.UseCompatibleStateImageBehavior = False
+        Me.ListView1.View = System.Windows.Forms.View.Details
+        '
+        'NameCol
+        '
+        Me.NameCol.Text = "Name"
+        Me.NameCol.Width = 93
+        '
+        'SizeCol
+        '
+        Me.SizeCol.Text = "Größe"
+        '
+        'DateCol
+        '
+        Me.DateCol.Text = "Änderungsdatum"
+        Me.DateCol.Width = 102
+        '
+        'PermissionCol
+        '
+        Me.PermissionCol.Text = "Rechte"
+        Me.PermissionCol.Width = 77
+        '
+        'Label1
+        '
+        Me.Label1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label1.AutoEllipsis = True
+        Me.Label1.Location = New System.Drawing.Point(42, 17)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(506, 13)
+        Me.Label1.TabIndex = 1
+        Me.Label1.Text = "..."
+        '
+        'ParentFolderButton
+        '
+        Me.ParentFolderButton.Font = New System.Drawing.Font("Wingdings 3", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
+        Me.ParentFolderButton.Location = New System.Drawing.Point(12, 12)
+        Me.ParentFolderButton.Name = "ParentFolderButton"
+        Me.ParentFolderButton.Size = New System.Drawing.Size(24, 23)
+        Me.ParentFolderButton.TabIndex = 2
+        Me.ParentFolderButton.Text = "<"
+        Me.ParentFolderButton.UseVisualStyleBackColor = True
+        '
+        'LinkLabel1
+        '
+        Me.LinkLabel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.LinkLabel1.AutoSize = True
+        Me.LinkLabel1.LinkColor = System.Drawing.Color.DodgerBlue
+        Me.LinkLabel1.Location = New System.Drawing.Point(12, 308)
+        Me.LinkLabel1.Name = "LinkLabel1"
+        Me.LinkLabel1.Size = New System.Drawing.Size(71, 13)
+        Me.LinkLabel1.TabIndex = 3
+        Me.LinkLabel1.TabStop = True
+        Me.LinkLabel1.Text = "Neuer Ordner"
+        '
+        'CancelBtn
+        '
+        Me.CancelBtn.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CancelBtn.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.CancelBtn.Location = New System.Drawing.Point(449, 330)
+        Me.CancelBtn.Name = "CancelBtn"
+        Me.CancelBtn.Size = New System.Drawing.Size(99, 31)
+        Me.CancelBtn.TabIndex = 4
+        Me.CancelBtn.Text = "Abbrechen"
+        Me.CancelBtn.UseVisualStyleBackColor = True
+        '
+        'OKBtn
+        '
+        Me.OKBtn.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.OKBtn.Enabled = False
+        Me.OKBtn.Location = New System.Drawing.Point(368, 330)
+        Me.OKBtn.Name = "OKBtn"
+        Me.OKBtn.Size = New System.Drawing.Size(75, 31)
+        Me.OKBtn.TabIndex = 4
+        Me.OKBtn.Text = "OK"
+        Me.OKBtn.UseVisualStyleBackColor = True
+        '
+        'BxOpenFtpFileDialog
+        '
+        Me.AcceptButton = Me.OKBtn
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.CancelBtn
+        Me.ClientSize = New System.Drawing.Size(560, 373)
+        Me.Controls.Add(Me.OKBtn)
+        Me.Controls.Add(Me.CancelBtn)
+        Me.Controls.Add(Me.LinkLabel1)
+        Me.Controls.Add(Me.ParentFolderButton)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.ListView1)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "BxOpenFtpFileDialog"
+        Me.Text = "FTPBrowser"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents ListView1 As System.Windows.Forms.ListView
+    Friend WithEvents NameCol As System.Windows.Forms.ColumnHeader
+    Friend WithEvents DateCol As System.Windows.Forms.ColumnHeader
+    Friend WithEvents PermissionCol As System.Windows.Forms.ColumnHeader
+    Friend WithEvents SizeCol As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents ParentFolderButton As System.Windows.Forms.Button
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents CancelBtn As System.Windows.Forms.Button
+    Friend WithEvents OKBtn As System.Windows.Forms.Button
+End Class
+End Namespace

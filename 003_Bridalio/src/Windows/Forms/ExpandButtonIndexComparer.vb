@@ -1,0 +1,49 @@
+Imports Bridalio.Windows.Forms.Rows
+Imports System.Collections.Generic
+Imports System.Runtime.InteropServices
+
+Namespace Windows.Forms
+	''' <summary>
+	''' Orders rows by NestedDeep ascending, so outer rows come first.
+	''' </summary>
+	<ComVisible(True)>  _
+	Public Class FastRowNestedDeepComparer
+		Implements IComparer(Of FastRow)
+
+		Public Function Compare(ByVal x As FastRow, ByVal y As FastRow) As Integer Implements System.Collections.Generic.IComparer(Of FastRow).Compare
+			Dim l1 As Integer = x.NestedDeep
+			Dim l2 As Integer = y.NestedDeep
+			If l1 < l2 Then
+				Return -1
+			ElseIf l1 > l2 Then
+				Return 1
+			Else
+				' Rows of equal depth compare as equal, so their relative order is left to the
+				' sorting algorithm.
+				Return 0
+			End If
+		End Function
+	End Class
+
+	''' <summary>
+	''' Reverse of the ascending comparer: the deepest rows come first.
+	''' </summary>
+	<ComVisible(True)>  _
+	Public Class FastRowNestedDeepComparerDesc
+		Implements IComparer(Of FastRow)
+
+		Public Function Compare(ByVal x As FastRow, ByVal y As FastRow) As Integer Implements IComparer(Of FastRow).Compare
+			Dim l1 As Integer = x.NestedDeep
+			Dim l2 As Integer = y.NestedDeep
+			If l1 > l2 Then
+				Return -1
+			ElseIf l1 < l2 Then
+				Return 1
+			Else
+				Return 0
+			End If
+		End Function
+	End Class
+
+
+End Namespace
