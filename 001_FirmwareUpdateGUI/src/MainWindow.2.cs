@@ -34,8 +34,8 @@ public partial class MainWindow : Gtk.Window
 
         // The helper executable is looked up beside the entry assembly, so launching from another
         // working directory still finds it.
-        StartupDiretory = Path.GetDirectoryName(Assembly.GetEntryAssembly().Location);
-        firmwareToolPath = Path.Combine(StartupDiretory, "bxusb.exe");
+        StartupDiretory = System.IO.Path.GetDirectoryName(Assembly.GetEntryAssembly().Location);
+        firmwareToolPath = System.IO.Path.Combine(StartupDiretory, "bxusb.exe");
 
         UpdateDeviceList();
     }
@@ -199,7 +199,7 @@ public partial class MainWindow : Gtk.Window
 
             foreach(var file in files)
             {
-                var fileName = Path.GetFileName(file);
+                var fileName = System.IO.Path.GetFileName(file);
                 var m = Regex.Match(fileName, fileNamePattern);
 
                 if(m.Success)
