@@ -38,7 +38,7 @@ Public Class BxTextSearcher
 
  Private myStartOffset As Long
 
- Public Property StartOffset() As Long Implements ISupportTextSearch.StartOffset
+ Public Property StartOffset() As Long
   <DebuggerStepThrough()>
   Get
    Return myStartOffset

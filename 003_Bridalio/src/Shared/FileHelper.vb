@@ -43,7 +43,7 @@ Public Class FileHelper
                 End Using
             Catch ex As DirectoryNotFoundException
                 Return Nothing
-            Catch ex As Security.SecurityException
+            Catch ex As System.Security.SecurityException
                 Return Nothing
             Catch ex As PathTooLongException
                 Return Nothing

@@ -69,7 +69,7 @@ Public Class Formating
             Throw New ArgumentException("bitCount Parameter muss einen Wert zwischen 0 und 32 haben", "bitCount")
         End If
 
-        Dim sb As New Text.StringBuilder
+        Dim sb As New System.Text.StringBuilder
         For i As Integer = bitCount - 1 To 0 Step -1
             ' A space goes before every fourth bit counted from the right, never at the start. For
             ' example, value 5 with 6 bits gives "00 0101".
@@ -84,7 +84,7 @@ Public Class Formating
 
     <CLSCompliant(False)> _
     Public Shared Function ToBinaryString(ByVal value As ULong) As String
-        Dim sb As New Text.StringBuilder
+        Dim sb As New System.Text.StringBuilder
         For i As Integer = 63 To 0 Step -1
             sb.Append((value >> i) And 1UL)
         Next

@@ -169,7 +169,7 @@ Namespace [Shared]
         ''' Ist kein Treffer mehr vorhanden wird False zurück gegeben, anderseits True
         ''' </summary>
         ''' <remarks></remarks>
-        Public Function Find(ByVal options As BxFindReplaceOptions, ByVal offset As Long) As BxFindReplaceResult
+        Public Function Find(ByVal options As BxFindReplaceOptions, ByVal offset As Long) As BxFindReplaceResult Implements ISupportTextSearch.Find
             Dim result As BxFindReplaceResult = BxFindReplaceResult.Successless
             Dim searcher As New BxTextSearcher
             PrepareCurrentText()
@@ -245,7 +245,7 @@ Namespace [Shared]
             Return result
         End Function
 
-        Public Function Find(ByVal Options As BxFindReplaceOptions) As BxFindReplaceResult
+        Public Function Find(ByVal Options As BxFindReplaceOptions) As BxFindReplaceResult Implements ISupportTextSearch.Find
             Dim precursor As Long
             If Options.SearchUp Then
                 ' Searching down resumes at the end of the hit, and searching up resumes at its
@@ -290,11 +290,11 @@ Namespace [Shared]
             Return Replace(options, offset)
         End Function
 
-        Public Function ReplaceAll(ByVal options As [Shared].BxFindReplaceOptions) As Integer
+        Public Function ReplaceAll(ByVal options As [Shared].BxFindReplaceOptions) As Integer Implements ISupportTextSearch.ReplaceAll
             Return 0
         End Function
 
-        Public Function ReplaceNext(ByVal Options As [Shared].BxFindReplaceOptions) As BxFindReplaceResult
+        Public Function ReplaceNext(ByVal Options As [Shared].BxFindReplaceOptions) As BxFindReplaceResult Implements ISupportTextSearch.ReplaceNext
             Throw New NotSupportedException("Noch nicht implementiert")
         End Function
 

@@ -622,7 +622,7 @@ Public Class BxBinaryDocument
     Public Sub SaveAsBinaryAsync(ByVal path As String)
         ' When the target is not writable, completion is raised at once on the caller's thread
         ' with Result False, and no worker starts.
-        If (Not FileIO.BxFileInfo.IsWriteable(path, True)) Then
+        If (Not BxFileInfo.IsWriteable(path, True)) Then
             RaiseEvent SaveBinaryCompleted(Me, New RunWorkerCompletedEventArgs(False, Nothing, False))
             Exit Sub
         End If
@@ -639,7 +639,7 @@ Public Class BxBinaryDocument
     End Sub
 
     Public Sub SaveAsIntelHexAsync(ByVal aFilename As String)
-        If (Not FileIO.BxFileInfo.IsWriteable(aFilename, True)) Then
+        If (Not BxFileInfo.IsWriteable(aFilename, True)) Then
             RaiseEvent SaveIntelHexCompleted(Me, New RunWorkerCompletedEventArgs(False, Nothing, False))
             Exit Sub
         End If
@@ -659,7 +659,7 @@ Public Class BxBinaryDocument
         ' IsReadonly refers to the loaded file, so a read-only source blocks SaveAs to any path.
         If Me.IsReadonly Then Throw New NotSupportedException("Document is readonly.")
         ' Returns without notice when the target is not writable.
-        If (Not FileIO.BxFileInfo.IsWriteable(path, True)) Then Exit Sub
+        If (Not BxFileInfo.IsWriteable(path, True)) Then Exit Sub
 
         Try
             Dim originalDeltas As New List(Of KeyValuePair(Of Long, BxBinaryDocumentOriginalFileDelta))

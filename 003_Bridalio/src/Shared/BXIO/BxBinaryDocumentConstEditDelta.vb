@@ -22,9 +22,9 @@ Friend Class BxBinaryDocumentConstEditDelta
     ''' </summary>
     Private myIsAutoFilledFromSeek As Boolean
 
-    Protected Overrides ReadOnly Property Backcolor As Drawing.Color
+    Protected Overrides ReadOnly Property Backcolor As System.Drawing.Color
         Get
-            Return Drawing.Color.Gold
+            Return System.Drawing.Color.Gold
         End Get
     End Property
 

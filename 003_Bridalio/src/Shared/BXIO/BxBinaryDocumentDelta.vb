@@ -212,19 +212,19 @@ Friend MustInherit Class BxBinaryDocumentDelta
         Return result
     End Function
 
-    Protected Overridable ReadOnly Property ID As Char
+    Protected Overridable ReadOnly Property ID As Char Implements IBxBinaryDocumentMetaInfoDelta.ID
         Get
             Return "?"c
         End Get
     End Property
 
-    Protected Overridable ReadOnly Property Backcolor As Drawing.Color
+    Protected Overridable ReadOnly Property Backcolor As System.Drawing.Color Implements IBxBinaryDocumentMetaInfoDelta.Backcolor
         Get
-            Return Drawing.Color.Gray
+            Return System.Drawing.Color.Gray
         End Get
     End Property
 
-    Public ReadOnly Property IsSentinel As Boolean
+    Public ReadOnly Property IsSentinel As Boolean Implements IBxBinaryDocumentMetaInfoDelta.IsSentinel
         Get
             Return TypeOf Me Is BxBinaryDocumentSentinelDelta
         End Get

@@ -19,9 +19,9 @@ Friend Class BxBinaryDocumentFileEditDelta
     ''' </summary>
     Private Const CapacityOfDelta As Integer = 10 * 1024 * 1024
 
-    Protected Overrides ReadOnly Property Backcolor As Drawing.Color
+    Protected Overrides ReadOnly Property Backcolor As System.Drawing.Color
         Get
-            Return Drawing.Color.Thistle
+            Return System.Drawing.Color.Thistle
         End Get
     End Property
 

@@ -100,9 +100,9 @@ Friend Class BxBinaryDocumentMemoryEditDelta
 
 #Region "BxBinaryDocumentDelta implementation..."
 
-    Protected Overrides ReadOnly Property Backcolor() As Drawing.Color
+    Protected Overrides ReadOnly Property Backcolor() As System.Drawing.Color
         Get
-            Return Drawing.Color.Salmon
+            Return System.Drawing.Color.Salmon
         End Get
     End Property
 

@@ -53,9 +53,9 @@ Friend Class BxBinaryDocumentOriginalFileDelta
 
 #Region "BxBinaryDocumentDelta implementation..."
 
-    Protected Overrides ReadOnly Property Backcolor() As Drawing.Color
+    Protected Overrides ReadOnly Property Backcolor() As System.Drawing.Color
         Get
-            Return Drawing.Color.Tan
+            Return System.Drawing.Color.Tan
         End Get
     End Property
 

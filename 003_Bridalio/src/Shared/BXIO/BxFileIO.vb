@@ -429,7 +429,7 @@ Namespace [Shared].BXIO
       Dim success As Integer = 1 'success counter that counts the folder
       Directory.CreateDirectory(destFolder)
 
-      For Each dir In dirs
+      For Each dir As String In dirs
         Dim dirname = Path.GetFileName(dir)
         Dim destDir = Path.Combine(destFolder, dirname)
         success += CopyFolder(dir, destDir)

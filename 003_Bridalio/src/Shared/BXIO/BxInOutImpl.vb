@@ -487,7 +487,7 @@ Namespace [Shared].BXIO
     ''' </summary>
     ''' <remarks></remarks>
     Public Class BxFileList
-        Inherits Collections.ObjectModel.Collection(Of System.IO.FileInfo)
+        Inherits System.Collections.ObjectModel.Collection(Of System.IO.FileInfo)
         ''' <summary>
         ''' Creates a FileInfo for the specified file and adds it to the list.
         ''' </summary>
@@ -714,7 +714,7 @@ Namespace [Shared].BXIO
                         Dim claimBytes(3) As Byte
                         If fs.Read(claimBytes, 0, 4) <> 4 Then Return True
                         Try
-                            checkSumClaim = Integer.Parse(Text.Encoding.ASCII.GetString(claimBytes), Globalization.NumberStyles.HexNumber)
+                            checkSumClaim = Integer.Parse(System.Text.Encoding.ASCII.GetString(claimBytes), Globalization.NumberStyles.HexNumber)
                         Catch ex As Exception
                             Return False
                         End Try
@@ -798,7 +798,7 @@ Namespace [Shared].BXIO
         ''' <returns>The number read.</returns>
         ''' <remarks></remarks>
         Private Function ReadNumber(ByVal fs As FileStream) As Integer
-            Dim sb As New Text.StringBuilder
+            Dim sb As New System.Text.StringBuilder
             Dim digit As Char
             ' Reading stops at the first non-digit, and that character is consumed too. After
             ' "QF1024*" the '*' is gone, so the main loop of LoadFile starts at the next field.

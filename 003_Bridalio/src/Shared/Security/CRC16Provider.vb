@@ -30,8 +30,8 @@ Public Class EPT1CRC16HashProvider
 	Protected Overrides Sub HashCore(ByVal array() As Byte, _
 									ByVal ibStart As Integer, _
 									ByVal cbSize As Integer)
-		' CInt rounds to nearest: 300 bytes give 1 block, 384 give 2.
-		Dim ArrayBlocksCount As Integer = CInt(cbSize / _Ept1ArrayBlockLength)
+		' A partial last block counts as a block: 300 bytes give 2 blocks.
+		Dim ArrayBlocksCount As Integer = CInt(Math.Ceiling(cbSize / _Ept1ArrayBlockLength))
 		Dim ArrayBlockRest As Boolean
 		If ArrayBlocksCount <> (cbSize / _Ept1ArrayBlockLength) Then
 			ArrayBlockRest = True
@@ -48,7 +48,7 @@ Public Class EPT1CRC16HashProvider
 			For i As Integer = 0 To _Ept1ArrayBlockLength - 1
 				If ArrayBlockRest Then
 					If (StartCounter + i) > (array.Length - 1) Then
-						Exit Sub
+						Exit For
 					End If
 				End If
 

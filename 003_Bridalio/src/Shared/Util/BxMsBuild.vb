@@ -93,7 +93,7 @@ Public Class BxMsBuild
     'It can be modified using the Component Designer.
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Me.BxCliProcess1 = New Bridalio.Shared.Util.BxCliProcess(Me.components)
+        Me.BxCliProcess1 = New Bridalio.Shared.BxCliProcess(Me.components)
         '
         'BxCliProcess1
         '
@@ -144,7 +144,7 @@ Public Class BxMsBuild
         RaiseEvent Finished(Me, EventArgs.Empty)
     End Sub
 
-    Private Sub BxCliProcess1_StdOutputReceived(ByVal sender As Object, ByVal e As Util.BxStringReceivedEventArgs) Handles BxCliProcess1.StdOutputReceived
+    Private Sub BxCliProcess1_StdOutputReceived(ByVal sender As Object, ByVal e As BxStringReceivedEventArgs) Handles BxCliProcess1.StdOutputReceived
         RaiseEvent StdOutputReceived(Me, e)
     End Sub
 End Class

@@ -73,7 +73,7 @@ Public Class BxWebResponse
     ''' Status is always BadRequest here whatever the server sent, and Url stays Nothing.
     ''' </summary>
     Public Sub New(ByVal aException As System.Net.WebException, ByVal aElapsedTime As TimeSpan)
-        myStatus = Net.HttpStatusCode.BadRequest
+        myStatus = System.Net.HttpStatusCode.BadRequest
         myResponseDocument = String.Empty
         myServer = String.Empty
         myStatusDescription = "WebException was raised"

@@ -14,7 +14,7 @@ Public Class BxHttpUploadHelper
     ''' <summary>
     ''' Convenience overload returning the reply body as text.
     ''' </summary>
-    Public Shared Function Upload(ByVal url As String, ByVal files() As BxUploadFile, ByVal formdata As Collections.Specialized.NameValueCollection) As String
+    Public Shared Function Upload(ByVal url As String, ByVal files() As BxUploadFile, ByVal formdata As System.Collections.Specialized.NameValueCollection) As String
         Using postresp As System.IO.Stream = _
             Upload(CType(WebRequest.Create(url), HttpWebRequest), files, formdata).GetResponseStream
 
@@ -28,7 +28,7 @@ Public Class BxHttpUploadHelper
     ''' All part streams are disposed here, either right after being written or before an error is
     ''' rethrown.
     ''' </summary>
-    Public Shared Function Upload(ByVal req As HttpWebRequest, ByVal files() As BxUploadFile, ByVal formdata As Collections.Specialized.NameValueCollection) As HttpWebResponse
+    Public Shared Function Upload(ByVal req As HttpWebRequest, ByVal files() As BxUploadFile, ByVal formdata As System.Collections.Specialized.NameValueCollection) As HttpWebResponse
         Dim mimeParts As New List(Of BxMimePart)
         Try
             'add form data parts
@@ -120,11 +120,11 @@ End Class
 ''' One part of a multipart body. Data must support Length, so only seekable streams work.
 ''' </summary>
 Public MustInherit Class BxMimePart
-    Private myHeaders As Collections.Specialized.NameValueCollection = New Collections.Specialized.NameValueCollection()
+    Private myHeaders As System.Collections.Specialized.NameValueCollection = New System.Collections.Specialized.NameValueCollection()
 
     Private myHeader As Byte()
 
-    Public ReadOnly Property Headers() As Collections.Specialized.NameValueCollection
+    Public ReadOnly Property Headers() As System.Collections.Specialized.NameValueCollection
         Get
             Return myHeaders
         End Get

@@ -1,0 +1,6 @@
+Namespace [Shared].BXIO
+    Public Enum BxIntelHexAddressingMode
+        Linear
+        Segment
+    End Enum
+End Namespace

@@ -1,0 +1,6 @@
+Namespace [Shared]
+    Public Enum BxLevelOfDetail
+        Summary
+        Full
+    End Enum
+End Namespace

@@ -1,0 +1,7 @@
+Namespace [Shared]
+    Public Enum BxRounding
+        Normal
+        Floor
+        Ceiling
+    End Enum
+End Namespace

@@ -1,0 +1,6 @@
+Namespace [Shared]
+    Public Enum BxStopWatchState
+        Stopped
+        Running
+    End Enum
+End Namespace

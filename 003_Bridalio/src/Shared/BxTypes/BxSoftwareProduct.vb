@@ -1,0 +1,7 @@
+Namespace [Shared].BxTypes
+    Public Enum BxSoftwareProduct
+        ProgExpress
+        ProgStudio
+        ProgTuner
+    End Enum
+End Namespace

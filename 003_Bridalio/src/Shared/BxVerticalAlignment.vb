@@ -1,0 +1,9 @@
+Namespace [Shared]
+    Public Enum BxVerticalAlignment
+        DontCare
+        Top
+        Middle
+        Bottom
+        Stretch
+    End Enum
+End Namespace

@@ -1,0 +1,12 @@
+Namespace [Shared]
+    ''' <summary>
+    ''' How a search pattern is matched.
+    ''' </summary>
+    Public Enum SearchAlgorithm
+        Text
+        FullText
+        Wildcards
+        RegularExpressions
+        Binary
+    End Enum
+End Namespace

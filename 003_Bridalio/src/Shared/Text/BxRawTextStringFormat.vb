@@ -1,0 +1,6 @@
+Namespace [Shared].Text
+    Public Enum BxRawTextStringFormat
+        [Default]
+        Compact
+    End Enum
+End Namespace
