@@ -332,7 +332,7 @@ Public Class BxFirmwareTools
         Dim hsb As Byte
 
         PrintProgressMessage("Software Security Check", 0)
-        If (Atmel.Dfu.TryReadConfigByte(handle, Atmel.DfuConfigByte.SSB, ssb)) Then
+        If (BxDfu.TryReadConfigByte(handle, DfuConfigByte.SSB, ssb)) Then
             Select Case ssb
                 Case &HFF : PrintOKMessage("Software Security Check (NO SECURITY)")
                 Case &HFE : PrintOKMessage("Software Security Check (WRITE SECURITY)")
@@ -345,7 +345,7 @@ Public Class BxFirmwareTools
         End If
 
         PrintProgressMessage("Hardware Security Check", 0)
-        If (Atmel.Dfu.TryReadConfigByte(handle, Atmel.DfuConfigByte.HSB, hsb)) Then
+        If (BxDfu.TryReadConfigByte(handle, DfuConfigByte.HSB, hsb)) Then
             If (hsb = Asc("{"c)) Then
                 PrintOKMessage("Hardware Security Check")
             Else
@@ -357,25 +357,25 @@ Public Class BxFirmwareTools
         End If
 
         ' Flash the Atmel MCU
-        Dim success As Boolean = True
+        Dim success As Boolean = False
 
         PrintProgressMessage("Erase MCU", 0)
 
         If (ssb = &HFF) Then
-            If (Atmel.Dfu.EraseFlashMemory(handle, Atmel.DfuErasePart.Block0)) Then
+            If (BxDfu.EraseFlashMemory(handle, DfuErasePart.Block0)) Then
                 PrintProgressMessage("Erase MCU", 20)
-                If (Atmel.Dfu.EraseFlashMemory(handle, Atmel.DfuErasePart.Block1)) Then
+                If (BxDfu.EraseFlashMemory(handle, DfuErasePart.Block1)) Then
                     PrintProgressMessage("Erase MCU", 40)
-                    If (Atmel.Dfu.EraseFlashMemory(handle, Atmel.DfuErasePart.Block2)) Then
+                    If (BxDfu.EraseFlashMemory(handle, DfuErasePart.Block2)) Then
                         PrintProgressMessage("Erase MCU", 60)
-                        If (Atmel.Dfu.EraseFlashMemory(handle, Atmel.DfuErasePart.Block3)) Then
+                        If (BxDfu.EraseFlashMemory(handle, DfuErasePart.Block3)) Then
                             success = True
                         End If
                     End If
                 End If
             End If
         Else
-            success = Atmel.Dfu.EraseFlashMemory(handle, Atmel.DfuErasePart.All)
+            success = BxDfu.EraseFlashMemory(handle, DfuErasePart.All)
         End If
 
         If (Not success) Then
@@ -393,7 +393,7 @@ Public Class BxFirmwareTools
         While (success AndAlso bytesToProgram > 0)
             pageSize = Math.Min(bytesToProgram, &H400)
 
-            success = Atmel.Dfu.ProgramFirmwareFrame(handle, rawFirmware, offset, pageSize)
+            success = BxDfu.ProgramFirmwareFrame(handle, rawFirmware, offset, pageSize)
 
             offset += pageSize
             bytesToProgram -= pageSize
@@ -402,15 +402,19 @@ Public Class BxFirmwareTools
             PrintProgressMessage("Programming MCU", percent)
         End While
 
-        PrintOKMessage("Programming MCU")
+        If (Not success) Then
+            BxUtil.LogUsbError("FAILED Programming MCU")
+        Else
+            PrintOKMessage("Programming MCU")
+        End If
 
         ' Restore the SSB pseudo factory programmed state
-        If Not Atmel.Dfu.WriteConfigurationByte(handle, Atmel.DfuConfigByte.SSB, &HFC) Then
+        If Not BxDfu.WriteConfigurationByte(handle, DfuConfigByte.SSB, &HFC) Then
             BxUtil.LogUsbError("Failed to set SSB")
         End If
 
         PrintProgressMessage("Software Security Check", 0)
-        If (Atmel.Dfu.TryReadConfigByte(handle, Atmel.DfuConfigByte.SSB, ssb)) Then
+        If (BxDfu.TryReadConfigByte(handle, DfuConfigByte.SSB, ssb)) Then
             Select Case ssb
                 Case &HFF : PrintOKMessage("Software Security Check (NO SECURITY)")
                 Case &HFE : PrintOKMessage("Software Security Check (WRITE SECURITY)")
@@ -424,7 +428,7 @@ Public Class BxFirmwareTools
 
 
         PrintProgressMessage("Hardware Security Check", 0)
-        If (Atmel.Dfu.TryReadConfigByte(handle, Atmel.DfuConfigByte.HSB, hsb)) Then
+        If (BxDfu.TryReadConfigByte(handle, DfuConfigByte.HSB, hsb)) Then
             If (hsb = Asc("{"c)) Then
                 PrintOKMessage("Hardware Security Check")
             Else
@@ -438,8 +442,8 @@ Public Class BxFirmwareTools
         PrintProgressMessage("Programmer Restart", 0)
         Dim cmd() As Byte = {&H4, &H3, &H0}
 
-        If (Atmel.Dfu.DfuDnload(handle, 0, cmd.Length, cmd, 2000) AndAlso
-            Atmel.Dfu.DfuDnload(handle, 0, 0, New Byte() {}, 2000)) Then
+        If (BxDfu.DfuDnload(handle, 0, cmd.Length, cmd, 2000) AndAlso
+            BxDfu.DfuDnload(handle, 0, 0, New Byte() {}, 2000)) Then
 
             PrintOKMessage("Programmer Restart")
         Else
@@ -521,7 +525,7 @@ Lbl_FlashBx3240DeviceExit:
             Throw New ArgumentNullException(NameOf(firmwareBox))
         End If
 
-        BxUtil.WriteStringIntoByteArray(newSerial, firmwareBox.CypressFirmware, &H39D8)
+        BxArrayUtil.InsertStringIntoArray(firmwareBox.CypressFirmware, &H39D8, newSerial)
 
         assemblyLocation = Reflection.Assembly.GetEntryAssembly.Location
         assemblyPathParentDirectory = Path.GetDirectoryName(assemblyLocation)
@@ -684,7 +688,7 @@ Lbl_FlashBx3240DeviceExit:
         Array.Copy(fpgaConfigData, tmpBuffer, tmpBuffer.Length)
 
         '********************BIT-REVERSER*************************
-        BxUtil.BitReverser(tmpBuffer)
+        BxArrayUtil.BitReverser(tmpBuffer)
         '********************BIT-REVERSER*************************
 
         Dim readOk As Boolean
@@ -1008,7 +1012,7 @@ Lbl_FlashBx3240DeviceExit:
 
         If (targetUsbProfile Is Nothing) Then
             Console.ForegroundColor = ConsoleColor.Red
-            Console.WriteLine("Device ID {0:D3}:{1:D3} not found.", targetUsbBusNumber, targetUsbDeviceAddress)
+            Console.Error.WriteLine("Device ID {0:D3}:{1:D3} not found.", targetUsbBusNumber, targetUsbDeviceAddress)
             Console.ResetColor()
         End If
 
@@ -1031,11 +1035,11 @@ Lbl_FlashBx3240DeviceExit:
 
             Case &H2FFD
                 ' empty bootloader mode
-                Console.WriteLine("For security reasons you need a device key to unbrick this device.")
+                Console.Error.WriteLine("For security reasons you need a device key to unbrick this device.")
                 Return
 
             Case Else
-                Console.WriteLine("This device is not supported.")
+                Console.Error.WriteLine("This device is not supported.")
         End Select
     End Sub
 

@@ -6,11 +6,11 @@ Namespace Database
 			If Bridalio.Shared.Utitilities.BxOSInfo.IsLinuxOrMacOS Then
 				Me.Add(My.Application.Info.DirectoryPath)
 			Else
-				Me.Add(Windows.Forms.Application.CommonAppDataPath)
+				Me.Add(System.Windows.Forms.Application.CommonAppDataPath)
 			End If
-			Me.Add(Windows.Forms.Application.LocalUserAppDataPath)
+			Me.Add(System.Windows.Forms.Application.LocalUserAppDataPath)
 
-			If Not System.IO.File.Exists(Windows.Forms.Application.StartupPath & "\NoBxServer.txt") Then
+			If Not System.IO.File.Exists(System.Windows.Forms.Application.StartupPath & "\NoBxServer.txt") Then
 				Me.Add(Environment.GetFolderPath(Environment.SpecialFolder.Desktop) & "\Databases")
 				Me.Add(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Databases")
 				Me.Add("X:\Softwareentwicklung\DotNet\Bridalio.Localizer\Database")

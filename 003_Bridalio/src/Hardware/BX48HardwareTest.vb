@@ -113,7 +113,7 @@ Public Class BX48HardwareTest
             Dim Measurement As String
 
             dataout(0) = &H91
-            returnvalue = SelectedProgrammer.UsbConnection.usb_send_bulk(BxUsbPipes.MethodDataOut, dataout, 1)
+            SelectedProgrammer.UsbConnection.usb_send_bulk(BxUsbPipes.MethodDataOut, dataout, 1)
             returnvalue = SelectedProgrammer.UsbConnection.usb_get_bulk(BxUsbPipes.ReadDataIn, datain, 32)
             For i = 0 To 8
                 ' Nine channels are read as big-endian pairs starting at byte 2, so bytes 2 to 19
@@ -396,7 +396,7 @@ Public Class BX48HardwareTest
 
         ClaCommand(0) = &HE3
 
-        returnvalue = SelectedProgrammer.UsbConnection.usb_send_bulk(BxUsbPipes.HardwareDataOut, ClaCommand, ClaCommand.Length)
+        SelectedProgrammer.UsbConnection.usb_send_bulk(BxUsbPipes.HardwareDataOut, ClaCommand, ClaCommand.Length)
         returnvalue = SelectedProgrammer.UsbConnection.usb_get_bulk(BxUsbPipes.HardwareDataIn, bxreturnvalue, bxreturnvalue.Length)
 
         If Not (returnvalue <> 6 OrElse bxreturnvalue(0) = &HE3) Then
@@ -534,7 +534,7 @@ Public Class BX48HardwareTest
             Dim dataout(0) As Byte, datain(1) As Byte
             ' The two-byte reply is read and not checked.
             dataout(0) = &HB8
-            returnvalue = SelectedProgrammer.UsbConnection.usb_send_bulk(BxUsbPipes.MethodDataOut, dataout, dataout.Length)
+            SelectedProgrammer.UsbConnection.usb_send_bulk(BxUsbPipes.MethodDataOut, dataout, dataout.Length)
             returnvalue = SelectedProgrammer.UsbConnection.usb_get_bulk(BxUsbPipes.ReadDataIn, datain, datain.Length)
         End If
     End Sub

@@ -1771,7 +1771,7 @@ Public MustInherit Class BXProgrammer
                                 ReadOptionsMask = BxArrayUtil.ConvertIntegerToByteArray(RestoreChipWorkData.GetActivChipMemory.DataMaskAnd, BufferSize)
                                 ' When 16-bit chips are stored high byte first, the mask byte
                                 ' pairs are swapped so they line up with the buffer byte order.
-                                If GlobalProgrammerSettings.ByteOrderAt16BitChips = BxByteOrders.HighByteFirst Then Swap(ReadOptionsMask, 2)
+                                If GlobalProgrammerSettings.ByteOrderAt16BitChips = BxByteOrder.BigEndian Then Swap(ReadOptionsMask, 2)
 
                                 Dim I As Integer = 0
                                 For i1 As Integer = 0 To ChipFileLength - 1
@@ -1789,7 +1789,7 @@ Public MustInherit Class BXProgrammer
 
                         Dim ProtectionMask As Integer = CType(myRestoreSpan.Tag, Integer)
                         ReadOptionsMask = BxArrayUtil.ConvertIntegerToByteArray(ProtectionMask, BufferSize)
-                        If GlobalProgrammerSettings.ByteOrderAt16BitChips = BxByteOrders.HighByteFirst Then Swap(ReadOptionsMask, 2)
+                        If GlobalProgrammerSettings.ByteOrderAt16BitChips = BxByteOrder.BigEndian Then Swap(ReadOptionsMask, 2)
 
                         ' K walks the mask byte by byte and wraps every BufferSize bytes, so a
                         ' 2-byte word mask repeats over the whole span.
@@ -2281,7 +2281,7 @@ Public MustInherit Class BXProgrammer
                         ChipWorkData.WaitForBlockTransferFinished()
                     End If
                     ' If EccEncoding = Yes then Check if all errors are corrected.
-                    If ChipWorkData.ChipData.Technology = BxChipTechnology.NANDFlash AndAlso ChipWorkData.ChipWorkDataSettings.NandSpareAreaUsage = BxNandSpareAreaUsage.EccEncoding Then
+                    If ChipWorkData.ChipData.Technology = BxChipTechnology.NANDFlash AndAlso ChipWorkData.ChipWorkDataSettings.NandSpareAreaUsage = BxSpareAreaUsage.ECCHammingBySamsung Then
                         ' Wenn diese Fehler auftreten auch die gelesenen Daten zurück liefern.
                         If ChipWorkData.HammingProvider.UncorrectableErrorFound AndAlso ChipWorkData.JobIsSubJobOf <> BxProgrammerJob.CheckChipIsEmpty Then
                             ' The data read is kept and only the flag fails. This check is not

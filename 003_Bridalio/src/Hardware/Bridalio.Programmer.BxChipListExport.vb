@@ -84,7 +84,7 @@ Public Class BxChipListExport
             End If
 
             If row("Data").ToString <> "" Then
-               DataLine = DataLine & String.Format("0x{0:X}: 0x{1:X}", row("Address"), row("Data"))
+               DataLine = DataLine & String.Format("0x{0:X}: 0x{1:X}", CLng(row("Address")), CLng(row("Data")))
             End If
 
          Next

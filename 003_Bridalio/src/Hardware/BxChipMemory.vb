@@ -320,7 +320,7 @@ Public Class BxChipMemory
     Friend ReadOnly EraseChipMethod As BxMethod
     Friend ReadOnly ProtectChipmethod As BxMethod
     Friend ReadOnly UnprotectChipMethod As BxMethod
-    Public ChipMemoryMethods As New Collections.ObjectModel.Collection(Of BxMethod)
+    Public ChipMemoryMethods As New Global.System.Collections.ObjectModel.Collection(Of BxMethod)
 
     Friend ReadOnly ReadChipCodeSnippetMethod As BxCodeSnippetMethod
     Friend ReadOnly ReadChipOptionsCodeSnippetMethod As BxCodeSnippetMethod
@@ -328,7 +328,7 @@ Public Class BxChipMemory
     Friend ReadOnly EraseChipCodeSnippetMethod As BxCodeSnippetMethod
     Friend ReadOnly ProtectChipCodeSnippetMethod As BxCodeSnippetMethod
     Friend ReadOnly UnprotectChipCodeSnippetMethod As BxCodeSnippetMethod
-    Public ChipCodeSnippetMethods As New Collections.ObjectModel.Collection(Of BxCodeSnippetMethod)
+    Public ChipCodeSnippetMethods As New Global.System.Collections.ObjectModel.Collection(Of BxCodeSnippetMethod)
 
     Friend ReadOnly ReadChipLimitUSBTransfer As Integer
     Friend ReadOnly ProgramChipLimitUSBTransfer As Integer

@@ -185,7 +185,7 @@ Namespace Hardware
             PinConnectID = row("PinConnectID")
             ' The join returns several Name columns, and Name1 is read as the package name.
             mPackageName = row("Name1").ToString
-            mPackageType = BxChipType.GetPackageType(BxValPlus(row("PackageType")))
+            mPackageType = BxChipType.GetPackageType(Number.BxValPlus(row("PackageType")))
             If CInt(row("HorizontalPins")) > 0 Then
                 ' Pins per column, truncated. Example: 64 pins with 8 horizontal gives 8. It stays
                 ' 0 when HorizontalPins is 0.
@@ -450,9 +450,9 @@ Namespace Hardware
                 ' With test and debug features on, any Usable value of 1 or more counts as usable.
                 ' Otherwise only exactly 1 does.
                 If GlobalProgrammerSettings.AllowTestAndDebugFeatures Then
-                    SupportUsable = BxValPlus(row("Usable")) >= 1
+                    SupportUsable = Number.BxValPlus(row("Usable")) >= 1
                 Else
-                    SupportUsable = BxValPlus(row("Usable")) = 1
+                    SupportUsable = Number.BxValPlus(row("Usable")) = 1
                 End If
 
                 Adapter = row("AName").ToString

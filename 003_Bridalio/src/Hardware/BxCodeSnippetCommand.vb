@@ -77,7 +77,7 @@ Namespace Hardware
         ''' <summary>
         ''' Throws for an index beyond ByteCodeCount - 1.
         ''' </summary>
-        Public ReadOnly Property ByteCode(ByVal ByteNumber As Integer) As Byte
+        Default Public ReadOnly Property ByteCode(ByVal ByteNumber As Integer) As Byte
             Get
                 Return mByteCode(ByteNumber)
             End Get

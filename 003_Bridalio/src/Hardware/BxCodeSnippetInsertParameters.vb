@@ -310,7 +310,7 @@ Namespace Hardware
                 For Each enumValue As BxCsConstants In [Enum].GetValues(GetType(BxCsConstants))
                     ' Each constant becomes BxValPlus of its numeric value; CByte throws an
                     ' OverflowException for enum values outside 0 to 255.
-                    cs.Code = Regex.Replace(cs.Code, String.Format("\b{0}\b", enumValue.ToString), BxValPlus(CByte(enumValue)).ToString, RegexOptions.Multiline)
+                    cs.Code = Regex.Replace(cs.Code, String.Format("\b{0}\b", enumValue.ToString), Number.BxValPlus(CByte(enumValue)).ToString, RegexOptions.Multiline)
                 Next
             End If
         End Sub

@@ -260,7 +260,7 @@ Namespace Hardware
                             cs = New BxIncludedCodeSnippet(CInt(dt.Rows(0)("CodeSnippetID")), False)
 
                             BxCodeSnippetInsertParameters.InsertMethodParameters(csds, cs, BxSpecialCompilerSettings.None)
-                            If csds.CompilerError <> BxCsCompilerError.NONE Then
+                            If csds.CompilerError <> BxCsCompilerErrors.None Then
                                 Return Result
                             End If
                             ' The LF that ended the include name would otherwise bump the new

@@ -436,7 +436,7 @@ Namespace Hardware
 
             ' While a job runs, the status shows the job name, the memory name if any, and "..."
             ' instead of the document size.
-            If ProcessInWork = JobClassType.UnkownJobClass Then
+            If ProcessInWork = BxProcessJob.None Then
                 If ActiveHexEditor Is Nothing Then
                     StatusDescriptionLabel.Text = Strings.Common.Ready
                 Else

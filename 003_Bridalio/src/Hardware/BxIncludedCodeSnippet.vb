@@ -38,7 +38,7 @@ Namespace Hardware
             End Set
         End Property
 
-        Public ReadOnly Property CodeRow(ByVal CodeLineNumber As Integer) As String
+        Default Public ReadOnly Property CodeRow(ByVal CodeLineNumber As Integer) As String
             Get
                 Return mCodeRows(CodeLineNumber)
             End Get

@@ -224,7 +224,7 @@ Public Class ChooseChipSettings
                 isCodeSnippetsAvailable = mProgrammer.UsesCodeSnippets
             End If
 
-            s = BxChipOptions.BxChipSettingsUtilities.GetNonStandardOptionsStringArray(ChipOptionsSet, isCodeSnippetsAvailable)
+            s = BxChipSettingsUtilities.GetNonStandardOptionsStringArray(ChipOptionsSet, isCodeSnippetsAvailable)
 
             ' The list counts as empty when it is Nothing or its first entry equals the localized
             ' no-special-options text, so both must come from the same language.

@@ -953,7 +953,7 @@ Public Class ChooseFile
 
     <ComponentModel.Browsable(False)> _
     <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
-    Public ReadOnly Property MultiFileObjectList As IList(Of IChooseFileObject) Implements IChooseFileObject.MultiFileObjectList
+    Public ReadOnly Property MultiFileObjectList As IList(Of IChooseFileObject)
         Get
             Return Me.ChooseFileMultiFileListCtrl1
         End Get

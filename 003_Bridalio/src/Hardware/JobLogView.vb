@@ -218,7 +218,7 @@ Public Class JobLogView
 
             If Programmer.ChipWorkData.SerialNumberSettings IsNot Nothing Then
                 ' A serial-number row is added only when a serial-number mode is active.
-                If Programmer.ChipWorkData.SerialNumberSettings.SerialNumberMode <> BxSerialNumberMode.None Then
+                If Programmer.ChipWorkData.SerialNumberSettings.SerialNumberMode <> SerialNumberSettings.SerialNumberModeEnum.NoSerialNumbers Then
                     Dim Text As String = Strings.Chip.SerialNumbers.SerialNumber & " " _
                         & Programmer.ChipWorkData.SerialNumberSettings.GetLastSerialNumberString()
                     Dim tn As New FastRow(Text, "star_grey")
@@ -868,7 +868,7 @@ Public Class JobLogView
             With someRows.Item(i)
                 ' Each line is prefixed with one "+" per NestedDeep level, then the first cell's
                 ' text. Child rows follow their parent depth-first.
-                aWriter.WriteLine(StrDup(.NestedDeep, "+") & .Item(0).Text)
+                aWriter.WriteLine(StrDup(.NestedDeep, "+") & .CellItem(0).Text)
                 WriteRowsToLog(aWriter, .SubRows)
             End With
         Next i

@@ -385,7 +385,7 @@ Public Class ProcessControl
         InitializeComponent()
         'Add any initialization after the InitializeComponent() call.
 
-        Me.mDb = Database.DBAccess.GetInstance(Database.DataBaseEnum.ChipDb)
+        Me.mDb = DBAccess.GetInstance(Database.DataBaseEnum.ChipDb)
 
         ' Registers this control for language changes.
         StringProvider.AddLanguageObserver(Me)
@@ -2310,7 +2310,7 @@ Public Class ProcessControl
         Me.RefreshSocketImage(Nothing)
     End Sub
 
-    Public Sub ProgProductionDataBaseChanged() Implements iObserver.ModelChanged
+    Public Sub ProgProductionDataBaseChanged()
         If Me.ChooseSettingsControl IsNot Nothing Then
             Dim SavedChipVariantID As Integer = Me.ChooseSettingsControl.ChipVariantID
 
@@ -2607,7 +2607,7 @@ Public Class ProcessControl
         Public MultiFileMode As Boolean = False
 
         Public SingleFileObject As IChooseFileObject
-        Public MultiFileObjectList As Collections.Generic.IList(Of IChooseFileObject)
+        Public MultiFileObjectList As Global.System.Collections.Generic.IList(Of IChooseFileObject)
 
         Public FileName As String = ""
         Public SourceChipName As String = ""

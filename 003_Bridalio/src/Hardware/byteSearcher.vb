@@ -46,7 +46,7 @@ Friend Class ByteSearcher
         myDocument = newDocument
     End Sub
 
-    Public Property FirstFindPos() As Long Implements Bridalio.Shared.ISupportTextSearch.FirstFindPos
+    Public Property FirstFindPos() As Long
         Get
             Return mFirstFindPos
         End Get

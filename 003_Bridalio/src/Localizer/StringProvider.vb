@@ -216,9 +216,9 @@ Partial Public Class StringProvider
   Public Shared ReadOnly Property RightToLeft() As System.Windows.Forms.RightToLeft
     Get
       If mRightToLeftLayout Then
-        Return Windows.Forms.RightToLeft.Yes
+        Return System.Windows.Forms.RightToLeft.Yes
       Else
-        Return Windows.Forms.RightToLeft.No
+        Return System.Windows.Forms.RightToLeft.No
       End If
     End Get
   End Property

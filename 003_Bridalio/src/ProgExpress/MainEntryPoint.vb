@@ -25,7 +25,7 @@ Friend Module MainEntryPoint
         _progExpress = New MainForm
         ' Blocks until the main window closes. The single-instance lock in Main stays held for
         ' that whole time.
-        _progExpress.ShowDialog()
+        System.Windows.Forms.Application.Run(_progExpress)
     End Sub
 
     Private Sub HandleUnexpectedExceptionAndQuit(ex As Exception)

@@ -261,7 +261,7 @@ Partial Public Class MainForm
                 dialog.TheException = ex
                 ' Any answer other than OK ends the process at once with exit code -1, without
                 ' closing the form or saving settings.
-                If dialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+                If dialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
                     Environment.Exit(-1)
                 End If
             End Using
@@ -469,7 +469,7 @@ Partial Public Class MainForm
 
 
     Friend Function ExitProgram() As Boolean
-        Dim DialogResult As DialogResult = Windows.Forms.DialogResult.Yes
+        Dim DialogResult As DialogResult = System.Windows.Forms.DialogResult.Yes
 
         ' Set when the constructor fails. Closing then skips every save and prompt below.
         If ProgExpressCloseWithoutSaveAfterError Then
@@ -485,7 +485,10 @@ Partial Public Class MainForm
         End If
 
         '' Write standard application settings into the default file
+        ' SaveProjectFile records the file it writes as the session project; the open project is kept.
+        Dim sessionProject As String = LastProjectOpenedOrSavedThisSession
         SaveProjectFile(System.IO.Path.Combine(New System.IO.DirectoryInfo(Application.LocalUserAppDataPath).Parent.FullName, "BxSettings.pep"))
+        If sessionProject <> "" Then LastProjectOpenedOrSavedThisSession = sessionProject
 
         '' Should we ask to save the current settings?
         If Not LastProjectOpenedOrSavedThisSession = Me.StandardSettingsFilePath Then
@@ -495,11 +498,11 @@ Partial Public Class MainForm
                 DialogResult = BxMsgBox.ShowDialog(StringProvider.Strings.Files.SaveProjectChanges & Environment.NewLine & LastProjectOpenedOrSavedThisSession, _
                           MessageBoxButtons.YesNoCancel, Nothing, MessageBoxDefaultButton.Button1, Nothing, Nothing, Nothing)
 
-                If DialogResult = Windows.Forms.DialogResult.Cancel Then
+                If DialogResult = System.Windows.Forms.DialogResult.Cancel Then
                     Return False
                 End If
             End If
-            If DialogResult = Windows.Forms.DialogResult.Yes Then
+            If DialogResult = System.Windows.Forms.DialogResult.Yes Then
                 SaveProjectFile(LastProjectOpenedOrSavedThisSession)
             End If
         End If
@@ -579,6 +582,14 @@ Partial Public Class MainForm
 #End Region
 
 #Region " Timers and events "
+
+    ''' <summary>
+    ''' A changed device node starts Timer1, which refreshes the programmer list once.
+    ''' </summary>
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        If m.Msg = WM_DEVICECHANGE AndAlso m.WParam.ToInt64() = DBT_DEVNODES_CHANGED Then Timer1.Start()
+        MyBase.WndProc(m)
+    End Sub
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Stopped first so this acts as a one-shot refresh and does not fire again while the

@@ -97,7 +97,7 @@ Partial Public Class MainForm
    Private pepFileVersion As String
    Private CharacterCheckAtPepFiles As String
 
-   Private ReadOnly LogWindowCollapsed As Boolean()
+   Private ReadOnly LogWindowCollapsed As Boolean() = New Boolean(ProgExpressModeEnum.SoftwareOptions) {}
 
 #End Region
 

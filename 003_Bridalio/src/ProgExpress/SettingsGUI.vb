@@ -263,7 +263,7 @@ Public Class SettingsGUI
         OpenFileDialog.DefaultExt = "pep"
         OpenFileDialog.Filter = Bridalio.Localizer.StringProvider.Strings.Chip.Common.ProgExpressProjectFile & " *.pep|" & "*.pep"
 
-        If OpenFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If OpenFileDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             txtAutoLoadProjectPath.Text = OpenFileDialog.FileName
         End If
     End Sub
@@ -272,7 +272,7 @@ Public Class SettingsGUI
         OpenFileDialog.DefaultExt = "ogg"
         OpenFileDialog.Filter = Bridalio.Localizer.StringProvider.Strings.Multimedia.Audio.WavFiles & " *.ogg|" & "*.ogg"
 
-        If OpenFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If OpenFileDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             cboSoundProcessFinishedPath.Text = OpenFileDialog.FileName
         End If
     End Sub
@@ -281,7 +281,7 @@ Public Class SettingsGUI
         OpenFileDialog.DefaultExt = "wav"
         OpenFileDialog.Filter = Bridalio.Localizer.StringProvider.Strings.Multimedia.Audio.WavFiles & " *.wav|" & "*.wav"
 
-        If OpenFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If OpenFileDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             cboSoundProcessFailedPath.Text = OpenFileDialog.FileName
         End If
     End Sub
@@ -520,15 +520,15 @@ Public Class SettingsGUI
     Private Sub txtAutoLoadProjectPath_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtAutoLoadProjectPath.KeyDown
         Select Case e.KeyCode
             Case Keys.F2
-                MainForm.SetScreenshotSettings(MainForm.BxScreenshotType.BigProgMode)
+                DirectCast(TopLevelControl, MainForm).SetScreenshotSettings(MainForm.BxScreenshotType.BigProgMode)
             Case Keys.F3
-                MainForm.SetScreenshotSettings(MainForm.BxScreenshotType.BigHexEditorMode)
+                DirectCast(TopLevelControl, MainForm).SetScreenshotSettings(MainForm.BxScreenshotType.BigHexEditorMode)
             Case Keys.F4
-                MainForm.SetScreenshotSettings(MainForm.BxScreenshotType.SmallProgMode)
+                DirectCast(TopLevelControl, MainForm).SetScreenshotSettings(MainForm.BxScreenshotType.SmallProgMode)
             Case Keys.F5
-                MainForm.SetScreenshotSettings(MainForm.BxScreenshotType.SmallHexEditorMode)
+                DirectCast(TopLevelControl, MainForm).SetScreenshotSettings(MainForm.BxScreenshotType.SmallHexEditorMode)
             Case Keys.F7
-                MainForm.SetVideoSettings()
+                DirectCast(TopLevelControl, MainForm).SetVideoSettings()
             Case Keys.F8
 
             Case Keys.F9
@@ -555,7 +555,7 @@ Public Class SettingsGUI
     ''' Picking a folder also ticks the checkbox. Both changes fire handlers that call UseSettings.
     ''' </summary>
     Private Sub btnBrowseWorkDirectory_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BxGdiButton2.ButtonClicked
-        If FolderBrowserDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If FolderBrowserDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             txtWorkDirectoryPath.Text = FolderBrowserDialog.SelectedPath
             chkWorkDirectoryUsed.Checked = True
         End If
@@ -584,7 +584,7 @@ Public Class SettingsGUI
                 Strm = New IO.MemoryStream(My.Resources.pe2020Slide)
                 rf.LicenseStream = Strm
 
-                If rf.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                If rf.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                     Dim LicenseCollection As Bridalio.Windows.Forms.BxLicenseCollection = Bridalio.Windows.Forms.BxLicenseCollection.GetInstance
                     If Not LicenseCollection.Contains(rf.SelectedLicence.ProductKey) Then
                         LicenseCollection.AddSilent(rf.SelectedLicence)

@@ -70,7 +70,7 @@ Public Class StartScreen
                   Localizer.StringProvider.Strings.Multimedia.Video.AskVideoOnline, _
                   MessageBoxButtons.OKCancel, _
                   MessageBoxIcon.Question, _
-                  My.Application.Info.ProductName) = Windows.Forms.DialogResult.OK Then
+                  My.Application.Info.ProductName) = System.Windows.Forms.DialogResult.OK Then
 
                     video.ShowVideo(BxSoftwareProduct.ProgExpress, curCulture)
                 End If

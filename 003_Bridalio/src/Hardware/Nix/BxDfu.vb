@@ -227,7 +227,50 @@ Namespace Hardware.Nix
         Next
       End Using
     End Function
+
+    ''' <summary>
+    ''' Reads a configuration byte: the read is selected by a download [05 selector] and confirmed
+    ''' by status before a one-byte upload returns it; value is left unchanged on any failure.
+    ''' </summary>
+    Public Shared Function TryReadConfigByte(ByVal deviceHandle As MonoUsbDeviceHandle, ByVal configByte As DfuConfigByte, ByRef value As Byte) As Boolean
+      Dim retval(0) As Byte
+      If Not SendToDevice(deviceHandle, DfuRequest.DFU_DNLOAD, &H5, CByte(CInt(configByte) >> 8), CByte(CInt(configByte) And &HFF)) Then Return False
+      If GetStatus(deviceHandle) <> DfuStatus.OK Then Return False
+      If Not ReadFromDevice(deviceHandle, DfuRequest.DFU_UPLOAD, retval, retval.Length) Then Return False
+      value = retval(0)
+      Return True
+    End Function
+
+    Public Shared Function WriteConfigurationByte(ByVal deviceHandle As MonoUsbDeviceHandle, ByVal configByte As DfuConfigByte, ByVal value As Byte) As Boolean
+      Return SendToDevice(deviceHandle, DfuRequest.DFU_DNLOAD, &H4, CByte(CInt(configByte) >> 8), CByte(CInt(configByte) And &HFF), value) AndAlso
+             GetStatus(deviceHandle) = DfuStatus.OK
+    End Function
+
+    ''' <summary>Erases one flash block, or the whole chip with DfuErasePart.All.</summary>
+    Public Shared Function EraseFlashMemory(ByVal deviceHandle As MonoUsbDeviceHandle, ByVal part As DfuErasePart) As Boolean
+      Return SendToDevice(deviceHandle, DfuRequest.DFU_DNLOAD, &H4, &H0, CByte(part)) AndAlso GetStatus(deviceHandle) = DfuStatus.OK
+    End Function
+
+    ''' <summary>A plain DFU download of length bytes, not padded; True when all were sent.</summary>
+    Public Shared Function DfuDnload(ByVal deviceHandle As MonoUsbDeviceHandle, ByVal blockNumber As Integer, ByVal length As Integer, ByVal data As Byte(), ByVal timeout As Integer) As Boolean
+      Return MonoUsbApi.ControlTransfer(deviceHandle, &H21, CByte(DfuRequest.DFU_DNLOAD), CShort(blockNumber), 0, data, CShort(length), timeout) = length
+    End Function
   End Class
+
+  ''' <summary>Configuration bytes of the Atmel bootloader: the two selector bytes of the read [05 ..] and write [04 ..] commands.</summary>
+  Public Enum DfuConfigByte
+    SSB = &H105
+    HSB = &H200
+  End Enum
+
+  ''' <summary>Flash blocks of the Atmel bootloader's erase command [04 00 part].</summary>
+  Public Enum DfuErasePart As Byte
+    Block0 = &H0
+    Block1 = &H20
+    Block2 = &H40
+    Block3 = &H80
+    All = &HFF
+  End Enum
 
 
 End Namespace

@@ -197,7 +197,7 @@ Public Class BxNixUsbConnection
     End Sub
 
 
-    Public Function GetDeviceSerialNumber() As String
+    Public Function GetDeviceSerialNumber() As String Implements IBxUsbConnection.GetDeviceSerialNumber
         Return SerialNumber
     End Function
 

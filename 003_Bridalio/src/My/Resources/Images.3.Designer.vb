@@ -8,47 +8,7 @@ Namespace My.Resources
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.
     '''</summary>
-    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0"),  _
-     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()>  _
-    Friend Class Images
-        
-        Private Shared resourceMan As Global.System.Resources.ResourceManager
-        
-        Private Shared resourceCulture As Global.System.Globalization.CultureInfo
-        
-        <Global.System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1811:AvoidUncalledPrivateCode")>  _
-        Friend Sub New()
-            MyBase.New
-        End Sub
-        
-        '''<summary>
-        '''  Returns the cached ResourceManager instance used by this class.
-        '''</summary>
-        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
-        Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
-            Get
-                If Object.ReferenceEquals(resourceMan, Nothing) Then
-                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("Bridalio.Localizer.Images", GetType(Images).Assembly)
-                    resourceMan = temp
-                End If
-                Return resourceMan
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Overrides the current thread's CurrentUICulture property for all
-        '''  resource lookups using this strongly typed resource class.
-        '''</summary>
-        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
-        Friend Shared Property Culture() As Global.System.Globalization.CultureInfo
-            Get
-                Return resourceCulture
-            End Get
-            Set
-                resourceCulture = value
-            End Set
-        End Property
+    Partial Friend Class Images
         
         '''<summary>
         '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
@@ -113,16 +73,6 @@ Namespace My.Resources
         '''<summary>
         '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
         '''</summary>
-        Friend Shared ReadOnly Property copy16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("copy16", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
         Friend Shared ReadOnly Property croatia16() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("croatia16", resourceCulture)
@@ -136,26 +86,6 @@ Namespace My.Resources
         Friend Shared ReadOnly Property croatia24() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("croatia24", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
-        Friend Shared ReadOnly Property cut16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("cut16", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
-        Friend Shared ReadOnly Property delete16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("delete16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -183,29 +113,9 @@ Namespace My.Resources
         '''<summary>
         '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
         '''</summary>
-        Friend Shared ReadOnly Property disk_blue16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("disk_blue16", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
         Friend Shared ReadOnly Property disks16() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("disks16", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
-        Friend Shared ReadOnly Property document_plain_new16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("document_plain_new16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -233,16 +143,6 @@ Namespace My.Resources
         '''<summary>
         '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
         '''</summary>
-        Friend Shared ReadOnly Property export16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("export16", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
         Friend Shared ReadOnly Property finland16() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("finland16", resourceCulture)
@@ -256,36 +156,6 @@ Namespace My.Resources
         Friend Shared ReadOnly Property finland24() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("finland24", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
-        Friend Shared ReadOnly Property folder_add16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("folder_add16", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
-        Friend Shared ReadOnly Property folder_ok16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("folder_ok16", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
-        Friend Shared ReadOnly Property folder_out16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("folder_out16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -423,16 +293,6 @@ Namespace My.Resources
         '''<summary>
         '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
         '''</summary>
-        Friend Shared ReadOnly Property information16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("information16", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
         Friend Shared ReadOnly Property italy16() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("italy16", resourceCulture)
@@ -493,16 +353,6 @@ Namespace My.Resources
         '''<summary>
         '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
         '''</summary>
-        Friend Shared ReadOnly Property paste16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("paste16", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
         Friend Shared ReadOnly Property poland16() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("poland16", resourceCulture)
@@ -536,26 +386,6 @@ Namespace My.Resources
         Friend Shared ReadOnly Property portugal24() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("portugal24", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
-        Friend Shared ReadOnly Property redo16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("redo16", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
-        Friend Shared ReadOnly Property refresh16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("refresh16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -683,16 +513,6 @@ Namespace My.Resources
         '''<summary>
         '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
         '''</summary>
-        Friend Shared ReadOnly Property undo16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("undo16", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
-        
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
         Friend Shared ReadOnly Property united_arab_emirates16() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("united_arab_emirates16", resourceCulture)
@@ -740,14 +560,5 @@ Namespace My.Resources
             End Get
         End Property
         
-        '''<summary>
-        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
-        '''</summary>
-        Friend Shared ReadOnly Property view16() As System.Drawing.Bitmap
-            Get
-                Dim obj As Object = ResourceManager.GetObject("view16", resourceCulture)
-                Return CType(obj,System.Drawing.Bitmap)
-            End Get
-        End Property
     End Class
 End Namespace

@@ -5,7 +5,7 @@ Namespace My.Resources
     '''</summary>
     <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0"),  _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
-    Friend Class Images
+    Partial Friend Class Images
         
         Private Shared resourceMan As Global.System.Resources.ResourceManager
         

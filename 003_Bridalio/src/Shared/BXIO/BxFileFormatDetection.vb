@@ -30,6 +30,13 @@ Namespace [Shared].BXIO
         ' FileShare.ReadWrite allows probing a file that another process holds open for writing.
         Using fs As FileStream = New FileStream(filePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
           Dim totalRead As Integer = fs.Read(buffer, 0, buffer.Length)
+          ' Text written with Encoding.Default starts with a UTF-8 byte order mark under Mono; the
+          ' detectors look at the text after it.
+          If totalRead >= 3 AndAlso buffer(0) = &HEF AndAlso buffer(1) = &HBB AndAlso buffer(2) = &HBF Then
+            totalRead -= 3
+            Array.Copy(buffer, 3, buffer, 0, totalRead)
+            Array.Clear(buffer, totalRead, 3)
+          End If
           prevFormat = GetHexFileFormat(filePath, buffer, 0, totalRead)
           fs.Close()
         End Using

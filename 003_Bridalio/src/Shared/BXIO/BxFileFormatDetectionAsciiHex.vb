@@ -7,7 +7,7 @@ Namespace [Shared].BXIO
       ' The buffer must start with STX (0x02), and every byte must be a marker, separator or hex
       ' digit.
       If buffer.Length = 0 OrElse buffer(0) <> &H2 Then Return HexFileFormat.Unknown
-      For Each c In buffer
+      For Each c In buffer.Take(length)
         Select Case c
           Case &H2, &H3, &HD, &HA, &H20, &H24, &H2C
           Case &H30 To &H39

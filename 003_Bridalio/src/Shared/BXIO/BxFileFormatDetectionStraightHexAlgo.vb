@@ -23,6 +23,7 @@ Namespace [Shared].BXIO
       Dim currentIndex As Integer
       Dim [byte] As Byte
       Dim lineCharCount As Integer
+      Dim fileCharCount As Integer
       While currentIndex < length AndAlso straightFormat = HexFileFormat.StraightHex
         [byte] = buffer(currentIndex)
         If (([byte] >= &H30) AndAlso ([byte] <= &H39)) OrElse (([byte] >= &H41) AndAlso ([byte] <= &H46)) OrElse (([byte] >= &H61) AndAlso ([byte] <= &H66)) Then		' (0 - 9, A - F, a - f)
@@ -30,6 +31,7 @@ Namespace [Shared].BXIO
           ' Any abitrary hex digit (0 - 9, A - F, a - f) can follow the line break
           ' ========================================================
           lineCharCount += 1
+          fileCharCount += 1
           ' A line longer than 512 digits rejects the buffer.
           If lineCharCount > 512 Then
             straightFormat = HexFileFormat.Unknown
@@ -63,7 +65,7 @@ Namespace [Shared].BXIO
       End While
 
       ' when file is not 32 bytes or line break is not present, reject
-      If ((lineCharCount Mod 2) <> 0) OrElse (lineCharCount < 32) OrElse (Not hasLineBreak) Then straightFormat = HexFileFormat.Unknown
+      If ((lineCharCount Mod 2) <> 0) OrElse (fileCharCount < 32) OrElse (Not hasLineBreak) Then straightFormat = HexFileFormat.Unknown
 
       Return straightFormat
     End Function

@@ -995,11 +995,11 @@ Namespace [Shared].BXIO
             '... so they need to get constructed new.
             If aPreserveFlag Then
                 'Redim's extends areas regulary
-                ReDim Preserve aBuffer(Math.Max(_fuselist.Length, aMinimumBufferLength) + aBufferOverSize - 1)
+                ReDim Preserve aBuffer(Math.Max(aOffset + _fuselist.Length, aMinimumBufferLength) + aBufferOverSize - 1)
             Else
                 'Attention: Not 100 % save but works if the array is big lateron...
                 'Fill list with init values.
-                ReDim aBuffer(Math.Max(_fuselist.Length, aMinimumBufferLength) + aBufferOverSize - 1)
+                ReDim aBuffer(Math.Max(aOffset + _fuselist.Length, aMinimumBufferLength) + aBufferOverSize - 1)
                 ' A nonzero Byte converts to True; a new array is already all zero, so only other
                 ' values need the fill.
                 If anInitValue Then
@@ -1008,9 +1008,8 @@ Namespace [Shared].BXIO
                     Next
                 End If
             End If
-            ' The sizing above does not include aOffset; aOffset plus the fuse byte count must fit
-            ' in aBuffer, or BlockCopy throws ArgumentException. Example: 2048 fuse bytes, minimum
-            ' 4096 and oversize 16 give a 4112-byte buffer.
+            ' The sizing above leaves room for aOffset plus the fuse bytes. Example: 2048 fuse
+            ' bytes at offset 0, minimum 4096 and oversize 16 give a 4112-byte buffer.
             Buffer.BlockCopy(_fuselist, 0, aBuffer, aOffset, _fuselist.Length)
 
             ' Releasing the list lets the next LoadFile on this instance start from a fresh array.

@@ -54,11 +54,12 @@ Namespace [Shared].BXIO
         End Sub
 
         ''' <summary>
-        ''' Writes DatabufferByteCount bytes as lines of 32 hex digit pairs. The last line ends
-        ''' without a line break.
+        ''' Writes DatabufferByteCount bytes as lines of 32 hex digit pairs, separated by CR LF. The
+        ''' last line ends without a line break.
         ''' </summary>
         Friend Shared Sub SaveStraightHex(ByVal filename As String, ByRef databuffer() As Byte, ByVal DatabufferByteCount As Integer)
             Using writer As New StreamWriter(New FileStream(Path.GetFullPath(filename), FileMode.Create, FileAccess.Write), Encoding.ASCII)
+                writer.NewLine = vbCrLf
                 For offset As Integer = 0 To DatabufferByteCount - 1 Step BytesPerLine
                     If offset > 0 Then writer.WriteLine()
                     For i As Integer = offset To Math.Min(offset + BytesPerLine, DatabufferByteCount) - 1

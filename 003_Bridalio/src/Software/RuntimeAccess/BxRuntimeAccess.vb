@@ -178,6 +178,10 @@ Namespace Software.RuntimeAccess
         End Sub
 
         Private Sub CloseAndDisposeDB()
+            If db Is Nothing Then Return
+            db.Close()
+            db.Dispose()
+            db = Nothing
         End Sub
 
         ''' <summary>

@@ -364,7 +364,7 @@ Namespace Windows.Forms
             For Each lic In Me
                 fullstate.Add(lic.GetState)
             Next
-            Return Join(fullstate.ToArray, "-+-")
+            Return Microsoft.VisualBasic.Join(fullstate.ToArray, "-+-")
         End Function
 
         Public Sub SetState(aState As String)

@@ -158,7 +158,7 @@ Namespace Windows.Forms
 
                 ' The selection collapses to one address past the first selected address.
                 sm.Select(sm.FirstAddress + 1, 0)
-            ElseIf car.Mode = BxHexeditorCaretMode.Insert AndAlso ed.IsCaretAtWordBeginning Then
+            ElseIf car.Mode = BxCaretMode.Insert AndAlso ed.IsCaretAtWordBeginning Then
                 ' The insert path left-aligns the bytes and reverses them for little-endian word
                 ' order, whatever the machine's byte order.
                 Dim data() As Byte = Document.CreateEmptyWord

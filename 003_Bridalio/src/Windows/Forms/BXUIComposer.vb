@@ -25,7 +25,7 @@ Public Class BXUIComposer
         myUIElements.Paint(e)
     End Sub
 
-    Public Sub AddControl(ByVal aControl As Control)
+    Public Sub AddControl(ByVal aControl As Control) Implements IBxUIHost.AddControl
         ' Expects a location in UI coordinates and converts it to client coordinates, because
         ' child controls are placed relative to the scrolled client area.
         aControl.Location = UILocation2ClientLocation(aControl.Location)
@@ -33,7 +33,7 @@ Public Class BXUIComposer
         Controls.Add(aControl)
     End Sub
 
-    Public Sub RemoveControl(ByVal aControl As Control)
+    Public Sub RemoveControl(ByVal aControl As Control) Implements IBxUIHost.RemoveControl
         Controls.Remove(aControl)
 
     End Sub
@@ -41,7 +41,7 @@ Public Class BXUIComposer
     Private Sub InvalidateHost() Implements IBxUIHost.Invalidate
         MyBase.Invalidate()
     End Sub
-    Public Overloads Sub Invalidate(ByVal aClip As Rectangle)
+    Public Overloads Sub Invalidate(ByVal aClip As Rectangle) Implements IBxUIHost.Invalidate
         MyBase.Invalidate(aClip)
     End Sub
     Public Overloads Sub Invalidate1(ByVal aClip As Region)
@@ -58,12 +58,12 @@ Public Class BXUIComposer
     ''' </summary>
     Private myCursorStack As New Stack(Of Cursor)
 
-    Public Sub SetCursor(ByVal newCursor As Cursor)
+    Public Sub SetCursor(ByVal newCursor As Cursor) Implements IBxUIHost.SetCursor
         myCursorStack.Push(Me.Cursor)
         Me.Cursor = newCursor
     End Sub
 
-    Public Sub RestoreCursor()
+    Public Sub RestoreCursor() Implements IBxUIHost.RestoreCursor
         If myCursorStack.Count > 0 Then
             Me.Cursor = myCursorStack.Pop()
         Else

@@ -18,7 +18,7 @@ Public MustInherit Class BXUIElement
         ''' Setting the same point does nothing. Otherwise subclasses get the shift, e.g. moving
         ''' from (10,5) to (12,3) calls OnOriginChanged(2, -2).
         ''' </summary>
-        Public Property Origin() As Point
+        Public Property Origin() As Point Implements IBxUIELement.Origin
             Get
                 Return myOrin
             End Get

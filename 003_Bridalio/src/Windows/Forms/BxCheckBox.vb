@@ -30,7 +30,7 @@ Public Class BxCheckBox
     <System.ComponentModel.Category("Lokalisierung")> _
     <System.ComponentModel.DisplayName("String ID")> _
     <System.ComponentModel.Editor(GetType(DesignerStringEditor), GetType(System.Drawing.Design.UITypeEditor))> _
-    Public Property TextStringID() As Integer
+    Public Property TextStringID() As Integer Implements IBxControl.TextStringID
         Get
             Return mStringID
         End Get
@@ -52,7 +52,7 @@ Public Class BxCheckBox
     <System.ComponentModel.Description("Doppelpunkt anhängen?")> _
     <System.ComponentModel.DisplayName("Mit Doppelpunkt")> _
     <System.ComponentModel.Category("Lokalisierung")> _
-    Public Property TextWithColon() As Boolean
+    Public Property TextWithColon() As Boolean Implements IBxControl.TextWithColon
         Get
             Return Me.mWithColon
         End Get

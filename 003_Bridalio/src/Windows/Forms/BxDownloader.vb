@@ -45,7 +45,7 @@ Namespace Windows.Forms
         Dim dNow As Date = Now()
         Try
 
-            Dim oTcp As New Net.Sockets.TcpClient("www.shop.example", 80)
+            Dim oTcp As New System.Net.Sockets.TcpClient("www.shop.example", 80)
             oTcp.Close()
             Return True
         Catch ex As Exception
@@ -118,7 +118,7 @@ Namespace Windows.Forms
             ' HEAD fetches only the headers, so Content-Length is read without downloading the
             ' body.
             webReq.Method = "HEAD"
-            GetUrlFileSize = CInt(BxValPlus(webReq.GetResponse.Headers.GetValues("Content-Length")(0)))
+            GetUrlFileSize = CInt(Number.BxValPlus(webReq.GetResponse.Headers.GetValues("Content-Length")(0)))
         Catch
             Return 0
         End Try

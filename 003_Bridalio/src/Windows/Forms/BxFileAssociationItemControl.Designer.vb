@@ -25,7 +25,7 @@ Namespace Windows.Forms
         'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
         <System.Diagnostics.DebuggerStepThrough()> _
         Private Sub InitializeComponent()
-            Dim vr As BxGdiVisualRenderer = ProgExpressRenderer.GetInstance
+            Dim vr As IBxRenderer = ProgExpressRenderer.GetInstance
             Me.chkAssociateFileEnabled = New Bridalio.Windows.Forms.BxCheckBox()
             Me.picIconImage = New System.Windows.Forms.PictureBox()
             Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()

@@ -28,7 +28,7 @@ Partial Public Class BxForm
       <DisplayName("TextStringID")> _
       <Category("Lokalisierung")> _
       <Editor(GetType(DesignerStringEditor), GetType(UITypeEditor))> _
-      Public Property TextStringID() As Integer
+      Public Property TextStringID() As Integer Implements IBxControl.TextStringID
         Get
             Return mStringID
         End Get
@@ -42,7 +42,7 @@ Partial Public Class BxForm
 
     <Description("Text mit abschließenden Doppelpunkt anzeigen")> _
      <Category("Lokalisierung")> _
-     Public Property TextWithColon() As Boolean
+     Public Property TextWithColon() As Boolean Implements IBxControl.TextWithColon
         Get
             Return mWithColon
         End Get

@@ -127,7 +127,7 @@ Public Class BxGdiButton
     <DisplayName("TextStringID")>
     <DefaultValue(-1)>
     <Editor(GetType(DesignerStringEditor), GetType(UITypeEditor))>
-    Public Property TextStringID As Integer
+    Public Property TextStringID As Integer Implements IBxControl.TextStringID
         Get
             Return mStringID
         End Get
@@ -174,7 +174,7 @@ Public Class BxGdiButton
         End Set
     End Property
 
-    Public Property TextWithColon As Boolean
+    Public Property TextWithColon As Boolean Implements IBxControl.TextWithColon
         Get
             Return Me.mWithColon
         End Get
@@ -220,7 +220,7 @@ Public Class BxGdiButton
     ''' Liefert den Identifier des lokalisierten Strings
     ''' </summary>
     ''' <returns>Den lokalisierten String</returns>
-    Public Function GetStringID() As Integer
+    Public Function GetStringID() As Integer Implements IBxControl.GetStringID
 
         Return Me.mStringID
 
@@ -230,7 +230,7 @@ Public Class BxGdiButton
     ''' Überprüft, ob der Text mit einem Doppelpunkt versehen werden soll
     ''' </summary>
     ''' <returns>True, wenn der Text mit einem Doppelpunkt versehen werdne soll</returns>
-    Public Function WithColon() As Boolean
+    Public Function WithColon() As Boolean Implements IBxControl.WithColon
 
         Return Me.mWithColon
 

@@ -41,7 +41,7 @@ Namespace Windows.Forms
 
         <Description("Wählt einen lokalisierten String")> _
         <Editor(GetType(DesignerStringEditor), GetType(System.Drawing.Design.UITypeEditor)), DisplayName("TextStringID")> _
-        Property TextStringID() As Integer
+        Property TextStringID() As Integer Implements IBxControl.TextStringID
             Get
                 Return mStringID
             End Get
@@ -53,7 +53,7 @@ Namespace Windows.Forms
         End Property
 
         ' REM braucht es nicht mehr.
-        Public Property TextWithColon() As Boolean
+        Public Property TextWithColon() As Boolean Implements IBxControl.TextWithColon
             Get
                 Return mWithColon
             End Get

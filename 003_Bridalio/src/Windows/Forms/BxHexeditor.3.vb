@@ -30,10 +30,6 @@ Partial Public Class BxHexeditor
         End Get
     End Property
 
-    ''' <summary>
-    ''' 10 * 1024 * 1024 bytes.
-    ''' </summary>
-    Public Const AvailableRAMForASingleModification As Long = 10485760L
 
     ''' <summary>
     ''' Bundles the callback with its argument because RunWorkerAsync accepts only one object.
@@ -66,7 +62,7 @@ Partial Public Class BxHexeditor
         End Get
     End Property
 
-    Private Event FileNameChanged As EventHandler Implements IEditor.FileNameChanged
+    Private Event FileNameChanged As EventHandler
 
 
     Public ReadOnly Property IsModified As Boolean Implements IEditor.IsModified
@@ -99,7 +95,7 @@ Partial Public Class BxHexeditor
         Save(filename, HexFileFormat.Auto)
     End Sub
 
-    Public Sub Save(filename As String, format As HexFileFormat)
+    Public Sub Save(filename As String, format As HexFileFormat) Implements IEditor.Save
         Document.SaveFile(filename, format)
     End Sub
 
@@ -127,7 +123,7 @@ Partial Public Class BxHexeditor
     End Sub
 
     <Description("Modus des Carets. Überschreiben oder Einfügen."), DefaultValue(GetType(Bridalio.Windows.Forms.BxCaretMode), "Overwrite")>
-    Public Property CaretMode As BxCaretMode Implements IEditor.CaretMode
+    Public Property CaretMode As BxCaretMode
         Get
             Return Caret.Mode
         End Get
@@ -508,7 +504,7 @@ Partial Public Class BxHexeditor
         ' handler would keep reopening the menu.
         If ContextMenuOpenedByKeyboard Then
             ContextMenuOpenedByKeyboard = False
-            Dim lCaretPosition As New Drawing.Point
+            Dim lCaretPosition As New System.Drawing.Point
             ' A menu opened from the keyboard is placed just below the caret instead of at the
             ' mouse position.
             lCaretPosition = Caret.ClientBounds.Location
@@ -591,7 +587,7 @@ Partial Public Class BxHexeditor
         RaiseEvent IsModifiedChanged(Me, e)
     End Sub
 
-    Public Event IsModifiedChanged As EventHandler
+    Public Event IsModifiedChanged As EventHandler Implements IEditor.IsModifiedChanged
 
 #End Region
 

@@ -402,7 +402,7 @@ Namespace Windows.Forms
         ''' True wenn keine Änderung am Dokument vorgenommen werden können.
         ''' </summary>
         <Category("Dokument")>
-        Public Property [Readonly]() As Boolean
+        Public Property [Readonly]() As Boolean Implements IEditor.ReadOnly
             Get
                 Return Me.m_Readonly
             End Get

@@ -35,7 +35,7 @@ Namespace Windows.Forms
             m_GutterIsVisible = True
             myAddressColor1 = Color.Teal
             myAddressColor2 = Color.FromArgb(255, 32, 32, 32)
-            myFont = New Drawing.Font("Courier New", 10.0F)
+            myFont = New System.Drawing.Font("Courier New", 10.0F)
 
             SetStyle(ControlStyles.Selectable, True)
             SetStyle(ControlStyles.UserPaint, True)
@@ -50,7 +50,7 @@ Namespace Windows.Forms
             InitializeViews()
             ' Setting Font alone is not relied on here. Font_Changed is called directly so that
             ' the metrics are ready before the hotkey table and the layout below.
-            Font = New Drawing.Font("Courier New", 9.75!, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+            Font = New System.Drawing.Font("Courier New", 9.75!, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
             Font_Changed(Me, EventArgs.Empty)
             m_CommandoKeyDownLookupTable = New BxHexeditorHotKeyLookupTable(Me)
             InitializeComponent()
@@ -61,7 +61,7 @@ Namespace Windows.Forms
             myVerticalScrollbar.Minimum = 0
             LayoutBounds()
             UpdateScrollBars()
-            printdocument = New Drawing.Printing.PrintDocument
+            printdocument = New System.Drawing.Printing.PrintDocument
             myZoom = New BxHexeditorZoomFeature(Me)
             myScrolling = New BxHexeditorScollFeature(Me)
             AddHandler m_HorizontalScrollbar.ValueChanged, AddressOf HScrollBarValueChanged
@@ -194,7 +194,7 @@ Namespace Windows.Forms
         End Sub
 
 
-        Public Sub Invalidate(ByVal dirtyRange As BxLongSpan)
+        Public Overloads Sub Invalidate(ByVal dirtyRange As BxLongSpan)
             ' Nothing is invalidated during an update or before the window handle exists.
             If myUpdateCounter > 0 Then
                 Return
@@ -294,7 +294,7 @@ Namespace Windows.Forms
                 Using g As Graphics = Graphics.FromImage(cachedimage)
                     Dim rect As Rectangle = m_Views(0).Header.Bounds
                     Dim headbottomy As Integer = rect.Height - 1
-                    Dim areaToClear As New Drawing.Rectangle(0, 0, Width, headbottomy)
+                    Dim areaToClear As New System.Drawing.Rectangle(0, 0, Width, headbottomy)
                     ProgExpressRenderer.DrawToolStripBackgroundHorizontal(g, areaToClear)
                     Using pe As New PaintEventArgs(g, e.ClipRectangle)
                         ' Views 2 and 3 are painted first because LayoutBounds shifts them left by
@@ -317,7 +317,7 @@ Namespace Windows.Forms
                     Dim r As Rectangle = ClientRectangle
                     ' While progress is shown, the whole control is darkened by a translucent
                     ' overlay.
-                    Using myBrush As New SolidBrush(Color.FromArgb(92, Drawing.Color.Black))
+                    Using myBrush As New SolidBrush(Color.FromArgb(92, System.Drawing.Color.Black))
                         e.Graphics.FillRectangle(myBrush, r)
                     End Using
                 End If
@@ -372,18 +372,18 @@ Namespace Windows.Forms
 
 #Region "Style-Sheet-Unterstützung"
 
-        Public Function GetColorSettings(ByVal sender As BxHexeditorUIColumn, ByVal offset As Long) As BxColorSetting Implements IEditor.GetColorSettings
+        Public Function GetColorSettings(ByVal sender As BxHexeditorUIColumn, ByVal offset As Long) As BxColorSetting
             Return m_ColorProvider.GetCharacterColorSettingsAtOffset(sender, offset)
         End Function
 #End Region
 
 
-        Public Sub IncreaseWidth() Implements IEditor.IncreaseWidth
+        Public Sub IncreaseWidth()
             ' This widens the line through the Ctrl+Right hotkey, and DecreaseWidth below uses
             ' Ctrl+Left.
             ProcessCmdKey(Nothing, Keys.Control Or Keys.Right)
         End Sub
-        Public Sub DecreaseWidth() Implements IEditor.DecreaseWidth
+        Public Sub DecreaseWidth()
             ProcessCmdKey(Nothing, Keys.Control Or Keys.Left)
         End Sub
         Public Sub ChangeLineIndent(ByVal increase As Boolean)
@@ -394,7 +394,7 @@ Namespace Windows.Forms
             End If
             ProcessCmdKey(Nothing, k)
         End Sub
-        Public Sub SetCaretToFirstNotFFPos() Implements IEditor.SetCaretToFirstNotFFPos
+        Public Sub SetCaretToFirstNotFFPos()
             ' FirstNFF can come back negative when no such byte exists. The clamp keeps the
             ' selection at address 0 in that case.
             Dim address As Long = Math.Max(OffsetToAddress(Document.FirstNFF), 0)
@@ -405,7 +405,7 @@ Namespace Windows.Forms
                 TopLine = Caret.LineNumber
             End If
         End Sub
-        Public Sub SetCaretToNextNotFFPos() Implements IEditor.SetCaretToNextNotFFPos
+        Public Sub SetCaretToNextNotFFPos()
             Cursor = Cursors.WaitCursor
             Try
                 Dim offset As Long = Document.NextNFF
@@ -421,7 +421,7 @@ Namespace Windows.Forms
                 Cursor = Cursors.Default
             End Try
         End Sub
-        Public Sub SetCaretToPreviousNotFFPos() Implements IEditor.SetCaretToPreviousNotFFPos
+        Public Sub SetCaretToPreviousNotFFPos()
             Cursor = Cursors.WaitCursor
             Try
                 Dim address As Long = OffsetToAddress(Document.PreviousNFF)
@@ -430,7 +430,7 @@ Namespace Windows.Forms
                 Cursor = Cursors.Default
             End Try
         End Sub
-        Public Sub SetCaretToLastNotFFPos() Implements IEditor.SetCaretToLastNotFFPos
+        Public Sub SetCaretToLastNotFFPos()
             Cursor = Cursors.WaitCursor
             Try
                 Dim offset As Long = Document.LastNFF
@@ -477,7 +477,7 @@ Namespace Windows.Forms
         ''' </summary>
         ''' <param name="showDefaultDialog">Ist der Wert true, dann wird vorher ein Druckdialog angezeigt, 
         ''' ansonsten nicht.</param>
-        Public Sub Print(ByVal showDefaultDialog As Boolean, ByVal documentName As String) Implements IEditor.Print
+        Public Sub Print(ByVal showDefaultDialog As Boolean, ByVal documentName As String)
             printdocument.DocumentName = documentName
 
             ' Only a selection range chosen in the dialog prints the selection. Without the dialog
@@ -856,7 +856,7 @@ Namespace Windows.Forms
         ''' <returns>Die maximale Ausdehnung einer Schrift.</returns>
         Private Function GetMaximumCharSize() As System.Drawing.Size
 
-            Dim s As New Drawing.Size(4, 4)
+            Dim s As New System.Drawing.Size(4, 4)
             Const BeispielThat As String = "@abcdefghijklmnopqrstuvwxyzABCDEFGHIJKLMNOPQRSTUVWXYZ1234567890!§$%&/()=?+#<>"
             Using g As Graphics = CreateGraphics()
                 Dim maxw, maxh As Single
@@ -864,7 +864,7 @@ Namespace Windows.Forms
                     ' GenericTypographic measures without the extra padding GDI+ normally adds.
                     ' The width and height maxima may come from different characters, so the
                     ' result is a cell that every sample character fits into.
-                    Dim mysize As SizeF = g.MeasureString(c, Font, 0, Drawing.StringFormat.GenericTypographic)
+                    Dim mysize As SizeF = g.MeasureString(c, Font, 0, System.Drawing.StringFormat.GenericTypographic)
                     If mysize.Height > maxh Then
                         maxh = mysize.Height
                     End If

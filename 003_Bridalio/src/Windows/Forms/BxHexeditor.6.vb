@@ -396,7 +396,7 @@ Namespace Windows.Forms
                         Dim toggleFocusedView = New BxHexeditorToggleFocusedEditView(Me)
                         toggleFocusedView.Execute()
                     End If
-                    If (e.Button And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left Then
+                    If (e.Button And System.Windows.Forms.MouseButtons.Left) = System.Windows.Forms.MouseButtons.Left Then
                         ' A 10x10 box centered on the press point. Selection dragging starts only
                         ' after the pointer moves more than 5 pixels away.
                         NotDraggingSelectionThreshold = New Rectangle(e.Location, New Size(10, 10))
@@ -421,7 +421,7 @@ Namespace Windows.Forms
         End Sub
 
         Private Sub HexView_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
-            If (e.Button And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left Then
+            If (e.Button And System.Windows.Forms.MouseButtons.Left) = System.Windows.Forms.MouseButtons.Left Then
                 NotDraggingSelectionThreshold = Nothing
             End If
             ' MouseUp runs only after a MouseDown in this control. Every button release returns
@@ -506,10 +506,10 @@ Namespace Windows.Forms
         End Sub
 
         Private Sub HexView_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
-            Dim dragging As Boolean = If(e.Y > HeadlineHeightInPixel AndAlso IsMouseDown AndAlso (e.Button And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left, (Control.MouseButtons And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left, False)
+            Dim dragging As Boolean = If(e.Y > HeadlineHeightInPixel AndAlso IsMouseDown AndAlso (e.Button And System.Windows.Forms.MouseButtons.Left) = System.Windows.Forms.MouseButtons.Left, (Control.MouseButtons And System.Windows.Forms.MouseButtons.Left) = System.Windows.Forms.MouseButtons.Left, False)
             ' Selection dragging begins only while the left button is held and the pointer has
             ' left the threshold box.
-            If Mode = HexeditorMode.ReadyToDragSelection AndAlso (Not NotDraggingSelectionThreshold = Nothing) AndAlso (Not NotDraggingSelectionThreshold.Contains(e.Location)) AndAlso (e.Button And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left Then
+            If Mode = HexeditorMode.ReadyToDragSelection AndAlso (Not NotDraggingSelectionThreshold = Nothing) AndAlso (Not NotDraggingSelectionThreshold.Contains(e.Location)) AndAlso (e.Button And System.Windows.Forms.MouseButtons.Left) = System.Windows.Forms.MouseButtons.Left Then
                 Mode = HexeditorMode.DraggingSelection
             End If
             If Mode = HexeditorMode.DraggingSelection Then
@@ -629,15 +629,15 @@ Namespace Windows.Forms
 
 #Region "Modification creation utilities"
 
-        Public Function CreateModification(ByVal deletedData() As Byte, ByVal insertedData() As Byte, ByVal startOffset As Long, ByVal name As String, ByVal modificationType As BxHexeditorDocumentModificationType, ByVal oldlineColumn As BxPosition, ByVal newLineColumn As BxPosition) As IUndoableBxAction Implements IEditor.CreateModification
+        Public Function CreateModification(ByVal deletedData() As Byte, ByVal insertedData() As Byte, ByVal startOffset As Long, ByVal name As String, ByVal modificationType As BxHexeditorDocumentModificationType, ByVal oldlineColumn As BxPosition, ByVal newLineColumn As BxPosition) As IUndoableBxAction
             Return New BxHexeditorModificationClass(m_Document, deletedData, insertedData, startOffset, name, modificationType, oldlineColumn, newLineColumn)
         End Function
 
-        Public Function CreateModification(ByVal deletionLength As Long, ByVal startOffset As Long, ByVal name As String, ByVal modificationType As BxHexeditorDocumentModificationType, ByVal oldlineColumn As BxPosition, ByVal newLineColumn As BxPosition) As IUndoableBxAction Implements IEditor.CreateModification
+        Public Function CreateModification(ByVal deletionLength As Long, ByVal startOffset As Long, ByVal name As String, ByVal modificationType As BxHexeditorDocumentModificationType, ByVal oldlineColumn As BxPosition, ByVal newLineColumn As BxPosition) As IUndoableBxAction
             Return New BxHexeditorModificationClass(m_Document, deletionLength, startOffset, name, modificationType, oldlineColumn, newLineColumn)
         End Function
 
-        Public Function CreateModification(ByVal deletionLength As Long, ByVal insertData() As Byte, ByVal startOffset As Long, ByVal name As String, ByVal modificationType As BxHexeditorDocumentModificationType, ByVal oldlineColumn As BxPosition, ByVal newLineColumn As BxPosition) As IUndoableBxAction Implements IEditor.CreateModification
+        Public Function CreateModification(ByVal deletionLength As Long, ByVal insertData() As Byte, ByVal startOffset As Long, ByVal name As String, ByVal modificationType As BxHexeditorDocumentModificationType, ByVal oldlineColumn As BxPosition, ByVal newLineColumn As BxPosition) As IUndoableBxAction
             Return New BxHexeditorModificationClass(m_Document, deletionLength, insertData, startOffset, name, modificationType, oldlineColumn, newLineColumn)
         End Function
 

@@ -309,7 +309,7 @@ Namespace Windows.Forms
     Private Sub ViewMenu_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
       Me.Invalidate()
     End Sub
-    Public Sub Reload()
+    Public Sub Reload() Implements IEditor.Reload
       ' Reloads only when a file name is set and the file still exists. It reopens with the
       ' document's current format.
       If String.IsNullOrEmpty(FileName) = False AndAlso System.IO.File.Exists(FileName) = True Then
@@ -398,10 +398,6 @@ Namespace Windows.Forms
       End If
 
     End Sub
-    Private Class HeavyLoadArgument
-      Public Callback As HeavyLoadProgress
-      Public argument As Object
-    End Class
 
     Public Class BxHexeditorSelectionManager
 

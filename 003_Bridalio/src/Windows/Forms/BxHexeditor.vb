@@ -153,7 +153,7 @@ Namespace Windows.Forms
         ''' Declared WithEvents so its Handles clauses follow whichever PrintDocument is assigned
         ''' here.
         ''' </summary>
-        Dim WithEvents printdocument As Drawing.Printing.PrintDocument
+        Dim WithEvents printdocument As System.Drawing.Printing.PrintDocument
         Private myMouseDownFlag As Boolean
 
         Private m_Document As HugeFileDocument
@@ -192,8 +192,8 @@ Namespace Windows.Forms
 
         Private m_ShowUndoWarningMessages As Boolean
 
-        Dim myModificationBackcolor As Drawing.Color
-        Dim myModificationForecolor As Drawing.Color
+        Dim myModificationBackcolor As System.Drawing.Color
+        Dim myModificationForecolor As System.Drawing.Color
 
         Dim myByteIndexInAPrintDocument As Integer
         Dim myUpdateCounter As Integer
@@ -214,8 +214,8 @@ Namespace Windows.Forms
         Private m_GutterIsVisible As Boolean
         Private WithEvents mySelectionManager As BxHexeditorSelectionManager
         Dim cachedimage As Bitmap
-        Dim myAddressColor1 As Drawing.Color
-        Dim myAddressColor2 As Drawing.Color
+        Dim myAddressColor1 As System.Drawing.Color
+        Dim myAddressColor2 As System.Drawing.Color
         Dim NotDraggingSelectionThreshold As Rectangle
         Dim DragWordsPerLineDecreaseRect As Rectangle
         Dim DragWordsPerLineIncreaseRect As Rectangle

@@ -47,7 +47,7 @@ Namespace Windows.Forms
 #Region " Implementing IEditor "
 
 
-        Public ReadOnly Property Column() As Long Implements Bridalio.Shared.IEditor.Column
+        Public ReadOnly Property Column() As Long
             Get
                 Return Me.BxHexeditor1.Column
             End Get
@@ -65,7 +65,7 @@ Namespace Windows.Forms
             End Get
         End Property
 
-        Public ReadOnly Property Line() As Long Implements Bridalio.Shared.IEditor.Line
+        Public ReadOnly Property Line() As Long
             Get
                 Return Me.BxHexeditor1.Line
             End Get
@@ -77,7 +77,7 @@ Namespace Windows.Forms
             Me.BxHexeditor1.Document.LoadFile(filename, Bridalio.Shared.HexFileFormat.Auto, 0, False)
         End Sub
 
-        Public ReadOnly Property Offset() As Long Implements Bridalio.Shared.IEditor.Offset
+        Public ReadOnly Property Offset() As Long
             Get
                 Return Me.BxHexeditor1.Offset
             End Get
@@ -403,7 +403,7 @@ Namespace Windows.Forms
         ''' An unnamed document, or one whose file no longer exists, is left untouched rather than
         ''' cleared.
         ''' </summary>
-        Public Sub Reload()
+        Public Sub Reload() Implements Bridalio.Shared.IEditor.Reload
             If String.IsNullOrEmpty(Me.FileName) Then Exit Sub
             If System.IO.File.Exists(Me.FileName) Then Load(Me.FileName)
         End Sub

@@ -87,7 +87,7 @@ Namespace Windows.Forms
 
 				Dim scrollOffset As Long
 				Dim saveAddress As Long = .Caret.Address
-				Dim saveColumn As Integer = .Caret.ColumnNumber
+				Dim saveColumn As Integer = CInt(.Caret.ColumnNumber)
 				' The caret keeps its data position. Its client point is recomputed after TopLine
 				' changes, so it moves with the content.
 				Dim savePos As Bridalio.Shared.BxTypes.BxPosition = .Caret.Position

@@ -187,7 +187,7 @@ Namespace Windows.Forms
 		''' <summary>
 		''' Repaints only the lines whose byte span touches dirtyRange.
 		''' </summary>
-		Public Overridable Sub Invalidate(ByVal dirtyRange As BxLongSpan)
+		Public Overridable Overloads Sub Invalidate(ByVal dirtyRange As BxLongSpan)
 
 			Using g As Graphics = Hexeditor.CreateGraphics()
 

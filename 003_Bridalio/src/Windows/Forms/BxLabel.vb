@@ -72,7 +72,7 @@ Namespace Windows.Forms
 			Category("Lokalisierung"), _
 			DisplayName("String ID"), _
 			Editor(GetType(DesignerStringEditor), GetType(UITypeEditor))> _
-		Public Property TextStringID() As Integer
+		Public Property TextStringID() As Integer Implements IBxControl.TextStringID
 			Get
 				Return mStringID
 			End Get
@@ -86,7 +86,7 @@ Namespace Windows.Forms
 		Description("Doppelpunkt anhängen?"), _
 		DisplayName("Mit Doppelpunkt"), _
 		Category("Lokalisierung")> _
-		Public Property TextWithColon() As Boolean
+		Public Property TextWithColon() As Boolean Implements IBxControl.TextWithColon
 			Get
 				Return mWithColon
 			End Get

@@ -57,7 +57,7 @@ Namespace Windows.Forms
 		<Description("Wählt einen lokalisierten String"), _
 		DisplayName("TextStringID"), _
 		Editor(GetType(DesignerStringEditor), GetType(UITypeEditor))> _
-		Public Property TextStringID() As Integer
+		Public Property TextStringID() As Integer Implements IBxControl.TextStringID
 			Get
 				Return mStringID
 			End Get
@@ -67,7 +67,7 @@ Namespace Windows.Forms
 			End Set
 		End Property
 
-		Public Property TextWithColon() As Boolean
+		Public Property TextWithColon() As Boolean Implements IBxControl.TextWithColon
 			Get
 				Return mWithColon
 			End Get

@@ -22,7 +22,7 @@ Partial Public Class BxPinConfigurator
         End Set
     End Property
 
-    Private WithEvents myChip As IBxChip
+    Private WithEvents myChip As BxChip
 
     Public ReadOnly Property PinCount As Integer
         Get

@@ -52,7 +52,7 @@ Namespace Windows.Forms
         Public Event FileNameChanged As EventHandler
         Private Event internTextChanged As EventHandler Implements IEditor.TextChanged
         Public Event IsModifiedChanged As EventHandler Implements IEditor.IsModifiedChanged
-        Public Event CaretMoved As EventHandler Implements IEditor.CaretMoved
+        Public Event CaretMoved As EventHandler
 
 #End Region
 
@@ -67,7 +67,7 @@ Namespace Windows.Forms
             End Set
         End Property
 
-        Public ReadOnly Property TextLength() As Integer Implements IEditor.TextLength
+        Public ReadOnly Property TextLength() As Integer
             Get
                 Return MyRichtexteditor1.TextLength
             End Get
@@ -327,10 +327,10 @@ Namespace Windows.Forms
 
         End Function
 
-        Public Function Replace(ByVal options As BxFindReplaceOptions, ByVal offset As Long) As BxFindReplaceResult Implements ISupportTextSearch.Replace
+        Public Function Replace(ByVal options As BxFindReplaceOptions, ByVal offset As Long) As BxFindReplaceResult
 
             'replace the current selection if it matches the regex
-            Dim searchregex As Text.RegularExpressions.Regex = BxTextSearcher.GetRegEx(options)
+            Dim searchregex As System.Text.RegularExpressions.Regex = BxTextSearcher.GetRegEx(options)
 
             ' The selection only has to contain a match, and every match inside it is replaced,
             ' not just the first.
@@ -371,7 +371,7 @@ Namespace Windows.Forms
 
         End Function
 
-        Public Function ReplaceNext(ByVal Options As BxFindReplaceOptions) As BxFindReplaceResult
+        Public Function ReplaceNext(ByVal Options As BxFindReplaceOptions) As BxFindReplaceResult Implements ISupportTextSearch.ReplaceNext
 
             Dim offset As Integer = CInt(IIf(Options.SearchUp, MyRichtexteditor1.SelectionStart, MyRichtexteditor1.SelectionStart + MyRichtexteditor1.SelectionLength))
 
@@ -387,7 +387,7 @@ Namespace Windows.Forms
 
 #End Region
 
-        Public Sub SelectText(ByVal offset As Long, ByVal length As Long) Implements ISupportTextSearch.Select
+        Public Sub SelectText(ByVal offset As Long, ByVal length As Long) Implements IEditor.SelectText
             MyRichtexteditor1.SelectionStart = CInt(offset)
             MyRichtexteditor1.SelectionLength = CInt(length)
         End Sub

@@ -89,7 +89,7 @@ Friend Class BxSearchDialogOptions
     End Property
 
     Private Sub PaintExpanderButton(ByVal sender As Object, ByVal e As PaintEventArgs) Handles BtnExpander.Paint
-        Dim p As Drawing.Point = New Drawing.Point((Me.BtnExpander.Width \ 2), (Me.BtnExpander.Height \ 2))
+        Dim p As System.Drawing.Point = New System.Drawing.Point((Me.BtnExpander.Width \ 2), (Me.BtnExpander.Height \ 2))
 
         e.Graphics.DrawLine(SystemPens.ControlText, p.X - 3, p.Y, p.X + 3, p.Y)
         ' The vertical stroke turns the minus sign into a plus sign while collapsed.
@@ -98,7 +98,7 @@ Friend Class BxSearchDialogOptions
 
     Protected Overridable Sub OnExpandedChanged(ByVal e As EventArgs)
         If Me.Expanded Then
-            MinimumSize = New Drawing.Size(100, Me._expandedHeight)
+            MinimumSize = New System.Drawing.Size(100, Me._expandedHeight)
             Height = Me._expandedHeight
         Else
             ' Saves the expanded height before shrinking, so expanding later restores it. Because
@@ -106,7 +106,7 @@ Friend Class BxSearchDialogOptions
             Me._expandedHeight = Height
             ' The minimum size must drop before the height does; otherwise the designer minimum of
             ' 171 would clamp the collapse.
-            MinimumSize = New Drawing.Size(100, Me.BtnExpander.Height)
+            MinimumSize = New System.Drawing.Size(100, Me.BtnExpander.Height)
             Height = Me.BtnExpander.Height
         End If
         Invalidate(True)
@@ -133,7 +133,7 @@ Friend Class BxSearchDialogOptions
         ' styles are available.
         If Me.Expanded AndAlso VisualStyleRenderer.IsSupported Then
             Dim renderer As New VisualStyleRenderer(VisualStyleElement.Button.GroupBox.Normal)
-            Dim rect As Drawing.Rectangle = ClientRectangle
+            Dim rect As System.Drawing.Rectangle = ClientRectangle
             rect.Inflate(-5, -5)
             renderer.DrawBackground(e.Graphics, rect)
         End If
@@ -148,7 +148,7 @@ Friend Class BxSearchDialogOptions
             .Items.Clear()
             ' Item order is part of the contract with Algorithm: index 0 is regular expressions,
             ' index 1 is wildcards.
-            .Items.AddRange(New String() {StringProvider.Strings.SearchReplaceAndFilter.RegularExpression.gf, StringProvider.Strings.SearchReplaceAndFilter.Wildcards.WildCards})
+            .Items.AddRange(New String() {StringProvider.Strings.SearchReplaceAndFilter.RegularExpression.RegularExpression, StringProvider.Strings.SearchReplaceAndFilter.Wildcards.WildCards})
             .SelectedIndex = i
             .EndUpdate()
         End With

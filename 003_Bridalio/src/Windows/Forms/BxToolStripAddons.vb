@@ -209,6 +209,7 @@ Public Class BxWindowsFormsToolbar
 #End Region
 
     Public Sub New()
+        MyBase.New()
         Dim NewRenderer As New BxToolStripRenderer()
         NewRenderer.Theme = BxSoftware.ProgExpress
         MyBase.Renderer = NewRenderer

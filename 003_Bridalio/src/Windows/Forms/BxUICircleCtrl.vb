@@ -49,7 +49,7 @@ Public Class BxUICircleCtrl
         Me.Invalidate()
     End Sub
 
-    Public Sub Invalidate() Implements IBXUIControl.Invalidate
+    Public Sub Invalidate()
         Dim r As Rectangle = Me.OutlineRectangle
         ' DrawEllipse reaches one pixel past the right and bottom edges, so the repaint area is
         ' widened by one.

@@ -11,7 +11,7 @@ Public Class BxUIElementCollection
         Inherits System.Collections.ObjectModel.Collection(Of IBxUIELement)
         Implements IBXUIControl
 
-        Public Event HostChanged As EventHandler Implements IBXUIControl.HostChanged
+        Public Event HostChanged As EventHandler
         Private myHost As IBxUIHost
         ''' <summary>
         ''' Assigning the current host again does nothing. A new host is pushed to every contained

@@ -151,7 +151,7 @@ Namespace Windows.Forms
    Me.Invalidate()
   End Sub
 
-  Public Sub Invalidate() Implements IBXUIControl.Invalidate
+  Public Sub Invalidate()
    If Me.Host IsNot Nothing Then
     Me.Host.Invalidate()
    End If

@@ -36,7 +36,7 @@ Public Class CalculateChecksumDialog
     ''' </summary>
     Public Sub LanguageChanged(ByVal sender As Object) Implements Bridalio.Localizer.ILanguageObserver.LanguageChanged
 
-        Me.Text = BxTextStringProvider.Strings.Numbers.Checksum.CalculateChecksum
+        Me.Text = Localizer.StringProvider.Strings.Numbers.Checksum.CalculateChecksum
 
     End Sub
 

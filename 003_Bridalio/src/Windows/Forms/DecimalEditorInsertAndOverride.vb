@@ -89,7 +89,7 @@ Namespace Windows.Forms
 
       ' BitConverter yields machine order. The bytes are reversed for a non-little-endian document
       ' on a little-endian machine. A failed parse leaves an empty array.
-      If hed.ByteOrder <> ByteOrder.LittleEndian AndAlso BitConverter.IsLittleEndian Then Array.Reverse(newOverridenBytes)
+      If hed.ByteOrder <> [Shared].BxTypes.BxByteOrder.LittleEndian AndAlso BitConverter.IsLittleEndian Then Array.Reverse(newOverridenBytes)
 
 
       Return newOverridenBytes
@@ -103,7 +103,7 @@ Namespace Windows.Forms
       Document.Read(absoluteWordBeginOffset, rawNumberBytes, 0, hed.BytesPerWord)
       ' Puts the bytes into machine order before BitConverter reads them, the inverse of the write
       ' path.
-      If hed.ByteOrder <> ByteOrder.LittleEndian AndAlso BitConverter.IsLittleEndian Then Array.Reverse(rawNumberBytes)
+      If hed.ByteOrder <> [Shared].BxTypes.BxByteOrder.LittleEndian AndAlso BitConverter.IsLittleEndian Then Array.Reverse(rawNumberBytes)
       Dim complemtedNumberStr As String = ""
 
       Select Case hed.BytesPerWord
@@ -143,7 +143,7 @@ Namespace Windows.Forms
           ' resets Selection
           sm.Select(sm.FirstAddress, 0)
         End If
-      ElseIf (car.Mode = BxCaretMode.InsertMode AndAlso ed.IsCaretAtWordBeginning) OrElse
+      ElseIf (car.Mode = BxCaretMode.Insert AndAlso ed.IsCaretAtWordBeginning) OrElse
         hed.Caret.Offset = Document.ByteCount Then
 
         ' Reached in insert mode at a word start, or at ByteCount in any mode. The new word is

@@ -943,7 +943,7 @@ Namespace Windows.Forms
                 If e.KeyCode = Keys.F2 Then
                     lRow.StartEditor(Nothing)
                 ElseIf e.Control And e.KeyCode = Keys.V Then
-                    ExcelDataPaste.PasteExcelData(Me)
+                    Utils.ExcelDataPaste.PasteExcelData(Me)
                 ElseIf Char.IsLetterOrDigit(ChrW(e.KeyValue)) Then
                     lRow.StartEditor(CStr(ChrW(e.KeyValue)))
                 End If

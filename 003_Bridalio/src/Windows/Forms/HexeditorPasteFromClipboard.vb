@@ -40,13 +40,13 @@ Namespace Windows.Forms
             'parameter validitation
             If Not Number.IsFirstOneOf(aWordLength, New Integer() {1, 2, 4, 8}) Then
                 Throw New ArgumentOutOfRangeException("aWordLength", "allowed values are 1, 2, 4, 8")
-            ElseIf Not Text.RegularExpressions.Regex.IsMatch(aHexSequence, "^\s*([0-9ABCDEF]+\s*)+$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            ElseIf Not System.Text.RegularExpressions.Regex.IsMatch(aHexSequence, "^\s*([0-9ABCDEF]+\s*)+$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New FormatException("aHexSequence contains an invalid format. allowed are Hexnumbers")
             End If
 
 
             'clean up string by removing inadequate spaces
-            aHexSequence = Text.RegularExpressions.Regex.Replace(aHexSequence, "\s", "")
+            aHexSequence = System.Text.RegularExpressions.Regex.Replace(aHexSequence, "\s", "")
 
 
             'pad lacking bytes, but ask user every time according to init value, and throw an cancelexception if not accepted
@@ -157,14 +157,14 @@ Namespace Windows.Forms
                             ' so only the selection is removed.
                             MsgBox("ParseHexSequenceToByteArray() throws an Exception.")
                         End Try
-                    ElseIf MsgBox(String.Format(StringProvider.Strings.HexEditor.Messages.PasteFormatException, Text.Encoding.Default.EncodingName), MsgBoxStyle.Question Or MsgBoxStyle.OkCancel, My.Application.Info.ProductName) = MsgBoxResult.Ok Then
-                        pasteData = Text.Encoding.Default.GetBytes(data)
+                    ElseIf MsgBox(String.Format(StringProvider.Strings.HexEditor.Messages.PasteFormatException, System.Text.Encoding.Default.EncodingName), MsgBoxStyle.Question Or MsgBoxStyle.OkCancel, My.Application.Info.ProductName) = MsgBoxResult.Ok Then
+                        pasteData = System.Text.Encoding.Default.GetBytes(data)
                     Else
                         Exit Sub
                     End If
                 Else
                     'anywhere else just paste what it is and put it into the array
-                    pasteData = Text.Encoding.Default.GetBytes(data)
+                    pasteData = System.Text.Encoding.Default.GetBytes(data)
                 End If
 
             End If

@@ -720,7 +720,7 @@ Namespace Windows.Forms
             Dim fileContents() As Byte
             If preserve Then
                 'read the other source-file
-                fileContents = File.ReadAllBytes(aFilePath)
+                fileContents = System.IO.File.ReadAllBytes(aFilePath)
                 'resize this document if necessary
                 If useroffset > Me.myBinaryDocument.Length Then
                     'resize this document

@@ -115,7 +115,7 @@ Partial Class IncreaseDecreaseDialog
         'BxNumberBox1
         '
         Me.BxNumberBox1.BackColor = System.Drawing.SystemColors.Window
-        Me.BxNumberBox1.CurrentBase = Bridalio.Shared.BxTypes.BxAllowedNumberBase.Decimal
+        Me.BxNumberBox1.CurrentBase = Bridalio.Windows.Forms.BxAllowedNumberBase.Decimal
         Me.BxNumberBox1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BxNumberBox1.Location = New System.Drawing.Point(9, 19)
         Me.BxNumberBox1.Maximum = 2147483647UL

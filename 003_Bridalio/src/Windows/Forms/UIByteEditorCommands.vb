@@ -26,7 +26,7 @@ Namespace Windows.Forms
 #End Region
 #Region "ByteEditorActionBase"
     <ComVisible(True)> _
-    Public MustInherit Class ByteEditorActionBase : Inherits BxAction
+    Public MustInherit Class ByteEditorActionBase : Inherits [Shared].BxAction
         Protected ByteEditor As UIByteEditor
         Public Sub New(ByVal owner As UIByteEditor)
             ' Checked once here so every derived action can use ByteEditor without its own null

@@ -83,7 +83,7 @@ Namespace Windows.Forms
     ''' Returns the instance stored in the table, so the same object runs on every press of that
     ''' key.
     ''' </summary>
-    Default Public ReadOnly Property Command(keydata As Keys) As IBxAction
+    Default Public ReadOnly Property Item(keydata As Keys) As IBxAction
       Get
         Return m_lookupTable(keydata)
       End Get

@@ -191,7 +191,7 @@ Namespace Windows.Forms
         End Function
 
         Public Overrides Function GetPreferredSize(ByVal aWordsPerLineValue As Integer) As System.Drawing.Size
-            Dim proposedSize As Drawing.Size = Me.Hexeditor.ClientSize
+            Dim proposedSize As System.Drawing.Size = Me.Hexeditor.ClientSize
             Dim wordsPerlineCalacated As Integer
             If Me.Fixed8BitEncoding Then
                 ' For example, 8 words of 4 bytes in fixed mode gives 32 + 2 = 34 char widths.

@@ -288,7 +288,7 @@ Namespace Windows.Forms
         ''' <param name="theBounds">the bounds</param>
         ''' <param name="theState">the state</param>
         ''' <param name="theBorderSetting">the borders to be painted</param>
-        Public Sub PaintBorder(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal theBounds As Rectangle, ByVal theState As BxState, ByVal theBorderSetting As BxBorder) Implements IBxRenderer.PaintBorder
+        Public Sub PaintBorder(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal theBounds As Rectangle, ByVal theState As BxState, ByVal theBorderSetting As BxBorder)
             Dim theColors() As Color = GetColors(BxRenderElement.HeaderBorder, theState)
             Using theBorderPen As New Pen(theColors(0))
                 ' The right and left lines run from Y to Bottom inclusive. The top and bottom
@@ -379,7 +379,7 @@ Namespace Windows.Forms
         ''' <param name="state">the state</param>
         ''' <param name="theBorderSetting">the borders to be painted</param>
         ''' <param name="theOrientation">the orientation of the gradient</param>
-        Public Sub PaintHeaderBackground(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal theBounds As Rectangle, ByVal state As BxState, ByVal theBorderSetting As BxBorder, Optional ByVal theOrientation As System.Windows.Forms.Orientation = System.Windows.Forms.Orientation.Horizontal) Implements IBxRenderer.PaintHeaderBackground
+        Public Sub PaintHeaderBackground(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal theBounds As Rectangle, ByVal state As BxState, ByVal theBorderSetting As BxBorder, Optional ByVal theOrientation As System.Windows.Forms.Orientation = System.Windows.Forms.Orientation.Horizontal)
             Dim rect As Rectangle = theBounds
             ' Needs both sides above 1. After the +1 below that is at least 3, which keeps the 40
             ' percent part at one pixel or more.
@@ -536,7 +536,7 @@ Namespace Windows.Forms
         ''' <param name="e">the PaintEventArgs</param>
         ''' <param name="theBounds">the bounds</param>
         ''' <param name="theState">the state</param>
-        Public Sub PaintListItemBackground(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal theBounds As System.Drawing.Rectangle, ByVal theState As BxState) Implements IBxRenderer.PaintListItemBackground
+        Public Sub PaintListItemBackground(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal theBounds As System.Drawing.Rectangle, ByVal theState As BxState)
             ' Clears the area first, so the pixels outside the rounded corners show the window
             ' color instead of what was painted before.
             e.Graphics.FillRectangle(SystemBrushes.Window, theBounds)
@@ -554,7 +554,7 @@ Namespace Windows.Forms
         ''' <param name="theBottomFillGradientColor">the bottomFillGradientColor</param>
         ''' <param name="theouterBordercolor">the border color</param>
         ''' <param name="theInnerBorderColor">the inner border color</param>
-        Public Sub PaintListItemBackground(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal theBounds As System.Drawing.Rectangle, ByVal theouterBordercolor As System.Drawing.Color, ByVal theInnerBorderColor As System.Drawing.Color, ByVal theTopFillGradienColor As System.Drawing.Color, ByVal thebottomFillGradientColor As System.Drawing.Color) Implements IBxRenderer.PaintListItemBackground
+        Public Sub PaintListItemBackground(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal theBounds As System.Drawing.Rectangle, ByVal theouterBordercolor As System.Drawing.Color, ByVal theInnerBorderColor As System.Drawing.Color, ByVal theTopFillGradienColor As System.Drawing.Color, ByVal thebottomFillGradientColor As System.Drawing.Color)
             ' Outer border with radius 4, inner border one pixel in with radius 2, fill two pixels
             ' in. Example: bounds of 100 x 20 give a 96 x 16 fill.
             BxDrawingTool.DrawRoundedRectangle(e.Graphics, theBounds, theouterBordercolor, 4)
@@ -577,7 +577,7 @@ Namespace Windows.Forms
         ''' <param name="theBounds">the bounds</param>
         ''' <param name="aState">the State</param>
         ''' <param name="isOn">Is set to true, the button is set to "On". Otherwise it's set to "Off"</param>
-        Public Sub PaintOnOffButton(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal theBounds As System.Drawing.Rectangle, ByVal aState As BxState, ByVal isOn As Boolean) Implements IBxRenderer.PaintOnOffButton
+        Public Sub PaintOnOffButton(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal theBounds As System.Drawing.Rectangle, ByVal aState As BxState, ByVal isOn As Boolean)
             ' Layering: full button, then a red or green tint, then a half-width knob on top.
             PaintButtonBackground(e, theBounds, aState)
             PaintButtonBorder(e, theBounds, aState)
@@ -653,7 +653,7 @@ Namespace Windows.Forms
         ''' <param name="theBounds">the bounds</param>
         ''' <param name="theStyle">the style of the combobox</param>
         ''' <param name="theState">the state of the combobox</param>
-        Public Sub PaintComboboxBackground(ByVal e As PaintEventArgs, ByVal theBounds As System.Drawing.Rectangle, ByVal theStyle As ComboBoxStyle, ByVal theState As BxState) Implements IBxRenderer.PaintComboboxBackground
+        Public Sub PaintComboboxBackground(ByVal e As PaintEventArgs, ByVal theBounds As System.Drawing.Rectangle, ByVal theStyle As ComboBoxStyle, ByVal theState As BxState)
             ' DropDownList draws only a push button; DropDown draws a window-colored text area
             ' with a border.
             If (theStyle = ComboBoxStyle.DropDownList) Then
@@ -765,7 +765,7 @@ Namespace Windows.Forms
         ''' <param name="e">the PaintEventArgs</param>
         ''' <param name="thePosition">the position of the marker</param>
         ''' <param name="theLength">the length of the marker</param>
-        Public Sub PaintExplorerInsertionLine(ByVal e As PaintEventArgs, ByVal thePosition As Point, ByVal theLength As Integer) Implements IBxRenderer.PaintExplorerInsertionLine
+        Public Sub PaintExplorerInsertionLine(ByVal e As PaintEventArgs, ByVal thePosition As Point, ByVal theLength As Integer)
             ' Create a path.
             Using insHotspotPath As New GraphicsPath()
                 ' Add border points to the path.
@@ -852,7 +852,7 @@ Namespace Windows.Forms
         ''' </summary>
         ''' <param name="e">the paint eventair</param>
         ''' <param name="theBounds">the bounds</param>
-        Public Sub PaintPanelBackground(ByVal e As PaintEventArgs, ByVal theBounds As Rectangle) Implements IBxRenderer.PaintPanelBackground
+        Public Sub PaintPanelBackground(ByVal e As PaintEventArgs, ByVal theBounds As Rectangle)
             ' A fixed opaque gray, not taken from the system colors.
             Using brs As New SolidBrush(Color.FromArgb(255, 237, 237, 237))
                 e.Graphics.FillRectangle(brs, theBounds)

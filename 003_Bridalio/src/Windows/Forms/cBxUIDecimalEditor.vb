@@ -69,7 +69,7 @@ Public Class UIBitEditor
 				Dim bitPosInByte As Integer = bitPos Mod 8
 				' Turns little-endian storage into display order so idxInWord 0 is the most
 				' significant byte. The second Reverse restores storage order before writing.
-				If Hexeditor.ByteOrder = ByteOrder.LittleEndian Then
+				If Hexeditor.ByteOrder = [Shared].BxTypes.BxByteOrder.LittleEndian Then
 					Array.Reverse(data)
 				End If
 				Dim mask As Integer
@@ -84,7 +84,7 @@ Public Class UIBitEditor
 					mask <<= bitPosInByte
 					data(idxInWord) = CByte(data(idxInWord) Or mask)
 				End If
-				If Hexeditor.ByteOrder = ByteOrder.LittleEndian Then
+				If Hexeditor.ByteOrder = [Shared].BxTypes.BxByteOrder.LittleEndian Then
 					Array.Reverse(data)
 				End If
 				Hexeditor.Document.Write(offset, data, 0, data.Length)
@@ -101,7 +101,7 @@ Public Class UIBitEditor
 				Dim bitPos As Integer = CInt(bitPosInWord - 1 - Hexeditor.Caret.ColumnNumber Mod bitPosInWord)
 				Dim idxInWord As Integer = data.Length - 1 - bitPos \ 8
 				Dim bitPosInByte As Integer = bitPos Mod 8
-				If Hexeditor.ByteOrder = ByteOrder.LittleEndian Then
+				If Hexeditor.ByteOrder = [Shared].BxTypes.BxByteOrder.LittleEndian Then
 					Array.Reverse(data)
 				End If
 				Dim mask As Integer
@@ -115,7 +115,7 @@ Public Class UIBitEditor
 					mask <<= bitPosInByte
 					data(idxInWord) = CByte(data(idxInWord) Or mask)
 				End If
-				If Hexeditor.ByteOrder = ByteOrder.LittleEndian Then
+				If Hexeditor.ByteOrder = [Shared].BxTypes.BxByteOrder.LittleEndian Then
 					Array.Reverse(data)
 				End If
 				Hexeditor.Document.Write(offset, data, 0, data.Length)
@@ -167,7 +167,7 @@ Public Class BitEditorLine
 			Buffer.BlockCopy(Data, wordNbr * ParentView.Hexeditor.BytesPerWord, wordData, 0, wordData.Length)
 			' Reversed so the binary text reads most significant byte first, the same order the
 			' bit commands use.
-			If ParentView.Hexeditor.ByteOrder = ByteOrder.LittleEndian Then
+			If ParentView.Hexeditor.ByteOrder = [Shared].BxTypes.BxByteOrder.LittleEndian Then
 				Array.Reverse(wordData)
 			End If
 			Dim dataset As String = ToBinaryString(wordData)

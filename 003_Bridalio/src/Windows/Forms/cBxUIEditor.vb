@@ -161,7 +161,7 @@ Public Class UIDecimalEditorLine
 
 	Public Sub DoPaintCaretMarker(ByVal e As PaintEventArgs)
 		Dim hex As BxHexeditor = DecimalEditor.Hexeditor
-		Dim selMgr As BxSelectionManager = hex.SelectionManager
+		Dim selMgr As BxHexeditor.BxHexeditorSelectionManager = hex.SelectionManager
 
 		Dim caretBounds As Rectangle = hex.Caret.ClientBounds
 		If Not DecimalEditor.HasFocus Then

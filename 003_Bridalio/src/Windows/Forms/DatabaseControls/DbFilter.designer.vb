@@ -27,7 +27,7 @@ Partial Class DbFilter
         Me.txtFilterText = New System.Windows.Forms.TextBox()
         Me.cbFilterType = New System.Windows.Forms.ComboBox()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
-        Me.BxLinkLabel1 = New Bridalio.Windows.Forms.DatabaseControls.BxLinkLabel()
+        Me.BxLinkLabel1 = New Bridalio.Windows.Forms.BxLinkLabel()
         Me.chkFilterActiv = New System.Windows.Forms.CheckBox()
         Me.GroupBox1.SuspendLayout()
         Me.SuspendLayout()
@@ -125,6 +125,6 @@ Partial Class DbFilter
     Friend WithEvents cbFilterType As System.Windows.Forms.ComboBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents chkFilterActiv As System.Windows.Forms.CheckBox
-    Friend WithEvents BxLinkLabel1 As Bridalio.Windows.Forms.DatabaseControls.BxLinkLabel
+    Friend WithEvents BxLinkLabel1 As Bridalio.Windows.Forms.BxLinkLabel
 End Class
 End Namespace

@@ -38,9 +38,9 @@ Partial Class DbGrid
         Me.SourceCodeToClipboardButton = New SOLNOZO.SandBar.ButtonItem
         Me.CheckButton = New SOLNOZO.SandBar.ButtonItem
         Me.RefreshButton = New SOLNOZO.SandBar.ButtonItem
-        Me.ComboBoxItem1 = New Bridalio.Windows.Forms.DatabaseControls.BxSandbarCombobox
+        Me.ComboBoxItem1 = New Bridalio.Windows.Forms.BxSandbarCombobox
         Me.ToolBar2 = New SOLNOZO.SandBar.ToolBar
-        Me.BxTreeView = New Bridalio.Windows.Forms.DatabaseControls.BxDragDropTreeview
+        Me.BxTreeView = New Bridalio.Windows.Forms.BxDragDropTreeview
         Me.SuspendLayout()
         '
         'ImageList

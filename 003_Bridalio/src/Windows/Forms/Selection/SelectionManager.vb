@@ -146,7 +146,7 @@ Namespace Windows.Forms.Selection
         ''' Deletes the currently selected rows/lines
         ''' </summary>
         Public Sub Delete()
-            Dim foo As FastGrid.RowSelection = _grid.SelectedRows
+            Dim foo As FastGrid.SelectedRowCollection = _grid.SelectedRows
             For Each item As Rows.FastRow In _grid.SelectedRows
                 item.Remove()
             Next

@@ -1,0 +1,50 @@
+Imports System.Windows.Forms
+Imports Bridalio.Hardware
+Imports Bridalio.Shared
+Imports Bridalio.Shared.BxTypes
+
+Namespace Hardware
+    <Collection("SimulatedProgrammer")>
+    Public Class HexDataControlTests
+
+        Private Shared Function ShowControl(ByVal product As BxSoftwareProduct) As BxHexDataControl
+            UseBuiltChipDb()
+            Dim form As New Form()
+            Dim control As New BxHexDataControl(product) With {.Dock = DockStyle.Fill}
+            form.Controls.Add(control)
+            form.Show()
+            Return control
+        End Function
+
+        <Fact>
+        Public Sub LoadsAnIntelHexFileIntoANewEditor()
+            Dim file As String = Path.Combine(Path.GetTempPath(), "hw-" & Guid.NewGuid().ToString("N") & ".hex")
+            IO.File.WriteAllText(file, ":0400000001020304F2" & vbLf & ":00000001FF" & vbLf)
+            Dim control As BxHexDataControl = ShowControl(BxSoftwareProduct.ProgExpress)
+            Try
+                control.LoadFileIntoEditor(False, file, HexFileFormat.Intel, 0, False)
+                Dim document = control.ActiveHexEditor.Document
+                Assert.True(document.ByteCount >= 4)
+                Assert.Equal({1, 2, 3, 4}, {document(0), document(1), document(2), document(3)}.Select(Function(b) CInt(b)).ToArray())
+            Finally
+                CloseWindowOf(control)
+                IO.File.Delete(file)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub EngineMapViewsAreOfferedOnlyInTheTunerProduct()
+            Dim control As BxHexDataControl = ShowControl(BxSoftwareProduct.ProgExpress)
+            Try
+                Assert.False(control.Mode2DButton.Available)
+                Assert.False(control.Mode3DButton.Available)
+                control.BxSoftwareProduct = BxSoftwareProduct.ProgTuner
+                Assert.True(control.Mode2DButton.Available)
+                Assert.True(control.Mode3DButton.Available)
+            Finally
+                CloseWindowOf(control)
+            End Try
+        End Sub
+
+    End Class
+End Namespace

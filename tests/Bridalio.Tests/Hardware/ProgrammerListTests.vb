@@ -1,0 +1,45 @@
+Imports Bridalio.Hardware
+Imports MonoLibUsb
+
+Namespace Hardware
+    <Collection("SimulatedProgrammer")>
+    Public Class ProgrammerListTests
+
+        Private Class CountingObserver
+            Implements Bridalio.Shared.iObserver
+            Public Notified As Integer
+            Public Sub Notify(ByVal sender As Object) Implements Bridalio.Shared.iObserver.Notify
+                Notified += 1
+            End Sub
+        End Class
+
+        <Fact>
+        Public Sub ScanListsTheConnectedProgrammerAndDropsItOnceUnplugged()
+            UseBuiltChipDb()
+            Dim device As SimulatedProgrammer = SimulatedProgrammer.Connected(0)
+            Dim manager As BxUsbDeviceManager = BxUsbDeviceManager.Singleton
+            Dim observer As New CountingObserver()
+            manager.Observers.Add(observer)
+            Try
+                manager.UpdateProgrammerCollection()
+                Dim programmer As BXProgrammer = manager.GetProgrammerFromCollection(device.SerialNumber)
+                Assert.NotNull(programmer)
+                Assert.Equal(BxDeviceModel.BX40, programmer.DeviceModel)
+                Assert.Equal(1, observer.Notified)
+                Assert.True(manager.CheckIfProgrammerIsReady(programmer, False))
+
+                ' A job on a programmer that left the bus is refused.
+                device.IsConnected = False
+                manager.UpdateProgrammerCollection()
+                Assert.Null(manager.GetProgrammerFromCollection(device.SerialNumber))
+                Assert.Equal(2, observer.Notified)
+                Assert.False(manager.CheckIfProgrammerIsReady(programmer, False))
+            Finally
+                device.IsConnected = True
+                manager.Observers.Remove(observer)
+                manager.UpdateProgrammerCollection()
+            End Try
+        End Sub
+
+    End Class
+End Namespace

@@ -1,0 +1,101 @@
+Imports System.Threading
+Imports System.Windows.Forms
+Imports ProgExpress
+
+' The main window and the singletons behind it are shared by every test of this assembly.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Namespace ProgExpressTests
+    <CollectionDefinition("MainForm")>
+    Public Class MainFormCollection
+        Implements ICollectionFixture(Of MainFormFixture)
+    End Class
+
+    ''' <summary>
+    ''' Creates the main window as MainEntryPoint.Main does (New MainForm, Application.Run) on its own UI thread,
+    ''' with fresh settings folders, and answers the modal dialogs the code opens.
+    ''' </summary>
+    Public Class MainFormFixture
+        Implements IDisposable
+
+        Public Form As MainForm
+        Public StartMode As ProgExpressModeEnum
+        ''' <summary>The text of every dialog answered, newest last.</summary>
+        Public ReadOnly Dialogs As New List(Of String)
+        Public Answer As DialogResult = DialogResult.OK
+        Public Password As String = ""
+        Public ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "pe_" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly _ui As Thread
+        Private ReadOnly _env As New Dictionary(Of String, String)
+
+        Public Sub New()
+            For Each v In {"XDG_DATA_HOME", "XDG_CONFIG_HOME"}
+                _env(v) = Environment.GetEnvironmentVariable(v)
+                Environment.SetEnvironmentVariable(v, Path.Combine(Dir, v))
+            Next
+            App.AppTestEnvironment.UseBuiltDatabases()
+            Dim ready As New ManualResetEventSlim()
+            Dim failure As Exception = Nothing
+            _ui = New Thread(
+                Sub()
+                    Try
+                        Form = New MainForm
+                        Dim t As New System.Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
+                        AddHandler t.Tick, AddressOf AnswerDialogs
+                        AddHandler Form.Load, Sub() Form.BeginInvoke(Sub()
+                                                                         StartMode = Form.ProgExpressMode
+                                                                         ready.Set()
+                                                                     End Sub)
+                        Application.Run(Form)
+                        Form.Dispose()
+                    Catch ex As Exception
+                        failure = ex
+                        ready.Set()
+                    End Try
+                End Sub)
+            _ui.SetApartmentState(ApartmentState.STA)
+            _ui.Start()
+            ready.Wait(TimeSpan.FromMinutes(2))
+            If failure IsNot Nothing Then Throw failure
+        End Sub
+
+        Private Sub AnswerDialogs(sender As Object, e As EventArgs)
+            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                If f Is Form OrElse Not f.Modal OrElse Not f.Visible Then Continue For
+                ' Mono's MessageBox draws its text itself.
+                Dim drawn = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Dialogs.Add(f.GetType().Name & ": " & String.Join(" ", Texts(f)) & " " & drawn?.GetValue(f))
+                Dim pw = TryCast(f, Bridalio.Windows.Forms.BxPasswordDialog)
+                If pw IsNot Nothing Then pw.Password = Password
+                f.DialogResult = Answer
+            Next
+        End Sub
+
+        Private Shared Iterator Function Texts(c As Control) As IEnumerable(Of String)
+            If c.Text <> "" Then Yield c.Text
+            For Each child As Control In c.Controls
+                For Each s In Texts(child)
+                    Yield s
+                Next
+            Next
+        End Function
+
+        ''' <summary>Runs the action on the UI thread, as a click would.</summary>
+        Public Sub Run(action As Action(Of MainForm))
+            Form.Invoke(Sub() action(Form))
+        End Sub
+
+        Public Function Panel(Of T As Control)() As T
+            Return Form.hctlMainDisplay.Controls.OfType(Of T)().Single()
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Answer = DialogResult.No
+            Run(Sub(f) f.Close())
+            _ui.Join(TimeSpan.FromMinutes(1))
+            For Each v In _env
+                Environment.SetEnvironmentVariable(v.Key, v.Value)
+            Next
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,62 @@
+Imports System.Windows.Forms
+Imports ProgExpress
+
+Namespace ProgExpressTests
+    <Collection("MainForm")>
+    Public Class RemoteControlTests
+        Private ReadOnly fx As MainFormFixture
+
+        Public Sub New(fixture As MainFormFixture)
+            fx = fixture
+            fx.Answer = DialogResult.OK
+            fx.Run(Sub(f) f.ChangeMode(ProgExpressModeEnum.StartScreen, True))
+        End Sub
+
+        <Fact>
+        Public Sub CommandLineCommandsRunInOrder()
+            Dim log = Path.Combine(fx.Dir, "log.txt")
+            fx.Run(Sub(f)
+                       Assert.True(f.RemoteControl.ParseCommands(BxRemoteControl.PrepareArgumentLine({"-mode", "read", "-processstep", "2", "off", "-savelog", log})))
+                       Assert.Equal(3, f.RemoteControl.CommandCount())
+                       f.RemoteControl.StartNextCommand()
+                       Assert.Equal(0, f.RemoteControl.CommandCount())
+                       Assert.Equal(ProgExpressModeEnum.ReadChip, f.ProgExpressMode)
+                       Assert.False(fx.Panel(Of Bridalio.Hardware.ProcessControl)().GetModeSettings().ProcessJobActivated.All(Function(x) x))
+                   End Sub)
+            Assert.True(File.Exists(log))
+        End Sub
+
+        <Fact>
+        Public Sub AnUnknownCommandShowsAnErrorAndClearsTheQueue()
+            fx.Run(Sub(f)
+                       Assert.True(f.RemoteControl.ParseCommands("-mode copy"))
+                       Assert.False(f.RemoteControl.ParseCommands("-hide -frobnicate now"))
+                       Assert.Equal(0, f.RemoteControl.CommandCount())
+                   End Sub)
+            Assert.Contains("Remote command error: ""frobnicate now", fx.Dialogs.Last())
+        End Sub
+
+        <Fact>
+        Public Sub CancelInAMessageBoxDropsTheRestOfTheQueue()
+            fx.Answer = DialogResult.Cancel
+            fx.Run(Sub(f)
+                       Assert.True(f.RemoteControl.ParseCommands("-msgbox ""go on?"" -mode program"))
+                       f.RemoteControl.StartNextCommand()
+                       Assert.Equal(ProgExpressModeEnum.StartScreen, f.ProgExpressMode)
+                   End Sub)
+            Assert.Contains("go on?", fx.Dialogs.Last())
+        End Sub
+
+        <Theory>
+        <InlineData("open ""C:\a b\x.hex"" ; note", "open", "C:\a b\x.hex", True)>
+        <InlineData("C:\work\x.pep", "open", "C:\work\x.pep", True)>
+        <InlineData("processstep 10 on", "processstep", "10", False)>
+        <InlineData("mode nowhere", "mode", "nowhere", False)>
+        Public Sub CommandsAreSplitAndChecked(line As String, command As String, firstParameter As String, valid As Boolean)
+            Dim cmd As New BxRemoteCommand(line)
+            Assert.Equal(command, cmd.Command)
+            Assert.Equal(firstParameter, cmd.Parameter(0))
+            Assert.Equal(valid, cmd.CheckValid())
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,66 @@
+Imports Bridalio.Shared
+Imports Bridalio.Shared.BXIO
+
+Namespace [Shared]
+    Public Class BinaryDocumentTests
+
+        ''' <summary>
+        ''' Test helper: an undoable edit made of two of the stream's own actions.
+        ''' </summary>
+        Private Class StreamEdit
+            Inherits BxUndoableAction
+            Private ReadOnly myDo, myUndo As IBxAction
+            Public Sub New(doAction As IBxAction, undoAction As IBxAction)
+                myDo = doAction
+                myUndo = undoAction
+            End Sub
+            Public Overrides Sub Execute()
+                myDo.Execute()
+            End Sub
+            Public Overrides Sub Undo()
+                myUndo.Execute()
+            End Sub
+            Public Overrides Function Clone() As IBxAction
+                Return New StreamEdit(myDo.Clone(), myUndo.Clone())
+            End Function
+        End Class
+
+        <Fact>
+        Public Sub EditsAreUndoneAndRedoneAndSaved()
+            Dim source As String = IO.Path.GetTempFileName()
+            Dim target As String = IO.Path.GetTempFileName()
+            Try
+                IO.File.WriteAllBytes(source, {1, 2, 3, 4, 5})
+                Using doc As New BxBinaryDocument(source)
+                    Dim stream As New BxBufferedStream(New BxByteStream(doc))
+                    Dim manager As New BxUndoRedoManager()
+                    manager.AddAndExecute(New StreamEdit(New BxBufferedStreamInsertBuffer(stream, 1, {9, 9}, 0, 2), New BufferedStreamDelete(stream, 1, 2)))
+                    manager.AddAndExecute(New StreamEdit(New BxBufferedStreamWrite(stream, 0, 7, 1), New BxBufferedStreamWrite(stream, 0, 1, 1)))
+                    manager.AddAndExecute(New StreamEdit(New BufferedStreamDelete(stream, 5, 2), New BxBufferedStreamInsertBuffer(stream, 5, {4, 5}, 0, 2)))
+                    Assert.Equal(New Byte() {7, 9, 9, 2, 3}, doc.ReadAll())
+                    Assert.True(stream.IsModified(0))
+
+                    For i As Integer = 1 To 4   ' one more undo than there are edits does nothing
+                        manager.Undo()
+                    Next
+                    Assert.False(manager.CanUndo())
+                    Assert.Equal(New Byte() {1, 2, 3, 4, 5}, doc.ReadAll())
+
+                    manager.Redo()
+                    manager.Redo()
+                    Assert.Equal(New Byte() {7, 9, 9, 2, 3, 4, 5}, doc.ReadAll())
+                    ' A new edit drops what is left to redo.
+                    manager.AddAndExecute(New StreamEdit(New BxBufferedStreamInsert(stream, 0, 0, 1), New BufferedStreamDelete(stream, 0, 1)))
+                    Assert.False(manager.CanRedo())
+
+                    doc.SaveAs(target)
+                End Using
+                Assert.Equal(New Byte() {0, 7, 9, 9, 2, 3, 4, 5}, IO.File.ReadAllBytes(target))
+            Finally
+                IO.File.Delete(source)
+                IO.File.Delete(target)
+            End Try
+        End Sub
+
+    End Class
+End Namespace

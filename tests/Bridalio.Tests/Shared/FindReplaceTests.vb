@@ -1,0 +1,35 @@
+Imports Bridalio.Shared
+Imports Bridalio.Shared.Search
+
+Namespace [Shared]
+    Public Class FindReplaceTests
+
+        <Fact>
+        Public Sub TextIsFoundAndReplaced()
+            Dim searcher As New BxTextSearcher With {.Text = "one two one"}
+            Dim options As New BxFindReplaceOptions With {.SearchPattern = "one", .ReplacePattern = "1", .FindReplaceMethod = SearchAlgorithm.FullText}
+            Assert.Equal(0L, searcher.Find(options).Offset)
+            Assert.Equal(8L, searcher.Find(options, 1).Offset)
+
+            options.SearchPattern = "t?o"
+            options.FindReplaceMethod = SearchAlgorithm.Wildcards
+            Assert.Equal("two", searcher.Find(options, 0).Text)
+
+            options.SearchPattern = "one"
+            options.FindReplaceMethod = SearchAlgorithm.FullText
+            Assert.Equal(2, searcher.ReplaceAll(options))
+            Assert.Equal("1 two 1", searcher.Text)
+        End Sub
+
+        <Fact>
+        Public Sub BytesAreFoundForwardAndBackward()
+            Dim data As Byte() = {1, 2, 3, 1, 2, 3, 4}
+            Dim search As New BxBinarySearch()
+            Assert.Equal(0, search.FindNextMatch(data, 0, data.Length, {1, 2, 3}))
+            Assert.Equal(3, search.FindNextMatch(data, 1, data.Length - 1, {1, 2, 3}))
+            Assert.Equal(-1, search.FindNextMatch(data, 0, data.Length, {3, 2}))
+            Assert.Equal(3, search.FindPreviousMatch(data, 6, 7, {1, 2, 3}))
+        End Sub
+
+    End Class
+End Namespace

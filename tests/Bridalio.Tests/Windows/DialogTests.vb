@@ -1,0 +1,149 @@
+Imports System.Windows.Forms
+Imports Bridalio.Windows.Forms
+Imports Bridalio.Shared
+Imports Microsoft.Win32
+
+Namespace Windows
+    ''' <summary>
+    ''' The dialogs the main program opens, answered through their own controls.
+    ''' </summary>
+    <Collection("Windows forms")>
+    Public Class DialogTests
+        Public Sub New()
+            App.AppTestEnvironment.UseBuiltDatabases()
+        End Sub
+
+        Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+            Return DirectCast(parent.Controls.Find(name, True)(0), T)
+        End Function
+
+        <Fact>
+        Public Sub MessageBoxReturnsTheAnswerAndTheDontShowAgainBox()
+            HexEditorTests.WhenShown(Of BxForm)(
+                Sub(box)
+                    For Each c As Control In box.Controls
+                        If TypeOf c Is CheckBox Then DirectCast(c, CheckBox).Checked = True
+                    Next
+                    box.CancelButton.PerformClick()
+                End Sub, "Windows test")
+            Dim answer = BxMsgBox.ShowDialog("Overwrite?", MessageBoxButtons.YesNo, checkBoxText:="Don't ask again", title:="Windows test")
+            Assert.Equal(DialogResult.No, answer)
+            Assert.True(BxMsgBox.CheckBoxResult)
+        End Sub
+
+        <Fact>
+        Public Sub PasswordDialogTakesOnlyNonBlankPasswords()
+            Dim okEnabledWhenBlank As Boolean = True
+            HexEditorTests.WhenShown(Of BxPasswordDialog)(
+                Sub(dlg)
+                    dlg.Password = "   "
+                    okEnabledWhenBlank = Find(Of BxGdiButton)(dlg, "OKBtn").Enabled
+                    dlg.Password = " secret "
+                    Find(Of BxGdiButton)(dlg, "OKBtn").PerformClick()
+                End Sub)
+            Using d As New BxPasswordDialog()
+                Assert.Equal(DialogResult.OK, d.ShowDialog())
+                Assert.False(okEnabledWhenBlank)
+                Assert.Equal("secret", d.Password)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub BugReportShowsTheExceptionAndExitAborts()
+            Dim shownMessage As String = Nothing
+            HexEditorTests.WhenShown(Of BxBugReportDialog)(
+                Sub(dlg)
+                    HexEditorTests.WhenShown(Of BxExceptionDetails)(
+                        Sub(details)
+                            shownMessage = details.MessageTextbox.Text
+                            details.Close()
+                            Find(Of Button)(dlg, "ExitApplicationButton").PerformClick()
+                        End Sub)
+                    Find(Of Button)(dlg, "DetailsButton").PerformClick()
+                End Sub)
+            Using dialog As New BxBugReportDialog()
+                dialog.TheException = New InvalidOperationException("programmer gone")
+                dialog.ShowExitApplicationButton = True
+                Assert.Equal(DialogResult.Abort, dialog.ShowDialog())
+            End Using
+            Assert.Equal("programmer gone", shownMessage)
+        End Sub
+
+        <Fact>
+        Public Sub FileAssociationIsWrittenToAndRemovedFromTheRegistry()
+            Dim association As New BxFileAssociation(".bxtest", False, "BridalioTest", "/opt/prog/Prog-Express.exe", "/opt/prog/icon.ico", "")
+            Using f As New Form(), control As New BxFileAssociationControl()
+                f.Controls.Add(control)
+                f.Show()
+                control.AddFileExtension(association)
+                Dim check = Find(Of CheckBox)(control, "chkAssociateFileEnabled")
+                check.Checked = True
+                control.SendModificationsToRegistry()
+                Using key = Registry.CurrentUser.OpenSubKey("Software\Classes\.bxtest")
+                    Assert.Equal("BridalioTest.bxtest", key.GetValue(""))
+                End Using
+                Using key = Registry.CurrentUser.OpenSubKey("Software\Classes\BridalioTest.bxtest\shell\open\command")
+                    Assert.Equal("""/opt/prog/Prog-Express.exe"" ""%1""", key.GetValue(""))
+                End Using
+                check.Checked = False
+                control.SendModificationsToRegistry()
+                Assert.Null(Registry.CurrentUser.OpenSubKey("Software\Classes\.bxtest"))
+            End Using
+        End Sub
+
+        Private ReadOnly mMessages As New List(Of Form)
+
+        ' Closes each message box (counting them) and otherwise enters a key and presses Register.
+        ' Closes each message box (counting them); otherwise enters a key and presses Register,
+        ' from the message loop so that the timer keeps ticking while Register shows its messages.
+        Private Sub AnswerRegistration(ByVal sender As Object, ByVal e As EventArgs)
+            For Each f As Form In Application.OpenForms
+                If f.Visible AndAlso f.GetType().Name = "MessageBoxForm" Then
+                    If Not mMessages.Contains(f) Then mMessages.Add(f)
+                    f.Close()
+                    Return
+                End If
+            Next
+            If mRegistering Then Return
+            For Each f As Form In Application.OpenForms
+                Dim rf = TryCast(f, RegistrationForm)
+                If rf IsNot Nothing AndAlso rf.Visible Then
+                    Find(Of TextBox)(rf, "TextBox1").Text = "P1234"
+                    For i = 2 To 5
+                        Find(Of TextBox)(rf, "TextBox" & i).Text = "ABCDE"
+                    Next
+                    mRegistering = True
+                    rf.BeginInvoke(New MethodInvoker(
+                        Sub()
+                            Find(Of Button)(rf, "BtnRegister").PerformClick()
+                            mRegistering = False
+                        End Sub))
+                End If
+            Next
+        End Sub
+
+        Private mRegistering As Boolean
+
+        <Fact>
+        Public Sub RegistrationRefusesAKeyNotInTheKeyListAndGivesUpAfterThree()
+            Dim answer As New Timer With {.Interval = 50}
+            AddHandler answer.Tick, AddressOf AnswerRegistration
+            answer.Start()
+            Using rf As New RegistrationForm()
+                rf.LicenseStream = New MemoryStream(Global.Bridalio.My.Resources.Resources.pe2020Slide)
+                Assert.Equal(DialogResult.Cancel, rf.ShowDialog())
+                Assert.Null(rf.SelectedLicence.ProductKey)
+            End Using
+            answer.Dispose()
+            Assert.Equal(4, mMessages.Count)
+        End Sub
+
+        <Fact>
+        Public Sub ActivationWithoutTheLicenceServerFails()
+            Dim licence As New BxLicence() With {.ProductKey = "P1234ABCDEABCDEABCDEABCDE"}
+            Assert.False(licence.DoInternetActivation())
+            Assert.False(licence.IsActivated)
+            Assert.True(licence.IsUseable)
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,273 @@
+Imports System.Windows.Forms
+Imports Bridalio.Windows.Forms
+Imports Bridalio.Shared
+
+Namespace Windows
+    ''' <summary>
+    ''' The hex editor as BxHexDataControl hosts it: a BxHexeditor docked in a shown window, with a
+    ''' file loaded. Dialogs are answered as a user would, through their own controls.
+    ''' </summary>
+    <Collection("Windows forms")>
+    Public Class HexEditorTests
+        Implements IDisposable
+
+        Private ReadOnly mForm As New Form()
+        Private ReadOnly mEditor As BxHexeditor
+        Private ReadOnly mPath As String = Path.GetTempFileName()
+
+        Public Sub New()
+            App.AppTestEnvironment.UseBuiltDatabases()
+            File.WriteAllBytes(mPath, New Byte() {&HFF, &HFF, 1, 2, 3, 4, &HFF, 5})
+            mEditor = New BxHexeditor() With {.Dock = DockStyle.Fill}
+            mForm.Controls.Add(mEditor)
+            mForm.Show()
+            mEditor.Load(mPath)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            mForm.Dispose()
+            File.Delete(mPath)
+        End Sub
+
+        Private Function Bytes() As Byte()
+            Dim result(CInt(mEditor.Document.ByteCount) - 1) As Byte
+            For i = 0 To result.Length - 1
+                result(i) = mEditor.Document(i)
+            Next
+            Return result
+        End Function
+
+        ''' <summary>Answers the next dialog of type T that opens, once it is shown.</summary>
+        Friend Shared Sub WhenShown(Of T As Form)(ByVal answer As Action(Of T), Optional ByVal title As String = Nothing)
+            Dim timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each f As Form In Application.OpenForms
+                        Dim dlg = TryCast(f, T)
+                        If dlg IsNot Nothing AndAlso dlg.Visible AndAlso (title Is Nothing OrElse dlg.Text = title) Then
+                            timer.Dispose()
+                            answer(dlg)
+                            Return
+                        End If
+                    Next
+                End Sub
+            timer.Start()
+        End Sub
+
+        ' Hex digits typed into the hex pane, as its KeyDown handler takes them.
+        Private Sub Type(ByVal hexDigits As String)
+            For Each c As Char In hexDigits
+                mEditor.SendCmdKey(CType(AscW(c), Keys))
+            Next
+        End Sub
+
+        Friend Shared Sub WaitUntil(ByVal condition As Func(Of Boolean))
+            Dim limit As Date = Now.AddSeconds(20)
+            While Not condition() AndAlso Now < limit
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            End While
+        End Sub
+
+        <Fact>
+        Public Sub TypingOverwritesOrInsertsAndUndoRedoFollow()
+            mEditor.SelectionManager.Select(2, 0)
+            Type("AB")
+            Assert.Equal(New Byte() {&HFF, &HFF, &HAB, 2, 3, 4, &HFF, 5}, Bytes())
+            mEditor.CaretMode = BxCaretMode.Insert
+            mEditor.SelectionManager.Select(0, 0)
+            Type("12")
+            Assert.Equal(New Byte() {&H12, &HFF, &HFF, &HAB, 2, 3, 4, &HFF, 5}, Bytes())
+            Dim typed = Bytes()
+            While mEditor.CanUndo
+                mEditor.Undo()
+            End While
+            Assert.Equal(New Byte() {&HFF, &HFF, 1, 2, 3, 4, &HFF, 5}, Bytes())
+            While mEditor.CanRedo
+                mEditor.Redo()
+            End While
+            Assert.Equal(typed, Bytes())
+        End Sub
+
+        <Fact>
+        Public Sub ReadonlyEditorKeepsItsBytes()
+            mEditor.Readonly = True
+            mEditor.SelectionManager.Select(2, 2)
+            mEditor.Copy()
+            Type("AB")
+            mEditor.Paste()
+            mEditor.Cut()
+            Assert.Equal(New Byte() {&HFF, &HFF, 1, 2, 3, 4, &HFF, 5}, Bytes())
+            Assert.False(mEditor.CanUndo)
+        End Sub
+
+        <Fact>
+        Public Sub CutCopyPaste()
+            mEditor.SelectionManager.Select(2, 2)
+            mEditor.Copy()
+            mEditor.SelectionManager.Select(7, 1)
+            mEditor.Paste()
+            Assert.Equal(New Byte() {&HFF, &HFF, 1, 2, 3, 4, &HFF, 1, 2}, Bytes())
+            mEditor.SelectionManager.Select(0, 2)
+            mEditor.Cut()
+            Assert.Equal(New Byte() {1, 2, 3, 4, &HFF, 1, 2}, Bytes())
+            mEditor.Undo()
+            Assert.Equal(9L, mEditor.Document.ByteCount)
+        End Sub
+
+        <Fact>
+        Public Sub FindsAndReplacesText()
+            File.WriteAllBytes(mPath, System.Text.Encoding.ASCII.GetBytes("one two one"))
+            mEditor.Load(mPath)
+            mEditor.SelectionManager.Select(0, 0)
+            Dim options As New BxFindReplaceOptions() With {.SearchPattern = "one", .ReplacePattern = "ONE", .ChangeSelection = True, .FindReplaceMethod = SearchAlgorithm.FullText}
+            Dim found = mEditor.Find(options, 1)
+            Assert.Equal(8L, found.Offset)
+            mEditor.Replace(options, 0)
+            Assert.Equal("one two ONE", System.Text.Encoding.ASCII.GetString(Bytes()))
+        End Sub
+
+        <Fact>
+        Public Sub GoesToFirstAndNextNonFFByte()
+            mEditor.SetCaretToFirstNotFFPos()
+            Assert.Equal(2L, mEditor.Caret.Offset)
+            mEditor.SelectionManager.Select(5, 0)
+            mEditor.SetCaretToNextNotFFPos()
+            Assert.Equal(7L, mEditor.Caret.Offset)
+        End Sub
+
+        <Fact>
+        Public Sub SelectsRangeByAddress()
+            WhenShown(Of BxHexeditorSelectDialog)(
+                Sub(dlg)
+                    dlg.StartValueNumberBox.LongValue = 5
+                    dlg.EndValueNumberBox.LongValue = 3
+                    dlg.AcceptButton.PerformClick()
+                End Sub)
+            mEditor.OpenManualSelectionDialog()
+            Assert.Equal(New Byte() {2, 3, 4}, mEditor.SelectionManager.SelectedBytes)
+        End Sub
+
+        <Fact>
+        Public Sub FillsSelectionWithValue()
+            mEditor.SelectionManager.Select(1, 3)
+            WhenShown(Of SetSelectionDialog)(
+                Sub(dlg)
+                    dlg.BxNumberBox1.Value = &H7E
+                    dlg.BxRibbonButton1.PerformClick()
+                End Sub)
+            mEditor.OpenFillSelectionDialog()
+            Assert.Equal(New Byte() {&HFF, &H7E, &H7E, &H7E, 3, 4, &HFF, 5}, Bytes())
+        End Sub
+
+        <Fact>
+        Public Sub FillValueIsClampedToTheWordSize()
+            mEditor.SelectionManager.Select(0, 1)
+            WhenShown(Of SetSelectionDialog)(
+                Sub(dlg)
+                    dlg.BxNumberBox1.NumberText = "1FE"
+                    dlg.BxRibbonButton1.PerformClick()
+                End Sub)
+            mEditor.OpenFillSelectionDialog()
+            Assert.Equal(&HFF, mEditor.Document(0))
+        End Sub
+
+        <Fact>
+        Public Sub FillsSelectionWithSequence()
+            mEditor.SelectionManager.Select(0, 4)
+            WhenShown(Of FillSequentialDialog)(
+                Sub(dlg)
+                    dlg.BxNumberBox1.Value = 10
+                    dlg.BxNumberBox2.Value = 2
+                    dlg.BxRibbonButton1.PerformClick()
+                End Sub)
+            mEditor.OpenFillSelectionSequentialDialog()
+            Assert.Equal(New Byte() {10, 12, 14, 16, 3, 4, &HFF, 5}, Bytes())
+        End Sub
+
+        <Fact>
+        Public Sub FillsSelectionWithRandomBytes()
+            Dim before = Bytes()
+            mEditor.SelectionManager.Select(0, 8)
+            mEditor.FillselectionWithRandomValues()
+            Assert.NotEqual(before, Bytes())
+            mEditor.Undo()
+            Assert.Equal(before, Bytes())
+        End Sub
+
+        <Fact>
+        Public Sub InsertsBytes()
+            mEditor.SelectionManager.Select(2, 0)
+            WhenShown(Of BxHexeditorInsertBytesDialog)(
+                Sub(dlg)
+                    dlg.ValueNumber.Value = &HAA
+                    dlg.QuantityNumber.Value = 3
+                    dlg.BxGdiButton1.PerformClick()
+                End Sub)
+            mEditor.OpenFillIntoDialog()
+            Assert.Equal(New Byte() {&HFF, &HFF, &HAA, &HAA, &HAA, 1, 2, 3, 4, &HFF, 5}, Bytes())
+        End Sub
+
+        <Fact>
+        Public Sub IncreasesValues()
+            mEditor.SelectionManager.Select(2, 2)
+            WhenShown(Of IncreaseDecreaseDialog)(
+                Sub(dlg)
+                    dlg.RadioValue.Checked = True
+                    dlg.BxNumberBox1.Value = 5
+                    dlg.BxRibbonButton1.PerformClick()
+                End Sub)
+            mEditor.OpenIncreaseDecreaseDialog()
+            Assert.Equal(New Byte() {&HFF, &HFF, 6, 7, 3, 4, &HFF, 5}, Bytes())
+        End Sub
+
+        <Fact>
+        Public Sub SwapsBytesOfWords()
+            mEditor.SelectionManager.Select(2, 4)
+            WhenShown(Of SwapSelectionContentDialog)(Sub(dlg) dlg.BxRibbonButton1.PerformClick())
+            mEditor.OpenSwapContentDialog()
+            Assert.Equal(New Byte() {&HFF, &HFF, 2, 1, 4, 3, &HFF, 5}, Bytes())
+        End Sub
+
+        <Fact>
+        Public Sub CopiesBlockToAddress()
+            mEditor.SelectionManager.Select(2, 2)
+            WhenShown(Of CopySelectionDialog)(
+                Sub(dlg)
+                    dlg.RadioOverride.Checked = True
+                    dlg.BxNumberBox1.Value = 6
+                    dlg.BxRibbonButton1.PerformClick()
+                End Sub)
+            mEditor.OpenCopyToDialog()
+            Assert.Equal(New Byte() {&HFF, &HFF, 1, 2, 3, 4, 1, 2}, Bytes())
+        End Sub
+
+        <Fact>
+        Public Sub ComputesChecksumOfSelection()
+            mEditor.SelectionManager.Select(2, 4)
+            Dim shown As String = Nothing
+            WhenShown(Of CalculateChecksumDialog)(
+                Sub(dlg)
+                    dlg.BxButton1.PerformClick()
+                    shown = dlg.TextBox1.Text
+                    dlg.Close()
+                End Sub)
+            mEditor.OpenCalculateChecksumDialog()
+            Assert.Equal("000A", shown)
+        End Sub
+
+        <Fact>
+        Public Sub CopiesFormattedTextAndSaves()
+            mEditor.SelectionManager.Select(2, 2)
+            mEditor.CopyFormated()
+            Assert.Contains("01 02", Clipboard.GetText())
+            mEditor.SelectionManager.Select(0, 1)
+            Type("00")
+            Dim target As String = mPath & ".bin"
+            mEditor.Save(target)
+            WaitUntil(Function() mEditor.Enabled)
+            Assert.Equal(New Byte() {0, &HFF, 1, 2, 3, 4, &HFF, 5}, File.ReadAllBytes(target))
+            File.Delete(target)
+        End Sub
+    End Class
+End Namespace
