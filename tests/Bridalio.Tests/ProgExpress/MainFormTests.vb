@@ -101,7 +101,7 @@ Namespace ProgExpressTests
             fx.Run(Sub(f)
                        f.ChangeMode(ProgExpressModeEnum.ProductionMode)
                        f.SaveProjectFile(project)
-                       LastUsedProjects.GetInstance().SetIntoLastUsed(project)
+                       LastUsed.LastUsedProjects.GetInstance().SetIntoLastUsed(project)
                        f.SettingsModeButton.PerformClick()
                        fx.Panel(Of SettingsGUI)().rbnAutoLoadLastProject.Checked = True
                        f.StartButton.PerformClick()

@@ -98,7 +98,7 @@ Namespace Windows
         ' from the message loop so that the timer keeps ticking while Register shows its messages.
         Private Sub AnswerRegistration(ByVal sender As Object, ByVal e As EventArgs)
             For Each f As Form In Application.OpenForms
-                If f.Visible AndAlso f.GetType().Name = "MessageBoxForm" Then
+                If mRegistering AndAlso f.Visible AndAlso f.GetType().Name = "MessageBoxForm" Then
                     If Not mMessages.Contains(f) Then mMessages.Add(f)
                     f.Close()
                     Return

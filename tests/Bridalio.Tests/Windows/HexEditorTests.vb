@@ -137,6 +137,15 @@ Namespace Windows
         End Sub
 
         <Fact>
+        Public Sub WidensAndNarrowsTheLines()
+            Dim width As Integer = mEditor.WordsPerLine
+            mEditor.IncreaseWidth()
+            Assert.Equal(width + 1, mEditor.WordsPerLine)
+            mEditor.DecreaseWidth()
+            Assert.Equal(width, mEditor.WordsPerLine)
+        End Sub
+
+        <Fact>
         Public Sub SelectsRangeByAddress()
             WhenShown(Of BxHexeditorSelectDialog)(
                 Sub(dlg)
@@ -254,6 +263,15 @@ Namespace Windows
                 End Sub)
             mEditor.OpenCalculateChecksumDialog()
             Assert.Equal("000A", shown)
+        End Sub
+
+        <Fact>
+        Public Sub ReloadsAFileChangedOutsideWhenTheUserAgrees()
+            File.WriteAllBytes(mPath, New Byte() {9, 9})
+            File.SetLastWriteTime(mPath, Now.AddMinutes(1))
+            WhenShown(Of BxForm)(Sub(box) box.AcceptButton.PerformClick())
+            WaitUntil(Function() mEditor.Document.ByteCount = 2)
+            Assert.Equal(New Byte() {9, 9}, Bytes())
         End Sub
 
         <Fact>
