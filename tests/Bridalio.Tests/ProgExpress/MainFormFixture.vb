@@ -27,6 +27,7 @@ Namespace ProgExpressTests
         Public ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "pe_" & Guid.NewGuid().ToString("N"))
         Private ReadOnly _ui As Thread
         Private ReadOnly _env As New Dictionary(Of String, String)
+        Private ReadOnly _later As New List(Of MainForm)
 
         Public Sub New()
             For Each v In {"XDG_DATA_HOME", "XDG_CONFIG_HOME"}
@@ -48,6 +49,7 @@ Namespace ProgExpressTests
                                                                      End Sub)
                         Application.Run(Form)
                         Form.Dispose()
+                        _later.ForEach(Sub(l) l.Dispose())
                     Catch ex As Exception
                         failure = ex
                         ready.Set()
@@ -78,6 +80,12 @@ Namespace ProgExpressTests
                     Yield s
                 Next
             Next
+        End Function
+
+        ''' <summary>Creates the main window again (on the UI thread), as the next start of the program does.</summary>
+        Public Function StartAgain() As MainForm
+            _later.Add(New MainForm)
+            Return _later.Last()
         End Function
 
         ''' <summary>Runs the action on the UI thread, as a click would.</summary>

@@ -99,14 +99,13 @@ Namespace ProgExpressTests
         Public Sub NextStartLoadsTheLastProject()
             Dim project = Path.Combine(fx.Dir, "last.pep")
             fx.Run(Sub(f)
+                       f.SettingsModeButton.PerformClick()
+                       fx.Panel(Of SettingsGUI)().rbnAutoLoadLastProject.Checked = True
                        f.ChangeMode(ProgExpressModeEnum.ProductionMode)
                        f.SaveProjectFile(project)
                        LastUsed.LastUsedProjects.GetInstance().SetIntoLastUsed(project)
-                       f.SettingsModeButton.PerformClick()
-                       fx.Panel(Of SettingsGUI)().rbnAutoLoadLastProject.Checked = True
-                       f.StartButton.PerformClick()
                        Assert.True(f.ExitProgram())
-                       Dim nextStart As New MainForm
+                       Dim nextStart = fx.StartAgain()
                        Assert.Equal(ProgExpressModeEnum.ProductionMode, nextStart.ProgExpressMode)
                        Assert.Contains("(last.pep)", nextStart.Text)
                        f.SettingsModeButton.PerformClick()
