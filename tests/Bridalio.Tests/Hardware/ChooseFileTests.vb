@@ -16,10 +16,11 @@ Namespace Hardware
             form.Controls.Add(chooser)
             form.Show()
             Try
-                chooser.ChecksumAlgorithm = ChecksumProvider.HashAlgorithm.CRC32
                 chooser.FilePath = file
+                chooser.FurtherInformation = True
+                chooser.ChecksumAlgorithm = ChecksumProvider.HashAlgorithm.CRC32
                 Dim until As Date = Now.AddSeconds(20)
-                While Not chooser.ChecksumValid AndAlso Now < until
+                While Not Text.RegularExpressions.Regex.IsMatch(chooser.Checksum, "^[0-9A-F]+$") AndAlso Now < until
                     Application.DoEvents()
                 End While
                 Assert.Equal("CBF43926", chooser.Checksum)

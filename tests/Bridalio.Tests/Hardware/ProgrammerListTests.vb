@@ -41,5 +41,37 @@ Namespace Hardware
             End Try
         End Sub
 
+        <Fact>
+        Public Sub DeviceInfoFileAndFirmwareCheckDescribeTheConnectedProgrammer()
+            UseBuiltChipDb()
+            Dim device As SimulatedProgrammer = SimulatedProgrammer.Connected(0)
+            Dim manager As BxUsbDeviceManager = BxUsbDeviceManager.Singleton
+            Dim file As String = Path.GetTempFileName()
+            Dim firmware As String = device.FirmwareVersion
+            Try
+                manager.SaveDeviceInfoFile(file)
+                Dim info As String() = IO.File.ReadAllLines(file)
+                Assert.Equal({"[BxDevices]", "Count=1", "", "[BxDevice 0]"}, info.Take(4).ToArray())
+                Assert.Contains("Serial number=" & device.SerialNumber, info)
+                Assert.Contains("Current job=Idle", info)
+                Assert.Contains("Device modell=BX40", info)
+                Assert.True(manager.IsProgrammerFirmwareUpToDate())
+
+                ' A programmer with an older firmware than the database's latest is found out of date.
+                device.FirmwareVersion = "01.05"
+                device.IsConnected = False
+                manager.UpdateProgrammerCollection()
+                device.IsConnected = True
+                Assert.False(manager.IsProgrammerFirmwareUpToDate())
+            Finally
+                IO.File.Delete(file)
+                device.FirmwareVersion = firmware
+                device.IsConnected = False
+                manager.UpdateProgrammerCollection()
+                device.IsConnected = True
+                manager.UpdateProgrammerCollection()
+            End Try
+        End Sub
+
     End Class
 End Namespace

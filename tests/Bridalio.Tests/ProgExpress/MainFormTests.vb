@@ -96,7 +96,7 @@ Namespace ProgExpressTests
         End Sub
 
         <Fact>
-        Public Sub NextStartLoadsTheLastProject()
+        Public Sub NextStartLoadsTheLastProjectWhichTheRecentListOpensAgain()
             Dim project = Path.Combine(fx.Dir, "last.pep")
             fx.Run(Sub(f)
                        f.SettingsModeButton.PerformClick()
@@ -108,6 +108,10 @@ Namespace ProgExpressTests
                        Dim nextStart = fx.StartAgain()
                        Assert.Equal(ProgExpressModeEnum.ProductionMode, nextStart.ProgExpressMode)
                        Assert.Contains("(last.pep)", nextStart.Text)
+                       ' The recent list of the toolbar opens it again.
+                       nextStart.ChangeMode(ProgExpressModeEnum.StartScreen)
+                       nextStart.btnOpenProject.DropDownItems(0).PerformClick()
+                       Assert.Equal(ProgExpressModeEnum.ProductionMode, nextStart.ProgExpressMode)
                        f.SettingsModeButton.PerformClick()
                        fx.Panel(Of SettingsGUI)().rbnAutoLoadLastSettings.Checked = True
                    End Sub)
