@@ -204,8 +204,7 @@ Partial Public Class BxHexDataControl
 
     Public Sub CloseAllDocuments()
         For Each ChipviewDoc As BxHexDataDocument In GetAllHexeditorDocuments()
-            ' CType throws if a document's parent is not a TabbedDocument.
-            CType(ChipviewDoc.Parent, SOLNOZO.SandDock.TabbedDocument).Close()
+            myDocumentTabControl.TabPages.Remove(CType(ChipviewDoc.Parent, TabPage))
         Next ChipviewDoc
     End Sub
 
@@ -219,7 +218,7 @@ Partial Public Class BxHexDataControl
         For Each Doc As BxHexDataDocument In GetAllHexeditorDocuments()
             ' Compared by reference, so only the active document itself survives.
             If Doc IsNot activeEditor Then
-                CType(Doc.Parent, SOLNOZO.SandDock.TabbedDocument).Close()
+                myDocumentTabControl.TabPages.Remove(CType(Doc.Parent, TabPage))
             End If
         Next Doc
     End Sub

@@ -64,7 +64,7 @@ Partial Public Class BxHexDataControl
     ''' This stays Nothing until assigned. Collection(Of T) accepts duplicate entries and Nothing
     ''' items, so neither is rejected on Add.
     ''' </summary>
-    Private ProcessJobList As Collection(Of BxProcessJob)
+    Private ProcessJobList As New Collection(Of BxProcessJob)
     Private LastProcessJob As BxProcessJob
     ''' <summary>
     ''' A String field starts as Nothing, not as an empty string. Calling a member such as Length on

@@ -26,12 +26,25 @@ Namespace EndToEnd
             Device.Socket = SimulatedChip.Create("29F010")
             ' Plugged in anew, so that the window's thread owns the programmer, as when the program finds it.
             fx.Run(Sub(f)
+                       ReportToTheWindowsThread()
                        Device.IsConnected = False
                        BxUsbDeviceManager.Singleton.UpdateProgrammerCollection()
                        Device.IsConnected = True
                        BxUsbDeviceManager.Singleton.UpdateProgrammerCollection()
                        f.ChangeMode(ProgExpressModeEnum.StartScreen, True)
                    End Sub)
+        End Sub
+
+        ''' <summary>Mono's WindowsFormsSynchronizationContext hands every callback to one shared control, made by the
+        ''' first thread that used it; jobs report to the window as in the program only while that control is the window thread's.</summary>
+        Private Shared Sub ReportToTheWindowsThread()
+            Dim invoker = GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+            Dim current = TryCast(invoker?.GetValue(Nothing), Control)
+            If current IsNot Nothing AndAlso current.InvokeRequired Then
+                Dim windows As New Control()
+                windows.CreateControl()
+                invoker.SetValue(Nothing, windows)
+            End If
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
@@ -113,8 +126,9 @@ Namespace EndToEnd
         Public Sub ProgramModeProgramsAnIntelHexFileStepByStep()
             Dim data As Byte() = Pattern(&H20000, 7)
             Device.Socket.Memory(9) = 0
+            Remote("-clearlog -mode program -selectchipvariant 2 -selectfile " & IntelHexFile("a.hex", data))
             Dim before As Integer = Passed
-            Remote("-clearlog -mode program -selectchipvariant 2 -selectfile " & IntelHexFile("a.hex", data) & " -run")
+            Remote("-run")
             Assert.Equal(data, Device.Socket.Memory)
             Assert.Equal(before + 1, Passed)
             Dim log As String = SavedLog()
@@ -254,13 +268,10 @@ Namespace EndToEnd
         Public Sub HexEditorEditsSavesInAnotherFormatAndProgramsTheData()
             Dim data As Byte() = Pattern(&H20000, 17)
             Dim file As String = BinaryFile("edit.bin", data)
-            Remote("-mode hexeditor -open " & file)
+            Remote("-mode hexeditor -open " & file & " -closealldocuments -open " & file)
             fx.Answer = DialogResult.Yes
             fx.Run(Sub(f)
                        Dim editor As BxHexDataControl = fx.Panel(Of BxHexDataControl)()
-                       ' Until /work/coord/requests-endtoend.txt item 2 lands: nothing creates the editor's job list.
-                       Dim jobs = GetType(BxHexDataControl).GetField("ProcessJobList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                       If jobs.GetValue(editor) Is Nothing Then jobs.SetValue(editor, New ObjectModel.Collection(Of BxProcessJob))
                        editor.AutoIdentifyChipButton.PerformClick()
                        editor.ActiveHexEditor.Document.Edit(&H20, 1, {&HA5}, 0, 1)
                        editor.SaveFileAs(False, Bridalio.Shared.HexFileFormat.Intel)
@@ -275,8 +286,8 @@ Namespace EndToEnd
 
         <Fact>
         Public Sub UnsupportedChipIsRefusedWithTheCodesMessage()
-            Remote("-mode program -selectchipvariant 4 -selectfile " & BinaryFile("a.bin", Pattern(16, 1)))
-            fx.Run(Sub(f) fx.Panel(Of ProcessControl)().StartProcessClick())
+            Remote("-mode program -selectchipvariant " & Flash29F010Plcc & " -selectfile " & BinaryFile("a.bin", Pattern(16, 1)))
+            Remote("-run")
             Assert.Contains(StringProvider.Strings.Programmer.ProgrammerDoesntSupportChip.Split("{"c)(0), fx.Dialogs.Last())
             Assert.True(Device.Socket.Memory.All(Function(b) b = &HFF))
         End Sub

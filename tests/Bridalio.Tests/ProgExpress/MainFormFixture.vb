@@ -35,6 +35,12 @@ Namespace ProgExpressTests
                 Environment.SetEnvironmentVariable(v, Path.Combine(Dir, v))
             Next
             App.AppTestEnvironment.UseBuiltDatabases()
+            ' Mono's Windows Forms keeps its hidden window and its invoke control on the first thread that uses it:
+            ' that stays the runner's thread, as for the tests without a main window.
+            Using first As New Control()
+                first.CreateControl()
+                Dim context As New WindowsFormsSynchronizationContext()
+            End Using
             Dim ready As New ManualResetEventSlim()
             Dim failure As Exception = Nothing
             _ui = New Thread(
@@ -48,8 +54,14 @@ Namespace ProgExpressTests
                                                                          ready.Set()
                                                                      End Sub)
                         Application.Run(Form)
+                        t.Dispose()
                         Form.Dispose()
                         _later.ForEach(Sub(l) l.Dispose())
+                        ' Later tests switch the language: the disposed windows stop listening, as at the end of the program.
+                        Dim observers = CType(GetType(Bridalio.Localizer.StringProvider).GetField("mLanguageObserver", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), IEnumerable(Of Bridalio.Localizer.ILanguageObserver))
+                        For Each gone In observers.OfType(Of Control)().Where(Function(c) c.IsDisposed).ToList()
+                            Bridalio.Localizer.StringProvider.RemoveLanguageObserver(DirectCast(gone, Bridalio.Localizer.ILanguageObserver))
+                        Next
                     Catch ex As Exception
                         failure = ex
                         ready.Set()
@@ -63,7 +75,7 @@ Namespace ProgExpressTests
 
         Private Sub AnswerDialogs(sender As Object, e As EventArgs)
             For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If f Is Form OrElse Not f.Modal OrElse Not f.Visible Then Continue For
+                If f Is Form OrElse f.InvokeRequired OrElse Not f.Modal OrElse Not f.Visible Then Continue For
                 ' Mono's MessageBox draws its text itself.
                 Dim drawn = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Dialogs.Add(f.GetType().Name & ": " & String.Join(" ", Texts(f)) & " " & drawn?.GetValue(f))
