@@ -204,7 +204,8 @@ Partial Public Class BxHexDataControl
 
     Public Sub CloseAllDocuments()
         For Each ChipviewDoc As BxHexDataDocument In GetAllHexeditorDocuments()
-            myDocumentTabControl.TabPages.Remove(CType(ChipviewDoc.Parent, TabPage))
+            myDocumentTabControl.SelectedTab = CType(ChipviewDoc.Parent, TabPage)
+            CloseActiveDocument()
         Next ChipviewDoc
     End Sub
 
@@ -218,7 +219,8 @@ Partial Public Class BxHexDataControl
         For Each Doc As BxHexDataDocument In GetAllHexeditorDocuments()
             ' Compared by reference, so only the active document itself survives.
             If Doc IsNot activeEditor Then
-                myDocumentTabControl.TabPages.Remove(CType(Doc.Parent, TabPage))
+                myDocumentTabControl.SelectedTab = CType(Doc.Parent, TabPage)
+                CloseActiveDocument()
             End If
         Next Doc
     End Sub

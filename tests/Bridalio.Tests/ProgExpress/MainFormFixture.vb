@@ -28,6 +28,8 @@ Namespace ProgExpressTests
         Private ReadOnly _ui As Thread
         Private ReadOnly _env As New Dictionary(Of String, String)
         Private ReadOnly _later As New List(Of MainForm)
+        Private ReadOnly _invoker As Object
+        Private Shared ReadOnly InvokeControl As Reflection.FieldInfo = GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
 
         Public Sub New()
             For Each v In {"XDG_DATA_HOME", "XDG_CONFIG_HOME"}
@@ -41,6 +43,7 @@ Namespace ProgExpressTests
                 first.CreateControl()
                 Dim context As New WindowsFormsSynchronizationContext()
             End Using
+            _invoker = InvokeControl.GetValue(Nothing)
             Dim ready As New ManualResetEventSlim()
             Dim failure As Exception = Nothing
             _ui = New Thread(
@@ -113,6 +116,8 @@ Namespace ProgExpressTests
             Answer = DialogResult.No
             Run(Sub(f) f.Close())
             _ui.Join(TimeSpan.FromMinutes(1))
+            ' Tests of this collection may hand the callbacks to the window's thread, which has now ended.
+            InvokeControl.SetValue(Nothing, _invoker)
             For Each v In _env
                 Environment.SetEnvironmentVariable(v.Key, v.Value)
             Next
