@@ -1,6 +1,6 @@
 Namespace Database
 	Public Class SearchDirs
-		Inherits BXIOTest.BxSearchDirectories
+		Inherits Bridalio.Shared.BXIO.BxSearchDirectories
 
 		Public Sub New()
 			If Bridalio.Shared.Utitilities.BxOSInfo.IsLinuxOrMacOS Then
