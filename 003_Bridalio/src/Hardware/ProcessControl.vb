@@ -869,6 +869,7 @@ Public Class ProcessControl
                         If CurrentBxProgrammer.ProdControl.UsedInProduction Then
 
                             If BxUsbDeviceManager.Singleton.CheckIfProgrammerIsReady(CurrentBxProgrammer, True) = False Then
+                                RaiseEvent ProcessFinished(Me, EventArgs.Empty)
                                 Exit Sub
                             End If
                         End If
@@ -883,6 +884,7 @@ Public Class ProcessControl
 
 
                         If SendProcessDetailsToJobQueue(CurrentBxProgrammer) = False Then
+                            RaiseEvent ProcessFinished(Me, EventArgs.Empty)
                             Exit Sub
 
                         Else
@@ -902,6 +904,7 @@ Public Class ProcessControl
 
                     If CntOfUsedProgrammers = 0 Then
                         BxMsgBox.ShowDialog(StringProvider.Strings.Programmer.SelectProgrammerProduction, MessageBoxButtons.OK, Nothing, MessageBoxDefaultButton.Button1, Nothing, Nothing, Nothing)
+                        RaiseEvent ProcessFinished(Me, EventArgs.Empty)
                         Exit Sub
                     End If
 
@@ -909,6 +912,7 @@ Public Class ProcessControl
                 Else
 
                     If BxUsbDeviceManager.Singleton.CheckIfProgrammerIsReady(Me.ChooseProgrammerControl.SelectedBxProgrammer, True) = False Then
+                        RaiseEvent ProcessFinished(Me, EventArgs.Empty)
                         Exit Sub
                     End If
 
@@ -928,6 +932,7 @@ Public Class ProcessControl
 
 
                 If Me.ValidateSerialNumberFile(Me.mCopies) = False Then
+                    RaiseEvent ProcessFinished(Me, EventArgs.Empty)
                     Exit Sub
                 End If
 
@@ -970,6 +975,7 @@ Public Class ProcessControl
                     If PutJobsIntoProgrammerJobQueue(Me.ChooseProgrammerControl.SelectedBxProgrammer) = False Then
                         Me.InUseLock(False)
                         Me.ButtonModeStart = ButtonModeEnum.Start
+                        RaiseEvent ProcessFinished(Me, EventArgs.Empty)
                         Exit Sub
                     End If
 
