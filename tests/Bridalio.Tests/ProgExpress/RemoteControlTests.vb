@@ -48,6 +48,32 @@ Namespace ProgExpressTests
             Assert.Contains("go on?", fx.Dialogs.Last())
         End Sub
 
+        <Fact>
+        Public Sub RemoteTxtIsPolledAndARemoteFileIsReadAtOnce()
+            Dim remoteTxt = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "remote.txt")
+            Dim other = Path.Combine(fx.Dir, "other.txt")
+            File.WriteAllText(other, "-mode copy")
+            Try
+                fx.Run(Sub(f)
+                           Assert.True(f.RemoteControl.ParseCommands("-poll on 50"))
+                           f.RemoteControl.StartNextCommand()
+                       End Sub)
+                File.WriteAllText(remoteTxt, "-mode read" & vbLf & "-clearlog")
+                Dim until = Now.AddSeconds(30)
+                While CInt(fx.Form.Invoke(Function() fx.Form.ProgExpressMode)) <> ProgExpressModeEnum.ReadChip AndAlso Now < until
+                    Threading.Thread.Sleep(50)
+                End While
+                fx.Run(Sub(f)
+                           Assert.Equal(ProgExpressModeEnum.ReadChip, f.ProgExpressMode)
+                           Assert.True(f.RemoteControl.ParseCommands("-poll off -remotefile " & other))
+                           f.RemoteControl.StartNextCommand()
+                           Assert.Equal(ProgExpressModeEnum.CopyChip, f.ProgExpressMode)
+                       End Sub)
+            Finally
+                File.Delete(remoteTxt)
+            End Try
+        End Sub
+
         <Theory>
         <InlineData("open ""C:\a b\x.hex"" ; note", "open", "C:\a b\x.hex", True)>
         <InlineData("C:\work\x.pep", "open", "C:\work\x.pep", True)>
