@@ -28,7 +28,8 @@ Namespace Hardware
 
     Public Enum BxDeviceSeries
         Normal
-        BxProgrammerSeries
+        ''' <summary>The BX programmers are the normal series: the firmware update takes series 0, and the chip jobs' Normal branches are theirs.</summary>
+        BxProgrammerSeries = Normal
         UsbChipProgrammer
     End Enum
 

@@ -101,6 +101,16 @@ Namespace Chip
         End Sub
 
         <Fact>
+        Public Sub ReadAlsoReadsTheSectorProtectionAsTheChipsOptions()
+            Dim p As BXProgrammer = Programmer("29F010", Flash29F010)
+            Device.Socket.SectorProtected(2) = True
+            Assert.True(Run(p, BxProgrammerJob.ReadChip))
+            Dim protection = p.ChipWorkData.ChipData.ChipMemories(0).UserSettings.SectorProtection
+            Assert.Equal(BxLockBit.Protect, protection(2))
+            Assert.Equal(BxLockBit.NoAction, protection(1))
+        End Sub
+
+        <Fact>
         Public Sub VerifyPassesOnEqualDataAndFailsOnOtherData()
             Dim p As BXProgrammer = Programmer("29F010", Flash29F010)
             Dim data As Byte() = Pattern(&H20000)

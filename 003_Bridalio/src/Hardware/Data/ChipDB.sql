@@ -71,7 +71,8 @@ INSERT INTO ChipMethod (MethodID, Name, MethodType, MethodByte, BlockOperation) 
   (6, 'Program I2C page', 4, 20, 0),
   (7, 'Erase I2C (overprogram FF)', 5, 20, 0),
   (8, 'Protect sectors 12 V', 6, 1, 0),
-  (9, 'Unprotect sectors 12 V', 7, 1, 0);
+  (9, 'Unprotect sectors 12 V', 7, 1, 0),
+  (10, 'Read sector protection', 3, 10, 0);
 CREATE TABLE ChipMethodParameter (MethodID INTEGER NOT NULL, ParameterNumber INTEGER NOT NULL, Name TEXT NOT NULL, Description TEXT NOT NULL DEFAULT '',
   StandardValue TEXT NOT NULL DEFAULT '-', BitWidth INTEGER NOT NULL DEFAULT 8, UserOption INTEGER NOT NULL DEFAULT 0);
 CREATE TABLE ChipParameterValue (ChipID INTEGER NOT NULL, ChipMemoryID INTEGER NOT NULL, MethodID INTEGER NOT NULL, ParameterNumber INTEGER NOT NULL,
@@ -172,11 +173,11 @@ CREATE TABLE ChipMemory (ChipMemoryID INTEGER PRIMARY KEY, ChipID INTEGER NOT NU
   ReadChipLimitUSBTransfer INTEGER NOT NULL DEFAULT 0, ProgramChipLimitUSBTransfer INTEGER NOT NULL DEFAULT 0,
   DataAdjustmentID INTEGER NOT NULL DEFAULT 0, ChipBlockStructureID INTEGER NOT NULL DEFAULT 0);
 INSERT INTO ChipMemory (ChipMemoryID, ChipID, Name, ChipFirstAddress, ChipLastAddress, BitsPerAddress, WordsPerPage, WordsPerBlock,
-    ReadChipID, ProgramChipID, EraseChipID, ProtectChipID, UnprotectChipID,
+    ReadChipID, ReadChipOptionsID, ProgramChipID, EraseChipID, ProtectChipID, UnprotectChipID,
     ReadChipSequenceID, ProgramChipSequenceID, EraseChipSequenceID, ChipBlockStructureID) VALUES
-  (1, 1, 'Flash', 0, 131071, 8, 1, 16384, 0, 0, 0, 0, 0, 0, 0, 0, 0),
-  (2, 2, 'Flash', 0, 131071, 8, 1, 16384, 2, 3, 4, 8, 9, 4, 2, 3, 1),
-  (3, 3, 'EEPROM', 0, 2047, 8, 16, 0, 5, 6, 7, 0, 0, 0, 0, 0, 0);
+  (1, 1, 'Flash', 0, 131071, 8, 1, 16384, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0),
+  (2, 2, 'Flash', 0, 131071, 8, 1, 16384, 2, 10, 3, 4, 8, 9, 4, 2, 3, 1),
+  (3, 3, 'EEPROM', 0, 2047, 8, 16, 0, 5, 0, 6, 7, 0, 0, 0, 0, 0, 0);
 CREATE TABLE ChipMemorySpecials (ChipMemoryID INTEGER NOT NULL, FirstAddress INTEGER NOT NULL, LastAddress INTEGER NOT NULL, BitMask INTEGER NOT NULL DEFAULT 0,
   Restore INTEGER NOT NULL DEFAULT 0, SkipRead INTEGER NOT NULL DEFAULT 0, SkipEmptyCheck INTEGER NOT NULL DEFAULT 0, SkipProgram INTEGER NOT NULL DEFAULT 0, SkipVerify INTEGER NOT NULL DEFAULT 0);
 CREATE TABLE ChipMemoryDataSource (ChipMemoryID INTEGER NOT NULL, SourceWordAddress INTEGER NOT NULL, ChipWordAddress INTEGER NOT NULL);
