@@ -101,6 +101,21 @@ Namespace Chip
         End Sub
 
         <Fact>
+        Public Sub ShowProgrammerBlinksTheGreenLedAndLeavesItAsItWas()
+            Dim p As BXProgrammer = Programmer("29F010", Flash29F010)
+            Dim before As Byte = Device.ControlRegister
+            Dim blinked As Boolean
+            Dim show As New Thread(Sub() p.ShowProgrammer())
+            show.Start()
+            While show.IsAlive
+                blinked = blinked OrElse ((Device.ControlRegister Xor before) And 1) <> 0
+                Thread.Sleep(10)
+            End While
+            Assert.True(blinked)
+            Assert.Equal(before, Device.ControlRegister)
+        End Sub
+
+        <Fact>
         Public Sub ReadAlsoReadsTheSectorProtectionAsTheChipsOptions()
             Dim p As BXProgrammer = Programmer("29F010", Flash29F010)
             Device.Socket.SectorProtected(2) = True
