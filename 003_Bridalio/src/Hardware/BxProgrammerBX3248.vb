@@ -350,24 +350,11 @@ Public Class BxProgrammerBX3248
     End Function
 
     ''' <summary>
-    ''' The base class runs the empty check of this series once; it covers every used memory that has a
-    ''' read method, and ends at the first one that is not empty.
+    ''' The base class has chosen the memory, set up voltages and pins and sent the read sequence; the empty
+    ''' check reads that memory.
     ''' </summary>
     Protected Overrides Function CheckChipIsEmptyMethod(ChipWorkData As BxChipWorkData, worker As BackgroundWorker, e As DoWorkEventArgs) As BxChipWorkData
-        If Not ChipWorkData.UseCodeSnippets Then SetupVoltageAndPinConnect(ChipWorkData, BxVerifyVoltages.Nominal, BxPinConnectMode.Standard)
-        ChipWorkData.JobFinishedSuccessfully = True
-        For i As Integer = 0 To ChipWorkData.ChipData.ChipMemories.Count - 1
-            Dim Memory As BxChipMemory = ChipWorkData.ChipData.ChipMemories(i)
-            Dim Supported As Boolean = If(ChipWorkData.UseCodeSnippets, Memory.ReadChipCodeSnippetMethod.MethodSupported, Memory.ReadChipMethod.MethodSupported)
-            If Memory.UserSettings.UseChipMemory AndAlso Supported AndAlso Not Memory.Name.ToUpper.Contains("REAL TIME CLOCK") Then
-                ChipWorkData.SetActivChipMemory(i)
-                If Not ChipWorkData.UseCodeSnippets Then SendSequenzToProgrammer(ChipWorkData, Memory.ReadChipMethod)
-                ReadChipMethod(ChipWorkData, BxReadChipMethodFlags.CheckEmpty, worker, e)
-                If Not ChipWorkData.JobFinishedSuccessfully Then Exit For
-            End If
-        Next
-        If worker IsNot Nothing Then worker.ReportProgress(100)
-        Return ChipWorkData
+        Return ReadChipMethod(ChipWorkData, BxReadChipMethodFlags.CheckEmpty, worker, e)
     End Function
 
     ''' <summary>
@@ -470,7 +457,6 @@ Public Class BxProgrammerBX3248
         If Not ChipWorkData.ChipData.ReadSigMethod.MethodSupported Then Throw New BxErrors.ChipDoesntSupportThisMethod(ChipWorkData.ChipData.ReadSigMethod.MethodName)
         If VariantData.SignatureCount = 0 Then Return New Integer() {}
 
-        SetupVoltageAndPinConnect(ChipWorkData, BxVerifyVoltages.Nominal, BxPinConnectMode.Standard)
         SendSequenzToProgrammer(ChipWorkData, ChipWorkData.ChipData.ReadSigMethod)
         Dim FirstAddress As Integer = Integer.MaxValue
         Dim LastAddress As Integer = Integer.MinValue
