@@ -6,7 +6,7 @@ Namespace Hardware
     Public Class ChipBrowserTests
 
         Public Sub New()
-            UseBuiltChipDb()
+            App.AppTestEnvironment.UseBuiltDatabases()
         End Sub
 
         Private Shared Function Texts(ByVal nodes As TreeNodeCollection) As String()

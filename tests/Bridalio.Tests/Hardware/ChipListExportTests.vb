@@ -6,7 +6,7 @@ Namespace Hardware
 
         <Fact>
         Public Sub ListsTheChipsTheProgrammerSupportsWithTheirSignatures()
-            UseBuiltChipDb()
+            App.AppTestEnvironment.UseBuiltDatabases()
             Dim file As String = Path.GetTempFileName()
             Try
                 ' The BX40 (hardware 02.06) does not support the PLCC variant (4).

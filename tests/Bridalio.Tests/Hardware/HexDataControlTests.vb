@@ -8,7 +8,7 @@ Namespace Hardware
     Public Class HexDataControlTests
 
         Private Shared Function ShowControl(ByVal product As BxSoftwareProduct) As BxHexDataControl
-            UseBuiltChipDb()
+            App.AppTestEnvironment.UseBuiltDatabases()
             Dim form As New Form()
             Dim control As New BxHexDataControl(product) With {.Dock = DockStyle.Fill}
             form.Controls.Add(control)

@@ -6,7 +6,7 @@ Namespace Hardware
 
         <Fact>
         Public Sub ChipStepsQueueOnlyWithTheirChipChosen()
-            UseBuiltChipDb()
+            App.AppTestEnvironment.UseBuiltDatabases()
             Dim queue As New ProgrammerJobQueue(Nothing)
             Assert.Throws(Of BxErrors.NoChipSelected)(Function() queue.AddToJobQueue(BxProcessJob.EraseChip, Nothing))
             Assert.Throws(Of BxErrors.NoChipSelected)(Function() queue.AddToJobQueue(BxProcessJob.ReadChipDataIntoBuffer, Nothing))

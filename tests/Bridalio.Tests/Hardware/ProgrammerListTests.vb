@@ -15,7 +15,7 @@ Namespace Hardware
 
         <Fact>
         Public Sub ScanListsTheConnectedProgrammerAndDropsItOnceUnplugged()
-            UseBuiltChipDb()
+            App.AppTestEnvironment.UseBuiltDatabases()
             Dim device As SimulatedProgrammer = SimulatedProgrammer.Connected(0)
             Dim manager As BxUsbDeviceManager = BxUsbDeviceManager.Singleton
             Dim observer As New CountingObserver()
@@ -43,7 +43,7 @@ Namespace Hardware
 
         <Fact>
         Public Sub DeviceInfoFileAndFirmwareCheckDescribeTheConnectedProgrammer()
-            UseBuiltChipDb()
+            App.AppTestEnvironment.UseBuiltDatabases()
             Dim device As SimulatedProgrammer = SimulatedProgrammer.Connected(0)
             Dim manager As BxUsbDeviceManager = BxUsbDeviceManager.Singleton
             Dim file As String = Path.GetTempFileName()

@@ -7,7 +7,7 @@ Namespace Hardware
 
         <Fact>
         Public Sub GeneratorWritesEachCopysNumberAtItsChipAddress()
-            UseBuiltChipDb()
+            App.AppTestEnvironment.UseBuiltDatabases()
             Dim serials As New SerialNumberSettings With {
                 .SerialNumberMode = SerialNumberSettings.SerialNumberModeEnum.UseSerialNumberGenerator,
                 .NumberOfBytesGenerator = 4, .ChipAddressStartSerialNumberFromGenerator = &H10}
