@@ -475,6 +475,7 @@ Public Class BxFirmwareTools
 
             PrintProgressMessage("SetConfiguration", 0)
             If (MonoUsbApi.SetConfiguration(handle, 1) <> 0) Then
+                BxUtil.LogUsbError("FAILED SetConfiguration")
                 result = False
                 GoTo Lbl_FlashBx3240DeviceExit
             End If
@@ -632,7 +633,7 @@ Lbl_FlashBx3240DeviceExit:
         MonoUsbApi.ResetDevice(handle)
 
         If (Not BX48MainMCandFPGAPowerDown(handle)) Then
-            Console.WriteLine("Failed to power down MCU and FPGA")
+            Console.Error.WriteLine("Failed to power down MCU and FPGA")
             Return False
         End If
 
@@ -870,6 +871,7 @@ Lbl_FlashBx3240DeviceExit:
         If MonoUsbApi.BulkTransfer(handle, Bx48MethodDataRequestEndpoint, cmdbuf, 1, ReadbyteCount, 1000) = 0 Then
             flashok = (MonoUsbApi.BulkTransfer(handle, Bx48ReadDataResponseEndpoint, readbuf, readbuf.Length, ReadbyteCount, 1000) = 0)
         End If
+        If (Not flashok) Then Console.Error.WriteLine("Failed to start the main program of the BX48.")
 
         Return flashok
     End Function
@@ -894,7 +896,7 @@ Lbl_FlashBx3240DeviceExit:
 
     Public Sub FlashBx48Device(ByVal profile As MonoUsbProfile, ByVal firmwarePath As String, Optional ByVal newserial As String = "")
         If (Not (IO.File.Exists(firmwarePath))) Then
-            Console.WriteLine("firmware not found error")
+            Console.Error.WriteLine("firmware not found error")
             Return
         End If
 
@@ -948,12 +950,14 @@ Lbl_FlashBx3240DeviceExit:
 
                 programSuccess = (result <> 0)
                 If (Not programSuccess) Then
-                    Console.WriteLine("Failed to erase FPGA")
+                    Console.Error.WriteLine("Failed to erase FPGA")
                 Else
                     programSuccess = UpdateC8051F132Firmware(handle, firmwareBox)
                 End If
 
                 MonoUsbApi.ReleaseInterface(handle, 0)
+            Else
+                BxUtil.LogUsbError("FAILED Claiming Interface")
             End If
 
             handle.Close()

@@ -75,6 +75,20 @@ Public Class BxUsbJobsTests
     End Sub
 
     <Fact>
+    Public Sub Bx48FlashWithoutItsFirmwareFileFailsWithANonZeroExitCode()
+        ' A BX48 (product 19) beside the BX40 on the simulated bus
+        Dim bx48 As New SimulatedProgrammer(1, 10, 19, "48150617", "01.00", "01.01", Device.CryptKey)
+        SimulatedProgrammer.Connected.Add(bx48)
+        Try
+            Dim out As String = "", err As String = ""
+            Assert.NotEqual(0, Run(out, err, "flash", "001:010", Path.Combine(Path.GetTempPath(), Path.GetRandomFileName(), "Bx48v101ek.bin")))
+            Assert.Contains("firmware not found error", err)
+        Finally
+            SimulatedProgrammer.Connected.Remove(bx48)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Bx48FirmwarePackageUnpacksIntoItsThreeParts()
         Dim dir As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(dir)
