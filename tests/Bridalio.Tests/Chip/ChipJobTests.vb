@@ -161,14 +161,20 @@ Namespace Chip
         End Sub
 
         <Fact>
-        Public Sub ProtectedFlashRefusesProgrammingUntilUnprotected()
+        Public Sub ProtectProtectsOnlyTheChosenSectorsAndTheOthersStillProgram()
             Dim p As BXProgrammer = Programmer("29F010", Flash29F010)
+            Dim settings = p.ChipWorkData.ChipData.ChipMemories(0).UserSettings
+            settings.SectorProtection(0) = BxLockBit.Protect
+            settings.SectorProtection(3) = BxLockBit.Protect
             Assert.True(Run(p, BxProgrammerJob.ProtectChip))
-            Assert.True(Device.Socket.SectorProtected.All(Function(s) s))
+            Assert.Equal({True, False, False, True, False, False, False, False}, Device.Socket.SectorProtected)
             SetProgramData(p, Pattern(&H20000))
             Assert.False(Run(p, BxProgrammerJob.ProgramChip))
-            Assert.True(Run(p, BxProgrammerJob.UnprotectChip))
+            settings.SetChipMemoryFirstUsedWordAddress(&H4000)
+            settings.SetChipMemoryLastUsedWordAddress(&HBFFF)
             Assert.True(Run(p, BxProgrammerJob.ProgramChip))
+            Assert.True(Run(p, BxProgrammerJob.UnprotectChip))
+            Assert.True(Device.Socket.SectorProtected.All(Function(s) Not s))
         End Sub
 
         <Fact>

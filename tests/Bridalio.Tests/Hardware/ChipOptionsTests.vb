@@ -25,5 +25,19 @@ Namespace Hardware
             Assert.Equal(&H1FFFL, settings.ChipMemoryLastUsedWordAddress)
         End Sub
 
+        <Fact>
+        Public Sub SectorsChosenInTheDialogBecomeTheSectorProtection()
+            App.AppTestEnvironment.UseBuiltDatabases()
+            Global.Bridalio.Tests.Windows.HexEditorTests.WhenShown(Of BxChipOptions)(
+                Sub(dialog)
+                    Dim memory = dialog.Panel1.Controls.OfType(Of BxChipMemoryOptions)().Single()
+                    Dim sectors = memory.pnlChipOptions.Controls.OfType(Of BxSectorProtectionControl)().FirstOrDefault()
+                    If sectors IsNot Nothing Then sectors.txtSectorArray.Text = "0,3"
+                    dialog.DialogResult = DialogResult.OK
+                End Sub)
+            Dim options = BxChipOptions.ShowChipOptionForm(Flash29F010, Nothing, Nothing, ProcessControlMode.ChipProgramming, False)
+            Assert.Equal({1, 0, 0, 1, 0, 0, 0, 0}, options.ChipMemories(0).UserSettings.SectorProtection)
+        End Sub
+
     End Class
 End Namespace

@@ -70,6 +70,27 @@ Namespace Windows
         End Sub
 
         <Fact>
+        Public Sub TestAndCalibrateDialogShowsStartAndCloseUncovered()
+            Dim uncovered As New List(Of Boolean)
+            HexEditorTests.WhenShown(Of Global.Bridalio.Hardware.BxProgrammerTestGUI)(
+                Sub(dlg)
+                    For Each button As Control In {dlg.BxGdiButton1, dlg.BxGdiButton2}
+                        Dim centre = button.PointToScreen(New System.Drawing.Point(button.Width \ 2, button.Height \ 2))
+                        Dim hit As Control = dlg
+                        While hit.GetChildAtPoint(hit.PointToClient(centre)) IsNot Nothing
+                            hit = hit.GetChildAtPoint(hit.PointToClient(centre))
+                        End While
+                        uncovered.Add(hit Is button AndAlso dlg.ClientRectangle.Contains(dlg.RectangleToClient(button.RectangleToScreen(button.ClientRectangle))))
+                    Next
+                    dlg.Close()
+                End Sub)
+            Using dialog As New Global.Bridalio.Hardware.BxProgrammerTestGUI()
+                dialog.ShowDialog()
+            End Using
+            Assert.Equal({True, True}, uncovered)
+        End Sub
+
+        <Fact>
         Public Sub FileAssociationIsWrittenToAndRemovedFromTheRegistry()
             Dim association As New BxFileAssociation(".bxtest", False, "BridalioTest", "/opt/prog/Prog-Express.exe", "/opt/prog/icon.ico", "")
             Using f As New Form(), control As New BxFileAssociationControl()

@@ -56,7 +56,8 @@ INSERT INTO SeqStep (SequenceID, Address, Data) VALUES
 
 -- MethodType: BxMethodTypes (1 ReadSigID, 2 ReadChip, 3 ReadChipOptions, 4 ProgramChip, 5 EraseChip,
 -- 6 ProtectChip, 7 UnprotectChip), which also names the sequence column BxMethod reads (the
--- 'Not supported' method needs one too); MethodByte: the method number the programmer runs.
+-- 'Not supported' method needs one too); MethodByte: the method number the programmer runs;
+-- BlockOperation: BxMethodBlockOptions (1 Blocked: the method runs sector by sector).
 CREATE TABLE ChipMethod (MethodID INTEGER PRIMARY KEY, Name TEXT NOT NULL, MethodType INTEGER NOT NULL, MethodByte INTEGER NOT NULL,
   BlockOperation INTEGER NOT NULL DEFAULT 0, FitSequenceToA15A8 INTEGER NOT NULL DEFAULT 0,
   WaitTimeBeforePowerUp INTEGER NOT NULL DEFAULT 0, WaitTimeAfterPowerUp INTEGER NOT NULL DEFAULT 0,
@@ -70,8 +71,8 @@ INSERT INTO ChipMethod (MethodID, Name, MethodType, MethodByte, BlockOperation) 
   (5, 'Read I2C', 2, 20, 0),
   (6, 'Program I2C page', 4, 20, 0),
   (7, 'Erase I2C (overprogram FF)', 5, 20, 0),
-  (8, 'Protect sectors 12 V', 6, 1, 0),
-  (9, 'Unprotect sectors 12 V', 7, 1, 0),
+  (8, 'Protect sectors 12 V', 6, 1, 1),
+  (9, 'Unprotect sectors 12 V', 7, 1, 1),
   (10, 'Read sector protection', 3, 10, 0);
 CREATE TABLE ChipMethodParameter (MethodID INTEGER NOT NULL, ParameterNumber INTEGER NOT NULL, Name TEXT NOT NULL, Description TEXT NOT NULL DEFAULT '',
   StandardValue TEXT NOT NULL DEFAULT '-', BitWidth INTEGER NOT NULL DEFAULT 8, UserOption INTEGER NOT NULL DEFAULT 0);
