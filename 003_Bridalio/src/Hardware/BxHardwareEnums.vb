@@ -319,7 +319,7 @@ Namespace Hardware
 
     Public Enum BxTunerViewMode
         Hex
-        HexEditor
+        HexEditor = Hex
         Chart2D
         Chart3D
     End Enum

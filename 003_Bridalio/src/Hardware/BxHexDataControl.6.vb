@@ -205,7 +205,10 @@ Partial Public Class BxHexDataControl
     Public Sub CloseAllDocuments()
         For Each ChipviewDoc As BxHexDataDocument In GetAllHexeditorDocuments()
             myDocumentTabControl.SelectedTab = CType(ChipviewDoc.Parent, TabPage)
-            CloseActiveDocument()
+            ' Closed the way the tab's close button closes it, which asks to save changes.
+            Dim closing As New System.ComponentModel.CancelEventArgs(False)
+            BeforeClosing(myDocumentTabControl, closing)
+            If Not closing.Cancel Then CloseActiveDocument()
         Next ChipviewDoc
     End Sub
 
@@ -220,7 +223,9 @@ Partial Public Class BxHexDataControl
             ' Compared by reference, so only the active document itself survives.
             If Doc IsNot activeEditor Then
                 myDocumentTabControl.SelectedTab = CType(Doc.Parent, TabPage)
-                CloseActiveDocument()
+                Dim closing As New System.ComponentModel.CancelEventArgs(False)
+                BeforeClosing(myDocumentTabControl, closing)
+                If Not closing.Cancel Then CloseActiveDocument()
             End If
         Next Doc
     End Sub

@@ -33,6 +33,55 @@ Namespace Hardware
         End Sub
 
         <Fact>
+        Public Sub AnUnchangedFileSavesWithItsBytesAndSize()
+            Dim file As String = Path.Combine(Path.GetTempPath(), "hw-" & Guid.NewGuid().ToString("N") & ".bin")
+            Dim data As Byte() = Enumerable.Range(0, 20).Select(Function(i) CByte(i * 7 And &HFF)).ToArray()
+            IO.File.WriteAllBytes(file, data)
+            Dim control As BxHexDataControl = ShowControl(BxSoftwareProduct.ProgExpress)
+            Try
+                control.LoadFileIntoEditor(False, file, HexFileFormat.Auto, 0, False)
+                control.Refresh()   ' painting reads past the last line of data
+                control.ActiveHexEditor.Document.BinaryDocument.SaveAs(file & ".bin")
+                Assert.Equal(data, IO.File.ReadAllBytes(file & ".bin"))
+            Finally
+                CloseWindowOf(control)
+                IO.File.Delete(file)
+                IO.File.Delete(file & ".bin")
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub TheEditMenuIsThereWithADocumentOpen()
+            Dim control As BxHexDataControl = ShowControl(BxSoftwareProduct.ProgExpress)
+            Try
+                control.NewMenuButton.PerformClick()
+                Assert.True(control.EditMenu.Available)
+            Finally
+                CloseWindowOf(control)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub CloseAllAsksForAChangedDocument()
+            Dim control As BxHexDataControl = ShowControl(BxSoftwareProduct.ProgExpress)
+            Try
+                control.NewMenuButton.PerformClick()
+                control.ActiveHexEditor.Document.Write(0, New Byte() {1}, 0, 1)
+                Dim asked As String = Nothing
+                Windows.HexEditorTests.WhenShown(Of Bridalio.Windows.Forms.BxForm)(
+                    Sub(box)
+                        asked = box.Text
+                        box.CancelButton.PerformClick()   ' No: close without saving
+                    End Sub)
+                control.CloseAllDocuments()
+                Assert.NotNull(asked)
+                Assert.Null(control.ActiveHexEditor)
+            Finally
+                CloseWindowOf(control)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub EngineMapViewsAreOfferedOnlyInTheTunerProduct()
             Dim control As BxHexDataControl = ShowControl(BxSoftwareProduct.ProgExpress)
             Try

@@ -65,6 +65,23 @@ Namespace [Shared]
         End Sub
 
         <Fact>
+        Public Sub SmallAsciiHexIsNotTakenForJedec()
+            Dim path As String = TempFile(".txt")
+            Try
+                ' Under 1000 bytes the content decides: JEDEC ends in ETX and its checksum.
+                BxFileIO.SaveFile(path, HexFileFormat.Jedec, TestData(20), 20)
+                Assert.Equal(HexFileFormat.Jedec, BxFileFormatDetection.GetHexFileFormat(path))
+                ' ASCII hex also runs from STX to ETX; a "$S" line after ETX is no JEDEC checksum.
+                BxFileIO.SaveFile(path, HexFileFormat.AsciiHex, TestData(20), 20)
+                Assert.NotEqual(HexFileFormat.Jedec, BxFileFormatDetection.GetHexFileFormat(path))
+                IO.File.WriteAllText(path, ChrW(2) & vbCrLf & "$A0000," & vbCrLf & "01 02 03" & vbCrLf & ChrW(3) & vbCrLf)
+                Assert.Equal(HexFileFormat.AsciiHex, BxFileFormatDetection.GetHexFileFormat(path))
+            Finally
+                IO.File.Delete(path)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub UnknownFormatFallsBackToBinary()
             Assert.Equal(HexFileFormat.Unknown, BxFileFormatDetection.GetHexFileFormat(TempFile(".hex")))
             Dim path As String = TempFile(".dat")

@@ -128,6 +128,25 @@ Namespace Windows
         End Sub
 
         <Fact>
+        Public Sub FindReplaceDialogReplacesBytes()
+            Dim dlg = Bridalio.Hardware.HexEditorFindReplaceForm.GetInstance(mEditor)
+            dlg.Show()
+            Try
+                ' Each control lies where a click finds it, not under another one.
+                For Each c As Control In dlg.Controls
+                    Assert.Same(c, dlg.GetChildAtPoint(New System.Drawing.Point(c.Left + c.Width \ 2, c.Top + c.Height \ 2)))
+                Next
+                dlg.txtSearch.Text = "02 03"
+                dlg.txtReplaceWith.Text = "AA BB"
+                WhenShown(Of BxForm)(Sub(box) box.AcceptButton.PerformClick(), Application.ProductName)
+                dlg.btnReplaceAll.PerformClick()
+                Assert.Equal(New Byte() {&HFF, &HFF, 1, &HAA, &HBB, 4, &HFF, 5}, Bytes())
+            Finally
+                dlg.Close()
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub GoesToFirstAndNextNonFFByte()
             mEditor.SetCaretToFirstNotFFPos()
             Assert.Equal(2L, mEditor.Caret.Offset)

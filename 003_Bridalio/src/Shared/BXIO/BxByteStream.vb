@@ -54,7 +54,7 @@ Namespace [Shared].BXIO
                 Return myDocument.Position
             End Get
             Set(ByVal value As Long)
-                myDocument.Seek(value, SeekOrigin.Begin)
+                Seek(value, SeekOrigin.Begin)
             End Set
         End Property
 
@@ -66,7 +66,9 @@ Namespace [Shared].BXIO
         End Function
 
         Public Overrides Function Seek(ByVal offset As Long, ByVal origin As SeekOrigin) As Long
-            Return myDocument.Seek(offset, origin)
+            ' Stops at the end, so reading and painting past it leave the document's length alone.
+            Dim start As Long = myDocument.Seek(0, origin)
+            Return myDocument.Seek(Math.Min(start + offset, myDocument.Length), SeekOrigin.Begin)
         End Function
 
         Public Overrides Sub SetLength(ByVal value As Long)

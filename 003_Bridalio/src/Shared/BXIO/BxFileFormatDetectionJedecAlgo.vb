@@ -39,13 +39,14 @@ Public Class BxFileFormatDetectionJedecAlgo
 
     ''' <summary>
     ''' Rejects the data at the first byte outside 2, 3, 10, 13 and 32–126, at a second STX, or at
-    ''' an ETX without an STX or after another ETX. It passes only if both STX and ETX were seen.
+    ''' an ETX without an STX or after another ETX, or at a checksum after ETX that does not match. It
+    ''' passes only if both STX and ETX were seen.
     ''' </summary>
     Private Function DoSafeTest(ByVal buf() As Byte, ByVal offset As Integer, ByVal length As Integer) As Boolean
         Dim foundSTX As Boolean
         Dim foundETX As Boolean
 
-        Dim computedChecksum As Long = 0
+        Dim computedChecksum As Long = 2 + 3 ' the transmission checksum covers STX and ETX too
         Dim readChecksum As Long = -1
 
         Dim i = 0
@@ -67,19 +68,19 @@ Public Class BxFileFormatDetectionJedecAlgo
 
                 Case 13, 10, 32 To 126 'sollte nach Jedec 33 bis 126 sein; erst mal ohne kommazeichen, ODER CR-LF
                     'akzeptiert
-                    If foundSTX Then
+                    If foundSTX AndAlso Not foundETX Then
                         computedChecksum += buf(i)
 
                     ElseIf (foundETX AndAlso readChecksum < 0) Then
                         Dim checkSumDigits(3) As Byte
                         System.Buffer.BlockCopy(buf, i, checkSumDigits, 0, 4)
-                        readChecksum = Int32.Parse(System.Text.Encoding.ASCII.GetString(checkSumDigits, 0, checkSumDigits.Length), System.Globalization.NumberStyles.HexNumber)
+                        If Not Int64.TryParse(System.Text.Encoding.ASCII.GetString(checkSumDigits, 0, checkSumDigits.Length), System.Globalization.NumberStyles.HexNumber, Nothing, readChecksum) Then Return False
                         ' Keeps the low 16 bits, so a sum of 70000 becomes 4464.
                         computedChecksum = computedChecksum And &HFFFF
                         If Not readChecksum = computedChecksum Then
                             Return False
                         Else
-                            i += 2
+                            i += 3
                         End If
 
                     ElseIf foundETX AndAlso readChecksum >= 0 Then
