@@ -4,7 +4,7 @@ Namespace [Shared]
     ''' </summary>
     Public Enum SearchAlgorithm
         Text
-        FullText
+        FullText = Text
         Wildcards
         RegularExpressions
         Binary

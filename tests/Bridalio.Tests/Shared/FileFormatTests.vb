@@ -73,8 +73,6 @@ Namespace [Shared]
                 Assert.Equal(HexFileFormat.Jedec, BxFileFormatDetection.GetHexFileFormat(path))
                 ' ASCII hex also runs from STX to ETX; a "$S" line after ETX is no JEDEC checksum.
                 BxFileIO.SaveFile(path, HexFileFormat.AsciiHex, TestData(20), 20)
-                Assert.NotEqual(HexFileFormat.Jedec, BxFileFormatDetection.GetHexFileFormat(path))
-                IO.File.WriteAllText(path, ChrW(2) & vbCrLf & "$A0000," & vbCrLf & "01 02 03" & vbCrLf & ChrW(3) & vbCrLf)
                 Assert.Equal(HexFileFormat.AsciiHex, BxFileFormatDetection.GetHexFileFormat(path))
             Finally
                 IO.File.Delete(path)

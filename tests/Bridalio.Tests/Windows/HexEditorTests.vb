@@ -141,6 +141,14 @@ Namespace Windows
                 WhenShown(Of BxForm)(Sub(box) box.AcceptButton.PerformClick(), Application.ProductName)
                 dlg.btnReplaceAll.PerformClick()
                 Assert.Equal(New Byte() {&HFF, &HFF, 1, &HAA, &HBB, 4, &HFF, 5}, Bytes())
+                ' Text, case sensitive: the byte-wise scan of the searcher
+                dlg.rbnSearchWithinAnsiCode.Checked = True
+                dlg.chkIgnoreCase.Checked = False
+                dlg.txtSearch.Text = ChrW(5)
+                dlg.txtReplaceWith.Text = "A"
+                WhenShown(Of BxForm)(Sub(box) box.AcceptButton.PerformClick(), Application.ProductName)
+                dlg.btnReplaceAll.PerformClick()
+                Assert.Equal(New Byte() {&HFF, &HFF, 1, &HAA, &HBB, 4, &HFF, &H41}, Bytes())
             Finally
                 dlg.Close()
             End Try

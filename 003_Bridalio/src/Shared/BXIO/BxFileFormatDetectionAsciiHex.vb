@@ -9,7 +9,7 @@ Namespace [Shared].BXIO
       If buffer.Length = 0 OrElse buffer(0) <> &H2 Then Return HexFileFormat.Unknown
       For Each c In buffer.Take(length)
         Select Case c
-          Case &H2, &H3, &HD, &HA, &H20, &H24, &H2C
+          Case &H2, &H3, &HD, &HA, &H20, &H24, &H2C, &H53
           Case &H30 To &H39
           Case &H41 To &H46 ' Großbuchstaben A-F
           Case &H61 To &H66 ' Kleinbuchstaben A-F
