@@ -98,6 +98,11 @@ Public Class BxRemoteCommand
                     ' A single optional parameter is allowed, and it must be numeric.
                     If CountParameter() = 1 AndAlso Not Number.IsNumeric(Parameter(0), False) Then Return False
                     Return True
+                Case "minimize"
+                    If CountParameter() <> 0 Then
+                        Return False
+                    End If
+                    Return True
                 Case "hide"
                     If CountParameter() <> 0 Then
                         Return False

@@ -308,6 +308,8 @@ Partial Public Class MainForm
 
         BxLog.Write("Set software mode", False)
         GlobalProgrammerSettings.MsgWarningChipPositionSpecial = chipPosWarningOff
+        ' The options page may have shown the muted value while the project loaded.
+        If UC_SoftwareOptions IsNot Nothing Then UC_SoftwareOptions.ShowSettings()
         ' Loading a project can already have chosen a mode. The start screen is only used if none
         ' was set.
         If Me.ProgExpressMode = ProgExpressModeEnum.NotSpecified Then

@@ -22,7 +22,7 @@ Namespace App
             Dim copy As String = Path.GetTempFileName()
             File.Copy(shipped, copy, True)
             db.SetDatabaseFilePath(copy)
-            db.ExecuteSqlStatement("INSERT INTO Localization (StringID, LanguageID, String) SELECT 24, LanguageID, 'Englisch' FROM Languages WHERE Name = 'German'")
+            db.ExecuteSqlStatement("INSERT INTO Localization (StringID, LanguageID, String) SELECT 24, LanguageID, 'Engels' FROM Languages WHERE Name = 'Dutch'")
             Dim label As New Label With {.Tag = 24}
             ' Observers and controls left registered by other tests are set aside meanwhile.
             Dim observers = CType(GetType(StringProvider).GetField("mLanguageObserver", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Collections.ObjectModel.Collection(Of ILanguageObserver))
@@ -35,10 +35,10 @@ Namespace App
                 Assert.Equal("English", StringProvider.Strings.Languages.English)
                 Assert.Equal("Arabic:", StringProvider.GetStringByID(14, True))
 
-                StringProvider.Language = LanguageEnum.German
-                Assert.Equal("Englisch", StringProvider.Strings.Languages.English)
+                StringProvider.Language = LanguageEnum.Dutch
+                Assert.Equal("Engels", StringProvider.Strings.Languages.English)
                 Assert.Equal("Arabic", StringProvider.Strings.Languages.Arabic)
-                Assert.Equal("Englisch", label.Text)
+                Assert.Equal("Engels", label.Text)
                 Assert.Equal(2, notifications)
 
                 ' Another language than the active one is read from the database, with or without fallback.

@@ -118,6 +118,46 @@ Namespace ProgExpressTests
         End Sub
 
         <Fact>
+        Public Sub AReportSentFromTheBugReportDialogArrivesAtTheStandInServer()
+            Dim folder = Path.Combine(fx.Dir, "reports")
+            Dim attachment = Path.Combine(fx.Dir, "board.log")
+            File.WriteAllText(attachment, "read error at 0x0100")
+            Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            free.Start()
+            Dim port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
+            free.Stop()
+            Dim info As New ProcessStartInfo("mono", $"""{Path.Combine(Root(), "stubs", "BugReportServer", "bin", "Debug", "BugReportServer.exe")}"" ""{folder}"" {port}") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            Using server = Process.Start(info)
+                Try
+                    ' It listens once it has said so.
+                    Assert.StartsWith("Bug report stand-in", server.StandardOutput.ReadLine())
+                    ' The setting points at the stand-in; the program's start hands it to BxReport.
+                    Global.Bridalio.My.MySettings.Default("BugReportUrl") = $"http://127.0.0.1:{port}/bug/index.php"
+                    SettingsSoftware.GetFromSettingsProvider()
+                    Dim sent As String = Nothing
+                    fx.Run(Sub(f)
+                               Using dialog As New Bridalio.Windows.Forms.BxBugReportDialog()
+                                   dialog.Show()
+                                   dialog.SubjectTextbox.Text = "Chip not found"
+                                   dialog.AttachmentsListBox.Items.Add(attachment)
+                                   CType(dialog.Controls.Find("SubmitBugBtn", True).Single(), Button).PerformClick()
+                                   sent = dialog.LastReportGuid
+                               End Using
+                           End Sub)
+                    Assert.True(sent IsNot Nothing, String.Join(" | ", fx.Dialogs))
+                    Dim report = Path.Combine(folder, sent)
+                    Assert.Contains("Bug_Summary=Chip not found", File.ReadAllLines(Path.Combine(report, "report.txt")))
+                    Assert.Equal("read error at 0x0100", File.ReadAllText(Path.Combine(report, "attachments", "board.log")))
+                    Assert.True(File.Exists(Path.Combine(report, "notification.txt")))
+                Finally
+                    server.Kill()
+                    Global.Bridalio.My.MySettings.Default.Reload()
+                    SettingsSoftware.GetFromSettingsProvider()
+                End Try
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub AboutShowsTheSplashAndFirmwareUpdateStartsBxusbGui()
             Dim home = Path.Combine(Path.GetTempPath(), "bxabout" & Guid.NewGuid().ToString("N"))
             Directory.CreateDirectory(home)

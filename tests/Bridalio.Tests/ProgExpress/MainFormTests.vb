@@ -153,6 +153,25 @@ Namespace ProgExpressTests
         End Sub
 
         <Fact>
+        Public Sub WarningOptionIsKeptAfterASessionThatStartedOnTheOptionsPage()
+            fx.Run(Sub(f)
+                       f.SettingsModeButton.PerformClick()
+                       fx.Panel(Of SettingsGUI)().chkMsgWarningChipPositionSpecial.Checked = True
+                       Assert.True(f.ExitProgram())
+                       f.StartButton.PerformClick()
+                       ' The next start opens on the options page, which is left at once.
+                       Dim nextStart = fx.StartAgain()
+                       Assert.Equal(ProgExpressModeEnum.SoftwareOptions, nextStart.ProgExpressMode)
+                       nextStart.ChangeMode(ProgExpressModeEnum.StartScreen)
+                       Assert.True(f.ExitProgram())
+                   End Sub)
+            App.AppTestEnvironment.RestartSettings()
+            Bridalio.Software.Settings.Load()
+            GlobalProgrammerSettings.GetFromSettingsProvider()
+            Assert.True(GlobalProgrammerSettings.MsgWarningChipPositionSpecial)
+        End Sub
+
+        <Fact>
         Public Sub OperatorLockNeedsTheRightPasswordToOpen()
             SettingsProject.LockByPasswordActiv = True
             SettingsProject.LockModeSelection = True

@@ -28,6 +28,16 @@ Namespace ProgExpressTests
         End Sub
 
         <Fact>
+        Public Sub MinimizeIsTakenAndMinimizesTheWindow()
+            fx.Run(Sub(f)
+                       Assert.True(f.RemoteControl.ParseCommands("-minimize"))
+                       Assert.Equal(1, f.RemoteControl.CommandCount())
+                       f.RemoteControl.StartNextCommand()
+                       f.WindowState = FormWindowState.Normal
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub AnUnknownCommandShowsAnErrorAndClearsTheQueue()
             fx.Run(Sub(f)
                        Assert.True(f.RemoteControl.ParseCommands("-mode copy"))

@@ -44,6 +44,25 @@ Namespace [Shared]
         End Sub
 
         <Fact>
+        Public Sub AStartLeavesAnotherUsersTemporaryFilesAlone()
+            Dim own As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+            Dim homes As String = IO.Path.Combine(IO.Path.GetTempPath(), "bxusers" & Guid.NewGuid().ToString("N"))
+            Try
+                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(homes, "other"))
+                Dim others As String = BxTemporaryFileProvider.GetNewTemporaryFile()
+                ' This user's start clears its own leftovers only.
+                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(homes, "mine"))
+                Dim mine As String = BxTemporaryFileProvider.GetNewTemporaryFile()
+                BxTemporaryFileProvider.ForceCleanUpTemporaryFiles()
+                Assert.False(IO.File.Exists(mine))
+                Assert.True(IO.File.Exists(others))
+            Finally
+                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", own)
+                If IO.Directory.Exists(homes) Then IO.Directory.Delete(homes, True)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub StartupLogWritesEachStepWithItsTime()
             Dim log As Type = GetType(Utitilities.BxLog)
             Dim path As String = IO.Path.GetTempFileName()

@@ -2,7 +2,7 @@ Imports System.IO
 
 Namespace [Shared].BXIO
     ''' <summary>
-    ''' Hands out new, empty temporary files in a folder of this program and deletes them again.
+    ''' Hands out new, empty temporary files in this user's folder of this program and deletes them again.
     ''' </summary>
     Public Class BxTemporaryFileProvider
 
@@ -13,7 +13,8 @@ Namespace [Shared].BXIO
         ''' </summary>
         Public Shared ReadOnly Property TemporaryFolder() As String
             Get
-                Dim folder As String = Path.Combine(Path.GetTempPath(), If(String.IsNullOrEmpty(Application.ProductName), "Bridalio", Application.ProductName))
+                ' Per user, beside the single-instance lock, so one user's start never clears another's files.
+                Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), Application.CompanyName, If(String.IsNullOrEmpty(Application.ProductName), "Bridalio", Application.ProductName), "Temp")
                 Directory.CreateDirectory(folder)
                 Return folder
             End Get

@@ -120,7 +120,8 @@ Public Class BxWeb
             url = url.Trim()
 
             Dim postdatastr As String = PreparePostData(data)
-            ' ContentLength counts these bytes, so the writer below must use the same encoding.
+            ' ContentLength counts these bytes, which are sent as they are: a writer would put the
+            ' encoding's preamble (UTF-8's byte order mark under Mono) in front of them.
             Dim postdatabin() As Byte = System.Text.Encoding.Default.GetBytes(postdatastr)
 
             Dim httpWReq As HttpWebRequest = CType(WebRequest.Create(url), HttpWebRequest)
@@ -131,8 +132,8 @@ Public Class BxWeb
             httpWReq.Timeout = 50000
             httpWReq.Proxy = Nothing
 
-            Using writer As New StreamWriter(httpWReq.GetRequestStream(), System.Text.Encoding.Default)
-                writer.Write(postdatastr)
+            Using requestStream As Stream = httpWReq.GetRequestStream()
+                requestStream.Write(postdatabin, 0, postdatabin.Length)
             End Using
 
             ' A non-success status makes GetResponse throw WebException, which lands in the Catch.
