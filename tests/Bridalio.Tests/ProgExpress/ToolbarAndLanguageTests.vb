@@ -42,5 +42,21 @@ Namespace ProgExpressTests
                        Assert.Equal(StringProvider.Strings.Options.SoftwareOptions, f.hctlMainDisplay.Title)
                    End Sub)
         End Sub
+
+        <Fact>
+        Public Sub ChoosingGermanGivesGermanTexts()
+            fx.Run(Sub(f)
+                       f.SettingsModeButton.PerformClick()
+                       Dim page = fx.Panel(Of SettingsGUI)()
+                       Dim buttons = page.LanguagePage.Controls.OfType(Of BxGdiButton)()
+                       buttons.Single(Function(b) CType(b.Tag, LanguageEnum) = LanguageEnum.German).PerformClick()
+                       Assert.Equal("Software-Optionen", f.hctlMainDisplay.Title)
+                       Assert.Equal("Sprache", page.LanguagePage.Text)
+                       buttons.Single(Function(b) CType(b.Tag, LanguageEnum) = LanguageEnum.English).PerformClick()
+                   End Sub)
+            ' No string is left to fall back to English.
+            Dim db = Bridalio.Database.SqLiteDb.GetInstance(Bridalio.Database.DataBaseEnum.LocalizationDb)
+            Assert.Equal(0, db.GetDataInteger("SELECT COUNT(*) FROM Strings WHERE StringID NOT IN (SELECT StringID FROM Localization JOIN Languages USING (LanguageID) WHERE Name = 'German' AND String <> '')", True))
+        End Sub
     End Class
 End Namespace
