@@ -138,9 +138,14 @@ Namespace Windows
                 Next
                 dlg.txtSearch.Text = "02 03"
                 dlg.txtReplaceWith.Text = "AA BB"
-                WhenShown(Of BxForm)(Sub(box) box.AcceptButton.PerformClick(), Application.ProductName)
+                Dim message As String = Nothing
+                WhenShown(Of BxForm)(Sub(box)
+                                         message = box.Controls.OfType(Of TextBox)().Single().Text
+                                         box.AcceptButton.PerformClick()
+                                     End Sub, Application.ProductName)
                 dlg.btnReplaceAll.PerformClick()
                 Assert.Equal(New Byte() {&HFF, &HFF, 1, &HAA, &HBB, 4, &HFF, 5}, Bytes())
+                Assert.Equal("Search replaced 1 times", message)
                 ' Text, case sensitive: the byte-wise scan of the searcher
                 dlg.rbnSearchWithinAnsiCode.Checked = True
                 dlg.chkIgnoreCase.Checked = False
