@@ -40,6 +40,9 @@ Friend Module MainEntryPoint
 
     Public Sub Main(args() As String)
         Try
+            ' The bug report service's address comes from the application settings (Prog-Express.exe.config),
+            ' handed over first, so that a report from a start that fails below goes there too.
+            Bridalio.Shared.Web.BxReport.ReportUrl = My.Settings.BugReportUrl
             ' The Using keeps the lock until the first instance's window has closed.
             Using [single] = New Bridalio.Shared.Util.BxSingleInstanceController("instance.lock")
                 If [single].IsFirstInstance() Then

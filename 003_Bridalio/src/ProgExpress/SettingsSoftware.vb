@@ -60,8 +60,6 @@ Public Class SettingsSoftware
         End If
         ' The reporter ID is passed on on every load, whether it was stored or just created.
         Bridalio.Shared.Web.BxReport.ReporterGUID = ReporterGUID
-        ' The bug report service's address comes from the application settings (Prog-Express.exe.config).
-        Bridalio.Shared.Web.BxReport.ReportUrl = My.Settings.BugReportUrl
         LanguageString = Settings.ProgExpress.Other.Language
 
 

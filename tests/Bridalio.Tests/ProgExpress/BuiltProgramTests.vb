@@ -32,6 +32,8 @@ Namespace ProgExpressTests
             info.UseShellExecute = False
             info.EnvironmentVariables("XDG_CONFIG_HOME") = Path.Combine(home, "config")
             info.EnvironmentVariables("XDG_DATA_HOME") = Path.Combine(home, "data")
+            ' The desktop's programs, such as xdg-open, may stand in <home>/bin.
+            info.EnvironmentVariables("PATH") = Path.Combine(home, "bin") & ":" & Environment.GetEnvironmentVariable("PATH")
             Return Process.Start(info)
         End Function
 
@@ -118,8 +120,10 @@ Namespace ProgExpressTests
         End Sub
 
         <Fact>
-        Public Sub AReportSentFromTheBugReportDialogArrivesAtTheStandInServer()
+        Public Sub AReportFromAFailingStartArrivesAtTheStandInServer()
             Dim folder = Path.Combine(fx.Dir, "reports")
+            Dim program = Global.Bridalio.My.MyProject.Application.Info
+            Dim lockFolder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), program.CompanyName, program.ProductName, "instance.lock")
             Dim attachment = Path.Combine(fx.Dir, "board.log")
             File.WriteAllText(attachment, "read error at 0x0100")
             Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
@@ -131,19 +135,22 @@ Namespace ProgExpressTests
                 Try
                     ' It listens once it has said so.
                     Assert.StartsWith("Bug report stand-in", server.StandardOutput.ReadLine())
-                    ' The setting points at the stand-in; the program's start hands it to BxReport.
+                    ' The setting points at the stand-in; the program's start hands it to BxReport, also a start that
+                    ' fails: here its instance lock is a folder, so Main shows the bug-report dialog.
                     Global.Bridalio.My.MySettings.Default("BugReportUrl") = $"http://127.0.0.1:{port}/bug/index.php"
-                    SettingsSoftware.GetFromSettingsProvider()
+                    Directory.CreateDirectory(lockFolder)
                     Dim sent As String = Nothing
-                    fx.Run(Sub(f)
-                               Using dialog As New Bridalio.Windows.Forms.BxBugReportDialog()
-                                   dialog.Show()
-                                   dialog.SubjectTextbox.Text = "Chip not found"
-                                   dialog.AttachmentsListBox.Items.Add(attachment)
-                                   CType(dialog.Controls.Find("SubmitBugBtn", True).Single(), Button).PerformClick()
-                                   sent = dialog.LastReportGuid
-                               End Using
-                           End Sub)
+                    Global.Bridalio.Tests.Windows.HexEditorTests.WhenShown(Of Bridalio.Windows.Forms.BxBugReportDialog)(
+                        Sub(dialog)
+                            ' A failed post says so and leaves the dialog open: both are closed, so that the test fails.
+                            Global.Bridalio.Tests.Windows.HexEditorTests.WhenShown(Of Form)(Sub(box) box.Close(), "Commit failed!")
+                            dialog.SubjectTextbox.Text = "Chip not found"
+                            dialog.AttachmentsListBox.Items.Add(attachment)
+                            CType(dialog.Controls.Find("SubmitBugBtn", True).Single(), Button).PerformClick()
+                            sent = dialog.LastReportGuid
+                            dialog.Close()
+                        End Sub)
+                    MainEntryPoint.Main({})
                     Assert.True(sent IsNot Nothing, String.Join(" | ", fx.Dialogs))
                     Dim report = Path.Combine(folder, sent)
                     Assert.Contains("Bug_Summary=Chip not found", File.ReadAllLines(Path.Combine(report, "report.txt")))
@@ -151,16 +158,20 @@ Namespace ProgExpressTests
                     Assert.True(File.Exists(Path.Combine(report, "notification.txt")))
                 Finally
                     server.Kill()
+                    Directory.Delete(lockFolder)
                     Global.Bridalio.My.MySettings.Default.Reload()
-                    SettingsSoftware.GetFromSettingsProvider()
+                    Bridalio.Shared.Web.BxReport.ReportUrl = Global.Bridalio.My.MySettings.Default.BugReportUrl
                 End Try
             End Using
         End Sub
 
         <Fact>
-        Public Sub AboutShowsTheSplashAndFirmwareUpdateStartsBxusbGui()
+        Public Sub AboutShowsTheSplashHelpOpensTheManualAndFirmwareUpdateStartsBxusbGui()
             Dim home = Path.Combine(Path.GetTempPath(), "bxabout" & Guid.NewGuid().ToString("N"))
-            Directory.CreateDirectory(home)
+            ' xdg-open writes down what it was asked to open.
+            Directory.CreateDirectory(Path.Combine(home, "bin"))
+            File.WriteAllText(Path.Combine(home, "bin", "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & Path.Combine(home, "opened.txt") & """" & vbLf)
+            Process.Start("chmod", "+x " & Path.Combine(home, "bin", "xdg-open")).WaitForExit()
             Dim ours = Toolbars()
             Using program = Start(home, "-savelog " & Path.Combine(home, "ready.txt"))
                 Try
@@ -178,6 +189,10 @@ Namespace ProgExpressTests
                     Dim splash = NewProcess(before, Path.Combine("lib", "prog-express", "splash.exe"), "--progress=100", "--footer=")
                     Assert.NotEqual(0, splash)
                     Process.GetProcessById(splash).Kill()
+
+                    Click(toolbar, Function(f) f.BxToolStripButton3)
+                    Assert.True(WaitFor(Path.Combine(home, "opened.txt")))
+                    Assert.Equal(Path.Combine(Root(), "lib", "prog-express", "Manuals", "Prog-Express Manual English.pdf"), File.ReadAllText(Path.Combine(home, "opened.txt")).TrimEnd())
 
                     before = CommandLines()
                     Click(toolbar, Function(f) f.FirmwareUpdateButton)

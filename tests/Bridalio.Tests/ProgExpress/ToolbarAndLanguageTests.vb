@@ -15,9 +15,7 @@ Namespace ProgExpressTests
         End Sub
 
         <Fact>
-        Public Sub ManualAndVideoButtonsGiveTheCodesMessageWhenTheFileIsMissing()
-            fx.Run(Sub(f) f.BxToolStripButton3.PerformClick())
-            Assert.Contains(StringProvider.Strings.Files.Messages.CantFindFile & ": " & Path.Combine(Application.StartupPath, "Manuals", "Prog-Express Manual"), fx.Dialogs.Last())
+        Public Sub VideoButtonAsksBeforeShowingTheVideoOnline()
             fx.Run(Sub(f) fx.Panel(Of StartScreen)().btnShowVideo.PerformClick())
             Assert.Contains(StringProvider.Strings.Multimedia.Video.AskVideoOnline, fx.Dialogs.Last())
         End Sub
