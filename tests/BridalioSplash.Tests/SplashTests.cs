@@ -43,12 +43,17 @@ public class SplashTests
     public void SecondInstanceForwardsItsArgumentsToTheFirst()
     {
         var company = "BridalioTest" + Guid.NewGuid().ToString("N");
+        using (var other = Process.Start(new ProcessStartInfo("sleep", "30") { UseShellExecute = false }))
         using (var first = new PureSingleInstanceApplicationController(company, "Splash"))
         using (var second = new PureSingleInstanceApplicationController(company, "Splash"))
         {
             string[] received = null;
             var arrived = new ManualResetEvent(false);
+            // A stale lock named after an unrelated running program is not taken for the running instance.
+            File.Create(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), company, "Splash", other.Id + ".lock")).Close();
             Assert.True(first.IsFirstInstance());
+            Assert.False(other.HasExited);
+            other.Kill();
             first.ArgumentsReceived += (s, e) => { received = new string[e.Values.Count]; e.Values.CopyTo(received, 0); arrived.Set(); };
             Assert.False(second.IsFirstInstance());
             second.SendArgumentsToRunningInstance(new[] { "splash.exe", "--progress=30" });
