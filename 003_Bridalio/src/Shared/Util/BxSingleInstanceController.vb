@@ -10,8 +10,8 @@ Imports System.Text.RegularExpressions
 Namespace [Shared].Util
 
 ''' <summary>
-''' A lock file stores the owner's PID and process name. A lock whose process is gone or has another
-''' name is taken over.
+''' A lock file stores the owner's PID and process name. A lock whose process is gone, has another
+''' name or started after the lock was written is taken over.
 ''' </summary>
 Public Class BxSingleInstanceController
     Implements IDisposable
@@ -110,9 +110,9 @@ Public Class BxSingleInstanceController
         Try
             Dim p As Process = Process.GetProcessById(_lockProcessId)
             If p IsNot Nothing Then
-                ' The name check keeps a reused PID from counting as the owner. A process named
-                ' mono-sgen also counts.
-                If p.ProcessName = _lockProcessName OrElse p.ProcessName = "mono-sgen" Then
+                ' The name and a start before the lock was written keep a reused PID from counting
+                ' as the owner. A process named mono-sgen also counts.
+                If (p.ProcessName = _lockProcessName OrElse p.ProcessName = "mono-sgen") AndAlso p.StartTime <= IO.File.GetLastWriteTime(_lockFilePath) Then
                     result = True
                 End If
             End If
