@@ -29,6 +29,15 @@ Namespace [Shared]
             Using again As New BxSingleInstanceController(lockName)
                 Assert.True(again.IsFirstInstance())
             End Using
+            ' A lock left by a crash whose PID now belongs to a process started later is taken over.
+            Dim info = Global.Bridalio.My.MyProject.Application.Info
+            Dim lockPath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), info.CompanyName, info.ProductName, lockName)
+            Dim current As Process = Process.GetCurrentProcess()
+            IO.File.WriteAllText(lockPath, "ID=" & current.Id & ":ProcessName=" & current.ProcessName)
+            IO.File.SetLastWriteTime(lockPath, current.StartTime.AddHours(-1))
+            Using afterCrash As New BxSingleInstanceController(lockName)
+                Assert.True(afterCrash.IsFirstInstance())
+            End Using
         End Sub
 
         <Fact>
