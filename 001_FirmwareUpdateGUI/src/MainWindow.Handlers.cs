@@ -248,11 +248,11 @@ public partial class MainWindow : Gtk.Window
 
     protected void SelectedIndexChanged(object sender, EventArgs e)
     {
-        var count = this.comboboxDevices.Active;
+        var index = this.comboboxDevices.Active;
 
         // Active is -1 when nothing is selected. Any index outside the device list clears the
         // firmware list.
-        UpdateFirmwareList(count >= 0 && count < devices.Count ? count : -1);
+        UpdateFirmwareList(index >= 0 && index < devices.Count ? index : -1);
     }
 
     private async Task<bool> flashDevice(FirmwareUpdateGUI.BxDevice selectedDevice, FirmwareUpdateGUI.BxFirmware selectedFirmware)
@@ -377,8 +377,8 @@ public partial class MainWindow : Gtk.Window
 
     protected void ComboboxFirmware_SelectedIndexChanged(object sender, EventArgs e)
     {
-        var count = comboboxFirmware.Active;
-        var validSelection = (count >= 0 && count < firmwaresForActiveDevice.Count);
+        var index = comboboxFirmware.Active;
+        var validSelection = (index >= 0 && index < firmwaresForActiveDevice.Count);
 
         if (validSelection)
         {            
