@@ -255,8 +255,8 @@ Public Class BxFirmwareTools
         encryptedFile = File.ReadAllBytes(filePath)
         decryptedFile = DecryptFirmware(encryptedFile, GetPrivateBX48Key)
 
-        Using uncompressedStream As New MemoryStream(decryptedFile)
-            Using decompressionStream As New GZipStream(uncompressedStream, CompressionMode.Decompress)
+        Using compressedStream As New MemoryStream(decryptedFile)
+            Using decompressionStream As New GZipStream(compressedStream, CompressionMode.Decompress)
                 decompressedSize = ReadAllBytesFromStream(decompressionStream, buffer)
             End Using
         End Using
@@ -564,13 +564,13 @@ Lbl_FlashBx3240DeviceExit:
 
         cmdfxload = $"-D {devicepath} -I {tmpFirmwarePath} -c 0x01 -s {fxloadSecondStageFirmwarePath} -t fx2lp -d 19B2:0013 &> /dev/null"
 
-        Dim psi As Process = Process.Start(fxloadpath, cmdfxload)
+        Dim fxloadProcess As Process = Process.Start(fxloadpath, cmdfxload)
 
-        While (Not psi.HasExited)
+        While (Not fxloadProcess.HasExited)
             System.Threading.Thread.Sleep(100)
         End While
 
-        If (psi.ExitCode = 0) Then
+        If (fxloadProcess.ExitCode = 0) Then
             PrintOKMessage("Programming Cypress CY7C68013A")
         Else
             BxUtil.LogUsbError("FAILED to program Cypress CY7C68013A")
@@ -979,7 +979,7 @@ Lbl_FlashBx3240DeviceExit:
 
     Private Function IsBridalioDevicePredicate(itm As MonoUsbProfile) As Boolean
         Dim isStarterKit As Boolean
-        Dim isBX3240 As Boolean
+        Dim isBridalioVendor As Boolean
         Dim vendorId As Integer
         Dim productId As Integer
 
@@ -987,9 +987,9 @@ Lbl_FlashBx3240DeviceExit:
         productId = itm.DeviceDescriptor.ProductID
 
         isStarterKit = (vendorId = &H3EB) AndAlso (productId = &H2FFD)
-        isBX3240 = (vendorId = &H19B2)
+        isBridalioVendor = (vendorId = &H19B2)
 
-        If (Not isBX3240) AndAlso (Not isStarterKit) Then
+        If (Not isBridalioVendor) AndAlso (Not isStarterKit) Then
             Return False
         End If
 
