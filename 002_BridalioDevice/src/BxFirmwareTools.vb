@@ -16,8 +16,7 @@ Public Class BxFirmwareTools
     Const Bx48HardwareDataIn As Byte = 129
 
     Private Shared Function GetPrivateBX48Key() As Byte()
-        Dim key As Byte() = Encoding.ASCII.GetBytes("YOUR-32-BYTE-BX48-KEY-GOES-HERE!")
-        Return key
+        Return Encoding.ASCII.GetBytes("YOUR-32-BYTE-BX48-KEY-GOES-HERE!")
     End Function
 
     Private Sub PrintOKMessage(ByVal value As String, ByVal ts As TimeSpan)
@@ -98,12 +97,9 @@ Public Class BxFirmwareTools
 
     Public Function Encrypt3240Firmware(ByVal filePath As String, ByVal privatekey32() As Byte) As Byte()
         Dim originHexData() As Byte
-        Dim encryptedHexData() As Byte
 
         originHexData = File.ReadAllBytes(filePath)
-        encryptedHexData = EncryptFirmware(originHexData, privatekey32)
-
-        Return encryptedHexData
+        Return EncryptFirmware(originHexData, privatekey32)
     End Function
 
     Public Function DecryptFirmware(ByVal srcData() As Byte, ByVal privatekey() As Byte) As Byte()
@@ -146,12 +142,9 @@ Public Class BxFirmwareTools
 
     Public Function DecryptFirmware(filePath As String, ByVal privatekey As Byte()) As Byte()
         Dim originHexData() As Byte
-        Dim encryptedHexData() As Byte
 
         originHexData = File.ReadAllBytes(filePath)
-        encryptedHexData = DecryptFirmware(originHexData, privatekey)
-
-        Return encryptedHexData
+        Return DecryptFirmware(originHexData, privatekey)
     End Function
 
     Private Function CheckFirmwarePath(ByVal model As String, ByVal path As String) As Boolean
