@@ -78,7 +78,7 @@ Public Class BxFirmwareTools
             offset = (Not bx) And &H1F
             tmpKeyByte2 = (i * privateKey32(offset)) And &HFF
 
-            curByte = CByte((srcData(i) Xor privateKey32(bx) Xor tmpKeyByte2) Xor curKeyByte)
+            curByte = (srcData(i) Xor privateKey32(bx) Xor tmpKeyByte2) Xor curKeyByte
 
             ' File key ?
             If i >= 789 Then
@@ -123,7 +123,7 @@ Public Class BxFirmwareTools
             cx = (Not bx) And &H1F
             tmpKeyByte2 = (idx * privatekey(cx)) And &HFF
 
-            curByte = CByte((srcbuf(idx) Xor privatekey(bx) Xor tmpKeyByte2) Xor curKeyByte)
+            curByte = (srcbuf(idx) Xor privatekey(bx) Xor tmpKeyByte2) Xor curKeyByte
 
             ' File key?
             If idx >= 789 Then
