@@ -16,7 +16,7 @@ namespace Bridalio.Splash
     {
         private const string ImageResourceName = "Bridalio.Splash.Resources.background.png";
         private readonly Image _backgroundImage;
-        private readonly PureOptionSet _p;
+        private readonly PureOptionSet _options;
         private int _progress;
         private int _oldProgress;
         /// <summary>
@@ -51,7 +51,7 @@ namespace Bridalio.Splash
                 DesktopBounds = new Rectangle(Bounds.X, Bounds.Y, Bounds.Width + hw, Bounds.Height + hh);
             }
 
-            _p = new PureOptionSet
+            _options = new PureOptionSet
                 {
                     {"p|progress=", "set progress of splashscreen", arg =>
                                                                         {
@@ -87,7 +87,7 @@ namespace Bridalio.Splash
         private void ParseHelpArgument(string s)
         {
             // Help goes to standard output, not onto the form.
-            _p.WriteOptionDescriptions(Console.Out);
+            _options.WriteOptionDescriptions(Console.Out);
         }
 
         /// <summary>
@@ -97,7 +97,7 @@ namespace Bridalio.Splash
         {
             // Also raised from the controller's timer thread, so this only sets fields. The UI
             // timer notices the change and repaints.
-            _p.Parse(e.Values);
+            _options.Parse(e.Values);
         }
 
         private void Form1_DoubleClick(object sender, EventArgs e)
