@@ -100,7 +100,7 @@ namespace Bridalio.Splash
             _options.Parse(e.Values);
         }
 
-        private void Form1_DoubleClick(object sender, EventArgs e)
+        private void Splashscreen_DoubleClick(object sender, EventArgs e)
         {
             Close();
         }
@@ -276,7 +276,7 @@ namespace Bridalio.Splash
             Text = "splash";
             TopMost = true;
             Paint += Splashscreen_Paint;
-            DoubleClick += Form1_DoubleClick;
+            DoubleClick += Splashscreen_DoubleClick;
             ResumeLayout(false);
         }
         #endregion
