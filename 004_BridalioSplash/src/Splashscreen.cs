@@ -154,8 +154,8 @@ namespace Bridalio.Splash
                     {
                         // 114 - 50 = 64, so the caption box spans y 50..114 and ends at the top of
                         // the ring.
-                        var yPos = outerCircle.Y - 50;
-                        var rectangle = new Rectangle(10, 50, 300, yPos);
+                        var height = outerCircle.Y - 50;
+                        var rectangle = new Rectangle(10, 50, 300, height);
                         graphics.DrawString(_caption, font, Brushes.Black, rectangle, format);
                     }
                 }
