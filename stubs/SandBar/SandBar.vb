@@ -454,7 +454,7 @@ Namespace Global.SOLNOZO.SandBar
             End Get
         End Property
 
-        <TypeConverter(GetType(x01480672935e1b10))> _
+        <TypeConverter(GetType(RendererConverter))> _
         Public Shadows Property Renderer() As IToolBarRenderer
             Get
                 Return mRenderer
@@ -587,7 +587,7 @@ Namespace Global.SOLNOZO.SandBar
             End Get
         End Property
 
-        <TypeConverter(GetType(x01480672935e1b10))> _
+        <TypeConverter(GetType(RendererConverter))> _
         Public Shadows Property Renderer() As IToolBarRenderer
             Get
                 Return mRenderer
@@ -653,7 +653,7 @@ Namespace Global.SOLNOZO.SandBar
         End Sub
 
         Public Property OwnerForm() As Form
-        <TypeConverter(GetType(x01480672935e1b10))> _
+        <TypeConverter(GetType(RendererConverter))> _
         Public Property Renderer() As IToolBarRenderer
     End Class
 

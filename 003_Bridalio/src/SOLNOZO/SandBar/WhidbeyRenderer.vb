@@ -11,7 +11,7 @@ Namespace Global.SOLNOZO.SandBar
     ''' Lets the designer show a renderer property as a drop-down of names and write the chosen
     ''' renderer into generated code.
     ''' </summary>
-    Friend Class x01480672935e1b10
+    Friend Class RendererConverter
         Inherits TypeConverter
 
         Public Overrides Function CanConvertTo(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal destinationType As System.Type) As Boolean
