@@ -134,12 +134,12 @@ Namespace Global.SOLNOZO.SandBar
 
         Public Sub New()
             If Not Application.RenderWithVisualStyles Then
-                x3f960e027a3441e5()
+                ApplyLunaOliveColors()
             Else
                 Select Case VisualStyles.VisualStyleInformation.ColorScheme
-                    Case "NormalColor" : xe057fba0af96ba45()
-                    Case "Metallic" : x0ac2de2217c5007e()
-                    Case Else : x434cf9ebf433329c()
+                    Case "NormalColor" : ApplyLunaBlueColors()
+                    Case "Metallic" : ApplyLunaSilverColors()
+                    Case Else : ApplyStandardColors()
                 End Select
             End If
             ToolBarGradientColor1 = xaab0a0f66214f237
@@ -156,8 +156,8 @@ Namespace Global.SOLNOZO.SandBar
             End Get
         End Property
 
-        ''' <summary>Base scheme (any other visual style).</summary>
-        Friend Overridable Sub x434cf9ebf433329c()
+        ''' <summary>Standard scheme (any other visual style).</summary>
+        Friend Overridable Sub ApplyStandardColors()
             SetBaseColors()
         End Sub
 
@@ -189,18 +189,18 @@ Namespace Global.SOLNOZO.SandBar
             x154e298f2834a9ad = x228685f29c2ed324
         End Sub
 
-        ''' <summary>Classic scheme (no visual styles).</summary>
-        Friend Overridable Sub x3f960e027a3441e5()
+        ''' <summary>Olive scheme; this stand-in applies it when visual styles are off.</summary>
+        Friend Overridable Sub ApplyLunaOliveColors()
             SetBaseColors()
         End Sub
 
         ''' <summary>Blue scheme.</summary>
-        Friend Overridable Sub xe057fba0af96ba45()
+        Friend Overridable Sub ApplyLunaBlueColors()
             SetBaseColors()
         End Sub
 
         ''' <summary>Silver scheme.</summary>
-        Friend Overridable Sub x0ac2de2217c5007e()
+        Friend Overridable Sub ApplyLunaSilverColors()
             SetBaseColors()
         End Sub
 

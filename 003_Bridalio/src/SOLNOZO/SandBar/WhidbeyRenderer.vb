@@ -120,8 +120,8 @@ Namespace Global.SOLNOZO.SandBar
         ''' <summary>
         ''' The base colours are kept unchanged for this scheme.
         ''' </summary>
-        Friend Overrides Sub x434cf9ebf433329c()
-            MyBase.x434cf9ebf433329c()
+        Friend Overrides Sub ApplyStandardColors()
+            MyBase.ApplyStandardColors()
 
         End Sub
 
@@ -130,9 +130,9 @@ Namespace Global.SOLNOZO.SandBar
         ''' The base runs first, so any field not set here keeps the base value. These colours come
         ''' from SystemColors, so they follow the user's system scheme.
         ''' </summary>
-        Friend Overrides Sub x3f960e027a3441e5()
+        Friend Overrides Sub ApplyLunaOliveColors()
             ' Call the base class
-            MyBase.x3f960e027a3441e5()
+            MyBase.ApplyLunaOliveColors()
 
             ' Changes
             x0ea41556e91b8cce = SystemColors.Control
@@ -170,9 +170,9 @@ Namespace Global.SOLNOZO.SandBar
         End Sub
 
 
-        Friend Overrides Sub xe057fba0af96ba45()
+        Friend Overrides Sub ApplyLunaBlueColors()
             ' Call the base class
-            MyBase.xe057fba0af96ba45()
+            MyBase.ApplyLunaBlueColors()
 
             ' Changes
             x0ea41556e91b8cce = Color.FromArgb(231, 231, 214)
@@ -203,9 +203,9 @@ Namespace Global.SOLNOZO.SandBar
         End Sub
 
 
-        Friend Overrides Sub x0ac2de2217c5007e()
+        Friend Overrides Sub ApplyLunaSilverColors()
             ' Call the base class
-            MyBase.x0ac2de2217c5007e()
+            MyBase.ApplyLunaSilverColors()
 
             ' Changes
             x0ea41556e91b8cce = Color.FromArgb(214, 215, 231)
