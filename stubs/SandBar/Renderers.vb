@@ -126,11 +126,11 @@ Namespace Global.SOLNOZO.SandBar
     Public Class Office2003Renderer
         Inherits Office2002Renderer
 
-        Friend x0ea41556e91b8cce, xaab0a0f66214f237, xaaaf059eaea34d20, x8bb53ee85f70380e, _x273909d58eb80850, _
-            xa94aca0885c7a27e, x70d4b2922d9dda6a, _xa1359fb73f86c7a4, xca2b1cd1d862168f, x7f9d9df7414c77ae, _
-            x342ecbecb7467fe7, x963e6753ab680aa3, x89f2076276dd61f9, x1b9c0c9f53901c0e, xf1bce6e83ae00185, _
-            x5f8540e2e750d7a9, _x5bdc84993d5749e9, x228685f29c2ed324, x2b5af2e4edc60a47, x59bf7e25a95a2780, _
-            xf3f219013bfbc916, x546109961b6ba7ce, x1a50e46d85acd88d, x154e298f2834a9ad As Color
+        Friend mBackgroundGradientColor1, mBackgroundGradientColor2, mToolBarGradientColor1, mToolBarGradientColor2, mGrabHandleColor, _
+            mActionsButtonColor1, mActionsButtonColor2, mBorderColor, mFormCaptionBackColor, mFormCaptionForeColor, _
+            mToolBarSeparatorColor, mContainerBarBorderColor, mContainerBarBackgroundColor1, mContainerBarBackgroundColor2, mContainerBarToolBarBackgroundColor, _
+            mSelectedTextColor, mHighlightBorderColor, mHotGradientColor1, mHotGradientColor2, mPressedGradientColor1, _
+            mPressedGradientColor2, mCheckedGradientColor1, mCheckedGradientColor2, mMenuItemHighlightColor As Color
 
         Public Sub New()
             If Not Application.RenderWithVisualStyles Then
@@ -142,17 +142,17 @@ Namespace Global.SOLNOZO.SandBar
                     Case Else : ApplyStandardColors()
                 End Select
             End If
-            ToolBarGradientColor1 = xaab0a0f66214f237
-            ToolBarGradientColor2 = x0ea41556e91b8cce
-            BorderColor = x8bb53ee85f70380e
-            MenuBackgroundColor = x7f9d9df7414c77ae
-            HighlightColor = _x5bdc84993d5749e9
+            ToolBarGradientColor1 = mBackgroundGradientColor2
+            ToolBarGradientColor2 = mBackgroundGradientColor1
+            BorderColor = mToolBarGradientColor2
+            MenuBackgroundColor = mFormCaptionForeColor
+            HighlightColor = mHighlightBorderColor
         End Sub
 
         ''' <summary>The background of a status bar: the first scheme colour.</summary>
         Public ReadOnly Property StatusBarBackgroundColor() As Color
             Get
-                Return x0ea41556e91b8cce
+                Return mBackgroundGradientColor1
             End Get
         End Property
 
@@ -163,30 +163,30 @@ Namespace Global.SOLNOZO.SandBar
 
         ''' <summary>Base colours of every scheme; the schemes change some of them.</summary>
         Private Sub SetBaseColors()
-            x0ea41556e91b8cce = SystemColors.Control
-            xaab0a0f66214f237 = SystemColors.ControlLightLight
-            xaaaf059eaea34d20 = SystemColors.ControlLightLight
-            x8bb53ee85f70380e = SystemColors.ControlDark
-            _x273909d58eb80850 = SystemColors.ControlDark
-            xa94aca0885c7a27e = SystemColors.ControlLight
-            x70d4b2922d9dda6a = SystemColors.ControlDark
-            _xa1359fb73f86c7a4 = SystemColors.ControlDark
-            xca2b1cd1d862168f = SystemColors.ControlDark
-            x7f9d9df7414c77ae = SystemColors.Window
-            x342ecbecb7467fe7 = SystemColors.ControlDark
-            x963e6753ab680aa3 = Color.Transparent
-            x89f2076276dd61f9 = xaab0a0f66214f237
-            x1b9c0c9f53901c0e = x0ea41556e91b8cce
-            xf1bce6e83ae00185 = x8bb53ee85f70380e
-            x5f8540e2e750d7a9 = SystemColors.ControlText
-            _x5bdc84993d5749e9 = SystemColors.Highlight
-            x228685f29c2ed324 = InterpolateColors(SystemColors.Highlight, SystemColors.Window, 0.7F)
-            x2b5af2e4edc60a47 = x228685f29c2ed324
-            x59bf7e25a95a2780 = InterpolateColors(SystemColors.Highlight, SystemColors.Window, 0.5F)
-            xf3f219013bfbc916 = x59bf7e25a95a2780
-            x546109961b6ba7ce = InterpolateColors(SystemColors.Highlight, SystemColors.Window, 0.85F)
-            x1a50e46d85acd88d = x546109961b6ba7ce
-            x154e298f2834a9ad = x228685f29c2ed324
+            mBackgroundGradientColor1 = SystemColors.Control
+            mBackgroundGradientColor2 = SystemColors.ControlLightLight
+            mToolBarGradientColor1 = SystemColors.ControlLightLight
+            mToolBarGradientColor2 = SystemColors.ControlDark
+            mGrabHandleColor = SystemColors.ControlDark
+            mActionsButtonColor1 = SystemColors.ControlLight
+            mActionsButtonColor2 = SystemColors.ControlDark
+            mBorderColor = SystemColors.ControlDark
+            mFormCaptionBackColor = SystemColors.ControlDark
+            mFormCaptionForeColor = SystemColors.Window
+            mToolBarSeparatorColor = SystemColors.ControlDark
+            mContainerBarBorderColor = Color.Transparent
+            mContainerBarBackgroundColor1 = mBackgroundGradientColor2
+            mContainerBarBackgroundColor2 = mBackgroundGradientColor1
+            mContainerBarToolBarBackgroundColor = mToolBarGradientColor2
+            mSelectedTextColor = SystemColors.ControlText
+            mHighlightBorderColor = SystemColors.Highlight
+            mHotGradientColor1 = InterpolateColors(SystemColors.Highlight, SystemColors.Window, 0.7F)
+            mHotGradientColor2 = mHotGradientColor1
+            mPressedGradientColor1 = InterpolateColors(SystemColors.Highlight, SystemColors.Window, 0.5F)
+            mPressedGradientColor2 = mPressedGradientColor1
+            mCheckedGradientColor1 = InterpolateColors(SystemColors.Highlight, SystemColors.Window, 0.85F)
+            mCheckedGradientColor2 = mCheckedGradientColor1
+            mMenuItemHighlightColor = mHotGradientColor1
         End Sub
 
         ''' <summary>Olive scheme; this stand-in applies it when visual styles are off.</summary>

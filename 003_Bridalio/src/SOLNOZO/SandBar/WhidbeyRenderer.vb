@@ -135,37 +135,37 @@ Namespace Global.SOLNOZO.SandBar
             MyBase.ApplyLunaOliveColors()
 
             ' Changes
-            x0ea41556e91b8cce = SystemColors.Control
-            xaab0a0f66214f237 = Office2002Renderer.InterpolateColors( _
+            mBackgroundGradientColor1 = SystemColors.Control
+            mBackgroundGradientColor2 = Office2002Renderer.InterpolateColors( _
                 SystemColors.Control, SystemColors.ControlLightLight, 0.9F)
             ' Color is a structure, so this copies the current value. Later changes to
-            ' xaab0a0f66214f237 do not carry over, and the same applies to the other aliases
+            ' mBackgroundGradientColor2 do not carry over, and the same applies to the other aliases
             ' below.
-            xaaaf059eaea34d20 = xaab0a0f66214f237
-            x8bb53ee85f70380e = SystemColors.Control
-            _x273909d58eb80850 = Office2002Renderer.InterpolateColors( _
+            mToolBarGradientColor1 = mBackgroundGradientColor2
+            mToolBarGradientColor2 = SystemColors.Control
+            mGrabHandleColor = Office2002Renderer.InterpolateColors( _
                 SystemColors.ControlDark, SystemColors.Control, 0.38F)
-            xa94aca0885c7a27e = Color.FromArgb(239, 239, 239)
-            x70d4b2922d9dda6a = Color.FromArgb(173, 170, 156)
-            _xa1359fb73f86c7a4 = SystemColors.Control
-            xca2b1cd1d862168f = SystemColors.ControlDark
-            x7f9d9df7414c77ae = SystemColors.Window
-            x342ecbecb7467fe7 = Office2002Renderer.InterpolateColors( _
+            mActionsButtonColor1 = Color.FromArgb(239, 239, 239)
+            mActionsButtonColor2 = Color.FromArgb(173, 170, 156)
+            mBorderColor = SystemColors.Control
+            mFormCaptionBackColor = SystemColors.ControlDark
+            mFormCaptionForeColor = SystemColors.Window
+            mToolBarSeparatorColor = Office2002Renderer.InterpolateColors( _
                 SystemColors.ControlDark, SystemColors.Control, 0.5F)
 
-            x963e6753ab680aa3 = Color.Transparent
-            x89f2076276dd61f9 = xaab0a0f66214f237
-            x1b9c0c9f53901c0e = x0ea41556e91b8cce
-            xf1bce6e83ae00185 = x8bb53ee85f70380e
-            x5f8540e2e750d7a9 = SystemColors.ControlLightLight
-            _x5bdc84993d5749e9 = Color.FromArgb(148, 162, 115)
-            x228685f29c2ed324 = Color.FromArgb(181, 199, 140)
-            x2b5af2e4edc60a47 = x228685f29c2ed324
-            x59bf7e25a95a2780 = Color.FromArgb(148, 162, 115)
-            xf3f219013bfbc916 = x59bf7e25a95a2780
-            x546109961b6ba7ce = Color.FromArgb(198, 207, 156)
-            x1a50e46d85acd88d = x546109961b6ba7ce
-            x154e298f2834a9ad = Color.FromArgb(181, 199, 140)
+            mContainerBarBorderColor = Color.Transparent
+            mContainerBarBackgroundColor1 = mBackgroundGradientColor2
+            mContainerBarBackgroundColor2 = mBackgroundGradientColor1
+            mContainerBarToolBarBackgroundColor = mToolBarGradientColor2
+            mSelectedTextColor = SystemColors.ControlLightLight
+            mHighlightBorderColor = Color.FromArgb(148, 162, 115)
+            mHotGradientColor1 = Color.FromArgb(181, 199, 140)
+            mHotGradientColor2 = mHotGradientColor1
+            mPressedGradientColor1 = Color.FromArgb(148, 162, 115)
+            mPressedGradientColor2 = mPressedGradientColor1
+            mCheckedGradientColor1 = Color.FromArgb(198, 207, 156)
+            mCheckedGradientColor2 = mCheckedGradientColor1
+            mMenuItemHighlightColor = Color.FromArgb(181, 199, 140)
 
         End Sub
 
@@ -175,31 +175,31 @@ Namespace Global.SOLNOZO.SandBar
             MyBase.ApplyLunaBlueColors()
 
             ' Changes
-            x0ea41556e91b8cce = Color.FromArgb(231, 231, 214)
-            xaab0a0f66214f237 = Color.FromArgb(255, 251, 247)
-            xaaaf059eaea34d20 = Color.FromArgb(253, 253, 251)
-            x8bb53ee85f70380e = Color.FromArgb(181, 182, 156)
-            _x273909d58eb80850 = Color.FromArgb(198, 190, 181)
-            xa94aca0885c7a27e = Color.FromArgb(239, 239, 239)
-            x70d4b2922d9dda6a = Color.FromArgb(156, 154, 123)
-            _xa1359fb73f86c7a4 = Color.FromArgb(148, 146, 115)
-            xca2b1cd1d862168f = SystemColors.ControlDark
-            x7f9d9df7414c77ae = SystemColors.Window
-            x342ecbecb7467fe7 = Color.FromArgb(198, 195, 189)
+            mBackgroundGradientColor1 = Color.FromArgb(231, 231, 214)
+            mBackgroundGradientColor2 = Color.FromArgb(255, 251, 247)
+            mToolBarGradientColor1 = Color.FromArgb(253, 253, 251)
+            mToolBarGradientColor2 = Color.FromArgb(181, 182, 156)
+            mGrabHandleColor = Color.FromArgb(198, 190, 181)
+            mActionsButtonColor1 = Color.FromArgb(239, 239, 239)
+            mActionsButtonColor2 = Color.FromArgb(156, 154, 123)
+            mBorderColor = Color.FromArgb(148, 146, 115)
+            mFormCaptionBackColor = SystemColors.ControlDark
+            mFormCaptionForeColor = SystemColors.Window
+            mToolBarSeparatorColor = Color.FromArgb(198, 195, 189)
 
-            x963e6753ab680aa3 = Color.Transparent
-            x89f2076276dd61f9 = xaab0a0f66214f237
-            x1b9c0c9f53901c0e = x0ea41556e91b8cce
-            xf1bce6e83ae00185 = x8bb53ee85f70380e
-            x5f8540e2e750d7a9 = SystemColors.ControlText
-            _x5bdc84993d5749e9 = Color.FromArgb(49, 105, 198)
-            x228685f29c2ed324 = Color.FromArgb(198, 211, 239)
-            x2b5af2e4edc60a47 = x228685f29c2ed324
-            x59bf7e25a95a2780 = Color.FromArgb(156, 182, 231)
-            xf3f219013bfbc916 = x59bf7e25a95a2780
-            x546109961b6ba7ce = Color.FromArgb(231, 231, 239)
-            x1a50e46d85acd88d = x546109961b6ba7ce
-            x154e298f2834a9ad = x228685f29c2ed324
+            mContainerBarBorderColor = Color.Transparent
+            mContainerBarBackgroundColor1 = mBackgroundGradientColor2
+            mContainerBarBackgroundColor2 = mBackgroundGradientColor1
+            mContainerBarToolBarBackgroundColor = mToolBarGradientColor2
+            mSelectedTextColor = SystemColors.ControlText
+            mHighlightBorderColor = Color.FromArgb(49, 105, 198)
+            mHotGradientColor1 = Color.FromArgb(198, 211, 239)
+            mHotGradientColor2 = mHotGradientColor1
+            mPressedGradientColor1 = Color.FromArgb(156, 182, 231)
+            mPressedGradientColor2 = mPressedGradientColor1
+            mCheckedGradientColor1 = Color.FromArgb(231, 231, 239)
+            mCheckedGradientColor2 = mCheckedGradientColor1
+            mMenuItemHighlightColor = mHotGradientColor1
         End Sub
 
 
@@ -208,24 +208,24 @@ Namespace Global.SOLNOZO.SandBar
             MyBase.ApplyLunaSilverColors()
 
             ' Changes
-            x0ea41556e91b8cce = Color.FromArgb(214, 215, 231)
-            xaab0a0f66214f237 = Color.FromArgb(247, 243, 247)
-            xaaaf059eaea34d20 = Color.FromArgb(247, 247, 255)
-            x8bb53ee85f70380e = Color.FromArgb(156, 150, 181)
-            _x273909d58eb80850 = Color.FromArgb(82, 85, 115)
-            xa94aca0885c7a27e = Color.FromArgb(181, 178, 206)
-            x70d4b2922d9dda6a = Color.FromArgb(115, 117, 148)
-            _xa1359fb73f86c7a4 = Color.FromArgb(123, 125, 148)
-            xca2b1cd1d862168f = SystemColors.ControlDark
-            x7f9d9df7414c77ae = SystemColors.Window
-            x342ecbecb7467fe7 = Color.FromArgb(107, 109, 140)
+            mBackgroundGradientColor1 = Color.FromArgb(214, 215, 231)
+            mBackgroundGradientColor2 = Color.FromArgb(247, 243, 247)
+            mToolBarGradientColor1 = Color.FromArgb(247, 247, 255)
+            mToolBarGradientColor2 = Color.FromArgb(156, 150, 181)
+            mGrabHandleColor = Color.FromArgb(82, 85, 115)
+            mActionsButtonColor1 = Color.FromArgb(181, 178, 206)
+            mActionsButtonColor2 = Color.FromArgb(115, 117, 148)
+            mBorderColor = Color.FromArgb(123, 125, 148)
+            mFormCaptionBackColor = SystemColors.ControlDark
+            mFormCaptionForeColor = SystemColors.Window
+            mToolBarSeparatorColor = Color.FromArgb(107, 109, 140)
 
-            x963e6753ab680aa3 = Color.Transparent
-            x89f2076276dd61f9 = xaab0a0f66214f237
-            x1b9c0c9f53901c0e = x0ea41556e91b8cce
-            xf1bce6e83ae00185 = x8bb53ee85f70380e
-            x5f8540e2e750d7a9 = SystemColors.ControlText
-            _x5bdc84993d5749e9 = Color.FromArgb(74, 73, 107)
+            mContainerBarBorderColor = Color.Transparent
+            mContainerBarBackgroundColor1 = mBackgroundGradientColor2
+            mContainerBarBackgroundColor2 = mBackgroundGradientColor1
+            mContainerBarToolBarBackgroundColor = mToolBarGradientColor2
+            mSelectedTextColor = SystemColors.ControlText
+            mHighlightBorderColor = Color.FromArgb(74, 73, 107)
         End Sub
 
 
