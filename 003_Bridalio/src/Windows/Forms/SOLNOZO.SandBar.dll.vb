@@ -131,22 +131,22 @@ Namespace Windows.Forms
 		Public Overrides Sub DrawMenuBackground(graphics As Graphics, bounds As Rectangle, marginWidth As Integer, breakOffset As Integer, breakSize As Integer, menuDirection As SandBar.MenuProjection, _
 			rightToLeft As Boolean, rightAligned As Boolean)
 
-			Dim r As Rectangle = bounds
+			Dim contentArea As Rectangle = bounds
 			' The content area begins 4 px before the margin width ends and meets the margin strip
-			' r2 exactly, e.g. marginWidth 24 gives r2 20 px wide and r starting 20 px in.
-			r.Offset(marginWidth - 4, 0)
-			r.Width -= (marginWidth - 4)
-			Using brush As New Drawing2D.LinearGradientBrush(r, BackgroundGradientColor1, BackgroundGradientColor2, Drawing2D.LinearGradientMode.Horizontal)
-				graphics.FillRectangle(brush, r)
+			' marginArea exactly, e.g. marginWidth 24 gives marginArea 20 px wide and contentArea starting 20 px in.
+			contentArea.Offset(marginWidth - 4, 0)
+			contentArea.Width -= (marginWidth - 4)
+			Using brush As New Drawing2D.LinearGradientBrush(contentArea, BackgroundGradientColor1, BackgroundGradientColor2, Drawing2D.LinearGradientMode.Horizontal)
+				graphics.FillRectangle(brush, contentArea)
 			End Using
 
-			Dim r2 As Rectangle = bounds
-			r2.Width = marginWidth - 4
+			Dim marginArea As Rectangle = bounds
+			marginArea.Width = marginWidth - 4
 			Dim cRight As Color = Color.FromArgb(&HFFFFF4D9)
 			Dim cLeft As Color = Color.FromArgb(&HFFFFE9B2)
 
-			Using brush As New Drawing2D.LinearGradientBrush(r2, BackgroundGradientColor1, BackgroundGradientColor2, Drawing2D.LinearGradientMode.Horizontal)
-				graphics.FillRectangle(brush, r2)
+			Using brush As New Drawing2D.LinearGradientBrush(marginArea, BackgroundGradientColor1, BackgroundGradientColor2, Drawing2D.LinearGradientMode.Horizontal)
+				graphics.FillRectangle(brush, marginArea)
 			End Using
 
 			Using pen As New Pen(BorderColor)
@@ -157,7 +157,7 @@ Namespace Windows.Forms
 				pen.Width = 1
 				' Silver lines cover the left border and mark the margin/content boundary.
 				graphics.DrawLine(pen, bounds.Location, New Point(bounds.Left, bounds.Bottom))
-				graphics.DrawLine(pen, r2.Right, bounds.Top, r2.Right, bounds.Bottom)
+				graphics.DrawLine(pen, marginArea.Right, bounds.Top, marginArea.Right, bounds.Bottom)
 			End Using
 		End Sub
 
@@ -165,28 +165,28 @@ Namespace Windows.Forms
 
 
 			Using brush As New SolidBrush(GrabHandleColor)
-				Dim handleLength, left, right As Integer
+				Dim handleLength, handleMiddle, handleStart As Integer
 
 				If vertical Then
 					' The length is rounded to a multiple of 4, less 2, e.g. width 22 gives 18, so
 					' the loop draws 10 dots 2 px apart. The light shadow is drawn first, offset
 					' 1,1, so the dark dot stays on top.
 					handleLength = CInt((bounds.Width - 2) / 4) * 4 - 2
-					left = CInt(bounds.Y + bounds.Height / 2 - 1)
-					right = CInt(bounds.X + bounds.Width / 2 - handleLength / 2 - 1)
+					handleMiddle = CInt(bounds.Y + bounds.Height / 2 - 1)
+					handleStart = CInt(bounds.X + bounds.Width / 2 - handleLength / 2 - 1)
 
-					For i As Integer = right To right + handleLength Step 2
-						graphics.FillRectangle(SystemBrushes.ControlLightLight, New Rectangle(i + 1, left + 1, 1, 2))
-						graphics.FillRectangle(brush, New Rectangle(i, left, 1, 2))
+					For i As Integer = handleStart To handleStart + handleLength Step 2
+						graphics.FillRectangle(SystemBrushes.ControlLightLight, New Rectangle(i + 1, handleMiddle + 1, 1, 2))
+						graphics.FillRectangle(brush, New Rectangle(i, handleMiddle, 1, 2))
 					Next
 				Else
 					handleLength = CInt((bounds.Height - 2) / 4) * 4 - 2
-					left = CInt(bounds.X + bounds.Width / 2 - 1)
-					right = CInt(bounds.Y + bounds.Height / 2 - handleLength / 2)
+					handleMiddle = CInt(bounds.X + bounds.Width / 2 - 1)
+					handleStart = CInt(bounds.Y + bounds.Height / 2 - handleLength / 2)
 
-					For i As Integer = right To right + handleLength Step 2
-						graphics.FillRectangle(SystemBrushes.ControlLightLight, New Rectangle(left + 1, i + 1, 2, 1))
-						graphics.FillRectangle(brush, New Rectangle(left, i, 2, 1))
+					For i As Integer = handleStart To handleStart + handleLength Step 2
+						graphics.FillRectangle(SystemBrushes.ControlLightLight, New Rectangle(handleMiddle + 1, i + 1, 2, 1))
+						graphics.FillRectangle(brush, New Rectangle(handleMiddle, i, 2, 1))
 					Next
 				End If
 			End Using
