@@ -1570,14 +1570,14 @@ Public MustInherit Class BXProgrammer
     ''' programmer powers the target, and never during the ISP supply voltage test.
     ''' </summary>
     Private Sub ChipPowerDown(LastJobDoneOrCanceled As Boolean)
-        WaitTimePowerUpDown(CType(ChipWorkData, BxChipWorkData), BxPowerTransactions.BeforePowerDown)
-        If (CType(ChipWorkData, BxChipWorkData)).ChipWorkDataSettings.IspAccess Then
+        WaitTimePowerUpDown(ChipWorkData, BxPowerTransactions.BeforePowerDown)
+        If ChipWorkData.ChipWorkDataSettings.IspAccess Then
             If LastJobDoneOrCanceled AndAlso ChipWorkData.ChipWorkDataSettings.IspPowerTargetSystemByProgrammer AndAlso Not CurrentProgrammerJob = BxProgrammerJob.IspSupplyVoltageTest Then
                 System.Threading.Thread.Sleep(ChipWorkData.ChipWorkDataSettings.IspBeforePowerDownWaitTime_ms)
             End If
         End If
         Me.DeactivatePinDriver(LastJobDoneOrCanceled)
-        WaitTimePowerUpDown(CType(ChipWorkData, BxChipWorkData), BxPowerTransactions.AfterPowerDown)
+        WaitTimePowerUpDown(ChipWorkData, BxPowerTransactions.AfterPowerDown)
         If ChipWorkData.ChipWorkDataSettings.IspAccess Then
             If LastJobDoneOrCanceled AndAlso ChipWorkData.ChipWorkDataSettings.IspPowerTargetSystemByProgrammer AndAlso Not CurrentProgrammerJob = BxProgrammerJob.IspSupplyVoltageTest Then
                 System.Threading.Thread.Sleep(ChipWorkData.ChipWorkDataSettings.IspPowerDownWaitTime_ms)
@@ -1797,13 +1797,13 @@ Public MustInherit Class BXProgrammer
                         For i1 As Integer = 0 To ChipFileLength - 1
                             ' Clears the masked bits in the base data so that the next line can
                             ' set them from the chip read.
-                            BackupOriginalData(i1) = CType(BackupOriginalData(i1) And Not ReadOptionsMask(K), Byte)
+                            BackupOriginalData(i1) = BackupOriginalData(i1) And Not ReadOptionsMask(K)
                             ' Merge rule: bits set in the span's tag mask take the value just read
                             ' from the chip, and all other bits keep the base value. VB evaluates
                             ' And before Or, so this line is base Or (read And mask). Example with
                             ' one byte per address, mask &H0F, base &HFF and chip value &H35:
                             ' (&HFF And &HF0) Or (&H35 And &H0F) = &HF5.
-                            BackupOriginalData(i1) = CType(BackupOriginalData(i1) Or RestoreData(i1) And ReadOptionsMask(K), Byte)
+                            BackupOriginalData(i1) = BackupOriginalData(i1) Or RestoreData(i1) And ReadOptionsMask(K)
                             K = K + 1
                             If K = BufferSize Then K = 0
                         Next

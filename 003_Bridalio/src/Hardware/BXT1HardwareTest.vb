@@ -40,7 +40,7 @@ Public Class BXT1HardwareTest
     ''' </summary>
     Private ReadOnly Property mBXT1() As BXT1
         Get
-            Return CType(BxUsbDeviceManager.Singleton.BXT1, BXT1)
+            Return BxUsbDeviceManager.Singleton.BXT1
         End Get
     End Property
 
@@ -67,15 +67,15 @@ Public Class BXT1HardwareTest
 
             ' The 12-bit reading maps to 0..3000 mV before the channel factor, e.g. 2048 on VCC
             ' gives 1500 * 4 = 6000.
-            value = CType((lADCVal / 4096 * 3000 / 1), Double)
+            value = lADCVal / 4096 * 3000 / 1
 
             Dim lText As String = ""
             Select Case lChannel
-                Case 0 : value = CType(value * 8, Double) : lText = "Channel 0 - OPV_AMP: "
-                Case 1 : value = CType(value * 8, Double) : lText = "Channel 1 - V1: "
-                Case 2 : value = CType(value * 4, Double) : lText = "Channel 2 - V2: "
-                Case 3 : value = CType(value * 4, Double) : lText = "Channel 3 - VCC: "
-                Case 4 : value = CType(value * 4, Double) : lText = "Channel 4 - VCCIO: "
+                Case 0 : value = value * 8 : lText = "Channel 0 - OPV_AMP: "
+                Case 1 : value = value * 8 : lText = "Channel 1 - V1: "
+                Case 2 : value = value * 4 : lText = "Channel 2 - V2: "
+                Case 3 : value = value * 4 : lText = "Channel 3 - VCC: "
+                Case 4 : value = value * 4 : lText = "Channel 4 - VCCIO: "
                 Case 5 : value = CType(value, Double) : lText = "Channel 5 - not used: "
                 Case 6 : value = CType(value, Double) : lText = "Channel 6 - not used: "
                 Case 7 : value = CType(value, Double) : lText = "Channel 7 - not used: "

@@ -511,7 +511,7 @@ Namespace Hardware
         ' Split: read the existing interleaved span, replace only this lane, and write the whole
         ' span back, so the other lanes keep their data.
         If bufferSplitFactor > 1 Then
-          byteCount *= CInt(bufferSplitFactor)
+          byteCount *= bufferSplitFactor
           ReDim dataWorkArray(byteCount - 1)
           ' If the document does not yet cover the span, the work array stays zero, so the other
           ' lanes are written as zero.

@@ -63,7 +63,7 @@ Namespace Hardware
                     BxCommand = CsDs.GetNewSnippetCommand(BxCsCommands.CTRL, BxCsSpecialCommands.BXDATA)
                     PinStatus = GetPinStatus(CsDs)
                     If PinStatus < 0 Or PinStatus > 255 Then CsDs.SetCompilerError(BxCsCompilerErrors.UnknownPinDriverState) : Exit Sub
-                    BxCommand.Insert8BitValue(CByte(PinStatus))
+                    BxCommand.Insert8BitValue(PinStatus)
                     BxCommand.InsertPinNumber(PinNumbers(PinCounter))
                     ' The insert calls can set a compiler error. It is checked before the enable
                     ' commands are emitted.

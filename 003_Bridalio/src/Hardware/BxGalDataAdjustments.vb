@@ -27,7 +27,7 @@ Public Class BxGalDataAdjustments
                     Dim TargetIndex As Integer = CInt(Math.Truncate(BitNumberCompleteTargetArray / 8))
                     ' Target bits are counted from the MSB, so global bit 10 lands in byte 1 at
                     ' bit position 5.
-                    Dim targetBitnumber As Integer = 7 - CInt(BitNumberCompleteTargetArray Mod 8)
+                    Dim targetBitnumber As Integer = 7 - (BitNumberCompleteTargetArray Mod 8)
                     Bridalio.Shared.Utitilities.BxBitUtilities.BitMover(SourceArray(index), bitindex, TargetArray(TargetIndex), targetBitnumber)
                 End If
             Next
@@ -48,9 +48,9 @@ Public Class BxGalDataAdjustments
                 Dim SourceIndex As Integer = CInt(Math.Truncate(BitNumberCompleteSourceArray / 8))
                 ' The bit order is the reverse of ChipToDataArray_SpecialAdjustment. Here source
                 ' bits are counted from the MSB, while target bit numbers are used as they are.
-                Dim SourceBitNumber As Integer = 7 - CInt(BitNumberCompleteSourceArray Mod 8)
+                Dim SourceBitNumber As Integer = 7 - (BitNumberCompleteSourceArray Mod 8)
                 Dim TargetIndex As Integer = CInt(Math.Truncate(BitNumberCompleteTargetArray / 8))
-                Dim TargetBitNumber As Integer = CInt(BitNumberCompleteTargetArray Mod 8)
+                Dim TargetBitNumber As Integer = BitNumberCompleteTargetArray Mod 8
                 Bridalio.Shared.Utitilities.BxBitUtilities.BitMover(SourceArray(SourceIndex), SourceBitNumber, TargetArray(TargetIndex), TargetBitNumber)
 
             End If
@@ -67,7 +67,7 @@ Public Class BxGalDataAdjustments
                                                             ByVal ChipProductTermsPerRow As Integer) As Byte()
 
         'byte in row direction
-        Dim rowCount As Integer = CInt(Math.Ceiling(ChipMemoryWordCount / CInt(ChipProductTermsPerRow)))
+        Dim rowCount As Integer = CInt(Math.Ceiling(ChipMemoryWordCount / ChipProductTermsPerRow))
 
         'rowbyte in col direction 
         Dim rowByteLength As Integer = Utitilities.BxBitUtilities.BitNumberRoundToByteSize(ChipProductTermsPerRow)
@@ -106,7 +106,7 @@ Public Class BxGalDataAdjustments
                                                             ByVal ChipMemoryWordCount As Long, _
                                                             ByVal ChipProductTermsPerRow As Integer) As Byte()
 
-        Dim rowCount As Integer = CInt(Math.Ceiling(ChipMemoryWordCount / CInt(ChipProductTermsPerRow)))
+        Dim rowCount As Integer = CInt(Math.Ceiling(ChipMemoryWordCount / ChipProductTermsPerRow))
         Dim rowByteLength As Integer = Utitilities.BxBitUtilities.BitNumberRoundToByteSize(ChipProductTermsPerRow)
         Dim bitNumber As Long
         'run through chip array
@@ -163,7 +163,7 @@ Public Class BxGalDataAdjustments
 
             Dim byteIndexTarget As Integer = CInt(Math.Truncate(i / 8))
             ' Target bits are counted from the LSB, unlike the source bits.
-            Dim bitNumberTarget As Integer = CInt(i Mod 8)
+            Dim bitNumberTarget As Integer = i Mod 8
             Dim rowIsFusedAsStandardFuse As Integer
             If rowIsFused Then
                 rowIsFusedAsStandardFuse = 1

@@ -323,7 +323,7 @@ Public Class BxMapSeacherPattern
 
                     NewObj = New BxEngineMapRowPattern
                     NewObj.RowType = Pattern
-                    NewObj.StartOffset = CInt(mStartAddress)
+                    NewObj.StartOffset = mStartAddress
                     NewObj.Length = i
 
                     mRowPatterns.Add(NewObj)

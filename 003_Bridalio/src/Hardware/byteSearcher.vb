@@ -261,7 +261,7 @@ Friend Class ByteSearcher
 
             ' For start = 100 this gives offset 0 and readSize 101, so the block covers bytes 0 to
             ' 100.
-            offset = CLng(Max(start - scrubBuffer.Length - 1, 0))
+            offset = Max(start - scrubBuffer.Length - 1, 0)
             readSize = CInt(Min(scrubBuffer.Length, oldOffset - offset))
 
         End If
@@ -294,14 +294,14 @@ Friend Class ByteSearcher
                 End If
 
                 ' Erstmal einfach so
-                offset = Max(CLng(0), CLng(Min(offset - scrubBuffer.Length + matchArray.Length + 64, offset - 1)))
+                offset = Max(CLng(0), Min(offset - scrubBuffer.Length + matchArray.Length + 64, offset - 1))
                 readSize = CInt(Min(scrubBuffer.Length, oldOffset - offset))
             Else
                 ' Consecutive blocks overlap by the pattern length plus 64 bytes, so a match that
                 ' straddles a block border still lies inside one block. With offset 0, 1,048,576
                 ' bytes read and a 4-byte pattern, the next block starts at 1,048,508. Max keeps
                 ' the offset moving by at least one byte.
-                offset = CLng(Max(offset + bytesRead - matchArray.Length - 64, offset + 1))
+                offset = Max(offset + bytesRead - matchArray.Length - 64, offset + 1)
                 If offset >= LowerBoundLimit Then
                     Return -1
                 End If
@@ -426,7 +426,7 @@ Label1:
                     startOffset = myDocument.LastOffsetOf(mKey, v_offset, False)
                     ' Backward, the later of the two candidates is taken; Max also prefers a found
                     ' offset over -1.
-                    v_offset = CLng(Max(startOffset, startOffsetUpper))
+                    v_offset = Max(startOffset, startOffsetUpper)
                 End If
 
                 'So betritt man nie wieder die Schleife
@@ -455,7 +455,7 @@ Label1:
                     ' bytes for a 3-byte pattern in the example above.
                     Dim wordArray(wordOffset + mArray.Length - 1 + myOptions.BytesPerWord) As Byte
 
-                    myDocument.Read(wordStartOffset, wordArray, CInt(wordArray.Length))
+                    myDocument.Read(wordStartOffset, wordArray, wordArray.Length)
 
                     If myOptions.BytesPerWord > 1 Then
                         If myOptions.ByteOrder = BxTypes.BxByteOrder.LittleEndian Then
