@@ -28,8 +28,7 @@ Namespace Hardware
             If (Settings Is Nothing) Then Return Nothing
             ' Trim drops the newline left by the last AppendLine, so there is no empty last entry.
             ' When nothing differs, the single entry is the no-options text.
-            Dim Lines As String() = Split(GetNonStandardOptionsString(Settings, ForCodeSnippetProgrammer).Trim(), Environment.NewLine)
-            Return Lines
+            Return Split(GetNonStandardOptionsString(Settings, ForCodeSnippetProgrammer).Trim(), Environment.NewLine)
         End Function
 
         ''' <summary>
@@ -45,8 +44,7 @@ Namespace Hardware
                 TextResult = TextResult & GetNonStandardChipMemorySettings(ChipMemoryItem, ChipWorkData.ChipWorkDataSettings.ChipVariantID, ForCodeSnippetProgrammer)
             Next
 
-            Dim Lines As String() = Split(TextResult, Environment.NewLine)
-            Return Lines
+            Return Split(TextResult, Environment.NewLine)
         End Function
 
         Private Shared Function GetNonStandardChipDataSettings(ByVal ChipWorkDataSettings As BxChipWorkDataSettings) As String

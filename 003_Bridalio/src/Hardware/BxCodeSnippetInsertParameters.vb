@@ -68,8 +68,7 @@ Namespace Hardware
                         For Each method As BxCodeSnippetMethod In csds.ChipWorkData.GetActivChipMemory.ChipCodeSnippetMethods
                             For Each parameter As BxChipMethodParameterUserSpecific In method.UserOptionMethodParameters
                                 If parameter.ParameterName = name Then
-                                    Dim K As Integer = parameter.UserValue
-                                    value = K.ToString
+                                    value = parameter.UserValue.ToString
                                     ' Exit For leaves only the inner loop; the outer loop keeps
                                     ' searching, so the last matching method wins.
                                     Exit For

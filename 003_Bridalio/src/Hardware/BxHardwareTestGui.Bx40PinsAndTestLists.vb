@@ -94,8 +94,7 @@ Namespace Hardware
     Private Sub L_BX32_SelectedIndexChanged(sender As Object, e As EventArgs) Handles L_BX32.SelectedIndexChanged
       ' Choosing a test step always turns live mode on, so the selection is applied to the device.
       C_LiveMode.Checked = True
-      Dim tmp As String = L_BX32.Text
-      Select Case tmp
+      Select Case L_BX32.Text
         Case "Digital all", "Digital all / VPP12.5V VCC6.5V", "Digital all / VPP12.5V"
           R_BX32_Pin1Dig.Checked = True
           R_BX32_Pin3Dig.Checked = True
@@ -159,8 +158,7 @@ Namespace Hardware
     'BX40
     Private Sub L_BX40_SelectedIndexChanged(sender As Object, e As EventArgs) Handles L_BX40.SelectedIndexChanged
       C_LiveMode.Checked = True
-      Dim tmp As String = L_BX40.Text
-      Select Case tmp
+      Select Case L_BX40.Text
         Case "Digital all", "Digital all / VPP6.67V VCC6.5V", "Digital all / VPP12.5V", "Digital all - High"
           R_BX40_Pin1Dig.Checked = True
           R_BX40_Pin5Dig.Checked = True

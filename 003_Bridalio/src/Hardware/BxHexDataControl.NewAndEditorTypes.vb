@@ -369,9 +369,7 @@ Partial Public Class BxHexDataControl
 
     Private Sub RightEditorTypeButton(ByVal sender As Object)
         If ActiveHexDataDocument IsNot Nothing Then
-            Dim mEditorType As UIViewType = GetButtonEditorType(CType(sender, ToolStripMenuItem))
-
-            ActiveHexDataDocument.HexEditor.RightEditorType = mEditorType
+            ActiveHexDataDocument.HexEditor.RightEditorType = GetButtonEditorType(CType(sender, ToolStripMenuItem))
             ActiveHexEditor.RightEditor.ShowOriginalData = _
                 RightOriginalValuesButton2.Checked
 

@@ -761,11 +761,9 @@ Public Class ProcessControl
 
                     Select Case CurrentProcessStepJob.JobType
                         Case BxProcessJob.ProgramChipDataWithBuffer, BxProcessJob.ProgramAfterVerify
-                            Dim tmpresult As Boolean = (mDb.GetDataInteger("SELECT ProgramChipWithBufferByDefaultOn FROM Chip WHERE ChipID = " & ChipID, False) <> 0)
-                            CurrentProcessStepJob.Used = tmpresult
+                            CurrentProcessStepJob.Used = (mDb.GetDataInteger("SELECT ProgramChipWithBufferByDefaultOn FROM Chip WHERE ChipID = " & ChipID, False) <> 0)
                         Case BxProcessJob.SetProtectionBits, BxProcessJob.VerifyChipOptions
-                            Dim tmpresult As Boolean = (mDb.GetDataInteger("SELECT SetProtectionBitsByDefaultOn FROM Chip WHERE ChipID = " & ChipID, False) <> 0)
-                            CurrentProcessStepJob.Used = tmpresult
+                            CurrentProcessStepJob.Used = (mDb.GetDataInteger("SELECT SetProtectionBitsByDefaultOn FROM Chip WHERE ChipID = " & ChipID, False) <> 0)
                     End Select
                 End If
 
