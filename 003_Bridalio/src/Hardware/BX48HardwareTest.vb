@@ -465,7 +465,7 @@ Public Class BX48HardwareTest
                     msg = "X:\Softwareentwicklung\VHDL\BX48\output_file.rpd"
                     txtLog.Text += "Daten geladen von: " & msg & Environment.NewLine
 
-                    If SelectedProgrammer.Bx48FpgaConfigurationMemoryProgram(msg, Nothing, 0, 0, 0, 524288) Then
+                    If SelectedProgrammer.Bx48FpgaConfigurationMemoryProgram(msg, Nothing, 0, 0, 0, FpgaConfigurationMemorySize) Then
                         txtLog.Text += "FPGA Konfigurationsspeicher programmiert!"
                     Else
                         txtLog.Text += "Fehler beim Programmieren des FPGA Konfigurationsspeicher!"
