@@ -59,7 +59,7 @@ Public Class BXProductionControl
     ''' <summary>
     ''' Used only when it is above zero. The default -1 and 0 both mean that no shared chip is set.
     ''' </summary>
-    Private NotSpecificChipVariantID As Integer = -1
+    Private NotSpecificChipVariantID As Integer = BxConst.InvalidChipVariantID
     Private NotSpecificFileName As String = ""
 
     ''' <summary>
@@ -323,7 +323,7 @@ Public Class BXProductionControl
         End If
         BlinkLEDButton.ToolTipText = StringProvider.Strings.Programmer.BlinkProgrammerLED
         'Chip variant
-        If mProgrammerSpecificChipVariantID > -1 Then
+        If mProgrammerSpecificChipVariantID > BxConst.InvalidChipVariantID Then
             ChipButton.ToolTipText = mProgrammerSpecificChipName
 
         Else
@@ -405,7 +405,7 @@ Public Class BXProductionControl
 
 #Region "SpecificChip"
 
-    Private mProgrammerSpecificChipVariantID As Integer = -1
+    Private mProgrammerSpecificChipVariantID As Integer = BxConst.InvalidChipVariantID
     Public ReadOnly Property ProgrammerSpecificChipVariantID() As Integer
         Get
             Return mProgrammerSpecificChipVariantID
@@ -615,7 +615,7 @@ Public Class BXProductionControl
     End Property
 
     Private Sub ShowOptionsSettings()
-        Dim ChipVariantID As Integer = -1
+        Dim ChipVariantID As Integer = BxConst.InvalidChipVariantID
         If mProgrammerSpecificChipEnabled = False AndAlso NotSpecificChipVariantID > 0 Then
             ChipVariantID = NotSpecificChipVariantID
         Else

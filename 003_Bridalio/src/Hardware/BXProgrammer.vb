@@ -271,7 +271,7 @@ Public MustInherit Class BXProgrammer
         If (chipVariantID <> mChipVariantID) OrElse (chipVariantName <> mChipVariantName) Then
             mChipVariantID = chipVariantID
             mChipVariantName = chipVariantName
-            If mChipVariantID > -1 Then
+            If mChipVariantID > BxConst.InvalidChipVariantID Then
                 Dim prevReadFile As BxBinaryDocument = Nothing
                 Dim prevProgFile As BxBinaryDocument = Nothing
 
@@ -288,7 +288,7 @@ Public MustInherit Class BXProgrammer
                     ChipWorkData.ReadDataBinaryDocument = prevReadFile
                     ChipWorkData.ProgramDataBinaryDocument = prevProgFile
                 Else
-                    mChipVariantID = -1
+                    mChipVariantID = BxConst.InvalidChipVariantID
                 End If
             End If
         End If
@@ -321,7 +321,7 @@ Public MustInherit Class BXProgrammer
     ''' Returns True without a query for variant -1, for programmer ID 0 and for the UCP series.
     ''' </summary>
     Public Function ValidateProgrammerFirmwareIDIsSufficient(ChipVariantID As Integer, ShowMessage As Boolean) As Boolean
-        If ChipVariantID = -1 Then Return True
+        If ChipVariantID = BxConst.InvalidChipVariantID Then Return True
         If mProgrammerId = 0 Then Return True
         If DeviceSeries = BxDeviceSeries.UsbChipProgrammer Then Return True
 
@@ -364,7 +364,7 @@ Public MustInherit Class BXProgrammer
     ''' The job ends as None on every path, including before the unsupported-variant exception.
     ''' </summary>
     Private Sub GetChipWorkDataByAutoDetect()
-        Dim ChipVariantID As Integer = -1
+        Dim ChipVariantID As Integer = BxConst.InvalidChipVariantID
         Dim AutoDetectDatTable As New DataTable
         Dim DevicePinCount As Integer = GetDevicePinCountByPinConnectionTest()
         Dim AutoDetectSocketPins As String
@@ -389,7 +389,7 @@ Public MustInherit Class BXProgrammer
         FindVariantsSQL &= "   ORDER BY Name"
         AutoDetectDatTable = mDb.GetDataTable(FindVariantsSQL)
         If AutoDetectDatTable.Rows.Count = 0 Then 'no autodetect chip variant available
-            SetChipVariant(-1, "")
+            SetChipVariant(BxConst.InvalidChipVariantID, "")
 
             If ChipWorkData IsNot Nothing Then
                 If ChipWorkData.SelectedChipVariantData IsNot Nothing Then 'Device not supportet anymore
@@ -427,14 +427,14 @@ Public MustInherit Class BXProgrammer
                     Me.SetCurrentProgrammerJob(BxProgrammerJob.None)
                     SetChipVariant(ChipVariantID, mDb.GetChipNameListFromChipVariantID(ChipVariantID, True))
                 Else
-                    SetChipVariant(-1, "")
+                    SetChipVariant(BxConst.InvalidChipVariantID, "")
                     Me.SetCurrentProgrammerJob(BxProgrammerJob.None)
                     Throw New BxErrors.ProgrammerDoesntSupportChipVariant(DeviceName,
                                                                           mDb.GetChipNameListFromChipVariantID(
                                                                               ChipVariantID, True))
                 End If
             Else 'No chip variant detcted by auto detect
-                SetChipVariant(-1, "")
+                SetChipVariant(BxConst.InvalidChipVariantID, "")
                 If ChipWorkData IsNot Nothing Then
                     ChipWorkData.JobFinishedSuccessfully = False
                 End If
@@ -450,7 +450,7 @@ Public MustInherit Class BXProgrammer
     ''' display. The pin driver is deactivated on every normal return.
     ''' </summary>
     Private Function AutoDetect(AutoDetectChipID As Integer, AutoDetectChipVariantID As Integer) As Integer
-        Dim ChipVariantID As Integer = -1
+        Dim ChipVariantID As Integer = BxConst.InvalidChipVariantID
         Dim Pins As Byte()
         ReDim Pins(1)
         Dim ForeignSigDat As Integer()
@@ -784,7 +784,7 @@ Public MustInherit Class BXProgrammer
                     RefreshProdControl = False
                     Try
                         DoProgrammerJob(BxProgrammerJob.GetChipWorkDataByAutoDetect, Nothing)
-                        If ChipVariantId > -1 Then Return True
+                        If ChipVariantId > BxConst.InvalidChipVariantID Then Return True
 
                         Dim SignatureString As String = ""
                         If ChipWorkData IsNot Nothing Then
@@ -823,7 +823,7 @@ Public MustInherit Class BXProgrammer
 
         If programmerJob <> BxProgrammerJob.GetChipWorkDataByAutoDetect Then
             If ChipWorkData Is Nothing Then Throw New BxErrors.NoValidChipWorkData()
-            If ChipVariantId = -1 Then Throw New BxErrors.NoValidChipWorkData()
+            If ChipVariantId = BxConst.InvalidChipVariantID Then Throw New BxErrors.NoValidChipWorkData()
         End If
         If Not TestIfDeviceIsStillValid() Then Throw New BxErrors.ProgrammerDisconnected
 

@@ -161,7 +161,7 @@ Public Class BxChipWorkDataSettings
 
 #Region " Properties "
     Private mDB As DBAccess
-    Private mChipVariantID As Integer = -1
+    Private mChipVariantID As Integer = BxConst.InvalidChipVariantID
     Private mIspAccess As Boolean
 
     Public Property ChipVariantID() As Integer

@@ -322,7 +322,7 @@ Namespace Hardware
             If TypeOf sender Is ToolStripMenuItem Then
                 Dim menuItem As ToolStripMenuItem = TryCast(sender, ToolStripMenuItem)
                 SetChipVariant(CInt(menuItem.Tag), menuItem.Text)
-                If ChipVariantID > -1 Then
+                If ChipVariantID > BxConst.InvalidChipVariantID Then
                     DisplayChipName(menuItem.Text, True)
                     ' The recent-chips entry takes the button text after DisplayChipName has
                     ' stripped the parenthesised parts, not the raw menu text.
@@ -333,7 +333,7 @@ Namespace Hardware
             ElseIf TypeOf sender Is BXProgrammer Then
                 Dim programmer = TryCast(sender, BXProgrammer)
                 SetChipVariant(programmer.ChipVariantId, programmer.ChipVariantName)
-                If ChipVariantID > -1 Then
+                If ChipVariantID > BxConst.InvalidChipVariantID Then
                     DisplayChipName(programmer.ChipWorkData.ChipData.FullName, True)
                     LastUsed.LastUsedChips.GetInstance.SetIntoLastUsed(ChipVariantID, programmer.ChipWorkData.ChipData.FullName)
                 Else

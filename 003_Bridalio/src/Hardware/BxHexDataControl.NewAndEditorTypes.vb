@@ -211,7 +211,7 @@ Partial Public Class BxHexDataControl
 
 #Region "Membervariables"
 
-    Private mChipVariantID As Integer = -1
+    Private mChipVariantID As Integer = BxConst.InvalidChipVariantID
 
 #End Region
 

@@ -83,7 +83,7 @@ Partial Public Class BxHexDataControl
 
         ' A chip variant ID of -1 shows the prompt to choose a chip in the new language. A chosen
         ' chip keeps its displayed name.
-        If ChipVariantID = -1 Then
+        If ChipVariantID = BxConst.InvalidChipVariantID Then
             DisplayChipName(StringProvider.Strings.Chip.Process.PleaseChooseAChip, False)
         End If
 

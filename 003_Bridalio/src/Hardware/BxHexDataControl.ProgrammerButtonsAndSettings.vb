@@ -538,7 +538,7 @@ Partial Public Class BxHexDataControl
     Public Class BxHexEditorSettings
         Public FileName As ArrayList = New ArrayList()
         Public DestinationChipName As String
-        Private mDestinationChipVariantID As Integer = -1
+        Private mDestinationChipVariantID As Integer = BxConst.InvalidChipVariantID
         Public ActiveEditorNumber As Integer
         Public ChipOptionSettings As BxChipOptionSettings
         Public SerialNumberSet As SerialNumberSettings = New SerialNumberSettings()
@@ -606,7 +606,7 @@ Partial Public Class BxHexDataControl
     Public Sub SetModeSettings(ByVal Settings As BxHexEditorSettings)
         Dim docs() As BxHexDataDocument = GetAllHexeditorDocuments()
 
-        If (Settings.DestinationChipVariantID > -1) Then
+        If (Settings.DestinationChipVariantID > BxConst.InvalidChipVariantID) Then
             SetChipVariant(Settings.DestinationChipVariantID, Settings.DestinationChipName)
             ChooseChipButton.Text = Settings.DestinationChipName
         End If

@@ -79,14 +79,14 @@ Partial Public Class BxHexDataControl
     ''' </summary>
     Private Function ValidateSelections() As Boolean
         TestAndRefreshProgrammerSelection()
-        If (SelectedProgrammer IsNot Nothing) And ChipVariantID > -1 Then
+        If (SelectedProgrammer IsNot Nothing) And ChipVariantID > BxConst.InvalidChipVariantID Then
             Return True
         Else
             If SelectedProgrammer Is Nothing Then
                 Windows.Forms.BxMsgBox.ShowDialog(Strings.Programmer.PleaseChooseAConnectedProgrammer())
                 OpenDevicesMenuToChooseProgrammer()
                 Return False
-            ElseIf ChipVariantID = -1 Then
+            ElseIf ChipVariantID = BxConst.InvalidChipVariantID Then
                 Windows.Forms.BxMsgBox.ShowDialog(Strings.Chip.Process.PleaseChooseAChip())
                 ChooseChip(Me, System.EventArgs.Empty)
                 Return False
@@ -494,7 +494,7 @@ Partial Public Class BxHexDataControl
             WriteJobVerifyChipOptions.Enabled = CheckProgrammerConnected And mDb.GetFunctionIsSupported(ChipVariantID, BxProgrammerJob.ReadChipOptions, mCheckModel, CheckForCodeSnippetProgrammer)
 
             'Schreib-Voreinstellungen aus der ChipDatenbank setzen
-            If ChipVariantID <> -1 Then
+            If ChipVariantID <> BxConst.InvalidChipVariantID Then
                 Dim mChipID As Integer = mDb.GetChipIDFromChipVariantID(ChipVariantID)
                 WriteJobProgramButton.Checked = WriteJobProgramButton.Enabled And CType(WriteJobProgramButton.Tag, Boolean) And mDb.GetDataInteger("SELECT ProgramChipWithBufferByDefaultOn FROM Chip WHERE ChipID = " & mChipID, False) <> 0
                 WriteJobSetProtectionBits.Checked = WriteJobSetProtectionBits.Enabled And CType(WriteJobSetProtectionBits.Tag, Boolean) And mDb.GetDataInteger("SELECT SetProtectionBitsByDefaultOn FROM Chip WHERE ChipID = " & mChipID, False) <> 0

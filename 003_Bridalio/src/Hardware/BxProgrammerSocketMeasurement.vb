@@ -447,7 +447,7 @@ Public Class BxProgrammerSocketMeasurement
         Dim menuitem As ToolStripMenuItem = TryCast(sender, ToolStripMenuItem)
         If menuitem IsNot Nothing Then
             ChipVariantID = CType(menuitem.Tag, Integer)
-            If ChipVariantID > -1 Then
+            If ChipVariantID > BxConst.InvalidChipVariantID Then
                 DisplayChipName(menuitem.Text)
                 ' Stores ChooseChipButton.Text after DisplayChipName has set it, so the saved name
                 ' has its parenthesised parts removed.

@@ -357,7 +357,7 @@ Public Class BxTempChipVariant
   Public TempChipVariantID As Integer
   Public TempChipID As Integer
   Public Name As String
-  Public ChipVariantID As Integer = -1
+  Public ChipVariantID As Integer = BxConst.InvalidChipVariantID
   Public PinConnectID As Integer = -1
   Public PackageID As Integer = -1
   Public PinCount As Integer

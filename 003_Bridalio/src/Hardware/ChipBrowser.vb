@@ -108,7 +108,7 @@ Public Class ChipBrowser
 
         ' With no chip selected the dialog stays open; ChipVariantID is now -1 while the name
         ' properties keep their earlier values.
-        If mChipVariantID = -1 Then
+        If mChipVariantID = BxConst.InvalidChipVariantID Then
             Exit Sub
         End If
 
@@ -146,7 +146,7 @@ Public Class ChipBrowser
     Private Sub ChipTreeView_SelChanged(ByVal obj As Object) Handles ChipTreeView.SelChanged
 
 
-        If Me.ChipTreeView.GetSelectedChipVariantID() <> -1 Then
+        If Me.ChipTreeView.GetSelectedChipVariantID() <> BxConst.InvalidChipVariantID Then
             btnOK.Enabled = True
         Else
             btnOK.Enabled = False
@@ -163,7 +163,7 @@ Public Class ChipBrowser
             Return
         End If
 
-        If ChipTreeView.GetSelectedChipVariantID() <= -1 Then
+        If ChipTreeView.GetSelectedChipVariantID() <= BxConst.InvalidChipVariantID Then
             Return
         End If
 

@@ -728,7 +728,7 @@ Partial Public Class ChipTreeView
 
         Cursor.Current = Cursors.WaitCursor
         Dim ChipVariantID As Integer = GetSelectedChipVariantID()
-        If ChipVariantID <> -1 Then
+        If ChipVariantID <> BxConst.InvalidChipVariantID Then
             If Bridalio.Windows.Forms.BxMsgBox.ShowDialog("Are you sure that you want to delete this chip variant and all ProgSupport data for it?", MessageBoxButtons.YesNoCancel, Nothing, MessageBoxDefaultButton.Button1, Nothing, Nothing, Nothing) <> DialogResult.Yes Then
                 Exit Sub
             End If

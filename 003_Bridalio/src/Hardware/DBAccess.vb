@@ -525,7 +525,7 @@ Public Class DBAccess
     ''' </summary>
     Public Function GetChipVariantPinConnectPinCount(ByVal ChipVariantID As Integer) As Integer
 
-        If ChipVariantID > -1 Then
+        If ChipVariantID > BxConst.InvalidChipVariantID Then
             Return GetDataInteger("SELECT PinCount FROM PinConnection p, ChipVariant v WHERE p.PinConnectID = v.PinConnectID AND v.ChipVariantID = " & ChipVariantID, True)
         Else
             Return 0
@@ -535,7 +535,7 @@ Public Class DBAccess
 
     Public Function GetChipVariantPinCount(ByVal ChipVariantID As Integer) As Integer
 
-        If ChipVariantID > -1 Then
+        If ChipVariantID > BxConst.InvalidChipVariantID Then
             Return GetDataInteger("SELECT PinCount FROM ChipVariant cv, Package p WHERE cv.PackageID = p.PackageID AND cv.ChipVariantID = " & ChipVariantID, True)
         Else
             Return 0
@@ -545,7 +545,7 @@ Public Class DBAccess
 
     Public Function GetChipVariantPositionPin1(ByVal ChipVariantID As Integer) As Integer
 
-        If ChipVariantID > -1 Then
+        If ChipVariantID > BxConst.InvalidChipVariantID Then
             Return GetDataInteger("SELECT PositionPin1 FROM PinConnection p, ChipVariant v WHERE p.PinConnectID = v.PinConnectID AND v.ChipVariantID = " & ChipVariantID, True)
         Else
             Return 0
@@ -562,7 +562,7 @@ Public Class DBAccess
 
         Dim AdapterPins As Integer
 
-        If ChipVariantID > -1 And ProgrammerID > 0 Then
+        If ChipVariantID > BxConst.InvalidChipVariantID And ProgrammerID > 0 Then
             AdapterPins = GetDataInteger("SELECT PinCount FROM ProgSupport ps, Adapter a, Package p WHERE ps.ChipVariantID = " & ChipVariantID & " AND ps.ProgrammerID = " & ProgrammerID & " AND ps.AdapterID = a.AdapterID AND a.SocketPackageID = p.PackageID", True)
             If AdapterPins > 0 Then
                 Return AdapterPins
@@ -626,7 +626,7 @@ Public Class DBAccess
         Dim sql As String
         Dim dt As DataTable
 
-        If ChipVariantID > -1 Then
+        If ChipVariantID > BxConst.InvalidChipVariantID Then
             sql = " SELECT * "
             sql &= "  FROM Chip c, ChipVariant v, ChipMemory cmem "
             sql &= " WHERE c.ChipID = v.ChipID "

@@ -165,11 +165,11 @@ Public Class JobLogView
                 LogAddProgrammerNode(Programmer, .tnProcessInformation)
 
                 ' An ID of -1 or below means the job has no source chip, so no chip node is added.
-                If Programmer.JobQueue.SourceChipVariantID > -1 Then
+                If Programmer.JobQueue.SourceChipVariantID > BxConst.InvalidChipVariantID Then
                     LogAddChipNode(.tnProcessInformation, Strings.Chip.Common.SourceChip, Programmer.JobQueue.SourceChipVariantID, Programmer.JobQueue.SourceChipVariantName)
                 End If
 
-                If Programmer.JobQueue.DestinationChipVariantID > -1 Then
+                If Programmer.JobQueue.DestinationChipVariantID > BxConst.InvalidChipVariantID Then
                     LogAddChipNode(.tnProcessInformation, Strings.Chip.Common.DestinationChip, Programmer.JobQueue.DestinationChipVariantID, Programmer.JobQueue.DestinationChipVariantName)
                 End If
 

@@ -625,7 +625,7 @@ Public Class ProcessControl
                 Else
                     ' -1 means this mode has no destination chip selector, and the destination
                     ' checks are then skipped.
-                    DestinationChipVariantID = -1
+                    DestinationChipVariantID = BxConst.InvalidChipVariantID
                 End If
 
                 If Me.ChooseSourceChipControl IsNot Nothing Then
@@ -637,14 +637,14 @@ Public Class ProcessControl
                     End If
 
                 Else
-                    SourceChipVariantID = -1
+                    SourceChipVariantID = BxConst.InvalidChipVariantID
                 End If
 
                 ' Rows with no capability check stay supported.
                 Dim SupportedByChip As Boolean = True
                 Dim SupportedBySettings As Boolean = True
 
-                If DestinationChipVariantID <> -1 Then
+                If DestinationChipVariantID <> BxConst.InvalidChipVariantID Then
 
                     Select Case CurrentProcessStepJob.JobType
 
@@ -702,7 +702,7 @@ Public Class ProcessControl
                 End If
 
 
-                If SourceChipVariantID <> -1 Then
+                If SourceChipVariantID <> BxConst.InvalidChipVariantID Then
 
                     Select Case CurrentProcessStepJob.JobType
 
@@ -753,7 +753,7 @@ Public Class ProcessControl
                 CurrentProcessStepJob.Supported = True
 
                 'don't show to many checks when destination chip has changed
-                If ChipSelectionChanged AndAlso DestinationChipVariantID <> -1 Then
+                If ChipSelectionChanged AndAlso DestinationChipVariantID <> BxConst.InvalidChipVariantID Then
                     ' Defaults are applied only when the chip changed, so changing programmers
                     ' keeps the user's ticks. DestinationChipVariantID holds the value for the
                     ' last programmer of the inner loop. A nonzero column means the row is ticked.
@@ -1475,7 +1475,7 @@ Public Class ProcessControl
 
                     ' A "!" in the save path is replaced by the chip name list of the selected
                     ' variant.
-                    If BxProgrammer.ChipWorkData.SelectedChipVariantData.ChipVariantID > -1 Then
+                    If BxProgrammer.ChipWorkData.SelectedChipVariantData.ChipVariantID > BxConst.InvalidChipVariantID Then
                         FileName = FileName.Replace("!", mDb.GetChipNameListFromChipVariantID(BxProgrammer.ChipWorkData.SelectedChipVariantData.ChipVariantID, True))
                     End If
 
@@ -2226,7 +2226,7 @@ Public Class ProcessControl
     ''' other modes use the selected one.
     ''' </summary>
     Public Sub RefreshSocketImage(ByVal programmer As BXProgrammer)
-        Dim ChipVariantID As Integer = -1
+        Dim ChipVariantID As Integer = BxConst.InvalidChipVariantID
 
         If programmer Is Nothing Then
             If Me.AppeareanceMode = ProcessControlMode.ProductionMode Then
@@ -2320,7 +2320,7 @@ Public Class ProcessControl
 
             ' Passing through -1 makes the second assignment a change, so the settings are applied
             ' again to the same chip after a database change.
-            Me.ChooseSettingsControl.ChipVariantID = -1
+            Me.ChooseSettingsControl.ChipVariantID = BxConst.InvalidChipVariantID
             Me.ChooseSettingsControl.ChipVariantID = SavedChipVariantID
 
         End If
@@ -2618,9 +2618,9 @@ Public Class ProcessControl
         ''' <summary>
         ''' -1 means no chip chosen.
         ''' </summary>
-        Public SourceChipVariantID As Integer = -1
+        Public SourceChipVariantID As Integer = BxConst.InvalidChipVariantID
         Public DestinationChipName As String = ""
-        Public DestinationChipVariantID As Integer = -1
+        Public DestinationChipVariantID As Integer = BxConst.InvalidChipVariantID
         Public ChipOptionSettings As BxChipOptionSettings
         Public SerialNumbers As New SerialNumberSettings
 

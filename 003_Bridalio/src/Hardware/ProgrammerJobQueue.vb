@@ -58,7 +58,7 @@ Namespace Hardware
         ''' -1 means no source variant is selected. Validation and the start checks rely on this
         ''' value.
         ''' </summary>
-        Private mSourceChipVariantID As Integer = -1
+        Private mSourceChipVariantID As Integer = BxConst.InvalidChipVariantID
         Private mSourceChipVariantName As String
         Public ReadOnly Property SourceChipVariantID As Integer
             Get
@@ -76,7 +76,7 @@ Namespace Hardware
             mSourceChipVariantName = chipVariantName
         End Sub
 
-        Private mDestinationChipVariantID As Integer = -1
+        Private mDestinationChipVariantID As Integer = BxConst.InvalidChipVariantID
         Private mDestinationChipVariantName As String
         Public ReadOnly Property DestinationChipVariantID As Integer
             Get
@@ -115,13 +115,13 @@ Namespace Hardware
         Private Function ValidateSelections(Job As BxProcessJob) As Boolean
             Select Case Job
                 Case BxProcessJob.VerifySourceChipSignature
-                    If SourceChipVariantID = -1 Then Throw New BxErrors.NoChipSelected()
+                    If SourceChipVariantID = BxConst.InvalidChipVariantID Then Throw New BxErrors.NoChipSelected()
                 Case BxProcessJob.VerifyDestinationChipSignature
-                    If DestinationChipVariantID = -1 Then Throw New BxErrors.NoChipSelected()
+                    If DestinationChipVariantID = BxConst.InvalidChipVariantID Then Throw New BxErrors.NoChipSelected()
                 Case BxProcessJob.CheckChipIsEmpty
-                    If DestinationChipVariantID = -1 Then Throw New BxErrors.NoChipSelected()
+                    If DestinationChipVariantID = BxConst.InvalidChipVariantID Then Throw New BxErrors.NoChipSelected()
                 Case BxProcessJob.EraseChip
-                    If DestinationChipVariantID = -1 Then Throw New BxErrors.NoChipSelected()
+                    If DestinationChipVariantID = BxConst.InvalidChipVariantID Then Throw New BxErrors.NoChipSelected()
                 Case BxProcessJob.LoadFileIntoBuffer
                     ' Loading needs either a file name or data already in the document. Nothing is
                     ' checked when there is no work data.
@@ -129,21 +129,21 @@ Namespace Hardware
                         If mBxProgrammer.ChipWorkData.ProgramDataBinaryDocument.FileName = "" AndAlso mBxProgrammer.ChipWorkData.ProgramDataBinaryDocument.Length = 0 Then Throw New BxErrors.NoLoadFileName()
                     End If
                 Case BxProcessJob.ProgramChipDataWithBuffer
-                    If DestinationChipVariantID = -1 Then Throw New BxErrors.NoChipSelected()
+                    If DestinationChipVariantID = BxConst.InvalidChipVariantID Then Throw New BxErrors.NoChipSelected()
                 Case BxProcessJob.ReadChipDataIntoBuffer
-                    If SourceChipVariantID = -1 Then Throw New BxErrors.NoChipSelected()
+                    If SourceChipVariantID = BxConst.InvalidChipVariantID Then Throw New BxErrors.NoChipSelected()
                 Case BxProcessJob.SaveBufferToFile
                     If mBxProgrammer.ChipWorkData.ReadDataBinaryDocument.FileName = "" Then Throw New BxErrors.NoSaveFileName
                 Case BxProcessJob.SetProtectionBits
-                    If DestinationChipVariantID = -1 Then Throw New BxErrors.NoChipSelected()
+                    If DestinationChipVariantID = BxConst.InvalidChipVariantID Then Throw New BxErrors.NoChipSelected()
                 Case BxProcessJob.RemoveProtectionBits
-                    If DestinationChipVariantID = -1 Then Throw New BxErrors.NoChipSelected()
+                    If DestinationChipVariantID = BxConst.InvalidChipVariantID Then Throw New BxErrors.NoChipSelected()
                 Case BxProcessJob.VerifySourceChipDataWithBuffer
-                    If SourceChipVariantID = -1 Then Throw New BxErrors.NoChipSelected()
+                    If SourceChipVariantID = BxConst.InvalidChipVariantID Then Throw New BxErrors.NoChipSelected()
                 Case BxProcessJob.VerifyDestinationChipDataWithBuffer
-                    If DestinationChipVariantID = -1 Then Throw New BxErrors.NoChipSelected()
+                    If DestinationChipVariantID = BxConst.InvalidChipVariantID Then Throw New BxErrors.NoChipSelected()
                 Case BxProcessJob.VerifyChipOptions
-                    If DestinationChipVariantID = -1 Then Throw New BxErrors.NoChipSelected()
+                    If DestinationChipVariantID = BxConst.InvalidChipVariantID Then Throw New BxErrors.NoChipSelected()
             End Select
 
             Return True
@@ -232,9 +232,9 @@ Namespace Hardware
                 ' With ISP access, a supply-voltage test runs first. It targets the destination
                 ' chip if one is selected, otherwise the source chip. With neither selected,
                 ' nothing is prepended.
-                If DestinationChipVariantID > -1 Then
+                If DestinationChipVariantID > BxConst.InvalidChipVariantID Then
                     ProcessJobQueue_Tmp.Enqueue(BxProcessJob.IspSupplyVoltageTestDestinationChip) : ProcessJobQueueProgBar_Tmp.Enqueue(Nothing)
-                ElseIf SourceChipVariantID > -1 Then
+                ElseIf SourceChipVariantID > BxConst.InvalidChipVariantID Then
                     ProcessJobQueue_Tmp.Enqueue(BxProcessJob.IspSupplyVoltageTestSourceChip) : ProcessJobQueueProgBar_Tmp.Enqueue(Nothing)
                 End If
 
@@ -287,9 +287,9 @@ Namespace Hardware
 
                 Select Case ProcessJob
                     Case BxProcessJob.CheckChipIsEmpty
-                        If DestinationChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If DestinationChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                     Case BxProcessJob.EraseChip
-                        If DestinationChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If DestinationChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                     Case BxProcessJob.LoadFileIntoBuffer ' convert non-binary files to binary files
                         If Not String.IsNullOrEmpty(mBxProgrammer.ChipWorkData.ProgramDataBinaryDocument.FileName) Then
                             Try
@@ -324,43 +324,43 @@ Namespace Hardware
                     Case BxProcessJob.ProgramChipDataWithBuffer
                         checkProgrammerfirmware = True
                         checkChecksum = True
-                        If DestinationChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If DestinationChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                         LogSettingsAndSerialsAfterJobsFinished = True
                     Case BxProcessJob.ReadChipDataIntoBuffer
-                        If SourceChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If SourceChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                     Case BxProcessJob.RemoveProtectionBits
-                        If DestinationChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If DestinationChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                     Case BxProcessJob.SetProtectionBits
-                        If DestinationChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If DestinationChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                     Case BxProcessJob.VerifyDestinationChipDataWithBuffer
                         checkChecksum = True
                         checkProgrammerfirmware = True
-                        If DestinationChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If DestinationChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                         LogSettingsAndSerialsAfterJobsFinished = True
                     Case BxProcessJob.VerifyDestinationChipSignature
-                        If DestinationChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If DestinationChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                     Case BxProcessJob.VerifySourceChipDataWithBuffer
                         checkProgrammerfirmware = True
-                        If SourceChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If SourceChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                         LogSettingsAndSerialsAfterJobsFinished = True
                     Case BxProcessJob.VerifySourceChipSignature
-                        If SourceChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If SourceChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                     Case BxProcessJob.WaitForChipInserted
-                        If DestinationChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If DestinationChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                     Case BxProcessJob.WaitForChipRemoved
-                        If DestinationChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If DestinationChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
 
                     Case BxProcessJob.PinConnectionTestSourceChip
-                        If SourceChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If SourceChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                     Case BxProcessJob.PinConnectionTestDestinationChip
-                        If DestinationChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If DestinationChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
 
                     Case BxProcessJob.IspSupplyVoltageTestSourceChip
-                        If SourceChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If SourceChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                     Case BxProcessJob.IspSupplyVoltageTestDestinationChip
-                        If DestinationChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If DestinationChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                     Case BxProcessJob.VerifyChipOptions
-                        If DestinationChipVariantID = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                        If DestinationChipVariantID = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                 End Select
             Next
 
@@ -426,14 +426,14 @@ Namespace Hardware
 
             ' Firmware checks come after all user dialogs and file conversion. A side whose
             ' variant is -1 is not checked.
-            If SourceChipVariantID > -1 Then
+            If SourceChipVariantID > BxConst.InvalidChipVariantID Then
                 If Not mBxProgrammer.ValidateProgrammerFirmwareIDIsSufficient(SourceChipVariantID, True) Then
                     CancelJobQueueByFault(True)
                     Exit Sub
                 End If
             End If
 
-            If DestinationChipVariantID > -1 Then
+            If DestinationChipVariantID > BxConst.InvalidChipVariantID Then
                 If Not mBxProgrammer.ValidateProgrammerFirmwareIDIsSufficient(DestinationChipVariantID, True) Then
                     CancelJobQueueByFault(True)
                     Exit Sub
@@ -673,7 +673,7 @@ Namespace Hardware
                 ' destination variant cannot be set.
                 Case BxProcessJob.LoadFileIntoBuffer
                     mBxProgrammer.SetChipVariant(DestinationChipVariantID, DestinationChipVariantName)
-                    If mBxProgrammer.ChipVariantId = -1 Then CancelJobQueueByFault(True) : Exit Sub
+                    If mBxProgrammer.ChipVariantId = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
                     SetProgressBar(progressBar, True, 50)
                     If Not mJobLogView Is Nothing Then mJobLogView.LogAddChecksum(BxProgrammer, ProcessJob)
                     SetProgressBar(progressBar, True, 100)
@@ -731,7 +731,7 @@ Namespace Hardware
 
             ' Every job that reaches this point needs a variant. If SetChipVariant leaves
             ' ChipVariantId at -1, the run is cancelled.
-            If mBxProgrammer.ChipVariantId = -1 Then CancelJobQueueByFault(True) : Exit Sub
+            If mBxProgrammer.ChipVariantId = BxConst.InvalidChipVariantID Then CancelJobQueueByFault(True) : Exit Sub
 
             mBxProgrammer.RefreshProdControl = False
 

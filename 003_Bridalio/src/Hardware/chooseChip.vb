@@ -24,7 +24,7 @@ Public Class ChooseChip
     ''' <summary>
     ''' -1 means no chip is chosen. ValidateSelection and RefreshDisplay test for &gt; -1.
     ''' </summary>
-    Private mChipVariantID As Integer = -1
+    Private mChipVariantID As Integer = BxConst.InvalidChipVariantID
     Private mChipVariantName As String = ""
     Private ChooseChipMode As ChooseChipModeEnum = ChooseChipModeEnum.Chip
     Private mAutoIdentifyButtonEnabled As Boolean = True
@@ -226,7 +226,7 @@ Public Class ChooseChip
     End Sub
 
     Public Function ValidateSelection() As Boolean
-        If (mChipVariantID > -1) Then Return True
+        If (mChipVariantID > BxConst.InvalidChipVariantID) Then Return True
         BxMsgBox.ShowDialog(Strings.Chip.Process.PleaseChooseAChip)
         Return False
     End Function
@@ -260,7 +260,7 @@ Public Class ChooseChip
             If mProgrammerSpecificLock Then
                 BxGdiButton1.Title = Strings.Chip.Production.ChooseChipSeparately
                 BxGdiButton1.Text = " "
-            ElseIf ChipVariantID > -1 Then
+            ElseIf ChipVariantID > BxConst.InvalidChipVariantID Then
                 Select Case ChooseChipMode
 
                     Case ChooseChipModeEnum.SourceChip

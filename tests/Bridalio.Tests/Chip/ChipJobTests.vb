@@ -44,7 +44,7 @@ Namespace Chip
             BxUsbDeviceManager.Singleton.UpdateProgrammerCollection()
             Dim p As BXProgrammer = BxUsbDeviceManager.Singleton.GetProgrammerFromCollection(Device.SerialNumber)
             DialogCloser.Start()
-            p.SetChipVariant(-1, "")
+            p.SetChipVariant(BxConst.InvalidChipVariantID, "")
             p.SetChipVariant(chipVariantID, chip)
             p.ChipWorkData.ReadDataBinaryDocument = New BxBinaryDocument(BxTemporaryFileProvider.GetNewTemporaryFile())
             p.ChipWorkData.ProgramDataBinaryDocument = New BxBinaryDocument(BxTemporaryFileProvider.GetNewTemporaryFile())
@@ -155,7 +155,7 @@ Namespace Chip
         <Fact>
         Public Sub AutoIdentifyFindsTheFlashInTheSocket()
             Dim p As BXProgrammer = Programmer("29F010", Flash29F010)
-            p.SetChipVariant(-1, "")
+            p.SetChipVariant(BxConst.InvalidChipVariantID, "")
             p.DoProgrammerJob(BxProgrammerJob.GetChipWorkDataByAutoDetect, Nothing)
             Assert.Equal(Flash29F010, p.ChipVariantId)
         End Sub
