@@ -181,7 +181,7 @@ Partial Public Class BxHexDataControl
         Me.CloseActiveDocument()
     End Sub
 
-    Private Sub ContextMenuStrip1_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TabContextMenuStrip.Opening
+    Private Sub TabContextMenuStrip_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TabContextMenuStrip.Opening
 
         If Not HasActiveDocument() Then
             ' Suppresses the tab menu entirely when no document is open.
@@ -458,7 +458,7 @@ Partial Public Class BxHexDataControl
     Private Sub PinContactTestButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
 
-    Private Sub BxToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WordLen24BitButton2.Click, Wordlen24BitButton.Click
+    Private Sub Wordlen24BitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WordLen24BitButton2.Click, Wordlen24BitButton.Click
         ' 24-bit words span 3 bytes per block.
         ActiveHexDataDocument.BytesPerBlock = 3
         UpdateButtonProperties()

@@ -56,7 +56,7 @@ Public Class BxLogControl
         ps.FailedChips = LogView.FailCounter
     End Sub
 
-    Private Sub BxToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
+    Private Sub SaveButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
         Using sfd As New SaveFileDialog
 
             sfd.Filter = Bridalio.Localizer.StringProvider.Strings.Files.Filter.TextFileFilter

@@ -4,7 +4,7 @@ Namespace Hardware
 ''' </summary>
 Public Class BxTimeKeeperOptionControl
 
-    Private Sub BxRadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbnUseSourceOrHexEditorData.CheckedChanged
+    Private Sub rbnUseSourceOrHexEditorData_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbnUseSourceOrHexEditorData.CheckedChanged
 
     End Sub
 End Class

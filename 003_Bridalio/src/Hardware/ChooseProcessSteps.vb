@@ -187,12 +187,12 @@ Public Class ChooseProcessSteps
     ''' Cancelling stops the button's own drop-down from opening, so a click on the arrow only
     ''' raises ArrowClicked and the host decides what to show.
     ''' </summary>
-    Private Sub BxGdiCombobox1_BeforeOpeningDropDown(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles StartProcessButton.BeforeOpeningDropDown
+    Private Sub StartProcessButton_BeforeOpeningDropDown(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles StartProcessButton.BeforeOpeningDropDown
         RaiseEvent ArrowClicked(Me, EventArgs.Empty)
         e.Cancel = True
     End Sub
 
-    Private Sub BxGdiCombobox1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles StartProcessButton.Paint
+    Private Sub StartProcessButton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles StartProcessButton.Paint
         If Me.CopiesVisible Then
             Dim f As New Font("Tahoma", 8, FontStyle.Regular)
             Dim s As String = Localizer.StringProvider.Strings.Chip.Common.NumberOfCopies

@@ -2428,7 +2428,7 @@ Public Class ProcessControl
 
 #Region "Event Handlers"
 
-    Private Sub ChooseProcessSteps1_ArrowClicked(ByVal sender As Object, ByVal e As EventArgs) Handles btnChooseProcessSteps.ArrowClicked
+    Private Sub btnChooseProcessSteps_ArrowClicked(ByVal sender As Object, ByVal e As EventArgs) Handles btnChooseProcessSteps.ArrowClicked
         Me.JobPanel.Visible = Not Me.JobPanel.Visible
 
         ' The toggled state becomes the user's choice, which ProcessEnd restores after each run.
