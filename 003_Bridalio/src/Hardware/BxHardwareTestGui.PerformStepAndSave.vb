@@ -70,10 +70,10 @@ Partial Public Class BxHardwareTestGui
                 ' Substring throws. With no "." at all, IndexOf gives -1, so the first four
                 ' characters are taken. For example, "Step.1234x" yields "1234", which BxValPlus
                 ' turns into the first argument of GetNewChipWorkData.
-                Dim TestProgrammer As BxChipWorkData = BxChipWorkData.GetNewChipWorkData(CInt(Number.BxValPlus(HardwareTestStep.TestName.Substring(HardwareTestStep.TestName.IndexOf(".") + 1, 4))), UC_Programmer.SelectedBxProgrammer.ProgrammerID, UC_Programmer.SelectedBxProgrammer.HardwareVersion, UC_Programmer.SelectedBxProgrammer.FirmwareVersion, False)
-                TestProgrammer.JobType = BxProgrammerJob.ReadChip
-                UC_Programmer.SelectedBxProgrammer.ChipWorkData = TestProgrammer
-                UC_Programmer.SelectedBxProgrammer.SetupVoltageAndPinConnect(TestProgrammer, BxVerifyVoltages.Nominal, BxPinConnectMode.Standard)
+                Dim TestChipWorkData As BxChipWorkData = BxChipWorkData.GetNewChipWorkData(CInt(Number.BxValPlus(HardwareTestStep.TestName.Substring(HardwareTestStep.TestName.IndexOf(".") + 1, 4))), UC_Programmer.SelectedBxProgrammer.ProgrammerID, UC_Programmer.SelectedBxProgrammer.HardwareVersion, UC_Programmer.SelectedBxProgrammer.FirmwareVersion, False)
+                TestChipWorkData.JobType = BxProgrammerJob.ReadChip
+                UC_Programmer.SelectedBxProgrammer.ChipWorkData = TestChipWorkData
+                UC_Programmer.SelectedBxProgrammer.SetupVoltageAndPinConnect(TestChipWorkData, BxVerifyVoltages.Nominal, BxPinConnectMode.Standard)
             ElseIf mTestProgrammer.DeviceModel = BxDeviceModel.BX40 Or (Number.BxValPlus(mTestProgrammer.HardwareVersion) >= 2 And (mTestProgrammer.DeviceModel = BxDeviceModel.BX32 Or mTestProgrammer.DeviceModel = BxDeviceModel.BX32P)) Then
                 Dim DirectValue As Byte()
                 Dim DirectMode As Byte
