@@ -109,9 +109,9 @@ Partial Public Class BxVSLikeTabControl
         Dim PanelY As Integer = 4 + (32 * myPages.Count) + 48
 
         Using GradiantetePanel As Drawing2D.GraphicsPath = New Drawing2D.GraphicsPath()
-            GradiantetePanel.AddLine(CInt(1), CInt(4), CInt(2), CInt(3))
-            GradiantetePanel.AddLine(CInt(2), CInt(2), CInt(3), CInt(1))
-            GradiantetePanel.AddLine(CInt(4), CInt(1), CInt(5), CInt(0))
+            GradiantetePanel.AddLine(1, 4, 2, 3)
+            GradiantetePanel.AddLine(2, 2, 3, 1)
+            GradiantetePanel.AddLine(4, 1, 5, 0)
             GradiantetePanel.AddLine(Width - 1, 0, Width - 1, Height - 1)
             GradiantetePanel.AddLine(124, Height - 1, 124, PanelY)
             GradiantetePanel.AddLine(123, PanelY - 1, 123, PanelY - 2)

@@ -149,10 +149,10 @@ Namespace Windows.Forms
         ''' </summary>
         Private Sub SetupMaxValBitmask(ByVal wordLen As Integer)
             Select Case wordLen
-                Case 1 : _maximumValueMask = CType(&HFFUL, ULong)
-                Case 2 : _maximumValueMask = CType(&HFFFFUL, ULong)
-                Case 4 : _maximumValueMask = CType(&HFFFFFFFFUL, ULong)
-                Case 8 : _maximumValueMask = CType(&HFFFFFFFFFFFFFFFFUL, ULong)
+                Case 1 : _maximumValueMask = &HFFUL
+                Case 2 : _maximumValueMask = &HFFFFUL
+                Case 4 : _maximumValueMask = &HFFFFFFFFUL
+                Case 8 : _maximumValueMask = &HFFFFFFFFFFFFFFFFUL
             End Select
 
         End Sub
@@ -184,7 +184,7 @@ Namespace Windows.Forms
                         Dim selLast As Long = .SelectionManager.SelectedSpanOffsetBased.Last
                         Dim selStart As Long = .SelectionManager.SelectedSpanOffsetBased.First
                         'get document byte count
-                        Dim documentlen As Long = CType(.Document.ByteCount, Long)
+                        Dim documentlen As Long = .Document.ByteCount
                         'initialize and start the Watch for updating the hexeditor in a reasonable interval
                         Dim watch As New BxStopWatch()
                         watch.Start()
@@ -215,7 +215,7 @@ Namespace Windows.Forms
 
                             ' update the hexeditor in reasonable intervals
                             If (watch.ElapsedTime.TotalMilliseconds > 100) Then
-                                .ShowProgressMessage(String.Format("{0} {1:n2}% ({2})", oldText, 100 - (CType((selectionlen / documentlen), Double) * 100), StringProvider.Strings.Messages.EscapeToAbort))
+                                .ShowProgressMessage(String.Format("{0} {1:n2}% ({2})", oldText, 100 - ((selectionlen / documentlen) * 100), StringProvider.Strings.Messages.EscapeToAbort))
                                 System.Windows.Forms.Application.DoEvents()
                                 ' Escape is checked only after each block is written and the watch
                                 ' has passed 100 ms. Stopping leaves the bytes written so far in

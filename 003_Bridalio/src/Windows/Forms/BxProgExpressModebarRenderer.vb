@@ -51,7 +51,7 @@ Namespace Windows.Forms
 			Dim r As Rectangle = e.Item.Bounds
 			' Only the item's size is kept, placed at the origin.
 			r.Location = Point.Empty
-			Dim buttonItem As BxToolStripButton = TryCast(TryCast(e.Item, BxToolStripButton), BxToolStripButton)
+			Dim buttonItem As BxToolStripButton = TryCast(e.Item, BxToolStripButton)
 			Dim mouseLocationInTSControl As Point = e.ToolStrip.PointToClient(Control.MousePosition)
 
 			If buttonItem IsNot Nothing AndAlso buttonItem.Selected Then

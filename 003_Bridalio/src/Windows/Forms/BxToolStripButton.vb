@@ -39,7 +39,7 @@ Namespace Windows.Forms
       LanguageChanged(Me)
      End If
     Catch ex As Exception
-     MsgBox("runtime=" & (CType(LicenseManager.UsageMode = LicenseUsageMode.Runtime, Boolean)).ToString() & vbCrLf & "Exception:" & vbCrLf & ex.ToString())
+     MsgBox("runtime=" & (LicenseManager.UsageMode = LicenseUsageMode.Runtime).ToString() & vbCrLf & "Exception:" & vbCrLf & ex.ToString())
     End Try
    End Set
   End Property

@@ -148,7 +148,7 @@ Namespace Windows.Forms
                 initValues(i) = hed.Document.InitValue
             Next
             initValues(0) = initValues(0) And &HF
-            initValues(0) = initValues(0) Or (CInt(Me.data) << 4 And &HF0)
+            initValues(0) = initValues(0) Or (Me.data << 4 And &HF0)
             If hed.ByteOrder = [Shared].BxTypes.BxByteOrder.LittleEndian Then
                 Array.Reverse(initValues)
             End If
@@ -303,7 +303,7 @@ Namespace Windows.Forms
                     newByte = newByte Or data
                 Else
                     newByte = newByte And &HF
-                    newByte = newByte Or CInt(data << 4)
+                    newByte = newByte Or (data << 4)
                 End If
                 Dim oldSelLength As Long = hed.Caret.Address
                 Dim oldPos As BxTypes.BxPosition = Me.car.Position

@@ -1559,10 +1559,10 @@ Namespace Windows.Forms
                 ' The removed row loses its grid, its parent and its neighbour links, and its
                 ' former neighbours are joined. Example: removing b from a, b, c leaves a.Next = c
                 ' and c.Previous = a.
-                DirectCast(Items(index), FastRow).Grid = Nothing
-                DirectCast(Items(index), FastRow).SetNextRow(Nothing)
-                DirectCast(Items(index), FastRow).ParentRow = Nothing
-                DirectCast(Items(index), FastRow).SetPreviousRow(Nothing)
+                Items(index).Grid = Nothing
+                Items(index).SetNextRow(Nothing)
+                Items(index).ParentRow = Nothing
+                Items(index).SetPreviousRow(Nothing)
                 RemoveHandler Me(index).RowCellChanged, AddressOf RowCellChanged
                 MyBase.RemoveItem(index)
                 If index - 1 < Count AndAlso index - 1 >= 0 Then
@@ -1658,7 +1658,7 @@ Namespace Windows.Forms
                 For i As Integer = 0 To lRowArray.GetUpperBound(0)
                     ' Each row's sub-rows are sorted first, recursively, so the tree keeps its
                     ' shape.
-                    DirectCast(Me(i), FastRow).SubRows.Sort()
+                    Me(i).SubRows.Sort()
                 Next
 
                 ' Array.Sort reorders the rows together with their keys. All keys of one column

@@ -189,7 +189,7 @@ Namespace Windows.Forms
                     Case TypeOf wrItem Is Cells.FastIntegerCell
                         Me.SerializeFastBinCell(DirectCast(wrItem, Cells.FastIntegerCell), writer)
                     Case TypeOf wrItem Is Cells.FastTextCell
-                        Me.SerializeFastCell(DirectCast(wrItem, Cells.FastTextCell), writer)
+                        Me.SerializeFastCell(wrItem, writer)
                 End Select
             Next
             writer.WriteEndElement()

@@ -97,7 +97,7 @@ Namespace Windows.Forms
 
                 ' Each word is parsed as UInt64, and GetBytes returns all 8 bytes in machine
                 ' order.
-                hexElement = BitConverter.GetBytes(CULng(UInt64.Parse(aHexSequence.Substring(((i - 1) * (2 * aWordLength)), (aWordLength * 2)), Globalization.NumberStyles.HexNumber)))
+                hexElement = BitConverter.GetBytes(UInt64.Parse(aHexSequence.Substring(((i - 1) * (2 * aWordLength)), (aWordLength * 2)), Globalization.NumberStyles.HexNumber))
                 Dim aryIndex As Integer = (i - 1) * aWordLength
 
                 ' On a little-endian machine the low bytes come first, so big-endian output

@@ -1130,7 +1130,7 @@ Namespace Windows.Forms
                 ' check
                 Select Case bytesPerWord
                     Case 1
-                        array(offset) = CByte(temp_buffer(0))
+                        array(offset) = temp_buffer(0)
                     Case 2
                         array(offset) = BitConverter.ToUInt16(temp_buffer, 0)
                     Case 3

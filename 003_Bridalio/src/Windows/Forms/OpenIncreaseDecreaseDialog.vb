@@ -154,7 +154,7 @@ Public Class OpenIncreaseDecreaseDialog
         Dim wordlen As Integer = CInt(args(2))
         Dim IsPercentValue As Integer = CInt(args(3))
         Dim IsCeil As Boolean = CBool(args(4))
-        Dim document As BXIO.BxBinaryDocument = CType(CType(args(5), HugeFileDocument).BinaryDocument, BXIO.BxBinaryDocument)
+        Dim document As BXIO.BxBinaryDocument = CType(args(5), HugeFileDocument).BinaryDocument
 
         'create length for easier handling
         Dim len As Long = span.AbsLength

@@ -78,10 +78,10 @@ Public Class UIByteEditor
       data = (keyValue - &H30) And &HFF
     ElseIf keyValue >= &H41 AndAlso keyValue <= &H46 Then
       'A bis F
-      data = (keyValue - CType(&H41, Integer) + 10I) And &HFF
+      data = (keyValue - &H41 + 10I) And &HFF
     ElseIf keyValue >= &H60 AndAlso keyValue <= &H69 Then
       'NumPad0 bis NumPad9
-      data = (keyValue - CType(&H60, Integer)) And &HFF
+      data = (keyValue - &H60) And &HFF
     Else
       res = False
     End If

@@ -39,33 +39,33 @@ Namespace Windows.Forms
                     ' True marks a current value below the original: current 3, original 10 → 7,
                     ' True.
                     If ias < orgs Then
-                        Return New BxSignedULong(CType((orgs - ias), System.Byte), True)
+                        Return New BxSignedULong((orgs - ias), True)
                     Else
-                        Return New BxSignedULong(CType((ias - orgs), System.Byte), False)
+                        Return New BxSignedULong((ias - orgs), False)
                     End If
                 Case 2
                     Dim ias = BitConverter.ToUInt16(akta, 0)
                     Dim orgs = BitConverter.ToUInt16(orga, 0)
                     If ias < orgs Then
-                        Return New BxSignedULong(CType((orgs - ias), System.UInt16), True)
+                        Return New BxSignedULong((orgs - ias), True)
                     Else
-                        Return New BxSignedULong(CType((ias - orgs), System.UInt16), False)
+                        Return New BxSignedULong((ias - orgs), False)
                     End If
                 Case 4
                     Dim ias = BitConverter.ToUInt32(akta, 0)
                     Dim orgs = BitConverter.ToUInt32(orga, 0)
                     If ias < orgs Then
-                        Return New BxSignedULong(CType((orgs - ias), System.UInt32), True)
+                        Return New BxSignedULong((orgs - ias), True)
                     Else
-                        Return New BxSignedULong(CType((ias - orgs), System.UInt32), False)
+                        Return New BxSignedULong((ias - orgs), False)
                     End If
                 Case 8
                     Dim ias = BitConverter.ToUInt64(akta, 0)
                     Dim orgs = BitConverter.ToUInt64(orga, 0)
                     If ias < orgs Then
-                        Return New BxSignedULong(CType((orgs - ias), System.UInt64), True)
+                        Return New BxSignedULong((orgs - ias), True)
                     Else
-                        Return New BxSignedULong(CType((ias - orgs), System.UInt64), False)
+                        Return New BxSignedULong((ias - orgs), False)
                     End If
             End Select
         End Function

@@ -295,7 +295,7 @@ Namespace Windows.Forms
         Public Function LineNumberToLineXYPos(ByVal aLineNumber As Long, ByVal aViewOrigin As Point) As Point
             Dim bpt As Point
             ' X sits one character width to the right of the origin.
-            bpt.X = CType(aViewOrigin.X + Me.Hexeditor.CharWidth, Integer)
+            bpt.X = aViewOrigin.X + Me.Hexeditor.CharWidth
 
             Try
                 bpt.Y = Me.Hexeditor.HeadlineHeightInPixel

@@ -71,7 +71,7 @@ Public Class UIProcentualLineSetup : Inherits LineSetup
                 If ous <> 0 Then
                     ' "/" on integers yields a Double in VB, so 3/2 gives 1.5 and the result is
                     ' 50, not 0.
-                    result = CDbl(ius / ous)
+                    result = ius / ous
                     result = (result * 100) - 100
                 ElseIf ous = 0 AndAlso ius = 0 Then
                     result = 0
@@ -82,7 +82,7 @@ Public Class UIProcentualLineSetup : Inherits LineSetup
                 Dim ous As UInt32 = BitConverter.ToUInt32(orgvalue, 0)
 
                 If ous <> 0 Then
-                    result = CDbl(ius / ous)
+                    result = ius / ous
                     result = (result * 100) - 100
                 ElseIf ous = 0 AndAlso ius = 0 Then
                     result = 0
@@ -93,7 +93,7 @@ Public Class UIProcentualLineSetup : Inherits LineSetup
                 Dim ous As UInt64 = BitConverter.ToUInt64(orgvalue, 0)
 
                 If ous <> 0 Then
-                    result = CDbl(ius / ous)
+                    result = ius / ous
                     result = (result * 100) - 100
                 ElseIf ous = 0 AndAlso ius = 0 Then
                     result = 0
@@ -172,12 +172,12 @@ Public Class UIProcentualLineSetup : Inherits LineSetup
             Dim forecolor As Color = scheme.Forecolor
             Dim backcolor As Color = scheme.Backcolor
 
-            line.SetString(charsPerWord * (CInt(i) + CInt(historyIndent)), value, forecolor, backcolor)
+            line.SetString(charsPerWord * (i + historyIndent), value, forecolor, backcolor)
             lineOffset += bytesPerWord
         Next i
 
 
-        line.ChopLineAt((CInt(wordCount) + CInt(historyIndent)) * charsPerWord)
+        line.ChopLineAt((wordCount + historyIndent) * charsPerWord)
     End Sub
 #End Region
 

@@ -154,7 +154,7 @@ Public Property ShowNewButton() As Boolean
         ' Walks up from the selection to the nearest folder node. If a top-level record is
         ' selected, this ends as Nothing and the new folder is added at the root.
         If parentNode IsNot Nothing Then
-            Do Until DirectCast(parentNode, BxDragDropTreeNode).IsFolder
+            Do Until parentNode.IsFolder
                 parentNode = parentNode.Parent
                 If parentNode Is Nothing Then
                     Exit Do

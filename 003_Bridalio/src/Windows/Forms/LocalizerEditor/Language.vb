@@ -37,8 +37,8 @@ Public Class Language
             txtDebugIDs.Text = myRow.Item("LanguageID").ToString & "@" & _
                                myRow.Item("FolderID").ToString
 
-            txtName.Text = CStr(myRow.Item("Name").ToString)
-            txtColonModifier.Text = CStr(myRow.Item("ColonModifier").ToString)
+            txtName.Text = myRow.Item("Name").ToString
+            txtColonModifier.Text = myRow.Item("ColonModifier").ToString
             ' A NULL flag reads as unchecked, and AndAlso keeps CBool from ever seeing DBNull.
             chkRightToLeft.Checked = Not IsDBNull(myRow.Item("RightToLeft")) AndAlso CBool(myRow.Item("RightToLeft"))
         Next

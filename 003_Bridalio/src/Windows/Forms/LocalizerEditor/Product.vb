@@ -33,7 +33,7 @@ Public Class Product
             txtDebugIDs.Text = myRow.Item("ProductID").ToString & "@" & _
                                myRow.Item("FolderID").ToString
 
-            txtName.Text = CStr(myRow.Item("Name").ToString)
+            txtName.Text = myRow.Item("Name").ToString
         Next
 
         ' Reached only when exactly one row matched; otherwise the language list is not refreshed.

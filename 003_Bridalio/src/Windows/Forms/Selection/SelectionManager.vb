@@ -92,7 +92,7 @@ Namespace Windows.Forms.Selection
                 ' An empty string under BXDATA is only a marker. Once another program replaces the
                 ' clipboard contents, PasteFromClipboard discards both held rows.
                 System.Windows.Forms.Clipboard.SetData("BXDATA", "")
-                _copyRow = DirectCast(_grid.SelectedAndFocusedRow, Rows.FastRow)
+                _copyRow = _grid.SelectedAndFocusedRow
                 _cuttedRow = Nothing
             End If
         End Sub
@@ -103,7 +103,7 @@ Namespace Windows.Forms.Selection
         Public Sub CutToClipboard()
             If _grid.SelectedAndFocusedRow IsNot Nothing Then
                 System.Windows.Forms.Clipboard.SetData("BXDATA", "")
-                _cuttedRow = DirectCast(_grid.SelectedAndFocusedRow, Rows.FastRow)
+                _cuttedRow = _grid.SelectedAndFocusedRow
                 _copyRow = Nothing
             End If
         End Sub

@@ -22,7 +22,7 @@ Namespace Windows.Forms.Utilities
                 If Controls(i) Is Control Then
                     Dim j As Integer
                     j = i + MovePosition
-                    j = CInt(Math.Max(0, Math.Min(j, Controls.GetUpperBound(0))))
+                    j = Math.Max(0, Math.Min(j, Controls.GetUpperBound(0)))
                     If i = j Then
                         Exit For
                     End If
