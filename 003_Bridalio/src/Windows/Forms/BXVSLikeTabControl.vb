@@ -416,8 +416,7 @@ Public Class BxVSLikeTabControlDesigner
         ' clicked in the designer. Elsewhere, designer selection and dragging still apply. With no
         ' pages the rectangle is empty.
         Dim rect As Rectangle = New Rectangle(1, 4, 124, 32 * ctrl.Pages.Count)
-        Dim contained As Boolean = rect.Contains(clientPoint)
-        Return contained
+        Return rect.Contains(clientPoint)
     End Function
 
 

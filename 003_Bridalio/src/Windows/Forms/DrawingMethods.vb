@@ -37,9 +37,7 @@ Namespace Windows.Forms
 			uG = Convert.ToByte(sG + ((dG - sG) * percentage))
 			uB = Convert.ToByte(sB + ((dB - sB) * percentage))
 			uA = Convert.ToByte(sA + ((dA - sA) * percentage))
-			Dim ret As Color
-			ret = Color.FromArgb(uA, uR, uG, uB)
-			Return ret
+			Return Color.FromArgb(uA, uR, uG, uB)
 		End Function
 	End Class
 End Namespace

@@ -555,8 +555,7 @@ Namespace Windows.Forms
         ''' <remarks></remarks>
         Public Overloads Function Read(ByVal seekOffset As Long, ByVal buffer() As Byte, ByVal bufferOffset As Integer, ByVal count As Integer) As Integer
             Me.myBaseStream.Seek(seekOffset, SeekOrigin.Begin)
-            Dim erg As Integer = Me.myBaseStream.Read(buffer, bufferOffset, count)
-            Return erg
+            Return Me.myBaseStream.Read(buffer, bufferOffset, count)
         End Function
 
 #Region "Modification procedures"

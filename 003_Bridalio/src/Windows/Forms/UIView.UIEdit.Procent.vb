@@ -311,8 +311,7 @@ Public Class UIProcentualViewNormalPositioning : Inherits UIPositioningStrategy
             absoluteLineIndent = 0
         End If
 
-        Dim converted As Long = lineOffset + columnOffset - absoluteLineIndent
-        Return converted
+        Return lineOffset + columnOffset - absoluteLineIndent
     End Function
 
     Public Overrides Function OffsetToColumnLine(ByVal offset As Long) As BxTypes.BxPosition
