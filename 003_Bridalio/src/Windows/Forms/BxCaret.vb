@@ -51,10 +51,10 @@ Namespace Windows.Forms
 				' A one-pixel-wide caret is a gray vertical line from top to bottom. Any wider
 				' caret is a translucent rounded box.
 				If Bounds.Width = 1 Then
-					Dim l1 = caretBounds.Location
-					Dim l2 = l1
-					l2.Y = caretBounds.Bottom
-					e.Graphics.DrawLine(Pens.Gray, l1, l2)
+					Dim lineTop = caretBounds.Location
+					Dim lineBottom = lineTop
+					lineBottom.Y = caretBounds.Bottom
+					e.Graphics.DrawLine(Pens.Gray, lineTop, lineBottom)
 				Else
 					' The wide half-transparent white pen is drawn first, so the fill and the
 					' border then sit on top of it as a halo.

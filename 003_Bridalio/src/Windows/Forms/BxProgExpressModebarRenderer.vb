@@ -120,29 +120,29 @@ Namespace Windows.Forms
 				bounds.Width = bounds.Width + 4
 				bounds.Height = bounds.Height + 10
 
-				Dim r4 As Rectangle = bounds
+				Dim highlightBounds As Rectangle = bounds
 
 				If idx >= 0 AndAlso idx < colorArray.Count Then
-					Using selectionHiliteBrush As New LinearGradientBrush(r4, colorArray(idx).Color1, colorArray(idx).Color2, 90)
-						e.Graphics.FillRectangle(selectionHiliteBrush, r4)
+					Using selectionHiliteBrush As New LinearGradientBrush(highlightBounds, colorArray(idx).Color1, colorArray(idx).Color2, 90)
+						e.Graphics.FillRectangle(selectionHiliteBrush, highlightBounds)
 					End Using
 				End If
 
 				' Left half is solid white. The right half fades from white to transparent and
 				' starts one pixel early so no seam shows, e.g. width 28 gives 14 px halves with
 				' the fade at X+13.
-				Dim r3 As Rectangle = r4
-				r3.Width = r3.Width \ 2
-				Dim r5 As Rectangle = r3
-				r5.X = r5.X + (r3.Width - 1)
+				Dim leftHalf As Rectangle = highlightBounds
+				leftHalf.Width = leftHalf.Width \ 2
+				Dim fadeBounds As Rectangle = leftHalf
+				fadeBounds.X = fadeBounds.X + (leftHalf.Width - 1)
 
-				e.Graphics.FillRectangle(Brushes.White, r3)
-				Using source As New LinearGradientBrush(r5, Color.White, Color.Transparent, 0)
-					e.Graphics.FillRectangle(source, r5)
+				e.Graphics.FillRectangle(Brushes.White, leftHalf)
+				Using source As New LinearGradientBrush(fadeBounds, Color.White, Color.Transparent, 0)
+					e.Graphics.FillRectangle(source, fadeBounds)
 				End Using
 
-				Using hilitBrush As New LinearGradientBrush(r4, Color.FromArgb(10, 7, 110, 209), Color.Transparent, 0)
-					e.Graphics.FillRectangle(hilitBrush, r4)
+				Using hilitBrush As New LinearGradientBrush(highlightBounds, Color.FromArgb(10, 7, 110, 209), Color.Transparent, 0)
+					e.Graphics.FillRectangle(hilitBrush, highlightBounds)
 				End Using
 
 				Using gradientPen As New Pen(Color.FromArgb(200, 255, 255, 255), 1)

@@ -248,8 +248,8 @@ Namespace Windows.Forms
                     oldCaretOffset = hed.Caret.Offset
                     ' The caret is stepped before the modification runs. oldPos and oldCaretOffset
                     ' are captured before that step.
-                    Dim leftCaret As New UIEditorCaretRight(ed)
-                    leftCaret.Execute()
+                    Dim caretRight As New UIEditorCaretRight(ed)
+                    caretRight.Execute()
                     newPos = oldPos
                     newPos.Column += 1
 
@@ -277,8 +277,8 @@ Namespace Windows.Forms
                     If newByte2.Length > 0 Then
                         Dim oldPosition As BxTypes.BxPosition = car.Position
                         Dim oldCaretOffset2 As Long = hed.Caret.Offset
-                        Dim leftCaret As New UIEditorCaretRight(ed)
-                        leftCaret.Execute()
+                        Dim caretRight As New UIEditorCaretRight(ed)
+                        caretRight.Execute()
                         Dim newPos2 As BxTypes.BxPosition = oldPosition
                         newPos2.Column += 1
                         Dim mod2 As [Shared].IUndoableBxAction = hed.CreateModification(New Byte() {}, newByte2, targetAddress, "Typeing", BxHexeditorDocumentModificationType.Typeing, oldPosition, newPos2)

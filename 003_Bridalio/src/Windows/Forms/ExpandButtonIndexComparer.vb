@@ -11,11 +11,11 @@ Namespace Windows.Forms
 		Implements IComparer(Of FastRow)
 
 		Public Function Compare(ByVal x As FastRow, ByVal y As FastRow) As Integer Implements System.Collections.Generic.IComparer(Of FastRow).Compare
-			Dim l1 As Integer = x.NestedDeep
-			Dim l2 As Integer = y.NestedDeep
-			If l1 < l2 Then
+			Dim xDepth As Integer = x.NestedDeep
+			Dim yDepth As Integer = y.NestedDeep
+			If xDepth < yDepth Then
 				Return -1
-			ElseIf l1 > l2 Then
+			ElseIf xDepth > yDepth Then
 				Return 1
 			Else
 				' Rows of equal depth compare as equal, so their relative order is left to the
@@ -33,11 +33,11 @@ Namespace Windows.Forms
 		Implements IComparer(Of FastRow)
 
 		Public Function Compare(ByVal x As FastRow, ByVal y As FastRow) As Integer Implements IComparer(Of FastRow).Compare
-			Dim l1 As Integer = x.NestedDeep
-			Dim l2 As Integer = y.NestedDeep
-			If l1 > l2 Then
+			Dim xDepth As Integer = x.NestedDeep
+			Dim yDepth As Integer = y.NestedDeep
+			If xDepth > yDepth Then
 				Return -1
-			ElseIf l1 < l2 Then
+			ElseIf xDepth < yDepth Then
 				Return 1
 			Else
 				Return 0

@@ -27,28 +27,28 @@ Namespace Windows.Forms
         ''' </summary>
         Private Function Buffer2EndinessBuffer(ByVal aBuffer() As Byte, ByVal offset As Integer, ByVal length As Integer) As Byte()
             Dim bytesPerChar As Integer = myTextEditor.Hexeditor.BytesPerWord
-            Dim c1 As Integer = length Mod bytesPerChar
-            Dim missingBytes As Integer = bytesPerChar - c1
+            Dim trailingBytes As Integer = length Mod bytesPerChar
+            Dim missingBytes As Integer = bytesPerChar - trailingBytes
             Dim pad As Byte = myTextEditor.Hexeditor.Document.InitValue
             Dim item As Byte() = New Byte(length - 1) {}
-            ' With length 5 and 4 bytes per word, c1 is 1 and missingBytes is 3. That gives an
+            ' With length 5 and 4 bytes per word, trailingBytes is 1 and missingBytes is 3. That gives an
             ' 8-byte buffer whose bytes 5 to 7 are &HFF.
-            If c1 <> 0 Then
+            If trailingBytes <> 0 Then
                 item = New Byte(item.Length + missingBytes - 1) {}
             End If
             pad = &HFF
             Buffer.BlockCopy(aBuffer, offset, item, 0, length)
-            If c1 > 0 AndAlso pad <> 0 Then
-                Dim l2 As Integer = item.Length - missingBytes
-                For i As Integer = l2 To item.Length - 1
+            If trailingBytes > 0 AndAlso pad <> 0 Then
+                Dim padStart As Integer = item.Length - missingBytes
+                For i As Integer = padStart To item.Length - 1
                     item(i) = pad
                 Next
             End If
             If myTextEditor.Hexeditor.ByteOrder = [Shared].BxTypes.BxByteOrder.LittleEndian Then
                 'endianess reversing has to be done word-wise.
-                Dim l1 As Integer = item.Length - 1
-                For i1 As Integer = 0 To l1 Step bytesPerChar
-                    Array.Reverse(item, i1, bytesPerChar)
+                Dim lastIndex As Integer = item.Length - 1
+                For wordStart As Integer = 0 To lastIndex Step bytesPerChar
+                    Array.Reverse(item, wordStart, bytesPerChar)
                 Next
             End If
             Return item

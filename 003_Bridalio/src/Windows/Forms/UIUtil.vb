@@ -110,36 +110,36 @@ Namespace Windows.Forms
   Public Shared Function GetAngle(ByVal location As Point) As Double
    Dim alpha As Double
 
-   Dim a0 As Integer = location.X
-   Dim a1 As Integer = location.Y
+   Dim x As Integer = location.X
+   Dim y As Integer = location.Y
 
    ' (0,0) has no direction, so callers must exclude it.
-   If (a0 = 0 AndAlso a1 = 0) Then _
+   If (x = 0 AndAlso y = 0) Then _
     Throw New InvalidOperationException()
 
-   If (a1 = 0) Then
-    If (a0 > 0) Then
+   If (y = 0) Then
+    If (x > 0) Then
      alpha = 0
-    ElseIf (a0 < 0) Then
+    ElseIf (x < 0) Then
      alpha = Math.PI
     End If
-   ElseIf (a0 = 0) Then
-    If (a1 > 0) Then
+   ElseIf (x = 0) Then
+    If (y > 0) Then
      alpha = Math.PI/2
-    ElseIf (a1 < 0) Then
+    ElseIf (y < 0) Then
      alpha = Math.PI*3/2
     End If
    Else
-    a0 = Math.Abs(a0)
-    a1 = Math.Abs(a1)
+    x = Math.Abs(x)
+    y = Math.Abs(y)
 
     ' The quadrant comes from the signed location, and the magnitudes feed the arctangent.
     ' Example: (-3,3) is Quadrant2, so atan(3/3)+π/2 = 3π/4.
     Select Case UIUtil.GetQuadrant(location)
-     Case GdiQuadant.Quadrant1 : alpha = Math.Atan(CType(a1, Double)/CType(a0, Double))
-     Case GdiQuadant.Quadrant2 : alpha = Math.Atan(a0/a1) + Math.PI/2
-     Case GdiQuadant.Quadrant3 : alpha = Math.Atan(a1/a0) + Math.PI
-     Case GdiQuadant.Quadrant4 : alpha = Math.Atan(a0/a1) + Math.PI*3/2
+     Case GdiQuadant.Quadrant1 : alpha = Math.Atan(CType(y, Double)/CType(x, Double))
+     Case GdiQuadant.Quadrant2 : alpha = Math.Atan(x/y) + Math.PI/2
+     Case GdiQuadant.Quadrant3 : alpha = Math.Atan(y/x) + Math.PI
+     Case GdiQuadant.Quadrant4 : alpha = Math.Atan(x/y) + Math.PI*3/2
     End Select
    End If
    Return alpha
