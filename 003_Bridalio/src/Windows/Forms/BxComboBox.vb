@@ -12,9 +12,9 @@ Public Class BxComboBox
     ''' <remarks>OI! Nicht ändern!</remarks>
     <System.Diagnostics.DebuggerStepThrough()> _
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        ' 522 is WM_MOUSEWHEEL. The wheel changes the selection only while the pointer is over the
+        ' The wheel changes the selection only while the pointer is over the
         ' box. Elsewhere, or when there is no parent, the message is swallowed with result 0.
-        If (Me.Parent IsNot Nothing AndAlso Me.Bounds.Contains(Me.Parent.PointToClient(Control.MousePosition))) OrElse m.Msg <> 522 Then
+        If (Me.Parent IsNot Nothing AndAlso Me.Bounds.Contains(Me.Parent.PointToClient(Control.MousePosition))) OrElse m.Msg <> SafeNativeMethods.WindowMessage.WM_MOUSEWHEEL Then
             MyBase.WndProc(m)
         Else
             m.Result = IntPtr.Zero

@@ -19,12 +19,12 @@ Public Class BxContextMenu
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
 
 
-        ' &H7B is WM_CONTEXTMENU and &H101 is WM_KEYUP. Every message, these two included, still
+        ' Every message, these two included, still
         ' reaches the base unchanged.
         Select Case m.Msg
-            Case &H7B ' Aufruf
+            Case SafeNativeMethods.WindowMessage.WM_CONTEXTMENU ' Aufruf
                 Exit Select
-            Case &H101  ' Verlassen
+            Case SafeNativeMethods.WindowMessage.WM_KEYUP  ' Verlassen
                 Dim ID As Integer = m.WParam.ToInt32()
         End Select
         MyBase.WndProc(m)

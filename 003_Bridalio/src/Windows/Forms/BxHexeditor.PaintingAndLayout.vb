@@ -779,7 +779,7 @@ Namespace Windows.Forms
         '''   Determines whether the user has opened the context menu using the keyboard.
         ''' </summary>
         Protected Overrides Sub WndProc(ByRef m As Message)
-            If m.Msg = &H7B Then
+            If m.Msg = SafeNativeMethods.WindowMessage.WM_CONTEXTMENU Then
                 ' The low and high words of lParam are read as signed 16-bit values so that the
                 ' -1,-1 marker for a keyboard-opened menu can be detected. A mouse-opened menu
                 ' carries screen coordinates instead.
@@ -789,7 +789,7 @@ Namespace Windows.Forms
                 ContextMenuOpenedByKeyboard = (lowWord = -1 AndAlso highWord = -1)
             End If
             MyBase.WndProc(m)
-            If m.Msg = &H21 Then
+            If m.Msg = SafeNativeMethods.WindowMessage.WM_MOUSEACTIVATE Then
                 m.Result = New IntPtr(1)
             End If
         End Sub

@@ -98,7 +98,7 @@ Namespace Windows.Forms
                     Me.itmCount = i
 
                     ' Rows are rounded up: 45 items at 20 per row give 3 rows, so 60 px of height.
-                    Me.AutoScrollMinSize = New Size(ItemsPerRow * deltaSize, CInt(Math.Ceiling(CDbl(itmCount) / CDbl(ItemsPerRow)) * 20))
+                    Me.AutoScrollMinSize = New Size(ItemsPerRow * deltaSize, CInt(Math.Ceiling(CDbl(itmCount) / CDbl(ItemsPerRow)) * deltaSize))
                 End If
                 isUpdating = False
             End If

@@ -53,9 +53,9 @@ Namespace Windows.Forms
     Dim m As System.Windows.Forms.Message
     m = New System.Windows.Forms.Message()
     m.HWnd = Handle
-    m.Msg = &H318
+    m.Msg = SafeNativeMethods.WM_PRINTCLIENT
     m.WParam = e.Graphics.GetHdc()
-    m.LParam = New IntPtr(4)
+    m.LParam = New IntPtr(SafeNativeMethods.PRF_CLIENT)
     DefWndProc(m)
     e.Graphics.ReleaseHdc(m.WParam)
    End If
