@@ -114,7 +114,6 @@ Namespace Windows
 
         Private ReadOnly mMessages As New List(Of Form)
 
-        ' Closes each message box (counting them) and otherwise enters a key and presses Register.
         ' Closes each message box (counting them); otherwise enters a key and presses Register,
         ' from the message loop so that the timer keeps ticking while Register shows its messages.
         Private Sub AnswerRegistration(ByVal sender As Object, ByVal e As EventArgs)
