@@ -1296,7 +1296,7 @@ Partial Public Class StringProvider
                 End Get
             End Property
 
-            Public Shared ReadOnly Property fq() As String
+            Public Shared ReadOnly Property ProgrammerWindowHeader() As String
                 Get
                     Return GetStringByID(329, False)
                 End Get

@@ -63,7 +63,7 @@ Partial Public Class StringProvider
         ''' <summary>
         ''' Tooltip of the operator lock button.
         ''' </summary>
-        Public Shared ReadOnly Property gg() As String
+        Public Shared ReadOnly Property OperatorLockToolTip() As String
           Get
             Return GetStringByID(1948, False)
           End Get

@@ -551,11 +551,11 @@ Partial Public Class MainForm
     Public Sub LanguageChanged(ByVal sender As Object) Implements Bridalio.Localizer.ILanguageObserver.LanguageChanged
         '' Fill in all localized strings
         Me.btnOpenProject.ToolTipText = StringProvider.Strings.Files.OpenProject
-        Me.btnOperatorLock.ToolTipText = StringProvider.Strings.Security.OperatorMode.gg
+        Me.btnOperatorLock.ToolTipText = StringProvider.Strings.Security.OperatorMode.OperatorLockToolTip
         Me.OpenFileDialog.Filter = StringProvider.Strings.Chip.Common.ProgExpressProjectFile & " *.pep|*.pep"
         Me.SaveFileDialog.Filter = StringProvider.Strings.Chip.Common.ProgExpressProjectFile & " *.pep|*.pep"
         Me.DockableWindowLog.Text = StringProvider.Strings.Common.LogTextHeader
-        Me.DockableWindowProgrammer.Text = StringProvider.Strings.Programmer.fq
+        Me.DockableWindowProgrammer.Text = StringProvider.Strings.Programmer.ProgrammerWindowHeader
 
         ' Reapplied on each language change so right-to-left languages mirror the form.
         Me.RightToLeft = StringProvider.RightToLeft
