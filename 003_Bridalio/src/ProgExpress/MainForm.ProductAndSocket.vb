@@ -49,34 +49,34 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Every mode control raises this event, but only the control for the active mode may update
-    ''' the socket label. Events from the other controls leave r False and are ignored.
+    ''' the socket label. Events from the other controls leave fromActiveMode False and are ignored.
     ''' </summary>
     Private Sub SocketChanged(ByVal sender As Object, ByVal e As Bridalio.Hardware.SocketChangedEventArgs) _
         Handles UC_ProgramChip.SocketChanged, UC_CopyChip.SocketChanged, UC_ReadChip.SocketChanged, _
                 UC_ProductionMode.SocketChanged, UC_HexEditor.SocketChanged
-        Dim r As Boolean = False
+        Dim fromActiveMode As Boolean = False
         Dim pc As ProcessControl = TryCast(sender, ProcessControl)
         If pc IsNot Nothing Then
             Select Case pc.AppeareanceMode
 
                 Case Bridalio.Hardware.ProcessControlMode.ChipCopy
                     If ProgExpressMode = ProgExpressModeEnum.CopyChip Then
-                        r = True
+                        fromActiveMode = True
                     End If
 
                 Case Bridalio.Hardware.ProcessControlMode.ChipProgramming
                     If ProgExpressMode = ProgExpressModeEnum.ProgramChip Then
-                        r = True
+                        fromActiveMode = True
                     End If
 
                 Case Bridalio.Hardware.ProcessControlMode.ChipRead
                     If ProgExpressMode = ProgExpressModeEnum.ReadChip Then
-                        r = True
+                        fromActiveMode = True
                     End If
 
                 Case Bridalio.Hardware.ProcessControlMode.ProductionMode
                     If ProgExpressMode = ProgExpressModeEnum.ProductionMode Then
-                        r = True
+                        fromActiveMode = True
                     End If
 
             End Select
@@ -85,10 +85,10 @@ Partial Public Class MainForm
         ' The hex editor control is accepted by its type, and only while the hex-editor mode is
         ' active.
         If (ProgExpressMode = ProgExpressModeEnum.HexEditor And TypeOf sender Is Bridalio.Hardware.BxHexDataControl) Then
-            r = True
+            fromActiveMode = True
         End If
 
-        If r Then
+        If fromActiveMode Then
             If e.Programmer IsNot Nothing Then
                 Dim chipImage As String = ""
                 ' The previous image tag is saved before the image is replaced, so the
