@@ -192,7 +192,7 @@ Partial Public Class StringProvider
     Dim sql As String = "SELECT LanguageID FROM Languages"
     sql &= " WHERE Name LIKE '" & languageToCheck & "'"
 
-    Dim cID As Integer = CInt(mDb.GetDataInteger(sql, True))
+    Dim cID As Integer = mDb.GetDataInteger(sql, True)
 
     If cID = -1 Then ' -1 = Command Failed or no value found
       ' so store the English strings as default

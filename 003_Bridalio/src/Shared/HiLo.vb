@@ -152,7 +152,7 @@ Public Class HiLo
     ' *****************************
     <DebuggerStepThrough()> _
     Public Shared Function MakeShort(ByVal HiByte As Byte, ByVal LoByte As Byte) As Short
-        Return CShort(CShort(HiByte) << 8 Or LoByte)
+        Return CShort(HiByte) << 8 Or LoByte
     End Function
 
     ' *****************************

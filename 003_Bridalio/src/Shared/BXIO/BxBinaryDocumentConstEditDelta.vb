@@ -60,7 +60,7 @@ Friend Class BxBinaryDocumentConstEditDelta
     Private Sub SplitMeAt(ByVal deltaOffset As Long)
         If (deltaOffset < 0) Then Throw New ArgumentOutOfRangeException("deltaOffset")
 
-        Dim restLength As Long = CLng(Me.Length - deltaOffset)
+        Dim restLength As Long = Me.Length - deltaOffset
         Dim delta As BxBinaryDocumentConstEditDelta = New BxBinaryDocumentConstEditDelta(Me.Value, restLength)
 
         Me.myLength = deltaOffset
@@ -209,7 +209,7 @@ Friend Class BxBinaryDocumentConstEditDelta
         If (deltaOffset < 0 OrElse deltaOffset > Me.myLength) Then Throw New ArgumentOutOfRangeException("offsetInDelta")
         If (count < 0) Then Throw New ArgumentOutOfRangeException("count", "max says: a negatve count doen't makt any sense")
 
-        Dim bytesRemovedFromThis As Long = CLng(Math.Min(Me.myLength - deltaOffset, count))
+        Dim bytesRemovedFromThis As Long = Math.Min(Me.myLength - deltaOffset, count)
         Me.myLength -= bytesRemovedFromThis
 
         If bytesRemovedFromThis < count AndAlso Not NextDelta Is Nothing Then

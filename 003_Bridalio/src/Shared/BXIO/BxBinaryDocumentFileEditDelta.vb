@@ -339,7 +339,7 @@ Friend Class BxBinaryDocumentFileEditDelta
 
         If length <> bytesWritten Then
             'Es konnten nicht alle erforderlichen Bytes in dieses Delta geschrieben werden. Also in das nachfolgende weiterschreiben.
-            bytesWritten = CInt(bytesWritten + NextDelta.Write(0, buffer, offset + bytesWritten, length - bytesWritten))
+            bytesWritten = bytesWritten + NextDelta.Write(0, buffer, offset + bytesWritten, length - bytesWritten)
         End If
         result = bytesWritten
 

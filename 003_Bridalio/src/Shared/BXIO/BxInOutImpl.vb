@@ -851,10 +851,10 @@ Namespace [Shared].BXIO
 
             If value Then
                 'Set bit
-                _fuselist(byteindex) = CByte(_fuselist(byteindex) Or bitmasks(subindex))
+                _fuselist(byteindex) = _fuselist(byteindex) Or bitmasks(subindex)
             Else
                 'Clear bit
-                _fuselist(byteindex) = CByte(_fuselist(byteindex) And clearmasks(subindex))
+                _fuselist(byteindex) = _fuselist(byteindex) And clearmasks(subindex)
             End If
         End Sub
         ''' <summary>

@@ -241,7 +241,7 @@ Public Class BxHammingProvider
 			' when the block holds an odd number of ones. The indexes of such blocks are XORed
 			' into a.
 			If (temp = 1) Or (temp = 2) Then
-				a = a Xor CType(((_c) And &HFFFFFFFFUI), UInt32)
+				a = a Xor ((_c) And &HFFFFFFFFUI)
 				parity = (parity Xor 1UI) And &HFFFFFFFFUI
 			End If
 		Next
@@ -295,21 +295,21 @@ Public Class BxHammingProvider
 		temp = (temp << 16) Xor temp
 		temp = (temp >> 8) Xor temp
 		temp = (temp << 2) Xor temp
-		ecc = CType(ecc Or CType(((temp << 1) Xor temp) And &H800000, UInt32), UInt32)
+		ecc = ecc Or CType(((temp << 1) Xor temp) And &H800000, UInt32)
 
 		temp = (allXor And &HCCCCCCCCUI)
 		temp = (temp << 16) Xor temp
 		temp = (temp >> 8) Xor temp
 		temp = (temp << 4) Xor temp
 		temp = temp >> 2
-		ecc = CType(ecc Or CType(((temp << 1) Xor temp) And &H200000, UInt32), UInt32)
+		ecc = ecc Or CType(((temp << 1) Xor temp) And &H200000, UInt32)
 
 		temp = (allXor And &HAAAAAAAAUI)
 		temp = (temp << 16) Xor temp
 		temp = (temp >> 8) Xor temp
 		temp = (temp >> 4) Xor temp
 		temp = (temp << 2) Xor temp
-		ecc = CType(ecc Or CType((temp And &H80000UI), UInt32), UInt32)
+		ecc = ecc Or (temp And &H80000UI)
 
 		'
 		' und zu guter Letzt noch die Daten für das Spare-Bereich aufbereiten

@@ -52,9 +52,9 @@ Public Class EPT1CRC16HashProvider
 					End If
 				End If
 
-				Dim data As UInt16 = CUShort(CUShort(_CRC16 << 8) Or (array(StartCounter + i)))
+				Dim data As UInt16 = (_CRC16 << 8) Or (array(StartCounter + i))
 				_CRC16 = (_CRC16 >> 8)
-				_CRC16 = CUShort(data Xor _Table(_CRC16))
+				_CRC16 = data Xor _Table(_CRC16)
 			Next i
 
 
@@ -114,7 +114,7 @@ Public Class EPT1CRC16HashProvider
 			Dim data As UInt16 = CType(i << 8, UInt16)
 			For bit As Integer = 0 To 7
 				If (data And &H8000US) <> 0 Then
-					data = CUShort(CUShort(data << 1) Xor Polynomial)
+					data = (data << 1) Xor Polynomial
 				Else
 					data <<= 1
 				End If
