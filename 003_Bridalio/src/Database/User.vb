@@ -52,8 +52,7 @@ Namespace Database
 
     	Public Function GetUserName() As String
     	    Dim str1 As String = WindowsIdentity.GetCurrent.Name
-    	    Dim str2 As String = str1.Substring(str1.LastIndexOf("\", StringComparison.Ordinal) + 1)
-    	    Return str2
+    	    Return str1.Substring(str1.LastIndexOf("\", StringComparison.Ordinal) + 1)
     	End Function
 	End Class
 End Namespace

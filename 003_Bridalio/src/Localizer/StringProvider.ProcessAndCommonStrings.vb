@@ -26,8 +26,7 @@ Partial Public Class StringProvider
 					End Property
 					Public Shared ReadOnly Property ProgrammerJobDoingStringVerifyChipOptions() As String
 						Get
-							Dim b As String = StringProvider.GetStringByID(1884, False)
-							Return b
+							Return StringProvider.GetStringByID(1884, False)
 						End Get
 					End Property
 				End Class
@@ -42,26 +41,22 @@ Partial Public Class StringProvider
 					''' </summary>
 					Public Shared ReadOnly Property PinConnectError1() As String
 						Get
-							Dim b As String = StringProvider.GetStringByID(1467, False)
-							Return b
+							Return StringProvider.GetStringByID(1467, False)
 						End Get
 					End Property
 					Public Shared ReadOnly Property PinConnectError2() As String
 						Get
-							Dim b As String = StringProvider.GetStringByID(1468, False)
-							Return b
+							Return StringProvider.GetStringByID(1468, False)
 						End Get
 					End Property
 					Public Shared ReadOnly Property PinConnectError3() As String
 						Get
-							Dim b As String = StringProvider.GetStringByID(1469, False)
-							Return b
+							Return StringProvider.GetStringByID(1469, False)
 						End Get
 					End Property
 					Public Shared ReadOnly Property PinContactErrorsTitle() As String
 						Get
-							Dim b As String = StringProvider.GetStringByID(1470, False)
-							Return b
+							Return StringProvider.GetStringByID(1470, False)
 						End Get
 					End Property
 				End Class
@@ -74,80 +69,67 @@ Partial Public Class StringProvider
 			Public Class Process
 				Public Shared ReadOnly Property StopCurrentJob() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(202, False)
-						Return b
+						Return StringProvider.GetStringByID(202, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property WaitForChipInserted() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(219, False)
-						Return b
+						Return StringProvider.GetStringByID(219, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property WaitForChipRemoved() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(220, False)
-						Return b
+						Return StringProvider.GetStringByID(220, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property InsertDestinationChip() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(257, False)
-						Return b
+						Return StringProvider.GetStringByID(257, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property PleaseChooseAChip() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(268, False)
-						Return b
+						Return StringProvider.GetStringByID(268, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property ProcessFailed() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(275, False)
-						Return b
+						Return StringProvider.GetStringByID(275, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property ProcessFinished() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(276, False)
-						Return b
+						Return StringProvider.GetStringByID(276, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property ProcessStopped() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(277, False)
-						Return b
+						Return StringProvider.GetStringByID(277, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property SourceLongerChip() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(289, False)
-						Return b
+						Return StringProvider.GetStringByID(289, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property StartProcessAt() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(290, False)
-						Return b
+						Return StringProvider.GetStringByID(290, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property InvalidProcessStep() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1174, False)
-						Return b
+						Return StringProvider.GetStringByID(1174, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property SpecifyDetailForEachProgrammer() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1176, False)
-						Return b
+						Return StringProvider.GetStringByID(1176, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property StartProcess() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1201, False)
-						Return b
+						Return StringProvider.GetStringByID(1201, False)
 					End Get
 				End Property
 				''' <summary>
@@ -158,26 +140,22 @@ Partial Public Class StringProvider
 				''' </summary>
 				Public Shared ReadOnly Property StartCopyProcess() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1231, False)
-						Return b
+						Return StringProvider.GetStringByID(1231, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property StartProgramProcess() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1232, False)
-						Return b
+						Return StringProvider.GetStringByID(1232, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property StartReadProcess() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1233, False)
-						Return b
+						Return StringProvider.GetStringByID(1233, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property StartProductionProcess() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1234, False)
-						Return b
+						Return StringProvider.GetStringByID(1234, False)
 					End Get
 				End Property
 				''' <summary>
@@ -186,68 +164,57 @@ Partial Public Class StringProvider
 				''' </summary>
 				Public Shared ReadOnly Property DescriptionProgramChip() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1235, False)
-						Return b
+						Return StringProvider.GetStringByID(1235, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property DescriptionCopyChip() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1236, False)
-						Return b
+						Return StringProvider.GetStringByID(1236, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property DescriptionReadChip() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1237, False)
-						Return b
+						Return StringProvider.GetStringByID(1237, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property DescriptionChipProduction() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1238, False)
-						Return b
+						Return StringProvider.GetStringByID(1238, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property DescriptionHexEditor() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1239, False)
-						Return b
+						Return StringProvider.GetStringByID(1239, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property DescriptionSoftwareOptions() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1240, False)
-						Return b
+						Return StringProvider.GetStringByID(1240, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property PleaseChooseAChipBeforeChipOptions() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1528, False)
-						Return b
+						Return StringProvider.GetStringByID(1528, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property PleaseChooseAFileBeforeChipOptions() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1551, False)
-						Return b
+						Return StringProvider.GetStringByID(1551, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property PleaseOpenHexEditorBeforeChipOptions() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1552, False)
-						Return b
+						Return StringProvider.GetStringByID(1552, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property ChipSpecialMemoryOptions() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1553, False)
-						Return b
+						Return StringProvider.GetStringByID(1553, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property SaveChipOptionsIntoFile() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1554, False)
-						Return b
+						Return StringProvider.GetStringByID(1554, False)
 					End Get
 				End Property
 				''' <summary>
@@ -256,32 +223,27 @@ Partial Public Class StringProvider
 				''' </summary>
 				Public Shared ReadOnly Property StopReadProcess() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1774, False)
-						Return b
+						Return StringProvider.GetStringByID(1774, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property StopProductionProcess() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1775, False)
-						Return b
+						Return StringProvider.GetStringByID(1775, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property StopProgramProcess() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1776, False)
-						Return b
+						Return StringProvider.GetStringByID(1776, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property StopCopyProcess() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1777, False)
-						Return b
+						Return StringProvider.GetStringByID(1777, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property NandBlockCountOptimizeProposal() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1873, False)
-						Return b
+						Return StringProvider.GetStringByID(1873, False)
 					End Get
 				End Property
 			End Class
@@ -292,20 +254,17 @@ Partial Public Class StringProvider
 			Public Class Production
 				Public Shared ReadOnly Property ChooseChipOptionsSeparately() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1191, False)
-						Return b
+						Return StringProvider.GetStringByID(1191, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property ChooseFileSeparately() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1192, False)
-						Return b
+						Return StringProvider.GetStringByID(1192, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property ChooseChipSeparately() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1193, False)
-						Return b
+						Return StringProvider.GetStringByID(1193, False)
 					End Get
 				End Property
 			End Class
@@ -316,26 +275,22 @@ Partial Public Class StringProvider
 			Public Class Errors
 				Public Shared ReadOnly Property InvalidBlocksInRequiredValidArea() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1787, False)
-						Return b
+						Return StringProvider.GetStringByID(1787, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property TooManyInvalidBlocksInDevice() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1788, False)
-						Return b
+						Return StringProvider.GetStringByID(1788, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property TooManyInvalidBlocksInUserArea() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1789, False)
-						Return b
+						Return StringProvider.GetStringByID(1789, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property InvalidBlockFound() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1790, False)
-						Return b
+						Return StringProvider.GetStringByID(1790, False)
 					End Get
 				End Property
 				''' <summary>
@@ -345,14 +300,12 @@ Partial Public Class StringProvider
 				''' </summary>
 				Public Shared ReadOnly Property TotalInvalidBlockFoundPlural() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1791, False)
-						Return b
+						Return StringProvider.GetStringByID(1791, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property UncorrectableEccErrors() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1792, False)
-						Return b
+						Return StringProvider.GetStringByID(1792, False)
 					End Get
 				End Property
 				''' <summary>
@@ -361,8 +314,7 @@ Partial Public Class StringProvider
 				''' </summary>
 				Public Shared ReadOnly Property TotalInvalidBlockFoundSingular() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1806, False)
-						Return b
+						Return StringProvider.GetStringByID(1806, False)
 					End Get
 				End Property
 				''' <summary>
@@ -373,26 +325,22 @@ Partial Public Class StringProvider
 				''' </summary>
 				Public Shared ReadOnly Property FixedBitErrorAt() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1807, False)
-						Return b
+						Return StringProvider.GetStringByID(1807, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property FixedBitErrorChipValue() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1808, False)
-						Return b
+						Return StringProvider.GetStringByID(1808, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property EccErrorAt() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1809, False)
-						Return b
+						Return StringProvider.GetStringByID(1809, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property FixedBitErrorCorrectedTo() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1810, False)
-						Return b
+						Return StringProvider.GetStringByID(1810, False)
 					End Get
 				End Property
 				''' <summary>
@@ -401,8 +349,7 @@ Partial Public Class StringProvider
 				''' </summary>
 				Public Shared ReadOnly Property UncorrectableEccErrorFoundAt() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1811, False)
-						Return b
+						Return StringProvider.GetStringByID(1811, False)
 					End Get
 				End Property
 				''' <summary>
@@ -411,14 +358,12 @@ Partial Public Class StringProvider
 				''' </summary>
 				Public Shared ReadOnly Property ISPSupplyVoltageTestFailed() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1871, False)
-						Return b
+						Return StringProvider.GetStringByID(1871, False)
 					End Get
 				End Property
 				Public Shared ReadOnly Property PinVoltage() As String
 					Get
-						Dim b As String = StringProvider.GetStringByID(1872, False)
-						Return b
+						Return StringProvider.GetStringByID(1872, False)
 					End Get
 				End Property
 			End Class
@@ -432,26 +377,22 @@ Partial Public Class StringProvider
 		Public Class Common
 			Public Shared ReadOnly Property CurrentPosition() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(47, False)
-					Return b
+					Return StringProvider.GetStringByID(47, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Advanced() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(49, False)
-					Return b
+					Return StringProvider.GetStringByID(49, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property AllRightsReserved() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(52, False)
-					Return b
+					Return StringProvider.GetStringByID(52, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Close() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(81, False)
-					Return b
+					Return StringProvider.GetStringByID(81, False)
 				End Get
 			End Property
 			''' <summary>
@@ -460,80 +401,67 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property Cursor() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(87, False)
-					Return b
+					Return StringProvider.GetStringByID(87, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property DataHandling() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(89, False)
-					Return b
+					Return StringProvider.GetStringByID(89, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property General() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(106, False)
-					Return b
+					Return StringProvider.GetStringByID(106, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property LogTextHeader() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(126, False)
-					Return b
+					Return StringProvider.GetStringByID(126, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Messages() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(128, False)
-					Return b
+					Return StringProvider.GetStringByID(128, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property OK() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(148, False)
-					Return b
+					Return StringProvider.GetStringByID(148, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Project() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(165, False)
-					Return b
+					Return StringProvider.GetStringByID(165, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property ProtectedByLaws() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(167, False)
-					Return b
+					Return StringProvider.GetStringByID(167, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property SeparateBytes() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(189, False)
-					Return b
+					Return StringProvider.GetStringByID(189, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Bytes() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(226, False)
-					Return b
+					Return StringProvider.GetStringByID(226, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Fail() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(251, False)
-					Return b
+					Return StringProvider.GetStringByID(251, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Information() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(256, False)
-					Return b
+					Return StringProvider.GetStringByID(256, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Ready() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(281, False)
-					Return b
+					Return StringProvider.GetStringByID(281, False)
 				End Get
 			End Property
 			''' <summary>
@@ -542,20 +470,17 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property EmptyString() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(301, False)
-					Return b
+					Return StringProvider.GetStringByID(301, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Abort() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(303, False)
-					Return b
+					Return StringProvider.GetStringByID(303, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Choose() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(311, False)
-					Return b
+					Return StringProvider.GetStringByID(311, False)
 				End Get
 			End Property
 			''' <summary>
@@ -564,8 +489,7 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property Byte_() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(491, False)
-					Return b
+					Return StringProvider.GetStringByID(491, False)
 				End Get
 			End Property
 			''' <summary>
@@ -573,32 +497,27 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property Failed() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(520, False)
-					Return b
+					Return StringProvider.GetStringByID(520, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Success() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(524, False)
-					Return b
+					Return StringProvider.GetStringByID(524, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Back() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(542, False)
-					Return b
+					Return StringProvider.GetStringByID(542, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Cancel() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(544, False)
-					Return b
+					Return StringProvider.GetStringByID(544, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Finish() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(546, False)
-					Return b
+					Return StringProvider.GetStringByID(546, False)
 				End Get
 			End Property
 			''' <summary>
@@ -608,50 +527,42 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property [Next]() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(553, False)
-					Return b
+					Return StringProvider.GetStringByID(553, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property HelloWorld() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(562, False)
-					Return b
+					Return StringProvider.GetStringByID(562, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Config() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(579, False)
-					Return b
+					Return StringProvider.GetStringByID(579, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Data() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(584, False)
-					Return b
+					Return StringProvider.GetStringByID(584, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Enabled() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(592, False)
-					Return b
+					Return StringProvider.GetStringByID(592, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property No() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(620, False)
-					Return b
+					Return StringProvider.GetStringByID(620, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Off() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(621, False)
-					Return b
+					Return StringProvider.GetStringByID(621, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Unused() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(622, False)
-					Return b
+					Return StringProvider.GetStringByID(622, False)
 				End Get
 			End Property
 			''' <summary>
@@ -660,8 +571,7 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property [On]() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(623, False)
-					Return b
+					Return StringProvider.GetStringByID(623, False)
 				End Get
 			End Property
 			''' <summary>
@@ -670,32 +580,27 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property Informations() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(638, False)
-					Return b
+					Return StringProvider.GetStringByID(638, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Yes() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(659, False)
-					Return b
+					Return StringProvider.GetStringByID(659, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Additional() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(723, False)
-					Return b
+					Return StringProvider.GetStringByID(723, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Apply() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(727, False)
-					Return b
+					Return StringProvider.GetStringByID(727, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Automatic() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(728, False)
-					Return b
+					Return StringProvider.GetStringByID(728, False)
 				End Get
 			End Property
 			''' <summary>
@@ -704,14 +609,12 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property [Exit]() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(758, False)
-					Return b
+					Return StringProvider.GetStringByID(758, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Start() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(831, False)
-					Return b
+					Return StringProvider.GetStringByID(831, False)
 				End Get
 			End Property
 			''' <summary>
@@ -720,74 +623,62 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property [Stop]() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(834, False)
-					Return b
+					Return StringProvider.GetStringByID(834, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Examples() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(860, False)
-					Return b
+					Return StringProvider.GetStringByID(860, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Initializing() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(863, False)
-					Return b
+					Return StringProvider.GetStringByID(863, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Address() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(948, False)
-					Return b
+					Return StringProvider.GetStringByID(948, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property DoNotShowThisPageAgain() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(960, False)
-					Return b
+					Return StringProvider.GetStringByID(960, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property EnterName() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(962, False)
-					Return b
+					Return StringProvider.GetStringByID(962, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Use() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1001, False)
-					Return b
+					Return StringProvider.GetStringByID(1001, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Value() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1002, False)
-					Return b
+					Return StringProvider.GetStringByID(1002, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Add() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1036, False)
-					Return b
+					Return StringProvider.GetStringByID(1036, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Column() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1044, False)
-					Return b
+					Return StringProvider.GetStringByID(1044, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Constant() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1048, False)
-					Return b
+					Return StringProvider.GetStringByID(1048, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Description() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1054, False)
-					Return b
+					Return StringProvider.GetStringByID(1054, False)
 				End Get
 			End Property
 			''' <summary>
@@ -796,32 +687,27 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property [False]() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1062, False)
-					Return b
+					Return StringProvider.GetStringByID(1062, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Length() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1076, False)
-					Return b
+					Return StringProvider.GetStringByID(1076, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Line() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1082, False)
-					Return b
+					Return StringProvider.GetStringByID(1082, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Name() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1093, False)
-					Return b
+					Return StringProvider.GetStringByID(1093, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property None() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1095, False)
-					Return b
+					Return StringProvider.GetStringByID(1095, False)
 				End Get
 			End Property
 			''' <summary>
@@ -830,38 +716,32 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property [True]() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1129, False)
-					Return b
+					Return StringProvider.GetStringByID(1129, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Custom() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1141, False)
-					Return b
+					Return StringProvider.GetStringByID(1141, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Text() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1151, False)
-					Return b
+					Return StringProvider.GetStringByID(1151, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Clear() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1178, False)
-					Return b
+					Return StringProvider.GetStringByID(1178, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Other() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1202, False)
-					Return b
+					Return StringProvider.GetStringByID(1202, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Inactive() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1203, False)
-					Return b
+					Return StringProvider.GetStringByID(1203, False)
 				End Get
 			End Property
 			''' <summary>
@@ -869,38 +749,32 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property Example() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1211, False)
-					Return b
+					Return StringProvider.GetStringByID(1211, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Complete() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1213, False)
-					Return b
+					Return StringProvider.GetStringByID(1213, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property WhatDoYouWantToDo() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1242, False)
-					Return b
+					Return StringProvider.GetStringByID(1242, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property AutoIdentify() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1243, False)
-					Return b
+					Return StringProvider.GetStringByID(1243, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Ascending() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1244, False)
-					Return b
+					Return StringProvider.GetStringByID(1244, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Descending() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1245, False)
-					Return b
+					Return StringProvider.GetStringByID(1245, False)
 				End Get
 			End Property
 			''' <summary>
@@ -909,20 +783,17 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property nosorting() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1248, False)
-					Return b
+					Return StringProvider.GetStringByID(1248, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Retry() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1249, False)
-					Return b
+					Return StringProvider.GetStringByID(1249, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Ignore() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1250, False)
-					Return b
+					Return StringProvider.GetStringByID(1250, False)
 				End Get
 			End Property
 			''' <summary>
@@ -931,14 +802,12 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property RememberAnswerForThisFile() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1281, False)
-					Return b
+					Return StringProvider.GetStringByID(1281, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property RememberAnswer() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1282, False)
-					Return b
+					Return StringProvider.GetStringByID(1282, False)
 				End Get
 			End Property
 			''' <summary>
@@ -947,14 +816,12 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property DontShowThisDialogAgain() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1284, False)
-					Return b
+					Return StringProvider.GetStringByID(1284, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property ErrorSendDetailsToBridalio() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1295, False)
-					Return b
+					Return StringProvider.GetStringByID(1295, False)
 				End Get
 			End Property
 			''' <summary>
@@ -962,32 +829,27 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property [To]() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1297, False)
-					Return b
+					Return StringProvider.GetStringByID(1297, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property LeftSide() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1308, False)
-					Return b
+					Return StringProvider.GetStringByID(1308, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property RightSide() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1311, False)
-					Return b
+					Return StringProvider.GetStringByID(1311, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Increase() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1322, False)
-					Return b
+					Return StringProvider.GetStringByID(1322, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Decrease() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1323, False)
-					Return b
+					Return StringProvider.GetStringByID(1323, False)
 				End Get
 			End Property
 			''' <summary>
@@ -996,26 +858,22 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property Environment() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1342, False)
-					Return b
+					Return StringProvider.GetStringByID(1342, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property AsDefault() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1398, False)
-					Return b
+					Return StringProvider.GetStringByID(1398, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Remove() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1399, False)
-					Return b
+					Return StringProvider.GetStringByID(1399, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property MenuContents() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1412, False)
-					Return b
+					Return StringProvider.GetStringByID(1412, False)
 				End Get
 			End Property
 			''' <summary>
@@ -1024,26 +882,22 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property Titel() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1415, False)
-					Return b
+					Return StringProvider.GetStringByID(1415, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Command() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1416, False)
-					Return b
+					Return StringProvider.GetStringByID(1416, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Arguments() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1417, False)
-					Return b
+					Return StringProvider.GetStringByID(1417, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property ExternalTools() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1422, False)
-					Return b
+					Return StringProvider.GetStringByID(1422, False)
 				End Get
 			End Property
 			''' <summary>
@@ -1053,20 +907,17 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property Edit() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1425, False)
-					Return b
+					Return StringProvider.GetStringByID(1425, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property CommandLine() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1433, False)
-					Return b
+					Return StringProvider.GetStringByID(1433, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Documents() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1450, False)
-					Return b
+					Return StringProvider.GetStringByID(1450, False)
 				End Get
 			End Property
 			''' <summary>
@@ -1075,8 +926,7 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property [Type]() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1465, False)
-					Return b
+					Return StringProvider.GetStringByID(1465, False)
 				End Get
 			End Property
 			''' <summary>
@@ -1085,164 +935,137 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property [Date]() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1494, False)
-					Return b
+					Return StringProvider.GetStringByID(1494, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Action() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1496, False)
-					Return b
+					Return StringProvider.GetStringByID(1496, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property DoNotAskAgain() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1504, False)
-					Return b
+					Return StringProvider.GetStringByID(1504, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property OpenLocalApplicationDataFolder() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1516, False)
-					Return b
+					Return StringProvider.GetStringByID(1516, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property ProjectWebsite() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1527, False)
-					Return b
+					Return StringProvider.GetStringByID(1527, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Quantity() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1542, False)
-					Return b
+					Return StringProvider.GetStringByID(1542, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Timeout() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1563, False)
-					Return b
+					Return StringProvider.GetStringByID(1563, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property ExcludeText() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1564, False)
-					Return b
+					Return StringProvider.GetStringByID(1564, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Keyboard() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1576, False)
-					Return b
+					Return StringProvider.GetStringByID(1576, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Key() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1577, False)
-					Return b
+					Return StringProvider.GetStringByID(1577, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Width() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1588, False)
-					Return b
+					Return StringProvider.GetStringByID(1588, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Height() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1589, False)
-					Return b
+					Return StringProvider.GetStringByID(1589, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property CountDown() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1608, False)
-					Return b
+					Return StringProvider.GetStringByID(1608, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Internal() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1691, False)
-					Return b
+					Return StringProvider.GetStringByID(1691, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property AddOns() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1737, False)
-					Return b
+					Return StringProvider.GetStringByID(1737, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Active() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1738, False)
-					Return b
+					Return StringProvider.GetStringByID(1738, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Calculating() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1767, False)
-					Return b
+					Return StringProvider.GetStringByID(1767, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Properties() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1820, False)
-					Return b
+					Return StringProvider.GetStringByID(1820, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Unknown() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1827, False)
-					Return b
+					Return StringProvider.GetStringByID(1827, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property FurtherInformation() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1829, False)
-					Return b
+					Return StringProvider.GetStringByID(1829, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property ShowFurtherInformation() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1830, False)
-					Return b
+					Return StringProvider.GetStringByID(1830, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property HideFurtherInformation() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1831, False)
-					Return b
+					Return StringProvider.GetStringByID(1831, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property ResetToDefault() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1838, False)
-					Return b
+					Return StringProvider.GetStringByID(1838, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property ComingSoon() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1877, False)
-					Return b
+					Return StringProvider.GetStringByID(1877, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property ExitApplication() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1887, False)
-					Return b
+					Return StringProvider.GetStringByID(1887, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Software() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1916, False)
-					Return b
+					Return StringProvider.GetStringByID(1916, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property PleaseWait() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1942, False)
-					Return b
+					Return StringProvider.GetStringByID(1942, False)
 				End Get
 			End Property
 		End Class
@@ -1253,188 +1076,157 @@ Partial Public Class StringProvider
 		Public Class Edit
 			Public Shared ReadOnly Property Copy() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(84, False)
-					Return b
+					Return StringProvider.GetStringByID(84, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property CopySelection() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(85, False)
-					Return b
+					Return StringProvider.GetStringByID(85, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Cut() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(88, False)
-					Return b
+					Return StringProvider.GetStringByID(88, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Delete() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(94, False)
-					Return b
+					Return StringProvider.GetStringByID(94, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property EditSelection() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(96, False)
-					Return b
+					Return StringProvider.GetStringByID(96, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property FillSelection() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(101, False)
-					Return b
+					Return StringProvider.GetStringByID(101, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property FillUnusedBytesWith() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(102, False)
-					Return b
+					Return StringProvider.GetStringByID(102, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property IncreaseDecreaseValues() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(114, False)
-					Return b
+					Return StringProvider.GetStringByID(114, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Paste() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(156, False)
-					Return b
+					Return StringProvider.GetStringByID(156, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Redo() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(169, False)
-					Return b
+					Return StringProvider.GetStringByID(169, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Refresh() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(170, False)
-					Return b
+					Return StringProvider.GetStringByID(170, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property SetToValue() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(196, False)
-					Return b
+					Return StringProvider.GetStringByID(196, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property SwapData() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(203, False)
-					Return b
+					Return StringProvider.GetStringByID(203, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property SwapDataBlocks() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(204, False)
-					Return b
+					Return StringProvider.GetStringByID(204, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Undo() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(208, False)
-					Return b
+					Return StringProvider.GetStringByID(208, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Insert() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(468, False)
-					Return b
+					Return StringProvider.GetStringByID(468, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property CurrentSelection() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(474, False)
-					Return b
+					Return StringProvider.GetStringByID(474, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property CommentOutSelectedLines() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(743, False)
-					Return b
+					Return StringProvider.GetStringByID(743, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Rename() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(813, False)
-					Return b
+					Return StringProvider.GetStringByID(813, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property UncommentSelectedLines() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(842, False)
-					Return b
+					Return StringProvider.GetStringByID(842, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property EditValue() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1254, False)
-					Return b
+					Return StringProvider.GetStringByID(1254, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property SynchronizeEditorScrolling() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1296, False)
-					Return b
+					Return StringProvider.GetStringByID(1296, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property CollapseAllOutlining() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1301, False)
-					Return b
+					Return StringProvider.GetStringByID(1301, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property ExpandAllOutlining() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1302, False)
-					Return b
+					Return StringProvider.GetStringByID(1302, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Outlining() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1303, False)
-					Return b
+					Return StringProvider.GetStringByID(1303, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property MoveUp() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1413, False)
-					Return b
+					Return StringProvider.GetStringByID(1413, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property MoveDown() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1414, False)
-					Return b
+					Return StringProvider.GetStringByID(1414, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property CopyPathToClipboard() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1439, False)
-					Return b
+					Return StringProvider.GetStringByID(1439, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property InsertReplace() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1543, False)
-					Return b
+					Return StringProvider.GetStringByID(1543, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property InsertInto() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1544, False)
-					Return b
+					Return StringProvider.GetStringByID(1544, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property EditDataSource() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1623, False)
-					Return b
+					Return StringProvider.GetStringByID(1623, False)
 				End Get
 			End Property
 			''' <summary>
@@ -1443,38 +1235,32 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property EditDataSourceCurrent() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1624, False)
-					Return b
+					Return StringProvider.GetStringByID(1624, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property EditDataSourceOriginal() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1625, False)
-					Return b
+					Return StringProvider.GetStringByID(1625, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property EditType() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1626, False)
-					Return b
+					Return StringProvider.GetStringByID(1626, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property EditByValue() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1627, False)
-					Return b
+					Return StringProvider.GetStringByID(1627, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property EditByPercent() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1628, False)
-					Return b
+					Return StringProvider.GetStringByID(1628, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property CopyChecksumToClipboard() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1754, False)
-					Return b
+					Return StringProvider.GetStringByID(1754, False)
 				End Get
 			End Property
 			''' <summary>
@@ -1482,8 +1268,7 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property CopyFormated() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1784, False)
-					Return b
+					Return StringProvider.GetStringByID(1784, False)
 				End Get
 			End Property
 		End Class
@@ -1494,14 +1279,12 @@ Partial Public Class StringProvider
 		Public Class Options
 			Public Shared ReadOnly Property AdjustOptions() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(48, False)
-					Return b
+					Return StringProvider.GetStringByID(48, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property SoftwareOptions() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(137, False)
-					Return b
+					Return StringProvider.GetStringByID(137, False)
 				End Get
 			End Property
 			''' <summary>
@@ -1509,26 +1292,22 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property fp() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(154, False)
-					Return b
+					Return StringProvider.GetStringByID(154, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property AdditionalOptions() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(902, False)
-					Return b
+					Return StringProvider.GetStringByID(902, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property FontsAndColors() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1495, False)
-					Return b
+					Return StringProvider.GetStringByID(1495, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Shortcuts() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(1537, False)
-					Return b
+					Return StringProvider.GetStringByID(1537, False)
 				End Get
 			End Property
 		End Class
@@ -1538,86 +1317,72 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property AutoLoadLastProject() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(55, False)
-					Return b
+					Return StringProvider.GetStringByID(55, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property AutoLoadLastSettings() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(56, False)
-					Return b
+					Return StringProvider.GetStringByID(56, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property AutoLoadProject() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(57, False)
-					Return b
+					Return StringProvider.GetStringByID(57, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property AutoSaveProjectFile() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(58, False)
-					Return b
+					Return StringProvider.GetStringByID(58, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Browse() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(63, False)
-					Return b
+					Return StringProvider.GetStringByID(63, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property CompareEditorWithFile() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(82, False)
-					Return b
+					Return StringProvider.GetStringByID(82, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property ErrorLoadingProject() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(99, False)
-					Return b
+					Return StringProvider.GetStringByID(99, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property ImportFile() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(112, False)
-					Return b
+					Return StringProvider.GetStringByID(112, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property LoadFileIntoBuffer() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(121, False)
-					Return b
+					Return StringProvider.GetStringByID(121, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property OpenFile() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(149, False)
-					Return b
+					Return StringProvider.GetStringByID(149, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property OpenProject() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(152, False)
-					Return b
+					Return StringProvider.GetStringByID(152, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property Save() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(176, False)
-					Return b
+					Return StringProvider.GetStringByID(176, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property SaveProject() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(177, False)
-					Return b
+					Return StringProvider.GetStringByID(177, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property SaveToFile() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(178, False)
-					Return b
+					Return StringProvider.GetStringByID(178, False)
 				End Get
 			End Property
 			''' <summary>
@@ -1626,14 +1391,12 @@ Partial Public Class StringProvider
 			''' </summary>
 			Public Shared ReadOnly Property FileAndEditorEqual() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(252, False)
-					Return b
+					Return StringProvider.GetStringByID(252, False)
 				End Get
 			End Property
 			Public Shared ReadOnly Property FileAndEditorNotEqual() As String
 				Get
-					Dim b As String = StringProvider.GetStringByID(253, False)
-					Return b
+					Return StringProvider.GetStringByID(253, False)
 				End Get
 			End Property
 		End Class

@@ -207,9 +207,7 @@ Partial Public Class StringProvider
 
     ' The modifier is a composite format string with {0} standing for the text. A modifier of
     ' "{0}:" would turn "Size" into "Size:".
-    Dim strColonModifier As String = mDb.GetDataString(sql, True)
-
-    Return strColonModifier
+    Return mDb.GetDataString(sql, True)
   End Function
 
 
@@ -282,8 +280,7 @@ Partial Public Class StringProvider
   ''' </summary>
   Public Shared Function GetStringNameByID(ByVal aStringID As Integer) As String
     Dim sql As String = "SELECT Strings.Name" & vbNewLine & "FROM Strings" & vbNewLine & "WHERE Strings.StringID = " & aStringID
-    Dim Value As String = mDb.GetDataString(sql, True)
-    Return Value
+    Return mDb.GetDataString(sql, True)
   End Function
 
   Public Shared Function GetStringByID(ByVal StringID As Integer, ByVal WithColon As Boolean) As String

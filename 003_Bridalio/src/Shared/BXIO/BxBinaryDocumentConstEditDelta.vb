@@ -307,8 +307,7 @@ Friend Class BxBinaryDocumentConstEditDelta
             newDelta.InsertAfter(Me)
         End If
 
-        Dim result As Long = newDelta.Length
-        Return result
+        Return newDelta.Length
     End Function
 
     ''' <summary>

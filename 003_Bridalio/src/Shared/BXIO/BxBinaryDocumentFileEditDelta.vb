@@ -389,8 +389,7 @@ Friend Class BxBinaryDocumentFileEditDelta
             newDelta.InsertAfter(Me)
         End If
 
-        Dim result As Long = newDelta.Length
-        Return result
+        Return newDelta.Length
     End Function
 
     Public Overrides Function Clone(aDeltaIndex As Long, aLength As Long) As BxBinaryDocumentDelta
@@ -399,8 +398,7 @@ Friend Class BxBinaryDocumentFileEditDelta
         ' A short copy throws instead of returning a partial clone.
         If BxFileIO.CopyFile(Me._fileinfo.FullName, aDeltaIndex, newFilePath, 0, aLength) <> aLength Then Throw New IO.IOException("Unable to clone FileEditDelta")
 
-        Dim result As BxBinaryDocumentFileEditDelta = New BxBinaryDocumentFileEditDelta(newFilePath)
-        Return result
+        Return New BxBinaryDocumentFileEditDelta(newFilePath)
 
     End Function
 
