@@ -65,7 +65,7 @@ Namespace [Shared].BXIO
       Dim fi As FileInfo = New FileInfo(aFilePath)
       Dim i As Integer
       ' Detectors run in chain order, and the first nonzero result wins.
-      While (i < checkerCollection.Count) AndAlso (resultFormat = 0)
+      While (i < checkerCollection.Count) AndAlso (resultFormat = HexFileFormat.Unknown)
         resultFormat = checkerCollection(i).CheckBuffer(fi, buffer, offset, length)
         i += 1
       End While
