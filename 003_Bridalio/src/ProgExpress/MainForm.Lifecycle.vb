@@ -639,7 +639,7 @@ Partial Public Class MainForm
         End If
 
     End Sub
-    Private Sub BxToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirmwareUpdateButton.Click
+    Private Sub FirmwareUpdateButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirmwareUpdateButton.Click
         ' Blocked while the operator lock is active.
         If OperatorLock Then BxMsgBox.ShowDialog(StringProvider.Strings.Security.OperatorMode.ErrorOperatorModeIsOn) : Exit Sub
         BXProgrammer.RunFirmwareUpdateDialog()
@@ -743,7 +743,7 @@ Partial Public Class MainForm
         DockableWindowProgrammer.StringID = 329
     End Sub
 
-    Private Sub BxWindowsFormsToolbar1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles TopToolbar.Paint
+    Private Sub TopToolbar_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles TopToolbar.Paint
         Dim ProgExpressLogo As Image = My.Resources.ProgExpressLogo
         Dim spaceX As Integer = 4
 
