@@ -159,14 +159,10 @@ namespace Bridalio.Splash
                         {
                             var processId = int.Parse(fileName);
                             var process = Process.GetProcessById(processId);
-                            // Locks whose process has exited, is another program, or started after
-                            // the lock was written are removed. Under Mono another process running
-                            // this program is named mono-sgen. A name that is not a number or a
+                            // Locks whose process has exited, or started after the lock was written
+                            // (a reused process id), are removed. A name that is not a number or a
                             // missing process throws, and the catch deletes that lock.
-                            if (process.HasExited
-                                || (process.ProcessName != Process.GetCurrentProcess().ProcessName
-                                    && process.ProcessName != "mono-sgen")
-                                || process.StartTime > File.GetLastWriteTime(file))
+                            if (process.HasExited || process.StartTime > File.GetLastWriteTime(file))
                             {
                                 File.Delete(file);
                             }

@@ -49,8 +49,10 @@ public class SplashTests
         {
             string[] received = null;
             var arrived = new ManualResetEvent(false);
-            // A stale lock named after an unrelated running program is not taken for the running instance.
-            File.Create(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), company, "Splash", other.Id + ".lock")).Close();
+            // A stale lock whose process id now belongs to an unrelated program started later is not taken for the running instance.
+            var staleLock = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), company, "Splash", other.Id + ".lock");
+            File.Create(staleLock).Close();
+            File.SetLastWriteTime(staleLock, other.StartTime.AddHours(-1));
             Assert.True(first.IsFirstInstance());
             Assert.False(other.HasExited);
             other.Kill();
