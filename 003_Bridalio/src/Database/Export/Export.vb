@@ -74,7 +74,7 @@ Namespace Database.Export
                                                     End If
                                                 End If
                                             Else
-                                                str = str.Replace("{" & i & "}", dr(i).ToString)
+                                                str = str.Replace("{" & i & "}", Convert.ToString(dr(i), Globalization.CultureInfo.InvariantCulture))
                                             End If
                                         End If
                                     End If
