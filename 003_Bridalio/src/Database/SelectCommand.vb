@@ -107,6 +107,9 @@ Public Class SelectCommand
         Dim lSql As String = CommandBuilder.GetSqlPart("SELECT", SqlSelect, ", ")
 
         lSql += CommandBuilder.GetSqlPart("FROM", SqlFrom, ", ")
+        For Each lJoin As SqlJoin In SqlJoin
+            lSql += "LEFT OUTER JOIN " & lJoin.JoinWithTable & " ON " & lJoin.JoinOnColumn1 & " = " & lJoin.JoinOnColumn2 & Environment.NewLine
+        Next
         lSql += CommandBuilder.GetSqlPart("WHERE", SqlWhere, " AND ")
         lSql += CommandBuilder.GetSqlPart("GROUP BY", SqlGroupBy, ", ")
         lSql += CommandBuilder.GetSqlPart("ORDER BY", SqlOrderBy, ", ")
@@ -151,8 +154,8 @@ Public Class CommandBuilder
             For i As Integer = 0 To aList.Count - 1
 
                 If aList(i).ToString() <> "" Then
+                    If lIsAddedPart Then lSql += (aSeparator + Environment.NewLine)
                     lSql += aList(i).ToString()
-                    If i < aList.Count - 1 Then lSql += (aSeparator + Environment.NewLine)
 
                     lIsAddedPart = True
                 End If
@@ -175,8 +178,8 @@ Public Class CommandBuilder
             For i As Integer = 0 To aList.Count - 1
 
                 If aList(i).ToString() <> "" Then
+                    If lIsAddedPart Then lSql += (aSeparator + Environment.NewLine)
                     lSql += aList(i).ToString()
-                    If i < aList.Count - 1 Then lSql += (aSeparator + Environment.NewLine)
 
                     lIsAddedPart = True
                 End If
@@ -199,8 +202,8 @@ Public Class CommandBuilder
             For i As Integer = 0 To aList.Count - 1
 
                 If aList(i).ToString() <> "" Then
+                    If lIsAddedPart Then lSql += (aSeparator + Environment.NewLine)
                     lSql += aList(i).ToString()
-                    If i < aList.Count - 1 Then lSql += (aSeparator + Environment.NewLine)
 
                     lIsAddedPart = True
                 End If
@@ -223,8 +226,8 @@ Public Class CommandBuilder
             For i As Integer = 0 To aList.Count - 1
 
                 If aList(i).ToString() <> "" Then
+                    If lIsAddedPart Then lSql += (aSeparator + Environment.NewLine)
                     lSql += aList(i).ToString()
-                    If i < aList.Count - 1 Then lSql += (aSeparator + Environment.NewLine)
 
                     lIsAddedPart = True
                 End If
