@@ -20,10 +20,10 @@ Namespace Database
     	Public Sub New(aDatabase As SqLiteDb, Optional aUsername As String = "")
     	    If String.IsNullOrEmpty(aUsername) Then
     	        _mUserName = GetUserName()
-    	        _mUserName = _mUserName.Replace("'", "''")
     	    Else
-    	        _mUserName = aUsername.Replace("'", "''")
+    	        _mUserName = aUsername
     	    End If
+    	    Dim sqlUserName As String = _mUserName.Replace("'", "''")
 
     	    Dim dt As DataTable = aDatabase.GetDataTable("PRAGMA table_info ('User')")
     	    If dt.Rows.Count = 0 Then
@@ -32,16 +32,16 @@ Namespace Database
     	    Else
     	        Select Case aDatabase.DataBase
     	            Case DataBaseEnum.ChipDb, DataBaseEnum.LocalizationDb, DataBaseEnum.BusinessManager
-    	                _mUserId = aDatabase.GetDataInteger("SELECT UserID from User WHERE Name = '" + _mUserName + "'", True)
+    	                _mUserId = aDatabase.GetDataInteger("SELECT UserID from User WHERE Name = '" + sqlUserName + "'", True)
     	                If _mUserId = -1 Then
     	                    ' Username not found!
     	                    Select Case dt.Rows.Count
     	                        Case 2
-    	                            aDatabase.ExecuteSqlStatement("INSERT INTO User (Name) VALUES ('" & _mUserName & "')")
+    	                            aDatabase.ExecuteSqlStatement("INSERT INTO User (Name) VALUES ('" & sqlUserName & "')")
     	                        Case 3
-    	                            aDatabase.ExecuteSqlStatement("INSERT INTO User (Name, PasswordHash) VALUES ('" & _mUserName & "', '')")
+    	                            aDatabase.ExecuteSqlStatement("INSERT INTO User (Name, PasswordHash) VALUES ('" & sqlUserName & "', '')")
     	                    End Select
-    	                    _mUserId = aDatabase.GetDataInteger("SELECT UserID from User WHERE Name = '" + _mUserName + "'", True)
+    	                    _mUserId = aDatabase.GetDataInteger("SELECT UserID from User WHERE Name = '" + sqlUserName + "'", True)
     	                End If
     	            Case Else
     	                ' User table is not used
