@@ -399,7 +399,7 @@ Public Class BX48HardwareTest
         SelectedProgrammer.UsbConnection.usb_send_bulk(BxUsbPipes.HardwareDataOut, ClaCommand, ClaCommand.Length)
         returnvalue = SelectedProgrammer.UsbConnection.usb_get_bulk(BxUsbPipes.HardwareDataIn, bxreturnvalue, bxreturnvalue.Length)
 
-        If Not (returnvalue <> 6 OrElse bxreturnvalue(0) = &HE3) Then
+        If returnvalue <> 6 OrElse bxreturnvalue(0) <> &HE3 Then
             Throw New Exception("BX48 communication error!")
         Else
             ' Bytes 1 to 3 are compared with a fixed expected signature. Byte 4 is the status
