@@ -192,6 +192,7 @@ Public Class BXProductionControl
         UsedInProductionButtonUpdate()
 
     End Sub
+    Private mProgrammerFont As Font
     Private Sub UsedInProductionButtonUpdate()
         ShowButtonToolTips()
 
@@ -202,8 +203,13 @@ Public Class BXProductionControl
             FStyle = FontStyle.Regular
         End If
         ' Bold name means the device takes part in the run. Regular means it is excluded.
-        lblProgrammer.Font = New Font(lblProgrammer.Font.FontFamily, _
+        Dim OldFont As Font = mProgrammerFont
+        mProgrammerFont = New Font(lblProgrammer.Font.FontFamily, _
             lblProgrammer.Font.Size, FStyle)
+        lblProgrammer.Font = mProgrammerFont
+        If Not OldFont Is Nothing Then
+            OldFont.Dispose()
+        End If
         ShowLblCurrentJob()
     End Sub
 
