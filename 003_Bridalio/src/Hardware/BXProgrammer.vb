@@ -593,7 +593,7 @@ Public MustInherit Class BXProgrammer
                     Dim FirstPinCount As Integer = CInt(ChipVariantsDatTable.Rows(0).Item("PinCount"))
                     Dim ChipIDDiff As Boolean = False
                     Dim PinCountDiff As Boolean = False
-                    Dim All1to1 As Boolean = False
+                    Dim All1to1 As Boolean = True
                     For Each CV As DataRow In ChipVariantsDatTable.Rows
                         If CInt(CV.Item("ChipID")) <> FirstChipID Then
                             ChipIDDiff = True
@@ -1023,7 +1023,7 @@ Public MustInherit Class BXProgrammer
 
     Private Function GetProgrammerKeyNumber() As Byte()
         Dim PGCmd As Byte() = {0}
-        Dim PGKey(0) As Byte
+        Dim PGKey(31) As Byte
         PGCmd(0) = &HC4
         Me.UsbConnection.usb_send_bulk(BxUsbPipes.MethodDataOut, PGCmd, 1)
         Me.UsbConnection.usb_get_bulk(BxUsbPipes.ReadDataIn, PGKey, 32)
@@ -1692,7 +1692,7 @@ Public MustInherit Class BXProgrammer
             ForeignSigDat = ReadChipSignatureMethod(ChipWorkData, worker, e)
         End If
         Dim bSignatureOk As Boolean = True
-        If ChipWorkData.SelectedChipVariantData.SignatureCount = ForeignSigDat.GetUpperBound(0) + 1 Then
+        If ForeignSigDat IsNot Nothing AndAlso ChipWorkData.SelectedChipVariantData.SignatureCount = ForeignSigDat.GetUpperBound(0) + 1 Then
             For i As Integer = 0 To ChipWorkData.SelectedChipVariantData.SignatureCount - 1
                 bSignatureOk = ChipWorkData.SelectedChipVariantData.Signature(i).CheckIfEqualWhenMasked(ForeignSigDat(i))
                 If bSignatureOk = False Then Exit For
@@ -2604,11 +2604,15 @@ Public MustInherit Class BXProgrammer
         ReadChipWorkData.ReadDataBinaryDocument = Bd
         ReadChipWorkData.ProgramDataBinaryDocument = Bd
         ReadChip(ReadChipWorkData, BxReadChipMethodFlags.Read, BxVerifyVoltages.Nominal, worker, e)
+        If Not ReadChipWorkData.JobFinishedSuccessfully Then
+            OrgChipWorkData.JobFinishedSuccessfully = False
+            Exit Sub
+        End If
         worker.ReportProgress(60)
         ReadChipWorkData.JobType = BxProgrammerJob.ProtectChip
         ReadChipWorkData.GetActivChipMemory.ProtectChipmethod.MethodType.OverWriteCommandByte(BxMethodTypes.ProgramChip)
         ProgramChip(ReadChipWorkData, worker, e)
-        OrgChipWorkData.JobFinishedSuccessfully = True
+        OrgChipWorkData.JobFinishedSuccessfully = ReadChipWorkData.JobFinishedSuccessfully
     End Sub
 
     ''' <summary>
@@ -2650,7 +2654,7 @@ Public MustInherit Class BXProgrammer
                             If UsesCodeSnippets Then
                                 JobFinished = True
                             Else
-                                If (ChipWorkData.GetActivChipMemory.ProtectChipmethod.BlockOptions And BxMethodBlockOptions.Blocked) <> BxMethodBlockOptions.NonBlocking Then
+                                If (ChipWorkData.GetActivChipMemory.UnprotectChipMethod.BlockOptions And BxMethodBlockOptions.Blocked) <> BxMethodBlockOptions.NonBlocking Then
                                     worker.ReportProgress(CInt(100 * (BlockCounter + 1) / ChipWorkData.GetActivChipMemory.BlockStructure.Blocks.Count))
                                     If BlockCounter = ChipWorkData.GetActivChipMemory.BlockStructure.Blocks.Count - 1 Then JobFinished = True
                                 Else
@@ -2685,11 +2689,15 @@ Public MustInherit Class BXProgrammer
         ReadChipWorkData.ProgramDataBinaryDocument = Bd
 
         ReadChip(ReadChipWorkData, BxReadChipMethodFlags.Read, BxVerifyVoltages.Nominal, worker, e)
+        If Not ReadChipWorkData.JobFinishedSuccessfully Then
+            OrgChipWorkData.JobFinishedSuccessfully = False
+            Exit Sub
+        End If
         worker.ReportProgress(60)
         ReadChipWorkData.JobType = BxProgrammerJob.UnprotectChip
         ReadChipWorkData.GetActivChipMemory.UnprotectChipMethod.MethodType.OverWriteCommandByte(BxMethodTypes.ProgramChip)
         ProgramChip(ReadChipWorkData, worker, e)
-        OrgChipWorkData.JobFinishedSuccessfully = True
+        OrgChipWorkData.JobFinishedSuccessfully = ReadChipWorkData.JobFinishedSuccessfully
     End Sub
 
     ''' <summary>
