@@ -46,6 +46,22 @@ Public Class BXProgrammerCollection
         mMaxCollectionNumber -= 1
     End Sub
 
+    Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As BXProgrammer)
+        RemoveHandler Me(index).ProgressStep, AddressOf OnProgrammerProgressStep
+        RemoveHandler Me(index).WorkDone, AddressOf OnProgrammerWorkDone
+        MyBase.SetItem(index, item)
+        AddHandler item.ProgressStep, AddressOf OnProgrammerProgressStep
+        AddHandler item.WorkDone, AddressOf OnProgrammerWorkDone
+    End Sub
+
+    Protected Overrides Sub ClearItems()
+        For Each Programmer As BXProgrammer In Me
+            RemoveHandler Programmer.ProgressStep, AddressOf OnProgrammerProgressStep
+            RemoveHandler Programmer.WorkDone, AddressOf OnProgrammerWorkDone
+        Next
+        MyBase.ClearItems()
+    End Sub
+
 
     Private Sub OnProgrammerProgressStep(ByVal sender As Object, ByVal percentDone As Integer)
         RaiseEvent ProgrammerProgressStep(sender, percentDone)
