@@ -57,6 +57,7 @@ Public Class BXT1HardwareTest
         cmd(0) = 32
         mBXT1.UsbConnection.usb_send_bulk(BxUsbPipes.MethodDataOut, cmd, 2)
         readLen = mBXT1.UsbConnection.usb_get_bulk(BxUsbPipes.ReadDataIn, res, 32)
+        If readLen < 18 Then MsgBox("Übertragungsfehler!") : Exit Sub
 
         Dim lChannel As Integer
 
