@@ -126,7 +126,7 @@ Partial Public Class BxHardwareTestGui
         BX40Messinfo(count) = "Pin 1: 15.09-15.39 Volt"
         count += 1
         L_BX40.Items.Add("VPP = 16.49V")
-        BX40Messinfo(count) = "Pin 1: 16.59-16.69 Volt"
+        BX40Messinfo(count) = "Pin 1: 16.39-16.69 Volt"
         count += 1
         L_BX40.Items.Add("VPP = 17.52V")
         BX40Messinfo(count) = "Pin 1: 17.42-17.72 Volt"
