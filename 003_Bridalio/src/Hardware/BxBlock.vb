@@ -157,6 +157,7 @@ Public Class BxBlockStructure
         sql = "SELECT * FROM ChipBlockStructure cbs, ChipBlock cb "
         sql += "WHERE cbs.ChipBlockStructureID = cb.ChipBlockStructureID "
         sql += "  AND cbs.ChipBlockStructureID = " & blockStructureID
+        sql += " ORDER BY cb.BlockNumber"
 
         rv = mDb.GetDataTable(sql)
 
@@ -168,9 +169,9 @@ Public Class BxBlockStructure
                 ' The database numbers blocks from 1, while here they start at 0.
                 block.BlockNumber = CInt(row("BlockNumber")) - 1
                 block.BlockName = row("BlockName").ToString
-                ' CInt throws OverflowException for addresses beyond the Integer range.
-                block.StartAddress = CInt(row("StartAddress"))
-                block.EndAddress = CInt(row("EndAddress"))
+                ' Addresses are read as Long, so they may exceed the Integer range.
+                block.StartAddress = CLng(row("StartAddress"))
+                block.EndAddress = CLng(row("EndAddress"))
                 mBlocks.Add(block)
                 blockNmbr += 1
             Next
