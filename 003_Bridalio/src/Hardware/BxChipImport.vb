@@ -36,6 +36,7 @@ Public Class BxChipImport
             ' All rows go into one transaction committed after the loop.
             mDb.DataBase.StartTransaction()
             Dim oSr As New System.IO.StreamReader(DioCsvFilePath)
+            Try
             ' Skips the header row.
             oSr.ReadLine()
             While Not oSr.EndOfStream
@@ -82,8 +83,18 @@ Public Class BxChipImport
                     lastPrc = actPrc
                 End If
             End While
-            oSr.Close()
             mDb.DataBase.CommitTransaction()
+            Catch
+                ' A failed statement has already rolled the transaction back, and a second
+                ' rollback would throw over the first error.
+                Try
+                    mDb.DataBase.RollbackTransaction()
+                Catch
+                End Try
+                Throw
+            Finally
+                oSr.Close()
+            End Try
         End If
     End Sub
 
