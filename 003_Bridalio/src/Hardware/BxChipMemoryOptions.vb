@@ -172,7 +172,7 @@ Public Class BxChipMemoryOptions
                     Dim ValueCopyToBufferAddress As Long = 0
                     Dim Description As String = ""
                     Dim Offset As Integer = 0
-                    Dim ParameterValue As Integer
+                    Dim ParameterValue As Integer = 0
                     If ForCodeSnippetProgrammer Then
                         sql = "SELECT Value, Comment, ParameterID, UserParameterSetID FROM CodeParameterValue "
                         sql &= "WHERE ChipID = " & mChipMemory.ChipID
@@ -756,7 +756,7 @@ Public Class BxChipMemoryOptions
                                     tempTag = Int(tempTag / 2)
                                     TempValue = TempValue * 2
                                 End While
-                                mUserParameter.UserValue = TempValue And CInt([Shared].Number.BxValPlus(mControl.Tag))
+                                mUserParameter.UserValue = mUserParameter.UserValue Or (TempValue And CInt([Shared].Number.BxValPlus(mControl.Tag)))
                             End If
                         Case TypeOf mControl Is BxHexDecBox
                             mUserParameter.UserValue = mUserParameter.UserValue Or CType(mControl, BxHexDecBox).IntValue
