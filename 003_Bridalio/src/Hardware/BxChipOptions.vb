@@ -21,6 +21,10 @@ Public Class BxChipOptions
     ''' Kept so that reset can rebuild the memory controls with the same availability flag.
     ''' </summary>
     Private mDataSourceAvailableOrNotRequired As Boolean
+    ''' <summary>
+    ''' Kept so that reset can rebuild the memory controls in the mode this form was built with.
+    ''' </summary>
+    Private mShownForCodeSnippetProgrammer As Boolean
 
     Private mDB As DBAccess
 
@@ -76,6 +80,7 @@ Public Class BxChipOptions
             BxProgrammerUtilities.WriteMemoryOptionsIntoData(DataSource, 0, ChipOptionSettings.ChipMemories, ForCodeSnippetProgrammer)
             ChipOptionSettings.LastDataSourceFileInfo = FileInfo
         End If
+        f.Dispose()
 
         Return ChipOptionSettings
     End Function
@@ -92,11 +97,15 @@ Public Class BxChipOptions
 
     Private Sub ShowOptionSet(ByVal ChipOptionSettings As BxChipOptionSettings, ByVal DataSourceAvailableOrNotRequired As Boolean, ByVal ForCodeSnippetProgrammer As Boolean)
         mDataSourceAvailableOrNotRequired = DataSourceAvailableOrNotRequired
+        mShownForCodeSnippetProgrammer = ForCodeSnippetProgrammer
 
         If ChipOptionSettings IsNot Nothing Then
             mChipVariantID = ChipOptionSettings.ChipWorkDataSettings.ChipVariantID
 
             ' Cleared because reset calls this method again on the same form.
+            For i As Integer = Panel1.Controls.Count - 1 To 0 Step -1
+                Panel1.Controls(i).Dispose()
+            Next
             Panel1.Controls.Clear()
 
             If ChipOptionSettings.ChipWorkDataSettings.IspAccess Then
@@ -397,7 +406,7 @@ Public Class BxChipOptions
     ''' the form.
     ''' </summary>
     Private Sub btnReset_Click(sender As Object, e As EventArgs) Handles btnReset.Click
-        Me.ShowOptionSet(New BxChipOptionSettings(mChipVariantID), mDataSourceAvailableOrNotRequired, mForCodeSnippetProgrammer)
+        Me.ShowOptionSet(New BxChipOptionSettings(mChipVariantID), mDataSourceAvailableOrNotRequired, mShownForCodeSnippetProgrammer)
     End Sub
 End Class
 End Namespace
