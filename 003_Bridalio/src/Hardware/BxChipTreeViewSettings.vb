@@ -14,7 +14,7 @@ Public Class BxChipTreeViewSettings
   Private mShowChipsForProgrammerHardwareVersionInteger As Integer
   Private mShowChipVariantList As Boolean = True
   Private mSqlProgrammerTables As String
-  Private mSqlProgrammerID As String
+  Private mSqlProgrammerID As String = " AND m.Name <> 'Intern' "
 
   Public Function Clone() As BxChipTreeViewSettings
     ' ShowChipVariantList must be set after ChipEditorMode, whose setter overwrites it. The ID is
@@ -39,6 +39,7 @@ Public Class BxChipTreeViewSettings
       ' The chip editor hides the variant list by default. Set ShowChipVariantList afterwards to
       ' override this.
       mShowChipVariantList = Not mChipEditorMode
+      UpdateProgrammerSqlQueries()
     End Set
   End Property
 
