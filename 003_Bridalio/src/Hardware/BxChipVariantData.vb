@@ -292,6 +292,7 @@ Namespace Hardware
             Dim sr As New IO.StreamReader(G5ConfigFile.FullName)
 
             Dim G5ConfigFileText As String = sr.ReadToEnd
+            sr.Close()
             ' A missing dw_algo_id leaves an empty group, and CInt then throws.
             Dim DW_algo_ID As Integer = CInt(Regex.Match(G5ConfigFileText, "dw_algo_id\s*=\s*(\d*)").Groups(1).Value)
             ' Double spaces are halved only once, so runs of three or more spaces still leave
@@ -315,8 +316,8 @@ Namespace Hardware
                     ReDim mSignatures(1)
                     '0101 PRAMs = :   3xx xxx TypeID xxxxxxxx ;
                     Dim iSignature As Integer = Integer.Parse(arrDEVICE_PRAMS(5), System.Globalization.NumberStyles.HexNumber)
-                    mSignatures(0) = New BxChipSignature((iSignature >> 8) And &HFF, 0, "")
-                    mSignatures(1) = New BxChipSignature(iSignature And &HFF, 1, "")
+                    mSignatures(0) = New BxChipSignature(0, (iSignature >> 8) And &HFF, "")
+                    mSignatures(1) = New BxChipSignature(1, iSignature And &HFF, "")
 
             End Select
 
@@ -331,6 +332,7 @@ Namespace Hardware
             Dim match As Match
             Dim lst_text As String
             Dim lst_value As String
+            Try
             While sr.EndOfStream = False
 
                 ' The greedy value group keeps a trailing ';', which is cut off below.
@@ -409,6 +411,9 @@ Namespace Hardware
                 End If
 
             End While
+            Finally
+                sr.Close()
+            End Try
 
             If mPackageID = 0 Then 'Not set by Galeps list of housing ID's
                 ' If no DefPin line was read, MaxX32Pin is 0 and the name searched is "DIP 0".
