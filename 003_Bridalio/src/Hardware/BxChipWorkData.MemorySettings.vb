@@ -101,6 +101,9 @@ Namespace Hardware
             NewSettings.UseChipMemory = Me.UseChipMemory
             NewSettings.UseSpecificBufferArea = Me.UseSpecificBufferArea
             NewSettings.UseSpecificChipMemoryArea = Me.UseSpecificChipMemoryArea
+            NewSettings.RealTimeClockDateTimeOption = Me.RealTimeClockDateTimeOption
+            NewSettings.RealTimeClockDateTime = Me.RealTimeClockDateTime
+            NewSettings.RealTimeClockCalibration = Me.RealTimeClockCalibration
 
             ' Copies element by element into the clone's own array. This throws if this array was
             ' replaced with one longer than the memory's block count.
