@@ -111,7 +111,7 @@ Namespace Hardware
             If (AddressEndIndex > -1) Then
                 AddressEndIndex2 = AddressEndIndex
             Else
-                AddressEndIndex2 = description.Length - 1
+                AddressEndIndex2 = description.Length
             End If
             AddressEndIndex = description.IndexOf("#", AddressIndex + 1)
             If (AddressEndIndex > -1) Then
