@@ -136,7 +136,7 @@ Namespace Hardware
     Public Function Clone() As BxChipWorkData
       Dim Result As New BxChipWorkData(ChipData.ChipID, ProgrammerID, mProgrammerHardwareVersion, mProgrammerFirmwareVersion, False)
 
-      If Result.SelectedChipVariantData Is Nothing OrElse Result.SelectChipVariant(Result.SelectedChipVariantData.ChipVariantID) Then
+      If Me.SelectedChipVariantData Is Nothing OrElse Result.SelectChipVariant(Me.SelectedChipVariantData.ChipVariantID) Then
         If ChipWorkDataSettings IsNot Nothing Then
           Result.ChipWorkDataSettings = Me.ChipWorkDataSettings.Clone()
         End If
