@@ -230,6 +230,7 @@ Public Class BxChipWorkDataSettings
 
             .IspCheckPowerBeforeAccess = IspCheckPowerBeforeAccess
             .IspCheckPowerVoltage_mV = IspCheckPowerVoltage_mV
+            .IspAdditionallyWaitAfterResetOn = IspAdditionallyWaitAfterResetOn
             .IspAdditionallyWaitAfterResetOn_ms = IspAdditionallyWaitAfterResetOn_ms
 
             .ChipIsNandFlash = mChipIsNandFlash
