@@ -170,6 +170,10 @@ Public Class BxCodeSnippetDataset
                     ' not "\". lineEnd then steps back to the last token of the macro, so "\"
                     ' continues a definition onto the next line.
                     Do While True
+                        If Me.CodeToken(lineEnd) Is Nothing Then
+                            lineEnd -= 1
+                            Exit Do
+                        End If
                         If Me.CodeToken(lineEnd).mCodeSnippetLineNumber > oldLine Then
                             If (Me.CodeToken(lineEnd - 1).Token = "\") Then
                                 oldLine = Me.CodeToken(lineEnd).mCodeSnippetLineNumber
@@ -211,6 +215,10 @@ Public Class BxCodeSnippetDataset
                     ' the token before the next directive. A directive of the #if family met again
                     ' after the opening one gives DefError, so nesting is not allowed.
                     Do While True
+                        If Me.CodeToken(n) Is Nothing Then
+                            Me.SetCompilerError(BxCsCompilerErrors.DefError)
+                            Return
+                        End If
                         If Me.CodeToken(n).Token = "#if" Then
                             If (n <> intPos0) Then
                                 Me.SetCompilerError(BxCsCompilerErrors.DefError)
@@ -313,6 +321,7 @@ Public Class BxCodeSnippetDataset
                         For RCcount As Integer = ReplaceCodeLine.Count - 1 To 0 Step -1
                             Me.mCodeTokens.Insert(n, ReplaceCodeLine(RCcount))
                         Next
+                        If ReplaceCodeLine.Count = 0 Then n -= 1
                     End If
             End Select
             n += 1
@@ -504,6 +513,7 @@ Public Class BxCodeSnippetDataset
     ''' </summary>
     Friend Function AddParameterVariable(ByVal Name As String) As Boolean
         Dim NewVar As BxCodeVariable = Me.AddVariable(Name, BxCsVariableType.RAM)
+        If NewVar Is Nothing Then Return False
         Me.CsInsideFunction.ParameterList.Add(NewVar)
         Return True
     End Function
