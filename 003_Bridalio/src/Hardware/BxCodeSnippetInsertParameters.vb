@@ -197,7 +197,7 @@ Namespace Hardware
                         Case BxCsParameter.EndRow
                             ' letzte  zu programmierende,  zu verifizierende  oder zu lesende Zeile,
                             ' Seiten, die zu einem Block gehören, der nicht ins UserSegment faellt, bleiben dabei unbeachtet.
-                            value = Int(csds.ChipWorkData.ChipWorkDataSettings.UserAreaNumberOfBlocks * csds.ChipWorkData.GetActivChipMemory.WordsPerBlock / csds.ChipWorkData.GetActivChipMemory.WordsPerPage - 1).ToString
+                            value = Int((csds.ChipWorkData.ChipWorkDataSettings.UserAreaStartBlock + csds.ChipWorkData.ChipWorkDataSettings.UserAreaNumberOfBlocks) * csds.ChipWorkData.GetActivChipMemory.WordsPerBlock / csds.ChipWorkData.GetActivChipMemory.WordsPerPage - 1).ToString
 
                         Case BxCsParameter.EndRowPlus1
                             ' When reading invalid-block information, every block of the chip is
