@@ -112,19 +112,19 @@ Namespace Hardware
                             Case BxCsTokenType.[New]
                                 TokenState = BxCsTokenType.Operator
                             Case BxCsTokenType.Slash
-                                WaitForEndOfLine = True
-                                Do While cs.TokenizerPosition < cs.Code.Length - 2
+                                WaitForEndOfLine = False
+                                Do While cs.TokenizerPosition < cs.Code.Length - 1
                                     If cs.Code.Substring(cs.TokenizerPosition, 1) = vbLf Then
                                         cs.TokenizerLineCounter += 1
                                     End If
                                     If cs.Code.Substring(cs.TokenizerPosition, 2) = "*/" Then
-                                        cs.TokenizerPosition += 2
+                                        cs.TokenizerPosition += 1
                                         Exit Do
                                     Else
                                         cs.TokenizerPosition += 1
                                     End If
                                 Loop
-                                TokenStartPosition = cs.TokenizerPosition
+                                TokenStartPosition = cs.TokenizerPosition + 1
                                 TokenState = BxCsTokenType.[New]
                             Case Else
                                 EndDetectionFlag = True
@@ -145,7 +145,7 @@ Namespace Hardware
                         Select Case TokenState
                             Case BxCsTokenType.[New]
                                 TokenState = BxCsTokenType.Word
-                            Case BxCsTokenType.Operator
+                            Case BxCsTokenType.Operator, BxCsTokenType.Slash
                                 EndDetectionFlag = True
                                 EndFlag = True
                         End Select
@@ -178,7 +178,7 @@ Namespace Hardware
                         Select Case TokenState
                             Case BxCsTokenType.[New]
                                 TokenState = BxCsTokenType.Number
-                            Case BxCsTokenType.Operator
+                            Case BxCsTokenType.Operator, BxCsTokenType.Slash
                                 EndDetectionFlag = True
                                 EndFlag = True
                         End Select
@@ -196,7 +196,7 @@ Namespace Hardware
                                 TokenState = BxCsTokenType.Operator
                             Case BxCsTokenType.Operator
                                 'this is part of an operator (==, !=, <=, >=, ++, --, <<, >>, &&, ||, ^^)
-                            Case BxCsTokenType.Command
+                            Case BxCsTokenType.Command, BxCsTokenType.Word, BxCsTokenType.Number
                                 EndDetectionFlag = True
                                 EndFlag = True
                             Case BxCsTokenType.Bracket
@@ -257,6 +257,7 @@ Namespace Hardware
                             End If
                             ' From here cs is the included snippet, read from its position 0. The
                             ' parent keeps its position behind the include name.
+                            If ActualCharEndOfLine Then cs.TokenizerLineCounter += 1
                             cs = New BxIncludedCodeSnippet(CInt(dt.Rows(0)("CodeSnippetID")), False)
 
                             BxCodeSnippetInsertParameters.InsertMethodParameters(csds, cs, BxSpecialCompilerSettings.None)
@@ -279,6 +280,14 @@ Namespace Hardware
                     TokenStartPosition = cs.TokenizerPosition
                 Else
                     cs.TokenizerPosition += 1
+                End If
+                If cs.TokenizerPosition >= Len(cs.Code) AndAlso TokenStartPosition < Len(cs.Code) AndAlso Not DoIncludeDirective AndAlso Not WaitForEndOfLine Then
+                    Dim LastToken As String = cs.Code.Substring(TokenStartPosition).Trim
+                    If LastToken <> "" Then
+                        Result.Add(New BxCodeToken(LastToken, cs, cs.TokenizerLineCounter))
+                        TokenCount += 1
+                    End If
+                    TokenStartPosition = Len(cs.Code)
                 End If
                 ' This loops because nested includes can end together. The bottom snippet is never
                 ' popped, so the outer loop ends when it is exhausted.
