@@ -82,6 +82,10 @@ Public Class BxCsALU
 
             ' The sign is applied to the constant value only.
             If UseNegativeValue = True Then ' negative value to spend; simply change the sign
+                If OperandType = BxCsOperandType.Variable OrElse OperandType = BxCsOperandType.Function Then
+                    CsDs.SetCompilerError(BxCsCompilerErrors.SyntaxError)
+                    Exit Function
+                End If
                 ExternalValue = -ExternalValue
                 UseNegativeValue = False
             End If
@@ -127,10 +131,13 @@ Public Class BxCsALU
                                                     AllocationFound = True
                                             End Select
                                         Case "/"
-                                            ' Division rounds up: 7 / 2 folds to 4. A zero divisor
-                                            ' gives infinity or NaN, whose conversion back to
-                                            ' Int64 throws an OverflowException.
-                                            ExternalValue = Ceiling(ExternalValue / OperandValue)
+                                            ' Division truncates: 7 / 2 folds to 3. A zero divisor
+                                            ' is reported as a value overflow.
+                                            If OperandValue = 0 Then
+                                                CsDs.SetCompilerError(BxCsCompilerErrors.ValueOverflow)
+                                                Exit Function
+                                            End If
+                                            ExternalValue = ExternalValue \ OperandValue
                                             AllocationFound = True
                                         Case "*"
                                             ExternalValue *= OperandValue
@@ -242,11 +249,10 @@ Public Class BxCsALU
                        Token = "<<=" OrElse Token = ">>=" Then
                         If OperandType = BxCsOperandType.Variable Then
                             If Token = "<<=" OrElse Token = ">>=" Then
-                                ' The shift register is read from fixed row positions: token 2 for
-                                ' "a <<= b;", token 4 for "a = a << b;".
-                                WorkingCommand.InsertRegister2(CsDs.GetVariable(CsDs.Token(2)))
+                                ' The shift register is the operand read after the operator.
+                                WorkingCommand.InsertRegister2(WorkingVariable)
                             Else
-                                WorkingCommand.InsertRegister2(CsDs.GetVariable(CsDs.Token(4)))
+                                WorkingCommand.InsertRegister2(WorkingVariable)
                             End If
                         Else
                             ' A constant shift count is stored as one byte, so it must not exceed
