@@ -61,7 +61,7 @@ Public Class BxCsCall
                                 NewSnippetCommand.InsertRegister1(FunctionVariable)
                                 NewSnippetCommand.InsertRegister2(CsDs.GetVariable("CompilerWorkingRegister"))
                                 'Skip all tokens which are consumed by the new function call
-                                TokenPosition += Tokens - 3
+                                TokenPosition = Tokens - 1
                             End If
                         Case Else   'Call was bad...
                             CsDs.SetCompilerError(BxCsCompilerErrors.FunctionParameterExpected)
