@@ -192,7 +192,7 @@ Namespace Hardware
 
                     If (pi Is Nothing) Then
                         CsDs.SetCompilerError(BxCsCompilerErrors.UnknownParameter)
-
+                        Return Nothing
                     ElseIf pi.GetUpperBound(0) > 0 Then     ' abfrage auf mehr als 1 pin nicht angepasst, daher gleichnamige pins behandeln
                         CsDs.SetCompilerError(BxCsCompilerErrors.ComparingMultipleUsedPinNamesNotAllowed)
                         Return Nothing
