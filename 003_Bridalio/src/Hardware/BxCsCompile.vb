@@ -143,14 +143,16 @@ Namespace Hardware
                         CsDs.TokenConsumed = 1
                         CsDs.TokenCompiled = True
                         CsDs.CurrentNestedLevel += 1
-                    ' The closing brace is not consumed here. The caller, e.g. BxCsDoLoop, finds
-                    ' it as the current token and consumes it.
+                    ' A closing brace that ends this call is not consumed here. The caller, e.g.
+                    ' BxCsDoLoop, finds it as the current token and consumes it. A nested one is.
                     Case "}"
                         CsDs.GetNewSnippetCommand(BxCsCommands.NONE, BxCsSpecialCommands.NONE)
                         CsDs.CurrentNestedLevel -= 1
                         If CsDs.CurrentNestedLevel <= [myBase] Then  '{ }-Pair found
                             Return
                         End If
+                        CsDs.TokenConsumed = 1
+                        CsDs.TokenCompiled = True
 
                         'New in V3.4
                     Case "#include"
