@@ -164,6 +164,11 @@ Public Class BxCsDeclaration
                     ' Do while more of the parameters
                 Loop While CsDs.Token(FunctionParameterIndex - 1) = ","
 
+                If CsDs.Token(FunctionParameterIndex - 1) <> ")" Then
+                    CsDs.SetCompilerError(BxCsCompilerErrors.SyntaxError)
+                    Exit Sub
+                End If
+
             Else
                 'no parameters follow, next character behind ")"
                 FunctionParameterIndex += 1
@@ -192,6 +197,11 @@ Public Class BxCsDeclaration
 
                 If CsDs.Token(FunctionParameterIndex) = "{" Then
                     'function seem to be a definition
+
+                    If insertFunction.CodeAddress <> -1 Then
+                        CsDs.SetCompilerError(BxCsCompilerErrors.SyntaxError)
+                        Exit Sub
+                    End If
 
                     insertFunction.CodeAddress = CsDs.NextCodeAddress
 
@@ -225,6 +235,9 @@ Public Class BxCsDeclaration
                 End If
 
 
+            Else
+                ' A prototype leaves function scope.
+                CsDs.CsInsideFunction = Nothing
             End If
 
 
