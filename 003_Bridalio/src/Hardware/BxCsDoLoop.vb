@@ -55,6 +55,7 @@ Namespace Hardware
                                 Return
                             End If
                             SnippetCommand = CsDs.GetNewSnippetCommand(BxCsCommands.ICJANE, BxCsSpecialCommands.NONE)
+                            Adresse = SnippetCommand.csAddress
                             CsDs.TokenCompiled = True
                             CsDs.TokenConsumed = 7
                         End If
