@@ -3,7 +3,7 @@ Namespace Hardware
         Friend Shared Sub Compile(ByVal CsDs As BxCodeSnippetDataset)
             'get eventual return value
             If CsDs.Token(1) <> ";" Then
-                If CsDs.CsInsideFunction.WithReturnValue Then
+                If CsDs.CsInsideFunction IsNot Nothing AndAlso CsDs.CsInsideFunction.WithReturnValue Then
                     CsDs.TokenConsumed = BxCsALU.Compile(CsDs, 0, CsDs.GetVariable("CompilerWorkingRegister"))
                     CsDs.TokenCompiled = True
                 Else
