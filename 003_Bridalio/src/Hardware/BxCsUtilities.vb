@@ -69,7 +69,7 @@ Public Class BxCsUtilities
                 End If
 
             Case BxCsOperandType.Frequency
-                tmpAddress = Bridalio.Shared.Number.ConvertFrequencyToPeriodTimeInToNanoseconds(CsDs.Token(2))
+                tmpAddress = Bridalio.Shared.Number.ConvertFrequencyToPeriodTimeInToNanoseconds(Operand)
                 ' The nanosecond value is divided by 12.4 and rounded up, e.g. 100 ns gives
                 ' Ceiling(8.06) = 9. The result must fit in 32 unsigned bits.
                 If CLng(Math.Ceiling(tmpAddress / 12.4)) > &HFFFFFFFFL Then
@@ -80,7 +80,7 @@ Public Class BxCsUtilities
                 End If
 
             Case BxCsOperandType.Time
-                tmpAddress = Bridalio.Shared.Number.ConvertWaitStringToNanoseconds(CsDs.Token(2))
+                tmpAddress = Bridalio.Shared.Number.ConvertWaitStringToNanoseconds(Operand)
                 If CLng(Math.Ceiling(tmpAddress / 12.4)) > &HFFFFFFFFL Then
                     CsDs.SetCompilerError(BxCsCompilerErrors.ValueOverflow)
                     tmpValue = 0
