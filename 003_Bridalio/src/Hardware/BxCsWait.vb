@@ -11,6 +11,7 @@ Public Class BxCsWait
     Friend Shared Sub Compile(ByVal CsDs As BxCodeSnippetDataset)
         Dim tmpWaittime As Long = 0
         Dim Nextindex As Integer
+        Dim tmpSecondWaittime As Long
 
         Dim tmpOperand As String = CsDs.Token(1)
         Select Case BxCsUtilities.GetOperandType(CsDs, tmpOperand)
@@ -33,7 +34,12 @@ Public Class BxCsWait
                         'Complex nanoseconds program
                         'wait( 100ns + 100ns );
                     Case "+"
-                        tmpWaittime += Bridalio.Shared.Number.ConvertWaitStringToNanoseconds(CsDs.Token(3)) ' sind 100ns + 100ns also 200ns
+                        tmpSecondWaittime = Bridalio.Shared.Number.ConvertWaitStringToNanoseconds(CsDs.Token(3))
+                        If tmpSecondWaittime = -1 Then
+                            CsDs.SetCompilerError(BxCsCompilerErrors.WrongParameterValue)
+                            Exit Sub
+                        End If
+                        tmpWaittime += tmpSecondWaittime ' sind 100ns + 100ns also 200ns
 
                         If CsDs.Token(4) <> ";" Then
                             CsDs.SetCompilerError(BxCsCompilerErrors.MissingSemicolon)
@@ -42,7 +48,12 @@ Public Class BxCsWait
                         Nextindex = 4
 
                     Case "-"
-                        tmpWaittime -= Bridalio.Shared.Number.ConvertWaitStringToNanoseconds(CsDs.Token(3))
+                        tmpSecondWaittime = Bridalio.Shared.Number.ConvertWaitStringToNanoseconds(CsDs.Token(3))
+                        If tmpSecondWaittime = -1 Then
+                            CsDs.SetCompilerError(BxCsCompilerErrors.WrongParameterValue)
+                            Exit Sub
+                        End If
+                        tmpWaittime -= tmpSecondWaittime
 
                         If CsDs.Token(4) <> ";" Then
                             CsDs.SetCompilerError(BxCsCompilerErrors.MissingSemicolon)
