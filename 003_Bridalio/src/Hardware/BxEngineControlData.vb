@@ -43,7 +43,7 @@ Public Class BxEngineControlData
     Friend Sub AddEngineMap(ByVal EngineMap As BxEngineMap)
         mEngineMaps.Add(EngineMap)
         ' Stored indices are positions in mEngineMaps at the time of adding.
-        ' SetEngineMapCollection replaces that list without rebuilding this dictionary.
+        ' SetEngineMapCollection replaces that list and rebuilds this dictionary.
         If Not mMapStartAddressFirstEngineMapNumber.ContainsKey(EngineMap.MapStartWordAddress) Then
             mMapStartAddressFirstEngineMapNumber.Add(EngineMap.MapStartWordAddress, mEngineMaps.Count - 1)
         End If
@@ -97,6 +97,14 @@ Public Class BxEngineControlData
     Public Sub SetEngineMapCollection(ByVal EngineMapCollection As Collection(Of BxEngineMap))
         ' The given collection is used directly, not copied.
         mEngineMaps = EngineMapCollection
+        mMapStartAddressFirstEngineMapNumber.Clear()
+        If mEngineMaps IsNot Nothing Then
+            For i As Integer = 0 To mEngineMaps.Count - 1
+                If Not mMapStartAddressFirstEngineMapNumber.ContainsKey(mEngineMaps(i).MapStartWordAddress) Then
+                    mMapStartAddressFirstEngineMapNumber.Add(mEngineMaps(i).MapStartWordAddress, i)
+                End If
+            Next
+        End If
     End Sub
 
     ''' <summary>
@@ -144,11 +152,11 @@ Public Class BxEngineControlData
     ''' <returns>Always 0.</returns>
     Private Function UpdateArrayInformation() As Integer
 
-        ' '/' divides in floating point and the Integer assignment rounds to nearest even. For
-        ' example, 7 bytes at 2 per address give 4, and 5 bytes give 2.
-        mDataLength = mData.Length / GetBytesProAddress()
-        ' e.g. 8 bytes at 2 per address give length 4 and last address 2.
-        mDataLastAddress = mDataLength - GetBytesProAddress()
+        ' Integer division rounded up, so a final partial word still counts. For
+        ' example, 7 bytes at 2 per address give 4, and 5 bytes give 3.
+        mDataLength = (mData.Length + GetBytesProAddress() - 1) \ GetBytesProAddress()
+        ' e.g. 8 bytes at 2 per address give length 4 and last address 3.
+        mDataLastAddress = mDataLength - 1
 
     End Function
 
@@ -254,9 +262,9 @@ Public Class BxEngineControlData
         ' Starts one past Address and checks the ranges once, in insertion order. A jump into a
         ' range that was already checked is not revisited.
         For Each EmptyRange As BxEngineDataRange In mDataEmptyRanges
-            ' The upper test is exclusive, so LastAddress itself counts as outside. For Address 10
-            ' and Length 5 (last 14), 12 moves to 15 while 14 stays 14.
-            If NextAddress >= EmptyRange.Address AndAlso NextAddress < EmptyRange.LastAddress Then
+            ' The upper test is inclusive, so LastAddress itself counts as inside. For Address 10
+            ' and Length 5 (last 14), 12 and 14 move to 15.
+            If NextAddress >= EmptyRange.Address AndAlso NextAddress <= EmptyRange.LastAddress Then
                 ' The next address is in the empty range: Calculate better next address behind the empty range.
                 NextAddress = EmptyRange.LastAddress + 1
             End If
@@ -276,9 +284,9 @@ Public Class BxEngineControlData
 
         For Each EmptyRange As BxEngineDataRange In mDataEmptyRanges
             currentRange = EmptyRange
-            ' Uses the same exclusive bound as GetNextAddressOutsideEmptyRanges, so an address
-            ' equal to LastAddress returns True. With no ranges, every address is outside.
-            If Address >= currentRange.Address AndAlso Address < currentRange.LastAddress Then
+            ' Uses the same inclusive bound as GetNextAddressOutsideEmptyRanges, so an address
+            ' equal to LastAddress returns False. With no ranges, every address is outside.
+            If Address >= currentRange.Address AndAlso Address <= currentRange.LastAddress Then
                 ' The address is in an empty range
                 Return False
             End If
