@@ -238,7 +238,7 @@ Partial Public Class BxFirmwareUpdate
             If String.IsNullOrEmpty(FirmwareVersion) Then
                 'Get newest firmware in directory
                 Dim DirectoryInfo As New DirectoryInfo(sFileName)
-                Dim DirFiles As FileInfo() = DirectoryInfo.GetFiles("*" & CryptExtension & FirmwareExtension)
+                Dim DirFiles As FileInfo() = DirectoryInfo.GetFiles(FirmwareTypeName & "*" & CryptExtension & FirmwareExtension)
                 ' An empty directory returns "" silently. If files exist but none is accepted, the
                 ' file-not-found message is shown and "" returned.
                 If DirFiles.GetUpperBound(0) >= 0 Then
@@ -341,8 +341,8 @@ Partial Public Class BxFirmwareUpdate
 
                 Finally
                     Application.UseWaitCursor = False
+                    BxUsbDeviceManager.Singleton.BlockUpdateProgrammerCollection = False
                 End Try
-                BxUsbDeviceManager.Singleton.BlockUpdateProgrammerCollection = False
                 Return Result
             Case BxProgrammerJob.WaitingForReconnect
                 BxMsgBox.ShowDialog(Localizer.StringProvider.Strings.Programmer.ProgrammerReplug, MessageBoxButtons.OK, Nothing, MessageBoxDefaultButton.Button1, Nothing, Nothing, Nothing)
@@ -372,7 +372,7 @@ Partial Public Class BxFirmwareUpdate
                 If FileFormat = HexFileFormat.Intel Then
                     BxFileIO.LoadFile(FirmwarePath, FileFormat, Firmware, 0, False, -1, -1, 0)
                 Else
-                    Dim aFileStream As New FileStream(FirmwarePath, FileMode.Open, FileAccess.Read)
+                    Using aFileStream As New FileStream(FirmwarePath, FileMode.Open, FileAccess.Read)
 
                     If aFileStream.Length = 0 Then
                         BxMsgBox.ShowDialog(Localizer.StringProvider.Strings.Files.CantFindFirmware.Replace("{0}", FirmwarePath), MessageBoxButtons.OK, Nothing, MessageBoxDefaultButton.Button1, Nothing, Nothing, Nothing)
@@ -384,6 +384,7 @@ Partial Public Class BxFirmwareUpdate
 
                     aFileStream.Read(Firmware, 0, CInt(aFileStream.Length))
                     aFileStream.Close()
+                    End Using
                 End If
                 Return Firmware
             End If
@@ -440,7 +441,7 @@ Partial Public Class BxFirmwareUpdate
         End If
 
         ' The image is patched in a temporary copy so the -A.hex file in the firmware folder stays
-        ' unchanged. The copy is deleted on the success path.
+        ' unchanged. The copy is deleted on success and when the replugged device is not found.
         Dim NewFirmwarePath As String = BxTemporaryFileProvider.GetNewTemporaryFile
         File.Copy(FirmwarePath, NewFirmwarePath, True)
 
@@ -476,6 +477,7 @@ Partial Public Class BxFirmwareUpdate
         Else
             Dim CheckFile As New FileStream(NewFirmwarePath, FileMode.OpenOrCreate)
             If CheckFile.Length = 0 Then
+                CheckFile.Close()
                 Application.UseWaitCursor = False
                 BxMsgBox.ShowDialog(Localizer.StringProvider.Strings.Files.CantFindFirmware, MessageBoxButtons.OK, Nothing, MessageBoxDefaultButton.Button1, Nothing, Nothing, Nothing)
                 UpdateInWork = False
@@ -582,6 +584,12 @@ Partial Public Class BxFirmwareUpdate
                                 BxMsgBox.ShowDialog("Bitte das Gerät vom USB Port trennen und wieder anschließen!")
                             ElseIf counter = 20 Then
                                 BxMsgBox.ShowDialog("Das Gerät mit der Seriennummer " & snumber & " konnte nicht wieder erkannt werden. Programmierung abgebrochen!")
+                                File.Delete(NewFirmwarePath)
+                                If Progressbar IsNot Nothing Then
+                                    Progressbar.Visible = False
+                                    Progressbar.Value = 0
+                                End If
+                                UpdateInWork = False
                                 Return False
                             End If
                         Loop Until Programmer IsNot Nothing
@@ -674,7 +682,11 @@ Partial Public Class BxFirmwareUpdate
         End If
 
         BxArrayUtil.InsertStringIntoArray(firmware, 16288, Programmer.SerialNumber)
-        Return FlashAtmelFirmware(showSuccess, Progressbar, Programmer, firmware)
+        Try
+            Return FlashAtmelFirmware(showSuccess, Progressbar, Programmer, firmware)
+        Finally
+            UpdateInWork = False
+        End Try
     End Function
 
     Private Sub BxFirmwareUpdate_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
