@@ -79,13 +79,13 @@ Public Class BxGalDataAdjustments
             Dim ChipArrayBitNumber As Integer = CInt(bitNumber Mod 8)
 
             'productTermNumber 
-            Dim productTermNumber As Integer = CInt((ChipWordOffset + bitNumber) Mod rowByteLength)
+            Dim productTermNumber As Integer = CInt(bitNumber Mod rowByteLength)
 
             ' Positions at or beyond ChipProductTermsPerRow within a row of rowByteLength bits are
             ' padding and are skipped.
             If productTermNumber < ChipProductTermsPerRow Then
                 'Bitnumber of current sourcebyte inside the current source row
-                Dim sourceBitNumberWithinRow As Integer = CInt(Math.Truncate((ChipWordOffset + bitNumber) / rowByteLength))
+                Dim sourceBitNumberWithinRow As Integer = CInt(Math.Truncate(bitNumber / rowByteLength))
 
                 'Transpose bit index
                 Dim dataArrayBitNumber As Long = productTermNumber * rowCount + sourceBitNumberWithinRow + DataArrayBitOffset
