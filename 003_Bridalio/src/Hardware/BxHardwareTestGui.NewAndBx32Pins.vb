@@ -112,7 +112,7 @@ Namespace Hardware
             Dim pinstatusVcc2 As Byte = 0
 
             ' Any other model only gets the message box, whether or not live mode is on.
-            If UC_Programmer.SelectedBxProgrammer.DeviceModel = BxDeviceModel.BX32 Or UC_Programmer.SelectedBxProgrammer.DeviceModel = BxDeviceModel.BX32P Then
+            If UC_Programmer.SelectedBxProgrammer IsNot Nothing AndAlso (UC_Programmer.SelectedBxProgrammer.DeviceModel = BxDeviceModel.BX32 Or UC_Programmer.SelectedBxProgrammer.DeviceModel = BxDeviceModel.BX32P) Then
                 ' Without live mode, or if the programmer is not ready, nothing is sent and the
                 ' masks are discarded.
                 If (C_LiveMode.Checked) AndAlso BxUsbDeviceManager.Singleton.CheckIfProgrammerIsReady(UC_Programmer.SelectedBxProgrammer, True) Then
