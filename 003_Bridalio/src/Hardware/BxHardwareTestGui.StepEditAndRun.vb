@@ -163,8 +163,8 @@ Partial Public Class BxHardwareTestGui
             txtTestResults.Text &= " Das Gerät ist in Ordnung!" & Environment.NewLine
         End If
 
-        ' "hh" is the 12-hour clock with no AM/PM mark, so 01:00 and 13:00 print alike.
-        txtTestResults.Text &= "Test beendet um: " & Format(Now, "hh:mm:ss") & Environment.NewLine
+        ' "HH" is the 24-hour clock, so 01:00 and 13:00 print differently.
+        txtTestResults.Text &= "Test beendet um: " & Format(Now, "HH:mm:ss") & Environment.NewLine
 
         If TestOK = False Then
             BxMsgBox.ShowDialog("Es sind Fehler während des Tests aufgetreten!", MessageBoxButtons.OK, Nothing, MessageBoxDefaultButton.Button1, Nothing, Nothing, Nothing)
