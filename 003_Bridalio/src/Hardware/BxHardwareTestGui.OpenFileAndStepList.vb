@@ -16,6 +16,7 @@ Partial Public Class BxHardwareTestGui
         Dim TestStep As New BxHardwareTestStep(0)
 
         Dim MyFileStream = New IO.StreamReader(Filename)
+        Try
 
         lstTestSteps.Items.Clear()
 
@@ -97,7 +98,9 @@ Partial Public Class BxHardwareTestGui
             lstTestSteps.SelectedIndex = 0
         End If
 
-        MyFileStream.Close()
+        Finally
+            MyFileStream.Close()
+        End Try
     End Sub
 
     Private Sub cboTestProgrammerType_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles cboTestProgrammerType.SelectedIndexChanged
