@@ -338,32 +338,40 @@ Partial Public Class BxHexDataControl
                 LeftOriginalValuesButton2.Checked = False
                 LeftOriginalValuesButton.Checked = False
 
-                ActiveHexDataDocument.HexEditor.LeftEditor.ShowOriginalData = _
-                    LeftOriginalValuesButton2.Checked
+                If ActiveHexDataDocument IsNot Nothing Then
+                    ActiveHexDataDocument.HexEditor.LeftEditor.ShowOriginalData = _
+                        LeftOriginalValuesButton2.Checked
+                End If
             Case sender Is LeftOriginalValuesButton2
                 LeftActualValuesButton2.Checked = False
                 LeftCurrentValuesButton.Checked = False
                 LeftOriginalValuesButton2.Checked = True
                 LeftOriginalValuesButton.Checked = True
 
-                ActiveHexDataDocument.HexEditor.LeftEditor.ShowOriginalData = _
-                    LeftOriginalValuesButton2.Checked
+                If ActiveHexDataDocument IsNot Nothing Then
+                    ActiveHexDataDocument.HexEditor.LeftEditor.ShowOriginalData = _
+                        LeftOriginalValuesButton2.Checked
+                End If
             Case sender Is RightActualValuesButton2
                 RightActualValuesButton2.Checked = True
                 RightCurrentValuesButton.Checked = True
                 RightOriginalValuesButton2.Checked = False
                 RightOriginalValuesButton.Checked = False
 
-                ActiveHexDataDocument.HexEditor.RightEditor.ShowOriginalData = _
-                    RightOriginalValuesButton2.Checked
+                If ActiveHexDataDocument IsNot Nothing Then
+                    ActiveHexDataDocument.HexEditor.RightEditor.ShowOriginalData = _
+                        RightOriginalValuesButton2.Checked
+                End If
             Case sender Is RightOriginalValuesButton2
                 RightActualValuesButton2.Checked = False
                 RightCurrentValuesButton.Checked = False
                 RightOriginalValuesButton2.Checked = True
                 RightOriginalValuesButton.Checked = True
 
-                ActiveHexDataDocument.HexEditor.RightEditor.ShowOriginalData = _
-                    RightOriginalValuesButton2.Checked
+                If ActiveHexDataDocument IsNot Nothing Then
+                    ActiveHexDataDocument.HexEditor.RightEditor.ShowOriginalData = _
+                        RightOriginalValuesButton2.Checked
+                End If
         End Select
     End Sub
 
