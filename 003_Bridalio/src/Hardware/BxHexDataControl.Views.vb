@@ -541,6 +541,7 @@ Partial Public Class BxHexDataControl
             ' The editor is repainted so the imported data shows at once.
             ActiveHexEditor.Invalidate()
         End If
+        AImportFileDialog.Dispose()
     End Sub
 
 End Class
