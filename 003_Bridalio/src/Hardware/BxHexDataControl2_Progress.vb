@@ -182,11 +182,11 @@ Partial Public Class BxHexDataControl
 
                 If (ActiveHexEditor IsNot Nothing) And (ReadJobReadIntoActiveEditorButton.Checked Or ReadJobReadAdditionallyButton.Checked) Then
                     If ReadJobReadIntoActiveEditorButton.Checked Then
-                        ' The editor's parent is removed and a new editor is built on the same tab
+                        ' The editor's document is removed and a new one is built on the same tab
                         ' page. The assignment at 165 requires mHexEditorLiveReadTarget to be set
                         ' by then.
-                        Dim ntp As TabPage = TryCast(ActiveHexEditor.Parent, TabPage)
-                        ntp.Controls.Remove(ActiveHexEditor.Parent)
+                        Dim ntp As TabPage = TryCast(ActiveHexDataDocument.Parent, TabPage)
+                        ntp.Controls.Remove(ActiveHexDataDocument)
                         NewHexEditor(ntp, True)
                     Else
                         mHexEditorLiveReadTarget = ActiveHexEditor
@@ -200,6 +200,7 @@ Partial Public Class BxHexDataControl
                 End If
 
                 ' Added for each read run; it is removed in JobFinished.
+                RemoveHandler SelectedProgrammer.ProgressStep, AddressOf ProgrammerReadJobProgress
                 AddHandler SelectedProgrammer.ProgressStep, AddressOf ProgrammerReadJobProgress
             End If
 
