@@ -122,10 +122,10 @@ Public Class BxHexDataDocument
         mAutoSizeHeight = enabled
         Dim min As ULong = 0
         ' Full range of one word, for example 2 bytes per word gives 256^2 - 1 = 65535.
-        Dim max As ULong = CUInt(Math.Pow(2 ^ 8, HexEditor.BytesPerWord) - 1)
+        Dim max As ULong = If(HexEditor.BytesPerWord >= 8, ULong.MaxValue, CULng(Math.Pow(2 ^ 8, HexEditor.BytesPerWord) - 1))
         ' The start offset is clamped to the last byte, then turned into a word index, for example
         ' offset 10 with 4-byte words gives word 2.
-        Dim startWord As Long = CInt(Int(CDbl(Math.Min(HexEditor.SelectionManager.SelectionStartOffsetBased, HexEditor.Document.ByteCount - 1L)) / CDbl(HexEditor.BytesPerWord)))
+        Dim startWord As Long = CLng(Int(CDbl(Math.Min(HexEditor.SelectionManager.SelectionStartOffsetBased, HexEditor.Document.ByteCount - 1L)) / CDbl(HexEditor.BytesPerWord)))
         ' Math.Round rounds to even, so 6 selected bytes with 4-byte words count as 2 words.
         Dim selectedWordsCount As Integer = CInt(Math.Min(Math.Round(HexEditor.SelectionManager.SelectionLengthOffsetBased / HexEditor.BytesPerWord), Integer.MaxValue))
         ' With auto size off or an empty selection, the bar keeps the full 0..max range.
