@@ -139,7 +139,7 @@ Public Class BxHexDataEdit
             UndoData.SelectionStartOffset = SelectionStartOffset
             UndoData.SelectionByteCount = SelectionByteCount
             ReDim UndoData.UndoDataBuffer(SelectionByteCount - 1)
-            Array.Copy(Buffer, UndoData.UndoDataBuffer, SelectionByteCount)
+            mActiveHexDataDocument.HexEditor.Document.Read(SelectionStartOffset, UndoData.UndoDataBuffer, SelectionByteCount)
         End If
 
         For i As Integer = 0 To Buffer.Length - 1
