@@ -48,7 +48,7 @@ Public Class BxIICConverter
 
 
         'all things look good then execute the converter
-        Dim Hex2BixProcess As New Process()
+        Using Hex2BixProcess As New Process()
 
         ' Only file names are passed as arguments, so the BIX and HEX files are resolved against
         ' this folder.
@@ -97,17 +97,21 @@ Public Class BxIICConverter
 
         'execute
         Hex2BixProcess.Start()
+        Dim stdOutTask As System.Threading.Tasks.Task(Of String) = Hex2BixProcess.StandardOutput.ReadToEndAsync()
 
-        ' Success is judged only by standard error being empty. Standard output is read and shown
+        ' Success is judged only by standard error being empty. Standard output is shown
         ' only on failure.
         Dim strOutput As String = Hex2BixProcess.StandardError.ReadToEnd
+        Dim strStdOut As String = stdOutTask.Result
+        Hex2BixProcess.WaitForExit()
 
         If strOutput <> "" Then
-            MsgBox(Hex2BixProcess.StandardOutput.ReadToEnd & System.Environment.NewLine & strOutput)
+            MsgBox(strStdOut & System.Environment.NewLine & strOutput)
             Return False
         Else
             Return True
         End If
+        End Using
 
     End Function
 
