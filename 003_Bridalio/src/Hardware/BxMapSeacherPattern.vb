@@ -197,7 +197,7 @@ Public Class BxMapSeacherPattern
 
                         If Me.RemovePossibleRowPattern(BxEngineMapRowPatternType.UpOrEqual) _
                         OrElse Me.RemovePossibleRowPattern(BxEngineMapRowPatternType.Equal) _
-                        OrElse (LastDirection = BxRowDirection.NotSpecified _
+                        OrElse (LastDirection = BxRowDirection.UpOrEqual _
                         AndAlso Me.RemovePossibleRowPattern(BxEngineMapRowPatternType.DownAndUp)) _
                         OrElse (StartChangeDetected _
                         AndAlso (Me.RemovePossibleRowPattern(BxEngineMapRowPatternType.UpAndDown) _
