@@ -433,12 +433,12 @@ Public MustInherit Class BxEngineMapSearcher
         Set(ByVal value As Double)
             Dim iNewIntPercentDone As Integer
             If value > 0.0 Then
-                iNewIntPercentDone = iPercentStartValue + ((iPercentEndValue - iPercentStartValue) / value)
+                iNewIntPercentDone = iPercentStartValue + ((iPercentEndValue - iPercentStartValue) * value / 100)
             Else
                 iNewIntPercentDone = 0
             End If
             If iNewIntPercentDone <> Me.iPercentDone Then
-                Me.iPercentDone = value
+                Me.iPercentDone = iNewIntPercentDone
                 RaiseEvent ReportProgress(Me, iPercentDone)
             End If
         End Set
@@ -498,7 +498,7 @@ Public Class BxMapInsertMapData
 
         '--- Remove maps which end outside the data ---
         For iMapIndex As Integer = mEngineControlData.GetEngineMapCollection.Count - 1 To 0 Step -1
-            If mEngineControlData.GetEngineMapCollection.Item(iMapIndex).LastWordAddress > mEngineControlData.GetDataLength Then
+            If mEngineControlData.GetEngineMapCollection.Item(iMapIndex).LastWordAddress >= mEngineControlData.GetDataLength Then
                 mEngineControlData.GetEngineMapCollection.RemoveAt(iMapIndex)
             End If
         Next
@@ -616,6 +616,7 @@ Public Class BxMapProbabilityInheriter
             ' start-ordered maps its before value is already final here.
             oMapBeforeBegin.CalculateProbabilityTotal()
 
+            iMapCounter += 1
             Me.PercentDone = iMapCounter / iMapCountAfterSwap * 30 + 70
             iMapIndex += 1
         Loop
@@ -679,7 +680,8 @@ Public Class BxMapRemoverOverlappingMap
                     '--- remove the map with the lower probability ---
                     If oMapInPosCompare2.ProbabilityTotal > oMapInPosCompare1.ProbabilityTotal Then
                         mEngineControlData.GetEngineMapCollection.Remove(oMapInPosCompare1)
-                        iCompare1 += 1
+                        iCompare1 -= 1
+                        Exit While
                     Else
                         mEngineControlData.GetEngineMapCollection.Remove(oMapInPosCompare2)
                         iCompare2 -= 1
