@@ -143,9 +143,9 @@ Public Class BxNandChipControl
         If userareasize > 0 Then
             UAstring += String.Concat(Format(userareastart, "X"), "h-", Format(userareastart + userareasize - 1, "X"), "h, ")
         End If
-        ' The word count is multiplied by BitsPerAddress for the size shown. While that field is
+        ' The word count times BitsPerAddress gives bits, shown as bytes. While that field is
         ' 0, the size reads zero.
-        UAstring += Bridalio.[Shared].BxByteNumberString.GetNumberString(userareasize * Me.BitsPerAddress, Bridalio.[Shared].BxByteNumberString.ByteNumberStringFormat.BytesWithUnit, True)
+        UAstring += Bridalio.[Shared].BxByteNumberString.GetNumberString(userareasize * Me.BitsPerAddress \ 8, Bridalio.[Shared].BxByteNumberString.ByteNumberStringFormat.BytesWithUnit, True)
         UAstring += String.Concat(Bridalio.Localizer.StringProvider.Strings.Common.Byte_, ")")
         lblUserArea.Text = UAstring
     End Sub
