@@ -49,6 +49,7 @@ Namespace Hardware
                             CurrentActiveProgrammer = WaitingProgrammers.Dequeue()
                             CurrentActiveProgrammer.ProgrammerIsWaiting = False
                             TickCounter = 0
+                            CurrentProgrammerIsFinished = False
                         End If
                     Else
                         If CurrentProgrammerIsFinished Then
