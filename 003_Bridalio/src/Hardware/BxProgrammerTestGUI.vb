@@ -48,6 +48,7 @@ Public Class BxProgrammerTestGUI
             ' alike.
             Dim bProductionMode As Boolean = bxApplication.Contains("prog-production")
 
+            Try
             Dim path As String = ""
             Dim test = .TestAndCalibrate(bProductionMode, PB_Progress)
             ' Without a test result no report is written and no pass/fail message is shown, but
@@ -84,6 +85,13 @@ Public Class BxProgrammerTestGUI
             End If
 
             PB_Progress.Visible = False
+            Finally
+                BxGdiButton1.Enabled = True
+                BxGdiButton2.Enabled = True
+                UC_ChooseProgrammer.Enabled = True
+                Me.Cursor = Cursors.Default
+                PB_Progress.Visible = False
+            End Try
         End With
     End Sub
 
