@@ -73,6 +73,9 @@ Namespace Hardware
             Me.mVHH = VHH
             Me.mVCC = VCC
             Me.mVCCIO = VCCIO
+            If Imax <> -1 Then
+                Me.mImax = Imax
+            End If
             mImax = mImax * 1.2 + 25
             ' With over-current monitoring off, the limit is always 250 whatever was computed.
             If GlobalProgrammerSettings.OverCurrentMonitoring = False Then
