@@ -277,7 +277,7 @@ Public Class BxTempChip
           .AddSignatureWord(3, GetHexValue(ParameterValue.ToString, True))
 
         Case BxTempChipParameterType.ChipLastAddressH
-          TempLastMemoryAddress = GetHexValue(ParameterValue.ToString, False) * 65536
+          TempLastMemoryAddress = CLng(GetHexValue(ParameterValue.ToString, False)) * 65536
         Case BxTempChipParameterType.ChipFirstAddressL
           TempLastMemoryAddress += GetHexValue(ParameterValue.ToString, False)
           CurrentChipMemory.ChipLastAddress = TempLastMemoryAddress
@@ -401,7 +401,6 @@ Public Class BxTempChipVariant
     QueryText &= "   AND Package.PinCount = " & PinCount
     QueryText &= "   AND Package.Name LIKE '%" & Replace(Name, "'", "''") & "%'"
 
-    mChipID = mDb.GetDataInteger(QueryText, True)
     ChipVariantID = mDb.GetDataInteger(QueryText, True)
   End Sub
 
