@@ -9,6 +9,8 @@ Namespace Hardware
   ''' </summary>
   Public Class BxTestGui
 
+    Private mMeasuring As Boolean
+
     Public Sub New()
 
       InitializeComponent()
@@ -20,7 +22,7 @@ Namespace Hardware
 
     Private Sub btnSendTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSendTest.Click
       ' The device is checked only when starting; stopping always succeeds.
-      If Timer1.Enabled = False Then
+      If Not mMeasuring Then
         If (BxUsbDeviceManager.Singleton.BXT48 Is Nothing) Then
           BxMsgBox.ShowDialog("Es konnte kein BXT48 am USB Port gefunden werden!")
           Exit Sub
@@ -29,7 +31,8 @@ Namespace Hardware
       Else
         btnSendTest.Text = "Starte Messungen"
       End If
-      Timer1.Enabled = Not Timer1.Enabled
+      mMeasuring = Not mMeasuring
+      Timer1.Enabled = mMeasuring
     End Sub
 
 
@@ -59,7 +62,7 @@ Namespace Hardware
 
       lblResult.Text = ausgabestring
       Application.DoEvents()
-      Timer1.Enabled = True
+      Timer1.Enabled = mMeasuring
     End Sub
 
     ''' <summary>
