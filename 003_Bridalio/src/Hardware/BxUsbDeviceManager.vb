@@ -385,7 +385,7 @@ Public Class BxUsbDeviceManager
     ''' local Count hides the Count property here.
     ''' </summary>
     Public Sub SaveDeviceInfoFile(ByVal Filename As String)
-        Dim sw As New System.IO.StreamWriter(Filename)
+        Using sw As New System.IO.StreamWriter(Filename)
         Dim Coll As BXProgrammerCollection = BXProgrammerCollection.Singleton()
         UpdateProgrammerCollection()
         sw.WriteLine("[BxDevices]")
@@ -408,6 +408,7 @@ Public Class BxUsbDeviceManager
             Count += 1
         Next
         sw.Close()
+        End Using
     End Sub
 
     ''' <summary>
