@@ -31,8 +31,8 @@ Public Class BxUsbDeviceUtilities
         Dim z2 As Integer
 
 
-        ' Major comes from bits 16-23 and minor from bits 8-15; the low byte does not reach the
-        ' result. E.g. &H010203 gives major 1 and minor 2.
+        ' Major comes from bits 16-23 and minor from bits 8-15; the patch from the low byte is
+        ' added in the long form only. E.g. &H010203 gives major 1, minor 2 and patch 3.
         buif = Version
         buif = (buif And &HFF0000) >> 16
         buif2 = buif.ToString
@@ -52,7 +52,7 @@ Public Class BxUsbDeviceUtilities
         If ShortVersion Then
             Return Format(Bridalio.Shared.Number.BxValPlus(CStr(u2)), "0") & "." & Format(Bridalio.Shared.Number.BxValPlus(CStr(v2)), "0")
         Else
-            Return Format(Bridalio.Shared.Number.BxValPlus(CStr(u2)), "00") & "." & Format(Bridalio.Shared.Number.BxValPlus(CStr(v2)), "00")
+            Return Format(Bridalio.Shared.Number.BxValPlus(CStr(u2)), "00") & "." & Format(Bridalio.Shared.Number.BxValPlus(CStr(v2)), "00") & "." & Format(Bridalio.Shared.Number.BxValPlus(CStr(z2)), "00")
         End If
     End Function
 
