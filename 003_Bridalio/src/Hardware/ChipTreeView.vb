@@ -602,6 +602,7 @@ Partial Public Class ChipTreeView
     Public Sub UpdateChipName(ByVal ChipID As Integer, ByVal Name As String)
         Dim aTreeNode As New TreeNode
         aTreeNode = TV_Chips.TopNode
+        If aTreeNode Is Nothing Then Exit Sub
         Do
             Dim ChipTreeItem As BxChipTreeItem = TryCast(aTreeNode.Tag, BxChipTreeItem)
             If ChipTreeItem.ItemType = BxChipTreeItemType.Chip AndAlso ChipTreeItem.ItemID = ChipID Then
@@ -621,15 +622,15 @@ Partial Public Class ChipTreeView
     End Function
 
     ''' <summary>
-    ''' Walks up from the selection to the nearest node of ItemType. Level-0 nodes are never
-    ''' examined, and -1 means not found. An extension node resolves to its parent variant's ID.
+    ''' Walks up from the selection to the nearest node of ItemType, up to and including the root
+    ''' level, and -1 means not found. An extension node resolves to its parent variant's ID.
     ''' </summary>
     Private Function GetSelectedID(ByVal ItemType As BxChipTreeItemType) As Integer
         Dim aTreeNode As New TreeNode
         aTreeNode = TV_Chips.SelectedNode
         Dim ChipTreeItem As BxChipTreeItem
         If aTreeNode IsNot Nothing Then
-            While aTreeNode.Level <> 0
+            While aTreeNode IsNot Nothing
                 ChipTreeItem = TryCast(aTreeNode.Tag, BxChipTreeItem)
                 If ChipTreeItem.ItemType = ItemType Then
                     Return ChipTreeItem.ItemID
@@ -723,7 +724,6 @@ Partial Public Class ChipTreeView
     ''' chip is deleted only when the selection has no variant ancestor.
     ''' </summary>
     Private Sub B_Delete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
-        Dim IsFirstVariant As Boolean = True
         Dim SqlStatement As String
 
         Cursor.Current = Cursors.WaitCursor
@@ -753,11 +753,8 @@ Partial Public Class ChipTreeView
             For Each ChipVariantRow As DataRow In ChipVariantTable.Rows
                 SqlStatement = "DELETE FROM ProgSupport WHERE ChipVariantID = " & ChipVariantRow("ChipVariantID").ToString()
                 mDb.ExecuteSqlStatement(SqlStatement)
-                If IsFirstVariant Then
-                    mDb.ExecuteSqlStatement("DELETE FROM ChipVariantLIST WHERE ChipVariantID = " & ChipVariantRow("ChipVariantID").ToString())
-                    mDb.ExecuteSqlStatement("DELETE FROM Signature WHERE ChipVariantID = " & ChipVariantRow("ChipVariantID").ToString())
-                    IsFirstVariant = False
-                End If
+                mDb.ExecuteSqlStatement("DELETE FROM ChipVariantLIST WHERE ChipVariantID = " & ChipVariantRow("ChipVariantID").ToString())
+                mDb.ExecuteSqlStatement("DELETE FROM Signature WHERE ChipVariantID = " & ChipVariantRow("ChipVariantID").ToString())
                 mDb.ExecuteSqlStatement("DELETE FROM ChipVariant WHERE ChipVariantID = " & ChipVariantRow("ChipVariantID").ToString())
             Next
             ' The Chip row is removed after all of its variants.
