@@ -66,7 +66,7 @@ Public Class ChooseFile
                 Else
                     StartChecksumCalc()
                 End If
-                Me.ChecksumValid = (Me.ChecksumAlgorithm <> ChecksumProvider.HashAlgorithm.None)
+                Me.ChecksumValid = False
                 Me.RefreshExtraInfo()
                 RaiseEvent ChecksumAlgorithmChanged(Me, EventArgs.Empty)
             End If
@@ -860,19 +860,22 @@ Public Class ChooseFile
         Me.RefreshExtraInfo()
     End Sub
 
+    Private myFileTypeFile As String = ""
+
     Private Sub StartFileTypeCheck()
         Me.myFileTypeNameValid = False
         Me.myFileTypeName = Localizer.StringProvider.Strings.Files.AnalyzeFile
-        ' If a check is already running, no new one starts, and the running check's result is the
-        ' one shown.
+        ' If a check is already running, no new one starts. Its result is marked valid only if it
+        ' belongs to the file that is still selected.
         If Me.BackgroundWorker1.IsBusy = False Then
+            Me.myFileTypeFile = Me.mFileName
             Me.BackgroundWorker1.RunWorkerAsync(Me.mFileName)
         End If
     End Sub
 
     Private Sub FileTypeBackgroundWorker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim _file As String = CType(e.Argument, String)
-        Dim fileType As HexFileFormat = BXIO.BxFileFormatDetection.GetHexFileFormat(mFileName)
+        Dim fileType As HexFileFormat = BXIO.BxFileFormatDetection.GetHexFileFormat(_file)
         ' When detection gives no definite format, the file is shown as binary.
         If fileType = HexFileFormat.Auto OrElse fileType = HexFileFormat.Unknown Then fileType = HexFileFormat.Binary
         ' Formats without an entry below are shown by their enum name.
@@ -904,7 +907,7 @@ Public Class ChooseFile
             Me.myFileTypeNameValid = False
         Else
             Me.myFileTypeName = CStr(e.Result)
-            Me.myFileTypeNameValid = True
+            Me.myFileTypeNameValid = (Me.myFileTypeFile = Me.mFileName)
         End If
         Me.RefreshExtraInfo()
     End Sub
@@ -1115,7 +1118,7 @@ Public Class ChooseFile
     Private Sub BxBackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BxBackgroundWorker1.DoWork
         ' The zenity process runs on this worker thread, which checks every 100 ms whether it has
         ' exited. Exit code 0 means a file was chosen.
-        Dim proc As Process = Process.Start(New ProcessStartInfo("zenity", "--file-selection --title='Prog-Express' --file-filter='All Files | *.*' --file-filter='Binary | *.bin *._51' --file-filter='Intel Hex | *.hex *.ihx' --file-filter='Motorola S-Record | *.mhx *.s19 *.mcd *.gcc *.tcd' ") With {.CreateNoWindow = False, .RedirectStandardError = True, .RedirectStandardOutput = True, .UseShellExecute = False})
+        Using proc As Process = Process.Start(New ProcessStartInfo("zenity", "--file-selection --title='Prog-Express' --file-filter='All Files | *.*' --file-filter='Binary | *.bin *._51' --file-filter='Intel Hex | *.hex *.ihx' --file-filter='Motorola S-Record | *.mhx *.s19 *.mcd *.gcc *.tcd' ") With {.CreateNoWindow = False, .RedirectStandardError = True, .RedirectStandardOutput = True, .UseShellExecute = False})
         While proc.HasExited = False
             Threading.Thread.Sleep(100)
         End While
@@ -1132,6 +1135,7 @@ Public Class ChooseFile
             ' A cancelled dialog gives an empty result, which the completion handler ignores.
             e.Result = ""
         End If
+        End Using
     End Sub
 
     Private Sub BxGdiCombobox1_ComboboxItemClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles BxGdiCombobox1.SelectedIndexClickedAgain
@@ -1159,7 +1163,7 @@ Public Class ChooseFile
 
     Private Sub BxBackgroundWorker2_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BxBackgroundWorker2.DoWork
         ' This is the same as the load worker, but with the --save switch.
-        Dim proc As Process = Process.Start(New ProcessStartInfo("zenity", "--file-selection --save --title='Prog-Express' --file-filter='All Files | *.*' --file-filter='Binary | *.bin *._51' --file-filter='Intel Hex | *.hex *.ihx' --file-filter='Motorola S-Record | *.mhx *.s19 *.mcd *.gcc *.tcd' ") With {.CreateNoWindow = False, .RedirectStandardError = True, .RedirectStandardOutput = True, .UseShellExecute = False})
+        Using proc As Process = Process.Start(New ProcessStartInfo("zenity", "--file-selection --save --title='Prog-Express' --file-filter='All Files | *.*' --file-filter='Binary | *.bin *._51' --file-filter='Intel Hex | *.hex *.ihx' --file-filter='Motorola S-Record | *.mhx *.s19 *.mcd *.gcc *.tcd' ") With {.CreateNoWindow = False, .RedirectStandardError = True, .RedirectStandardOutput = True, .UseShellExecute = False})
         While proc.HasExited = False
             Threading.Thread.Sleep(100)
         End While
@@ -1174,6 +1178,7 @@ Public Class ChooseFile
 
             e.Result = ""
         End If
+        End Using
     End Sub
 
     Private Sub BxBackgroundWorker2_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BxBackgroundWorker2.RunWorkerCompleted
