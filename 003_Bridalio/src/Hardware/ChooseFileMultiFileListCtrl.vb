@@ -178,8 +178,8 @@ Public Class ChooseFileMultiFileListCtrl
         End Try
     End Function
     Public Sub CopyTo(ByVal array() As IChooseFileObject, ByVal arrayIndex As Integer) Implements System.Collections.Generic.ICollection(Of IChooseFileObject).CopyTo
-        For lIndex As Integer = arrayIndex To Count - 1
-            array(lIndex) = Me.Item(lIndex)
+        For lIndex As Integer = 0 To Count - 1
+            array(arrayIndex + lIndex) = Me.Item(lIndex)
         Next
     End Sub
     Public ReadOnly Property Count() As Integer Implements System.Collections.Generic.ICollection(Of IChooseFileObject).Count
@@ -240,6 +240,8 @@ Public Class ChooseFileMultiFileListCtrl
         lItem.BufferOffset = item.BufferOffset
         lItem.SelectionLength = item.SelectionLength
         lItem.SelectionStart = item.SelectionStart
+        lItem.ContextMenuStrip = BxWindowsFormsContextStrip1
+        AddHandler lItem.Resize, AddressOf ItemSizeChanged
         BxControlUtilities.InsertControlIntoControlCollection(BxPanel1.Controls, lItem, index)
     End Sub
 
