@@ -128,6 +128,9 @@ Public Class ChooseProcessStepJob
         ' Repaints so the strike-through line follows the new check state.
         Refresh()
     End Sub
+    Private Sub ChooseProcessStepJob_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        StringProvider.RemoveLanguageObserver(Me)
+    End Sub
     Private Sub B_Process_Click(ByVal sender As Object, ByVal e As EventArgs) Handles B_Process.ButtonClicked
 
         ' Event auslösen
