@@ -88,7 +88,7 @@ Public Class ChooseProcessSteps
         Set(ByVal value As Boolean)
             If value <> myUseCopySetsLabelInsteadOfCopy Then
                 myUseCopySetsLabelInsteadOfCopy = value
-                Me.Invalidate()
+                Me.Invalidate(True)
             End If
         End Set
     End Property
@@ -207,6 +207,7 @@ Public Class ChooseProcessSteps
             ' the rectangle is (299, 5, 78, 24).
             Dim r As New Rectangle(Me.N_Copies.Right - w + 2, Me.N_Copies.Location.Y - 20, w, 24)
             System.Windows.Forms.TextRenderer.DrawText(e.Graphics, s, f, r, Color.Black, Color.Transparent, TextFormatFlags.Right Or TextFormatFlags.SingleLine Or TextFormatFlags.VerticalCenter)
+            f.Dispose()
         End If
     End Sub
 
