@@ -93,6 +93,13 @@ Public Class ChooseProgrammer
         End If
         ' The list is rebuilt only after the selection has been settled.
         FillComboBoxWithActiveProgrammers()
+        ' The rebuilt list has no item chosen, so the settled selection is shown again.
+        For i As Integer = 0 To BxGdiCombobox1.ComboboxItems.Count - 1
+            If CType(BxGdiCombobox1.ComboboxItems(i), Forms.RibbonStyle.BxRibbonButtonComboBoxItem).Tag Is mSelectedBxProgrammer Then
+                BxGdiCombobox1.SelectedIndex = i
+                Exit For
+            End If
+        Next
     End Sub
 
     Public Property RefreshButtonVisible() As Boolean
