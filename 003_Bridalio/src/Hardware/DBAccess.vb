@@ -315,9 +315,9 @@ Public Class DBAccess
         Dim sql As String
         Dim dt As DataTable
         Dim Bytes As Integer
-        Dim ChipFirstAddress As Integer
-        Dim ChipLastAddress As Integer
-        Dim BitsPerAddress As Integer
+        Dim ChipFirstAddress As Long
+        Dim ChipLastAddress As Long
+        Dim BitsPerAddress As Long
 
         'Liste mit Speicherbereichen 
         sql = " SELECT * " &
@@ -1155,15 +1155,15 @@ Public Class DBAccess
         Command.Items.Add("TechnologyID", TempChip.TechnologyID)
         Command.Items.Add("DCSettingsID", TempChip.DCSettingsID)
         Command.Execute()
-        ' The highest TempChipID is taken as the new row. It is stored in TempChip.ChipID, and
-        ' every child row below uses it as TempChipID. The ChipID column above received the value
-        ' from before this overwrite.
-        TempChip.ChipID = mSqLiteDb.GetDataInteger("SELECT TempChipID FROM TempChip ORDER BY TempChipID DESC", True)
+        ' The highest TempChipID is taken as the new row. It is stored in TempChip.TempChipID, and
+        ' every child row below uses it as TempChipID. The ChipID column above keeps the chip's
+        ' own ChipID.
+        TempChip.TempChipID = mSqLiteDb.GetDataInteger("SELECT TempChipID FROM TempChip ORDER BY TempChipID DESC", True)
 
         For Each TempChipVariant As BxTempChipVariant In TempChip.ChipVariants
             Command = mSqLiteDb.GetInsertCommand()
             Command.TableName = "TempChipVariant"
-            Command.Items.Add("TempChipID", TempChip.ChipID)
+            Command.Items.Add("TempChipID", TempChip.TempChipID)
             Command.Items.Add("Name", TempChipVariant.Name)
             Command.Items.Add("PinCount", TempChipVariant.PinCount)
             Command.Items.Add("ChipVariantID", TempChipVariant.ChipVariantID)
@@ -1197,7 +1197,7 @@ Public Class DBAccess
 
             ' The highest variant ID of this chip is taken as the one just inserted, and the
             ' signatures below need it.
-            TempChipVariant.TempChipVariantID = mSqLiteDb.GetDataInteger("SELECT TempChipVariantID FROM TempChipVariant WHERE TempChipID = " & TempChip.ChipID & " ORDER BY TempChipVariantID DESC", True)
+            TempChipVariant.TempChipVariantID = mSqLiteDb.GetDataInteger("SELECT TempChipVariantID FROM TempChipVariant WHERE TempChipID = " & TempChip.TempChipID & " ORDER BY TempChipVariantID DESC", True)
 
             If Not TempChipVariant.Signatures Is Nothing Then
                 For i As Integer = 0 To TempChipVariant.Signatures.GetUpperBound(0)
@@ -1219,7 +1219,7 @@ Public Class DBAccess
         For Each TempChipMemory As BxTempChipMemory In TempChip.ChipMemories
             Command = mSqLiteDb.GetInsertCommand()
             Command.TableName = "TempChipMemory"
-            Command.Items.Add("TempChipID", TempChip.ChipID)
+            Command.Items.Add("TempChipID", TempChip.TempChipID)
             Command.Items.Add("ChipFirstAddress", TempChipMemory.ChipFirstAddress)
             Command.Items.Add("ChipLastAddress", TempChipMemory.ChipLastAddress)
             Command.Items.Add("BitsPerAddress", TempChipMemory.BitsPerAddress)
