@@ -116,13 +116,13 @@ Public Class DiffControl
             HexEditor1_Expected.SelectionManager.Select(DifferencePosition, 1)
             HexEditor1_Expected.FocusedEditor.SetCaret(AddressByte)
         Else
-            HexEditor1_Expected.SelectionManager.Select(HexEditor1_Expected.Document.WordCount - 1, 0)
+            HexEditor1_Expected.SelectionManager.Select(Math.Max(0, HexEditor1_Expected.Document.WordCount - 1), 0)
             HexEditor1_Expected.FocusedEditor.SetCaret(HexEditor1_Expected.Document.ByteCount)
         End If
         HexEditor1_Expected.ForceCaretVisibility(BxVerticalAlignment.DontCare)
 
         'Diff read image with verify results
-        If (DifferencePosition <= HexEditor2_Read.Document.ByteCount - 1) Then
+        If (DifferencePosition <= HexEditor2_Read.Document.WordCount - 1) Then
             HexEditor2_Read.SelectionManager.Select(DifferencePosition, 1)
             HexEditor2_Read.FocusedEditor.SetCaret(AddressByte)
         Else
@@ -229,9 +229,10 @@ Public Class DiffControl
                 ' Man koennte auch einfach beide Arrays byteweise vergleichen. Unterschiede werden dann wortweise angezeigt, weisen also mehrere  Unterschiede werden als eine Addresse angezeigt.
                 ' Nachteil wird vermutlich kaum sichtbar sein, da der Vergleich 2,5 bis 3,5 MB/sec mehr ausgibt.
 
+                Dim commonLength As Int32 = Math.Min(ByteReaded, readed)
                 i = 0
-                Do Until (i = -1) Or i >= maxByteLength
-                    i = Utitilities.BxArrayUtil.CompareArraysFast(bufExpected, bufRead, i, maxByteLength - i)
+                Do Until (i = -1) Or i >= commonLength
+                    i = Utitilities.BxArrayUtil.CompareArraysFast(bufExpected, bufRead, i, commonLength - i)
 
                     If i <> -1 Then
                         ' Converts the byte offset into a word address. For example, with
@@ -245,6 +246,13 @@ Public Class DiffControl
                         If (doStopAtFirstDifference) Then Return False
                     End If
                 Loop
+                ' Bytes present in only one document are listed word by word as differences.
+                If commonLength < maxByteLength Then
+                    For w As Long = CLng(Math.Floor((ByteStart + commonLength) / mHexEditorBytesPerWord)) To CLng(Math.Ceiling((ByteStart + maxByteLength) / mHexEditorBytesPerWord)) - 1
+                        If mVerifyDifferenceWordAddress.Count = 0 OrElse mVerifyDifferenceWordAddress.Item(mVerifyDifferenceWordAddress.Count - 1) <> w Then mVerifyDifferenceWordAddress.Add(w)
+                        If (doStopAtFirstDifference) Then Return False
+                    Next
+                End If
             End If
 
             ByteStart += maxByteLength
@@ -452,10 +460,10 @@ Public Class DiffControl
             TimerMove.Interval = CInt(TimerMove.Interval / 1.2) 'ersten 30 mal um eins weiter
         Else
             ' At the shortest interval, 29 more ticks pass at the current step before the step
-            ' starts growing. From then on, the forward step grows by a factor 1.1 per tick until
-            ' it passes 500.
+            ' starts growing. From then on, the step grows by a factor 1.1 per tick until its
+            ' size passes 500.
             If (MoveFastModeCount = 30) Then
-                If (MoveStepWidth < 500) Then MoveStepWidth = MoveStepWidth * 1.1
+                If (Math.Abs(MoveStepWidth) < 500) Then MoveStepWidth = MoveStepWidth * 1.1
             Else
                 MoveFastModeCount += 1
             End If
