@@ -249,15 +249,15 @@ Namespace Hardware
                                 Case "version"
                                     mFakeAssemblyVersion = value
                                 Case "production-counter", "productioncounter", "production counter"
-                                    If System.Text.RegularExpressions.Regex.IsMatch(value, "^(true)|(false)$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+                                    If System.Text.RegularExpressions.Regex.IsMatch(value, "^(true|false)$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                                         BxProgExpressStatistics.Instance.ProductionCounter = Boolean.Parse(value)
                                     End If
                                 Case "update-log", "updatelog", "update log"
-                                    If System.Text.RegularExpressions.Regex.IsMatch(value, "^(true)|(false)$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+                                    If System.Text.RegularExpressions.Regex.IsMatch(value, "^(true|false)$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                                         mUpdateLog = Boolean.Parse(value)
                                     End If
                                 Case "disable-bx48"
-                                    If System.Text.RegularExpressions.Regex.IsMatch(value, "^(true)|(false)$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+                                    If System.Text.RegularExpressions.Regex.IsMatch(value, "^(true|false)$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                                         If Boolean.Parse(value) Then
                                             ' Only a true value disables the scan, and the message
                                             ' names the file that caused it.
