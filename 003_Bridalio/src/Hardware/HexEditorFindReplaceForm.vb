@@ -38,6 +38,7 @@ Public Class HexEditorFindReplaceForm
         If mHexEditorSearchAndReplace Is Nothing Then
             mHexEditorSearchAndReplace = New HexEditorFindReplaceForm
         End If
+        If Not mHexEditor Is HexEditorControl Then mHexEditorSearchAndReplace.NewSearchBegin()
         mHexEditor = HexEditorControl
         ' Replace buttons are disabled when no editor is given or it is read-only.
         mHexEditorSearchAndReplace.btnReplace.Enabled = Not HexEditorControl Is Nothing AndAlso Not HexEditorControl.Readonly
@@ -214,6 +215,8 @@ Public Class HexEditorFindReplaceForm
             Return BxFindReplaceResult.Successless
         Else
             Dim result As BxFindReplaceResult
+            Dim firstOffset As Long = -1
+            Dim wrapped As Boolean = False
             Do
 
                 Dim findBytes() As Byte = ByteSearcher.GetByteArrayFromSearchPattern(Options.SearchPattern, Options)
@@ -280,7 +283,7 @@ Public Class HexEditorFindReplaceForm
                         Dim byteofs As Integer = CInt((Options.BytesPerWord - 1 - deltaIndex) Mod Options.BytesPerWord)
                         Dim wordIndex As Long = mHexEditor.SelectionManager.SelectionStartOffsetBased
                         For j As Integer = 0 To repPatternOriginal.Length - 1
-                            mHexEditor.Document.Edit(wordIndex + byteofs, 0, repPatternOriginal, j, 1)
+                            mHexEditor.Document.Edit(wordIndex + byteofs, 1, repPatternOriginal, j, 1)
                             If byteofs = 0 Then
                                 wordIndex += Options.BytesPerWord
                                 byteofs = Options.BytesPerWord - 1
@@ -301,10 +304,15 @@ Public Class HexEditorFindReplaceForm
                     ' With ChangeSelection False, Find does not move the selection, so this call
                     ' provides the selection the next pass compares.
                     ShowResultInHexEditor(result, Options)
+                    If firstOffset = -1 Then
+                        firstOffset = result.Offset
+                    ElseIf result.Rounded Then
+                        wrapped = True
+                    End If
                 End If
 
 
-            Loop While ReplaceAll And Not result Is Nothing
+            Loop While ReplaceAll And Not result Is Nothing AndAlso Not (wrapped AndAlso result.Offset >= firstOffset)
 
             mHexEditor.EndUpdate()
             If UserMsg Then
