@@ -52,6 +52,10 @@ Public Class ImportFileDialog
         Me.Close()
     End Sub
 
+    Private Sub ImportFileDialog_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        StringProvider.RemoveLanguageObserver(Me)
+    End Sub
+
     Public Sub LanguageChanged(ByVal sender As Object) Implements Localizer.ILanguageObserver.LanguageChanged
         Me.Text = StringProvider.Strings.Files.ImportFile
     End Sub
