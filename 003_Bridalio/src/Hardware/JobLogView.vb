@@ -340,10 +340,9 @@ Public Class JobLogView
                     CLng(((CLng(myRow.Item("ChipLastAddress")) - CLng(myRow.Item("ChipFirstAddress")) + 1) / 8) _
                     * CInt(myRow.Item("BitsPerAddress")))
 
-                sub_tn_sub_tn = tn.Nodes.Add( _
-                    StringProvider.WithColon(myRow.Item("CMemName").ToString()) & chipSize.ToString() & " " & StringProvider.Strings.Common.Byte_)
-                sub_tn_sub_tn.ImageKey = "details"
-                sub_tn_sub_tn.SelectedImageKey = sub_tn_sub_tn.ImageKey
+                Dim myMemory As New FastRow( _
+                    StringProvider.WithColon(myRow.Item("CMemName").ToString()) & chipSize.ToString() & " " & StringProvider.Strings.Common.Byte_, "details")
+                myChip.SubRows.Add(myMemory)
             Next
         End If
 
