@@ -287,6 +287,7 @@ Public Class BxNixUsbConnection
             Next
             ' If nothing matches, the old profile and handle are kept unchanged.
             If Not aProfile Is Nothing Then
+                Me.Close()
                 myUsbProfile = aProfile
                 myUsbDeviceHandle = myUsbProfile.OpenDeviceHandle()
             End If
@@ -308,7 +309,13 @@ Public Class BxNixUsbConnection
         ' length, tells how many bytes arrived.
         ReDim ReadArray(0 To ByteCount - 1)
         ' The timeout is in milliseconds, so 10000 is ten seconds.
-        Dim length As Integer = BulkTransfer(ep, ReadArray, ReadArray.Length, 10000)
+        Dim length As Integer
+        Try
+            length = BulkTransfer(ep, ReadArray, ReadArray.Length, 10000)
+        Catch
+            EndBulkTransfer()
+            Throw
+        End Try
         If Not EndBulkTransfer() Then
             Throw New System.IO.IOException("failed to release an usb interface after a bulk transfer.")
         End If
@@ -326,7 +333,15 @@ Public Class BxNixUsbConnection
             Throw New System.IO.IOException("failed to claim usb interface for a bulk transfer")
         End If
         ' A short write counts as a failure.
-        If Not BulkTransfer(ep, aBuffer, aLength, 10000) = aLength Then
+        Dim written As Integer
+        Try
+            written = BulkTransfer(ep, aBuffer, aLength, 10000)
+        Catch
+            EndBulkTransfer()
+            Throw
+        End Try
+        If Not written = aLength Then
+            EndBulkTransfer()
             Throw New System.IO.IOException("written byte count doesn't match the expected byte count")
         End If
         If Not EndBulkTransfer() Then
