@@ -160,12 +160,12 @@ Namespace Hardware
         ''' </summary>
         Public Sub StartJobQueue(JobQueueEventObserver As IJobQueueEventObserver, JobLogView As JobLogView, ChipOptionSettings As BxChipOptionSettings, SerialNumberSettings As SerialNumberSettings, ShowMessageAtSuccessfullyJobs As Boolean, ProductionMode As Boolean, FirstCopy As Boolean)
 
+            mJobQueueEventObserver = JobQueueEventObserver
+
             If Not BxUsbDeviceManager.Singleton.CheckIfProgrammerIsReady(Me.mBxProgrammer, True) Then
                 CancelJobQueueByFault(True)
                 Exit Sub
             End If
-
-            mJobQueueEventObserver = JobQueueEventObserver
 
             mJobLogView = JobLogView
 
@@ -591,7 +591,9 @@ Namespace Hardware
                     End If
 
                     ' Every verify writes its result to a new temporary document. DeleteTempFiles
-                    ' removes that file when the run finishes or is cancelled.
+                    ' removes that file when the next verify starts, or when the run finishes or
+                    ' is cancelled.
+                    DeleteTempFiles()
                     Dim ResultBinaryDocument = New BxBinaryDocument([Shared].BXIO.BxTemporaryFileProvider.GetNewTemporaryFile)
                     mBxProgrammer.ChipWorkData.VerifyResultBinaryDocument = ResultBinaryDocument
 
@@ -621,10 +623,10 @@ Namespace Hardware
                         mBxProgrammer.ChipWorkData.RunVerifyNominal = True
                         mBxProgrammer.ChipWorkData.RunVerifyMax = False
                     Else
-                        ' A min pass at the same voltage as reading is dropped. For example,
-                        ' VCC_VerifyMin equal to VCC_Read with min enabled globally leaves
-                        ' RunVerifyMin False.
-                        If mBxProgrammer.ChipWorkData.ChipData.DCSettings.VCC_VerifyMin = mBxProgrammer.ChipWorkData.ChipData.DCSettings.VCC_Read AndAlso GlobalProgrammerSettings.RunVerifyMin Then
+                        ' A min pass at the same voltage as reading is dropped when nominal verify
+                        ' is enabled globally. For example, VCC_VerifyMin equal to VCC_Read with
+                        ' nominal enabled globally leaves RunVerifyMin False.
+                        If mBxProgrammer.ChipWorkData.ChipData.DCSettings.VCC_VerifyMin = mBxProgrammer.ChipWorkData.ChipData.DCSettings.VCC_Read AndAlso GlobalProgrammerSettings.RunVerifyNominal Then
                             mBxProgrammer.ChipWorkData.RunVerifyMin = False
                         Else
                             mBxProgrammer.ChipWorkData.RunVerifyMin = GlobalProgrammerSettings.RunVerifyMin
