@@ -345,7 +345,7 @@ Partial Class SerialNumbers
         '
         'IncrementNumberBox
         '
-        Me.IncrementNumberBox.AbsolutMinimum = CType(200000, ULong)
+        Me.IncrementNumberBox.AbsolutMinimum = CType(0, ULong)
         Me.IncrementNumberBox.AllowedBases = CType((Bridalio.Windows.Forms.BxAllowedNumberBase.Decimal Or Bridalio.Windows.Forms.BxAllowedNumberBase.Hexadecimal), Bridalio.Windows.Forms.BxAllowedNumberBase)
         Me.IncrementNumberBox.BackColor = System.Drawing.SystemColors.Window
         Me.IncrementNumberBox.ForeColor = System.Drawing.Color.Black
