@@ -258,12 +258,14 @@ Public Class SerialNumbers
         NumberbaseComboBox.Items.Clear()
         NumberbaseComboBox.Items.Add(Strings.Numbers.Base.DecimalNumber)
         NumberbaseComboBox.Items.Add(Strings.Numbers.Base.HexadecimalNumber)
+        NumberbaseComboBox.SelectedIndex = myOldIndex
         NumberbaseComboBox.EndUpdate()
         myOldIndex = NumberFormatComboBox.SelectedIndex
         NumberFormatComboBox.BeginUpdate()
         NumberFormatComboBox.Items.Clear()
         NumberFormatComboBox.Items.Add(Strings.Numbers.Format.TextAscii)
         NumberFormatComboBox.Items.Add(Strings.Numbers.Format.BinaryBin)
+        NumberFormatComboBox.SelectedIndex = myOldIndex
         NumberFormatComboBox.EndUpdate()
     End Sub
 
