@@ -18,6 +18,7 @@ Public Class BxEngineTunerControl
 
     Private EngineMapSearch As BxEngineDataAnalyser
     Private EngineMapSearchUpdateRequested As Boolean
+    Private EngineMapSearchDocument As BxHexDataDocument
 
     ' Background Worker
     Private WithEvents EngineMapSearchWorker As New System.ComponentModel.BackgroundWorker
@@ -70,10 +71,10 @@ Public Class BxEngineTunerControl
         Dim cs As String
         Dim sum As Integer
 
-        For start As Integer = 0 To 643
+        For start As Integer = 0 To Math.Min(643, buffer.Length - 1)
             sum = 0
 
-            For to_ As Integer = start To 643
+            For to_ As Integer = start To Math.Min(643, buffer.Length - 1)
                 sum += buffer(to_)
                 sum = sum And &HFFFF
 
@@ -102,6 +103,7 @@ Public Class BxEngineTunerControl
                 BxMsgBox.ShowDialog(Bridalio.Localizer.StringProvider.Strings.HexEditor.Tuning.EngineMapSearchingRunsAlready)
             Else
                 pbrProgress.Visible = True
+                EngineMapSearchDocument = mHexEditorTabbedDocumentTag
                 ' The settings are read here on the UI thread and passed as the argument, so the
                 ' worker never touches the checkboxes.
                 EngineMapSearchWorker.RunWorkerAsync(GetSettings())
@@ -132,22 +134,22 @@ Public Class BxEngineTunerControl
             ' ReportProgress throws InvalidOperationException unless this is set before the
             ' analyser reports.
             Worker.WorkerReportsProgress = True
-            Dim hexEditTabDoc = mHexEditorTabbedDocumentTag
-            Dim documentLen As Integer = CInt(mActiveHexEditor.Document.ByteCount)
+            Dim hexEditTabDoc = EngineMapSearchDocument
+            Dim documentLen As Integer = CInt(hexEditTabDoc.HexEditor.Document.ByteCount)
 
             ' The accepted size is 8 to 8388608 bytes (8 * 1024 * 1024). Leaving early keeps
             ' e.Result Nothing without cancelling, so the completion handler shows no count but
             ' still redraws the list.
             If documentLen < 8 Then
-                BxMsgBox.ShowDialog(Bridalio.Localizer.StringProvider.Strings.HexEditor.Tuning.TooLessDataForEngineMapIdentification)
+                Me.Invoke(New Action(Sub() BxMsgBox.ShowDialog(Bridalio.Localizer.StringProvider.Strings.HexEditor.Tuning.TooLessDataForEngineMapIdentification)))
                 Exit Sub
             ElseIf documentLen > 8388608 Then ' 8 MB max
-                BxMsgBox.ShowDialog(Bridalio.Localizer.StringProvider.Strings.HexEditor.Tuning.TooMuchDataForEngineMapIdentification)
+                Me.Invoke(New Action(Sub() BxMsgBox.ShowDialog(Bridalio.Localizer.StringProvider.Strings.HexEditor.Tuning.TooMuchDataForEngineMapIdentification)))
                 Exit Sub
             End If
 
             Dim Buffer(documentLen - 1) As Byte
-            mActiveHexEditor.Document.Read(0, Buffer, Buffer.Length)
+            hexEditTabDoc.HexEditor.Document.Read(0, Buffer, Buffer.Length)
 
             Dim Settings As BxEngineTunerControlSettings = CType(e.Argument, BxEngineTunerControlSettings)
 
@@ -163,9 +165,8 @@ Public Class BxEngineTunerControl
                 e.Cancel = True
             End If
         Catch ex As Exception
-            ' Any exception ends as result 0, which the completion handler reports as zero maps
-            ' found.
-            e.Result = 0
+            ' Any exception is passed on, so the completion handler shows it through e.Error.
+            Throw
         End Try
     End Sub
 
@@ -198,7 +199,7 @@ Public Class BxEngineTunerControl
             BxMsgBox.ShowDialog(Bridalio.Localizer.StringProvider.Strings.HexEditor.Tuning.EngineMapSearchStopped)
         Else
             If Not e.Result Is Nothing Then
-                ' An Integer is the map count from DoWork, including 0 after an exception.
+                ' An Integer is the map count from DoWork.
                 If TypeOf e.Result Is Integer Then
                     BxMsgBox.ShowDialog(String.Format(Bridalio.Localizer.StringProvider.Strings.HexEditor.Tuning.FoundXEngineMaps, e.Result))
                 Else
