@@ -238,7 +238,7 @@ Public Class ChooseChip
         Set(ByVal value As Boolean)
             mAutoIdentifyButtonEnabled = value
             ' The stored flag is applied again by UpdateLock once all locks are released.
-            If mAutoIdentifyButtonEnabled And Not mOperatorLock Then
+            If mAutoIdentifyButtonEnabled And Not mOperatorLock And Not mInUseLock And Not mProgrammerSpecificLock Then
                 btnAutoIdentify.Enabled = True
             Else
                 btnAutoIdentify.Enabled = False
