@@ -302,7 +302,7 @@ Public Class LocalizeTools
             Case LanguageEnum.Catalan
                 Return 1027
             Case LanguageEnum.ChineseSimplified
-                Return 1028
+                Return 2052
             Case LanguageEnum.ChineseTraditional
                 Return &HC04
             Case LanguageEnum.Croatian
@@ -352,7 +352,7 @@ Public Class LocalizeTools
             Case LanguageEnum.Luxembourgish
                 Return 1134
             Case LanguageEnum.Macedonian
-                Return 1048
+                Return 1071
             Case LanguageEnum.Malay
                 Return 1086
             Case LanguageEnum.Mongolian
