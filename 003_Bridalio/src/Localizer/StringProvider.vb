@@ -194,7 +194,7 @@ Partial Public Class StringProvider
 
     Dim cID As Integer = mDb.GetDataInteger(sql, True)
 
-    If cID = -1 Then ' -1 = Command Failed or no value found
+    If cID = -1 AndAlso aLanguage <> LanguageEnum.English Then ' -1 = Command Failed or no value found
       ' so store the English strings as default
       cID = GetLanguageIdByEnum(LanguageEnum.English)
     End If
@@ -395,6 +395,7 @@ Partial Public Class StringProvider
 
     Loop
     CachingIsRunning = True
+    Try
 
 
     Dim productID As Integer
@@ -473,7 +474,9 @@ Partial Public Class StringProvider
       End If
     Next
 
-    CachingIsRunning = False
+    Finally
+      CachingIsRunning = False
+    End Try
   End Sub
 
   Private Shared CachingIsRunning As Boolean = False
