@@ -163,7 +163,7 @@ Public Class BxRemoteCommand
                             Return False
                     End Select
                 Case "poll"
-                    If CountParameter() = 0 Then
+                    If CountParameter() = 0 Or CountParameter() > 2 Then
                         Return False
                     End If
                     ' Option Compare Text makes the "on" and "off" checks case-insensitive.
