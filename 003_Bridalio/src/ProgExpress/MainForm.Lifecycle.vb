@@ -650,6 +650,7 @@ Partial Public Class MainForm
         If OperatorLock Then BxMsgBox.ShowDialog(StringProvider.Strings.Security.OperatorMode.ErrorOperatorModeIsOn) : Exit Sub
         Dim dialogX As New BxProgrammerTestGUI
         dialogX.ShowDialog()
+        dialogX.Dispose()
     End Sub
 
     Private Sub AboutProgExpressButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutProgExpressButton.Click
@@ -787,6 +788,7 @@ Partial Public Class MainForm
             UC_ProductionMode.OperatorLock(Lock)
         End If
 
+        ' The list's Lock = True enables its toggles, so operator mode passes Not Lock.
         BxProductionControlList1.Lock = Not Lock
 
         If Lock Then
