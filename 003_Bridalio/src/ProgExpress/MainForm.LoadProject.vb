@@ -383,7 +383,7 @@ Partial Public Class MainForm
                                             If i = 0 Then
                                                 aChipMemory.UserSettings.BufferFirstUsedWordAddress = BxValPlus(aValue)
                                             Else
-                                                aChipMemory.UserSettings.BufferFirstUsedWordAddress = aActualChipOptionSettings.ChipMemories(i).UserSettings.ChipMemoryLastUsedWordAddress + 1
+                                                aChipMemory.UserSettings.BufferFirstUsedWordAddress = aActualChipOptionSettings.ChipMemories(i - 1).UserSettings.ChipMemoryLastUsedWordAddress + 1
                                             End If
                                             aChipMemory.UserSettings.UseSpecificBufferArea = True
                                         Next
@@ -430,7 +430,7 @@ Partial Public Class MainForm
                                             Case "even" : aActualChipOptionSettings.ChipWorkDataSettings.SplitOption = BxSplitOptions.Even
                                             Case "odd" : aActualChipOptionSettings.ChipWorkDataSettings.SplitOption = BxSplitOptions.Odd
                                             Case "firstfromfour" : aActualChipOptionSettings.ChipWorkDataSettings.SplitOption = BxSplitOptions.FirstFromFour
-                                            Case "fecondfromfour" : aActualChipOptionSettings.ChipWorkDataSettings.SplitOption = BxSplitOptions.SecondFromFour
+                                            Case "secondfromfour", "fecondfromfour" : aActualChipOptionSettings.ChipWorkDataSettings.SplitOption = BxSplitOptions.SecondFromFour
                                             Case "thirdfromfour" : aActualChipOptionSettings.ChipWorkDataSettings.SplitOption = BxSplitOptions.ThirdFromFour
                                             Case "fourthfromfour" : aActualChipOptionSettings.ChipWorkDataSettings.SplitOption = BxSplitOptions.FourthFromFour
                                         End Select
