@@ -386,7 +386,7 @@ Partial Public Class MainForm
       Try
          ' Passing False overwrites any existing file. Open or write errors are shown in a dialog
          ' and are not passed back to the remote caller.
-         Dim myStreamWriter As New StreamWriter(SaveChipInfoIntoFile, False)
+         Using myStreamWriter As New StreamWriter(SaveChipInfoIntoFile, False)
 
          ' Any negative ID counts as unrecognized. A match for ID 1234 writes "ChipVariantID:
          ' 1234" followed by a "Name: " line.
@@ -399,6 +399,7 @@ Partial Public Class MainForm
          End If
 
          myStreamWriter.Close()
+         End Using
 
       Catch ex As Exception
          BxMsgBox.ShowDialog(ex.Message)
