@@ -269,8 +269,8 @@ Public Class SettingsGUI
     End Sub
 
     Private Sub btnSoundFinishedBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BxGdiButton3.ButtonClicked
-        OpenFileDialog.DefaultExt = "ogg"
-        OpenFileDialog.Filter = Bridalio.Localizer.StringProvider.Strings.Multimedia.Audio.WavFiles & " *.ogg|" & "*.ogg"
+        OpenFileDialog.DefaultExt = "wav"
+        OpenFileDialog.Filter = Bridalio.Localizer.StringProvider.Strings.Multimedia.Audio.WavFiles & " *.wav|" & "*.wav"
 
         If OpenFileDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             cboSoundProcessFinishedPath.Text = OpenFileDialog.FileName
