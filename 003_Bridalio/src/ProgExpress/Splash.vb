@@ -69,6 +69,9 @@ Public Class Splash
                     System.Threading.Thread.Sleep(50)
                 End If
         End Select
+        If splashProcess IsNot Nothing Then
+            splashProcess.Dispose()
+        End If
     End Sub
 
 #Region "Public Interface"
