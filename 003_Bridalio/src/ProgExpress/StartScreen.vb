@@ -76,7 +76,11 @@ Public Class StartScreen
                 End If
             End If
         Catch ex As Exception
-
+            BxMsgBox.ShowDialog(TopLevelControl, _
+              ex.Message, _
+              MessageBoxButtons.OK, _
+              MessageBoxIcon.Error, _
+              My.Application.Info.ProductName)
         End Try
     End Sub
 
