@@ -135,7 +135,7 @@ Friend Class BxBinaryDocumentFileEditDelta
     ''' </summary>
     Private Function InsertBytesAtTail(ByVal buffer() As Byte, ByVal bufferOffset As Integer, ByVal count As Integer) As Integer
         ' CInt holds because the capacity is at most 10 MiB.
-        Dim deltaCapacity As Integer = CInt(Me.RemainingCapacity)
+        Dim deltaCapacity As Integer = CInt(Math.Max(0L, Me.RemainingCapacity))
         Dim countMustFlow As Integer
         Dim countFits As Integer
 
@@ -384,6 +384,8 @@ Friend Class BxBinaryDocumentFileEditDelta
 
         If offsetInDelta = 0 Then
             newDelta.InsertBefore(Me)
+        ElseIf offsetInDelta = Me.Length Then
+            newDelta.InsertAfter(Me)
         Else
             Me.SplitDeltaAt(offsetInDelta)
             newDelta.InsertAfter(Me)
