@@ -316,7 +316,13 @@ Friend Class BxBinaryDocumentOriginalFileDeltaMemory
     Public Sub New(ByVal filename As String)
         Using s As New System.IO.FileStream(filename, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
             Dim Data(CType(s.Length, Integer) - 1) As Byte
-            s.Read(Data, 0, Data.Length)
+            Dim totalRead As Integer = 0
+            Do While totalRead < Data.Length
+                Dim n As Integer = s.Read(Data, totalRead, Data.Length - totalRead)
+                If n = 0 Then Exit Do
+                totalRead += n
+            Loop
+            If totalRead < Data.Length Then ReDim Preserve Data(totalRead - 1)
             containedData = Data
         End Using
     End Sub
