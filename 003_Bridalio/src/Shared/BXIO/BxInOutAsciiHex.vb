@@ -74,7 +74,7 @@ Namespace [Shared].BXIO
                       Dim readChecksum As Integer = Integer.Parse(m.Groups("chk").Value, Globalization.NumberStyles.HexNumber)
                       ' The checksum covers every data byte read before this line.
                       If currentChecksum <> readChecksum Then
-                        Diagnostics.Debugger.Break()
+                        Throw New FormatException("The ASCII HEX File " & aFilePath & " has a checksum that does not match its data. Loading failed.")
                       End If
                     Else
                       Throw New FormatException("The ASCII HEX File " & aFilePath & " contains invalid lines. Loading failed.")
@@ -97,13 +97,13 @@ Namespace [Shared].BXIO
         Dim currentBytesPerLine As Integer = 0
         Dim currentChecksum As Integer = 0
 
-        Dim transferBufferLength As Integer = databuffer.Length - 1
+        Dim transferBufferLength As Integer = DatabufferByteCount - 1
         currentAddress = 0
         While currentAddress <= transferBufferLength
           ' An address line comes every 512 bytes, because the address advances in steps of 16.
           ' For example, 1000 bytes give $A0000, and $A0200.
           If currentAddress Mod 512 = 0 Then sw.WriteLine(String.Format("$A{0:X4},", currentAddress))
-          Dim remainingBytesInBuffer As Integer = databuffer.Length - currentAddress '( != BytesPerLine)
+          Dim remainingBytesInBuffer As Integer = DatabufferByteCount - currentAddress '( != BytesPerLine)
           ' The last line holds only the bytes that remain. For example, 40 bytes give lines of
           ' 16, 16 and 8.
           If remainingBytesInBuffer >= 16 Then currentBytesPerLine = 16 Else currentBytesPerLine = remainingBytesInBuffer
