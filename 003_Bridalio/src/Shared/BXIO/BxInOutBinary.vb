@@ -25,7 +25,7 @@ Namespace [Shared].BXIO
 
 
       Dim filenamesc As String = IO.Path.GetFullPath(filename)
-      Dim fsread As New IO.FileStream(filename, IO.FileMode.Open, IO.FileAccess.Read)
+      Using fsread As New IO.FileStream(filename, IO.FileMode.Open, IO.FileAccess.Read)
       Dim DatabufferLastByteIndex As Integer = DatabufferByteCount
       Dim minIndex As Integer
       Dim i As Integer
@@ -43,6 +43,7 @@ Namespace [Shared].BXIO
       End If
       fsread.Read(databuffer, useroffset, CInt(fsread.Length))
       fsread.Close()
+      End Using
     End Sub
 
     ''' <summary>
