@@ -868,7 +868,7 @@ Namespace [Shared].BXIO
             If Me.FuseCount = -1 Then
                 Me.FuseCount = 16384
                 FuseCountEstimated = True
-            Else
+            ElseIf Not _initializedFuseList Then
                 FuseCountEstimated = False
             End If
             If Not _initializedFuseList Then RedimFuseList()
@@ -882,12 +882,12 @@ Namespace [Shared].BXIO
                 ' Continue Do jumps to the Loop While test, so a skipped '*' or end of stream (-1)
                 ' still ends the field. Spaces and line breaks between fuse digits are ignored.
                 If c < Asc("0"c) OrElse c > Asc("1"c) Then Continue Do
-                SetBit(num, (c = Asc("1"c)))
-                num += 1
-                If num > FuseCount Then
+                If num >= FuseCount Then
                     Me.FuseCount += 16384
                     RedimFuseList()
                 End If
+                SetBit(num, (c = Asc("1"c)))
+                num += 1
             Loop While Not c = Asc("*"c) AndAlso Not c = -1
             ' One past the last fuse set. Example: "L100 0101*" sets fuses 100 to 103 and leaves
             ' 104.
@@ -907,6 +907,7 @@ Namespace [Shared].BXIO
         ''' <remarks></remarks>
         Public Function LoadFile(ByVal aPath As String, ByRef aBuffer() As Byte, ByVal aOffset As Integer, ByVal aPreserveFlag As Boolean, ByVal anInitValue As Byte, ByVal aMinimumBufferLength As Integer, ByVal aBufferOverSize As Integer) As Integer
             FuseCount = -1
+            FuseCountEstimated = False
             PinCount = -1
             TestVectorCount = -1
 
@@ -914,8 +915,8 @@ Namespace [Shared].BXIO
             FuseCount = TryInitializeFuseCount(aPath)
             DefaultFuseState = -1
             _initializedFuseList = False
-            ' Fuses never listed in an L field stay 0; DefaultFuseState is only recorded, not
-            ' applied to the list.
+            ' Fuses never listed in an L field take the DefaultFuseState declared before the L
+            ' fields, or 0 when the file declares none.
             _byteInitValue = 0
 
             If Not IsJedecFile(aPath) Then
@@ -958,6 +959,7 @@ Namespace [Shared].BXIO
                             DefaultFuseState = 0
                         ElseIf b = Asc("1") Then
                             DefaultFuseState = 1
+                            _byteInitValue = CByte(&HFF)
                         Else
                             Throw New BXJedecIOException("The Jedec file contains invalid formating.")
                         End If
@@ -982,7 +984,8 @@ Namespace [Shared].BXIO
 
             ' No L field in the file leaves the list unallocated.
             If _fuselist Is Nothing Then
-                Throw New BXJedecIOException("Jedec file is invalid.")
+                If FuseCount < 0 Then Throw New BXJedecIOException("Jedec file is invalid.")
+                RedimFuseList()
             End If
 
             If FuseCountEstimated Then
