@@ -136,7 +136,7 @@ Public Class BxInOutIntelHex
                                 ' so offset 0x0200 lands at 0x10200.
                                 aktAdd = ((extLinearAdress + offset) Mod 4294967295) 'UInteger.MaxValue);
                             Else
-                                aktAdd = extSegmentAdress + (offset Mod 65535)
+                                aktAdd = extSegmentAdress + (offset Mod 65536)
                             End If
 
                             ' useroffset shifts every data record by the same amount, on top of
@@ -297,11 +297,10 @@ Public Class BxInOutIntelHex
                                     ' Bytes whose address falls outside the buffer are not
                                     ' written.
                                     databuffer(currentAbsoluteAddress + userOffset) = hexbuffer(idx)
+                                    ' The highest address written decides how far the buffer is
+                                    ' trimmed after loading.
+                                    lastUsedByteAddress = Math.Max(lastUsedByteAddress, currentAbsoluteAddress + userOffset)
                                 End If
-
-                                ' The highest address seen decides how far the buffer is trimmed
-                                ' after loading.
-                                lastUsedByteAddress = Math.Max(lastUsedByteAddress, currentAbsoluteAddress + userOffset)
                             Next
                         Case 1
                             done = True
@@ -327,7 +326,7 @@ Public Class BxInOutIntelHex
                                 Throw New NotSupportedException("Format of start linear address record is invalid")
                             End If
 
-                            If currentAbsoluteAddress <> 0 Then
+                            If offset <> 0 Then
                                 Throw New NotSupportedException(
                                     "Format of offset field of linear address record is invalid")
                             End If
@@ -352,7 +351,7 @@ Public Class BxInOutIntelHex
                             If reclen <> 4 Then
                                 Throw New NotSupportedException("Format of start linear address record is invalid")
                             End If
-                            If currentAbsoluteAddress <> 0 Then
+                            If offset <> 0 Then
                                 Throw New NotSupportedException(
                                     "Format of offset field of linear address record is invalid")
                             End If
@@ -370,9 +369,9 @@ Public Class BxInOutIntelHex
         Catch ex As Exception
 
             ' Any error, including a missing record mark or a bad hex digit, is shown in a message
-            ' box and does not reach the caller. Whatever was loaded up to that point still goes
-            ' through the trim below.
+            ' box and then passed on to the caller, so the trim below is skipped.
             MsgBox(ex.Message)
+            Throw
 
         Finally
             ' Closing the FileStream releases the file that the buffered stream and reader wrap.
