@@ -62,6 +62,7 @@ Namespace [Shared].BXIO
 
             Dim maxaddress As Integer
             Dim linecounter As Integer = 0
+            Try
             Do
                 linecounter += 1
                 ' ReadLine returns Nothing only at end of file, which ends the loop.
@@ -154,8 +155,10 @@ Namespace [Shared].BXIO
 
             Loop Until AllIsDone = True
 
-            ' End of file
-            BinaryReadFileStream.Close()
+            Finally
+                ' End of file
+                BinaryReadFileStream.Close()
+            End Try
 
             If preserve Then
                 ' With preserve the result never shrinks below osize. With maxaddress 0x1FF, osize
