@@ -33,6 +33,7 @@ Namespace [Shared].BXIO
             Dim BinaryReadFileStream As New System.IO.FileStream(FileName, IO.FileMode.Open, IO.FileAccess.Read)
             Dim ffSourceData As New System.IO.BufferedStream(BinaryReadFileStream)
             Dim SReader As New System.IO.StreamReader(ffSourceData)
+            Try
 
             Dim OSize As Integer = DatabufferByteCount
             If preserve Then
@@ -146,7 +147,6 @@ Namespace [Shared].BXIO
 
             Loop Until AllIsDone = True
 
-            BinaryReadFileStream.Close()
 
 
             If preserve Then
@@ -156,6 +156,9 @@ Namespace [Shared].BXIO
             Else
                 ReDim Preserve databuffer(MaxAddress + 1 + BufferOverSize - 1)
             End If
+            Finally
+                BinaryReadFileStream.Close()
+            End Try
 
 
         End Sub
