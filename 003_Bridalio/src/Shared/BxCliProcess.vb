@@ -156,8 +156,8 @@ Namespace [Shared]
         End Sub
 
         Private Sub BackgroundProcess_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundProcess.DoWork
-            ' If the start fails, DoWork ends. Reading e.Result in RunWorkerCompleted then
-            ' rethrows that error wrapped in TargetInvocationException.
+            ' If the start fails, DoWork ends. RunWorkerCompleted then finds that error in
+            ' e.Error and does not read e.Result.
             Dim proc = Process.Start(DirectCast(e.Argument, ProcessStartInfo))
             Dim myStopwatch As New Stopwatch()
             myStopwatch.Start()
@@ -184,6 +184,7 @@ Namespace [Shared]
             ' StdOutputReceived for it arrives before Exits.
             BackgroundProcess.ReportProgress(2, buffer.ToString & lastLine)
             e.Result = proc.ExitCode
+            proc.Dispose()
         End Sub
 
         Private Sub BackgroundProcess_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) _
@@ -193,8 +194,13 @@ Namespace [Shared]
 
         Private Sub BackgroundProcess_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) _
             Handles BackgroundProcess.RunWorkerCompleted
-            ' ExitCode is set before Exits is raised, so handlers can read it.
-            myExitCode = CInt(e.Result)
+            ' ExitCode is set before Exits is raised, so handlers can read it. A failed start
+            ' gives -1, so no earlier exit code is reported for this run.
+            If e.Error Is Nothing Then
+                myExitCode = CInt(e.Result)
+            Else
+                myExitCode = -1
+            End If
             RaiseEvent Exits(Me, EventArgs.Empty)
         End Sub
     End Class
