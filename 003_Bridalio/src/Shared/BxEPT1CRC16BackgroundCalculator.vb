@@ -45,17 +45,21 @@ Namespace [Shared]
             Dim alreadyCalculated As Boolean
 
             ' The cache is shared by all instances and only ever grows during the process.
-            If Not String.IsNullOrEmpty(mChecksumPackage.GetIdentifyString) AndAlso mKnownEPT1Results.ContainsKey(mChecksumPackage.GetIdentifyString) Then
-                mChecksumPackage.ChipEPT1CRC16 = mKnownEPT1Results(mChecksumPackage.GetIdentifyString)
-                alreadyCalculated = True
-            End If
+            SyncLock mKnownEPT1Results
+                If Not String.IsNullOrEmpty(mChecksumPackage.GetIdentifyString) AndAlso mKnownEPT1Results.ContainsKey(mChecksumPackage.GetIdentifyString) Then
+                    mChecksumPackage.ChipEPT1CRC16 = mKnownEPT1Results(mChecksumPackage.GetIdentifyString)
+                    alreadyCalculated = True
+                End If
+            End SyncLock
             If Not alreadyCalculated Then 'no known result in a file!
                 mChecksumPackage.ChipEPT1CRC16 = ChecksumProvider.CalculateChecksum(ChecksumProvider.HashAlgorithm.EPT1CRC16, mChecksumPackage.ByteArray)
                 If Not String.IsNullOrEmpty(mChecksumPackage.GetIdentifyString) Then
                     ' Only arrays of at least 65536 bytes are cached. Smaller ones are
                     ' recalculated every time.
                     If mChecksumPackage.ByteArray.Length >= 65536 Then
-                        mKnownEPT1Results.Add(mChecksumPackage.GetIdentifyString, mChecksumPackage.ChipEPT1CRC16)
+                        SyncLock mKnownEPT1Results
+                            mKnownEPT1Results(mChecksumPackage.GetIdentifyString) = mChecksumPackage.ChipEPT1CRC16
+                        End SyncLock
                     End If
                 End If
             End If
