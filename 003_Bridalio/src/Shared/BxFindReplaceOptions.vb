@@ -250,6 +250,13 @@ Public Class BxFindReplaceOptions
     Return -1
   End Function
 
+  ''' <summary>
+  ''' Matches GetHashCode(obj), so instances that are equal under Equals(Object) hash alike.
+  ''' </summary>
+  Public Overrides Function GetHashCode() As Integer
+    Return -1
+  End Function
+
 #End Region
 End Class
 
