@@ -84,7 +84,7 @@ Public Class BxFindReplaceResult
 
   <DebuggerStepThrough()>
   Public Sub New(ByVal offset As Long, ByVal text As String, ByVal rounded As Boolean)
-    Me.New(offset, text, rounded, False, text)
+    Me.New(offset, text, rounded, rounded, text)
   End Sub
 
   <DebuggerStepThrough()>
