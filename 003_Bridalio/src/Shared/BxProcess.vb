@@ -24,6 +24,8 @@ Namespace [Shared]
             processInfo.CreateNoWindow = True
 
             Dim p As Process = Process.Start(processInfo)
+            ' Standard error is read in the background so the child cannot block on it.
+            p.BeginErrorReadLine()
 
             ' While executing
             Dim lineOfOutput As String
