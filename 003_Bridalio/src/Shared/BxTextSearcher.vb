@@ -7,7 +7,7 @@ Imports System.Text.RegularExpressions
 Namespace [Shared]
 
 ''' <summary>
-''' Regex-based search over Text. It remembers the last hit index for the parameterless Find.
+''' Regex-based search over Text. It remembers where the last hit leaves off for the parameterless Find.
 ''' </summary>
 Public Class BxTextSearcher
  Implements ISupportTextSearch
@@ -63,8 +63,8 @@ Public Class BxTextSearcher
   If String.IsNullOrEmpty(Me.Text) Then Return result
 
   ' Clamps the start so it never exceeds the text. For example, length 10 with offset 25 starts at
-  ' 9.
-  offset = Math.Min(Me.Text.Length - 1, offset)
+  ' 10, the end, so a hit that ends the text is not found again.
+  offset = Math.Min(Me.Text.Length, offset)
   Dim M As Match = r.Match(Me.Text, CInt(offset))
 
   Dim crossedBounds As Boolean
@@ -84,7 +84,7 @@ Public Class BxTextSearcher
 
    result = New BxFindReplaceResult(M.Index, M.Value,
       False, crossedBounds, M.Value)
-   mLastOffset = M.Index
+   mLastOffset = CInt(IIf(options.SearchUp, M.Index, M.Index + Math.Max(M.Length, 1)))
   End If
   Return result
  End Function
@@ -163,17 +163,17 @@ Public Class BxTextSearcher
  ''' becomes "$$5" and yields "$5".
  ''' </summary>
  Public Shared Function GetRegExReplacePattern(ByVal options As BxFindReplaceOptions) As String
-  If options.SearchPattern Is Nothing Then
-   Throw New ArgumentNullException("pattern")
+  If options.ReplacePattern Is Nothing Then
+   Throw New ArgumentNullException("options.ReplacePattern")
   End If
 
 
   Dim pattern As String = options.ReplacePattern
   Select Case options.FindReplaceMethod
    Case SearchAlgorithm.Wildcards
-    pattern = System.Text.RegularExpressions.Regex.Replace(pattern, "\$", "$$")
+    pattern = System.Text.RegularExpressions.Regex.Replace(pattern, "\$", "$$$$")
    Case SearchAlgorithm.FullText
-    pattern = System.Text.RegularExpressions.Regex.Replace(pattern, "\$", "$$")
+    pattern = System.Text.RegularExpressions.Regex.Replace(pattern, "\$", "$$$$")
    Case SearchAlgorithm.RegularExpressions
     'Nichts machen
    Case Else
