@@ -60,7 +60,7 @@ Namespace [Shared].BxTypes
             ' beginning after StartAddress.
             For Each s As Bridalio.Shared.BxTypes.BxLongSpanWithTag In Me
                 If s.Intersects(toReturn) Then
-                    toReturn = s.First
+                    toReturn = Math.Max(s.First, StartAddress)
                 End If
 
                 If s.Start > StartAddress Then
@@ -78,14 +78,19 @@ Namespace [Shared].BxTypes
         ''' Die nächste Adresse, die von den Spannen NICHT gesetzt wird.
         ''' </returns>
         Public Function NextAddressOutsideSpans(ByVal StartAddress As Long) As Long
-            ' Only one pass is made in list order. After jumping to s.Last + 1, spans earlier in
-            ' the list are not checked again.
+            ' Passes are made in list order until no span contains the result. After jumping to
+            ' s.Last + 1, spans earlier in the list are checked again in the next pass.
             Dim res As Long = StartAddress
-            For Each s As Bridalio.Shared.BxTypes.BxLongSpanWithTag In Me
-                If s.Intersects(res) Then
-                    res = s.Last + 1
-                End If
-            Next
+            Dim moved As Boolean = True
+            Do While moved
+                moved = False
+                For Each s As Bridalio.Shared.BxTypes.BxLongSpanWithTag In Me
+                    If s.Intersects(res) Then
+                        res = s.Last + 1
+                        moved = True
+                    End If
+                Next
+            Loop
             Return res
         End Function
 
