@@ -111,9 +111,9 @@ Namespace [Shared].BxTypes
             Dim start_ As T = calc.Min(Me.First, range.First)
             Dim last_ As T = calc.Max(Me.Last, range.Last)
 
-            ' The length is recomputed only when the merged first and last differ; otherwise the
-            ' stored length is kept as it is.
-            If start_.CompareTo(last_) <> 0 Then
+            ' The length is recomputed unless the merged first and last are equal and the stored
+            ' length is already positive; then the stored length is kept as it is.
+            If start_.CompareTo(last_) <> 0 OrElse Not calc.IsPositive(m_Length) Then
                 ' Inclusive count: first 5 and last 14 give 14 - 5 + 1 = 10.
                 m_Length = calc.Subtract(last_, start_)
                 m_Length = calc.Increment(m_Length)
