@@ -94,7 +94,8 @@ Namespace [Shared].Drawing
                     ' gives 0.5.
                     Dim f As Double = ts.TotalMilliseconds / mFadeTimeMilliseconds
                     mOpacity = mStartOpacity + (f * (mEndOpacity - mStartOpacity))
-                    ' The timer stops only once the computed value leaves the range 0..1.
+                    ' The timer stops once the fade time has elapsed, at the end value.
+                    If f >= 1 Then mOpacity = mEndOpacity : Finished()
                     If mOpacity < 0 Then mOpacity = 0 : Finished()
                     If mOpacity > 1 Then mOpacity = 1 : Finished()
                     mForm.Opacity = mOpacity
@@ -135,7 +136,13 @@ Namespace [Shared].Drawing
             Next
 
             fd = New FadeDetails
+            AddHandler fd.FadeFinished, AddressOf FadeDetails_FadeFinished
+            FadeDetailList.Add(fd)
             fd.Fade(Form, DelayTimeMilliseconds, StartOpacity, EndOpacity, FadeTimeMilliseconds)
+        End Sub
+
+        Private Shared Sub FadeDetails_FadeFinished(ByVal sender As Object)
+            FadeDetailList.Remove(sender)
         End Sub
 
     End Class
