@@ -260,8 +260,9 @@ Public Class FileHelper
         Dim NTAccountRights As AuthorizationRuleCollection
         NTAccountRights = acl.GetAccessRules(True, True, GetType(System.Security.Principal.NTAccount))
 
-        Dim currentWindowsGroups = WindowsIdentity.GetCurrent().Groups
-        Dim currentWindowsPrincipal As New WindowsPrincipal(WindowsIdentity.GetCurrent())
+        Using currentIdentity As WindowsIdentity = WindowsIdentity.GetCurrent()
+        Dim currentWindowsGroups = currentIdentity.Groups
+        Dim currentWindowsPrincipal As New WindowsPrincipal(currentIdentity)
 
         Dim filterdList As List(Of FileSystemAccessRule) = FilterFileSystemRights(NTAccountRights)
 
@@ -282,6 +283,7 @@ Public Class FileHelper
                 End If
             End If
         Next
+        End Using
         ' Without a matching allow rule the result is False, so an empty ACL grants nothing.
         Return False
     End Function
