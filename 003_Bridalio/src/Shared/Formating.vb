@@ -128,6 +128,9 @@ Public Class Formating
 
         ' After the spaces are removed, every two characters form one byte.
         Text = Text.Replace(" ", "")
+        If Text.Length Mod 2 <> 0 Then
+            Return Nothing
+        End If
 
         Dim buffer(CInt(Text.Length / 2 - 1)) As Byte
         Dim Sucess As Boolean
@@ -214,7 +217,7 @@ Public Class Formating
 			If buf(i) = "1"c Then
 				binary += pow
 			End If
-			pow *= 2UL
+			If i < buf.Length - 1 Then pow *= 2UL
 		Next
 		Return binary
 	End Function
