@@ -83,8 +83,9 @@ Namespace [Shared].Maths
             Value += SequenceStep
             If Value > Maximum Then
                 If AllowOverflow Then
-                    ' Wraps by subtracting Maximum + 1: with Maximum 255, 254 + 3 = 257 becomes 1.
-                    Value -= Maximum + 1
+                    ' Wraps by subtracting Maximum - Minimum + 1: with Minimum 0 and Maximum 255,
+                    ' 254 + 3 = 257 becomes 1.
+                    Value -= Maximum - Minimum + 1
                 Else
                     Value = Maximum
                 End If
