@@ -81,9 +81,10 @@ Namespace [Shared]
         End Function
 
         Public Sub ClearFilelist()
-            ' Only the list is cleared. The start and current indices are kept and are not valid
-            ' for a new list until SetStart is called.
+            ' The list is cleared and the loaded text is marked as stale. The start and current
+            ' indices are kept and are not valid for a new list until SetStart is called.
             ListOfSystemFiles.Clear()
+            indexOfLastFile = -1
         End Sub
 
         Public ReadOnly Property CurrentFilePath() As String
@@ -110,6 +111,8 @@ Namespace [Shared]
                 IndexOfCurrentFile = indexOfStartFile
                 startOffset = offset
                 currentOffset = offset
+                lastFoundOffset = offset
+                lastFoundLength = 0
             End If
         End Sub
 
