@@ -151,19 +151,20 @@ Namespace [Shared].Net.Ftp
 
 #Region "Upload"
         ''' <summary>
-        ''' These fields are Shared, so they hold the values of the most recently started upload
-        ''' across all instances of the class.
+        ''' These fields hold the values of the upload most recently started by this instance.
         ''' </summary>
-        Private Shared UploadStartTime As DateTime
-        Private Shared UploadFtpUri As String
-        Private Shared UploadCredentials As NetworkCredential
-        Private Shared UploadedBytesTotal As Long
+        Private UploadStartTime As DateTime
+        Private UploadFtpUri As String
+        Private UploadCredentials As NetworkCredential
+        Private UploadedBytesTotal As Long
         Public Sub UploadFileAsync(ByVal localFile As String, ByVal serverFtpUri As String, ByVal credentials As NetworkCredential)
 
             ' A second upload is rejected, not queued. Callers check Busy first.
             If myIsBusy Then
                 Throw New NotSupportedException("multiple Uploads are not supported. Please Check the Busy Property first")
             End If
+
+            Dim uploadUri As New Uri(serverFtpUri)
 
             ' Busy is set before the upload starts and cleared only in the completion handler.
             myIsBusy = True
@@ -182,7 +183,7 @@ Namespace [Shared].Net.Ftp
             ' WebClient raises its progress and completion events through the synchronization
             ' context of the starting thread. Started from a form, the handlers below run on the
             ' UI thread.
-            myUploadClient.UploadFileAsync(New Uri(serverFtpUri), localFile)
+            myUploadClient.UploadFileAsync(uploadUri, localFile)
         End Sub
 
         Private Sub myUploadClient_UploadFileCompleted(ByVal sender As Object, ByVal e As System.Net.UploadFileCompletedEventArgs) Handles myUploadClient.UploadFileCompleted
