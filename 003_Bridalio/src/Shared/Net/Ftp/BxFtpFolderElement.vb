@@ -75,9 +75,9 @@ Namespace [Shared].Net.Ftp
         Public Sub New(ByVal url As String, ByVal rawLine As String)
             'the rawLine looks something like '-rw------- 1 owner group 40191158 Dec 16  2010 archive.zip'
             myUrl = New Uri(url)
-            ' Owner and group must be letters or digits. The name group takes the rest of the
+            ' Owner and group may be letters, digits, dashes or underscores. The name group takes the rest of the
             ' line, spaces included.
-            Dim DIR_REGEXP = "(?<permission>[drwx-]{10})\s+\d+\s+(?<owner>[a-z0-9]+)\s+(?<group>[a-z0-9]+)\s+" +
+            Dim DIR_REGEXP = "(?<permission>[dlrwxst-]{10})\s+\d+\s+(?<owner>[a-z0-9_-]+)\s+(?<group>[a-z0-9_-]+)\s+" +
                 "(?<size>\d+)\s+(?<date>(jan|feb|mar|apr|may|jun|jul|aug|oct|sep|nov|dec)\s+\d+\s+(\d+:\d+|\d{4}))\s(?<name>.*)"
 
             Dim Match = Regex.Match(rawLine, DIR_REGEXP, RegexOptions.IgnoreCase)
@@ -99,11 +99,11 @@ Namespace [Shared].Net.Ftp
             End If
             ' A "/" is always appended, so folder URIs end with it. FtpUri trims it again for
             ' files.
-            myUrl = New Uri(myUrl.AbsoluteUri & Name & "/")
+            myUrl = New Uri(myUrl.AbsoluteUri & Uri.EscapeDataString(If(Name, "")) & "/")
         End Sub
 
         Public Function CompareTo(other As BxFtpFolderElement) As Integer Implements IComparable(Of BxFtpFolderElement).CompareTo
-            Return Name.CompareTo(other.Name)
+            Return String.Compare(Name, other.Name)
         End Function
     End Class
 End Namespace
