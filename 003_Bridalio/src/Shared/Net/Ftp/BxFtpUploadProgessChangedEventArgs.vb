@@ -70,7 +70,7 @@ Namespace [Shared].Net.Ftp
                 Dim value = RemainingTime
                 Dim Result As String
                 ' Under 60 s only seconds are shown, and under an hour mm:ss. Beyond that hh:mm:ss
-                ' shows only the hours part, so whole days are not displayed.
+                ' counts the total hours, so whole days are included in the hours.
                 Select Case value.TotalSeconds
                     Case Is < 1
                         Result = "weniger als eine Sekunde"
@@ -79,7 +79,7 @@ Namespace [Shared].Net.Ftp
                     Case Is < 3600
                         Result = String.Format("{0:D2}:{1:D2}", value.Minutes, value.Seconds)
                     Case Else
-                        Result = String.Format("{0:hh\:mm\:ss}", value)
+                        Result = String.Format("{0:00}:{1:D2}:{2:D2}", Math.Floor(value.TotalHours), value.Minutes, value.Seconds)
                 End Select
                 Return Result
             End Get
@@ -98,9 +98,13 @@ Namespace [Shared].Net.Ftp
                 ' rate leaves 0 s.
                 secondsRemaining = myRemainingBytesToSent / byteRatePerSec
             End If
-            ' The milliseconds are converted with CInt. That throws OverflowException for more
-            ' than 2,147,483,647 ms, about 24.8 days.
-            myRemainingTime = New TimeSpan(0, 0, 0, 0, CInt(secondsRemaining * 1000))
+            ' The seconds are converted directly; estimates beyond the TimeSpan range are capped
+            ' at TimeSpan.MaxValue.
+            If secondsRemaining >= TimeSpan.MaxValue.TotalSeconds Then
+                myRemainingTime = TimeSpan.MaxValue
+            Else
+                myRemainingTime = TimeSpan.FromSeconds(secondsRemaining)
+            End If
 
             myTotalBytesToSend = totalbytesToSend
             myBytesSent = bytesSent
