@@ -41,7 +41,8 @@ Public Class Number
     Public Shared Function ConvertToNumberFromHexOrDec(value As String) As Integer
         ' Decimal is tried first, so "10" is ten, not sixteen. Hex is used only when the text has
         ' letters or a prefix.
-        If IsNumeric(value, False) Then Return Integer.Parse(value)
+        Dim iParsed As Integer
+        If IsNumeric(value, False) Then Return If(Integer.TryParse(value, iParsed), iParsed, -1)
         ' Empty text returns 0. Nothing throws in IsNumeric before reaching this check.
         If value = "" Then
             Return 0
@@ -51,7 +52,7 @@ Public Class Number
                 Try
                     ' Hex is read as a 32-bit pattern, so "FFFFFFFF" returns -1, the same value
                     ' returned for invalid text.
-                    Return Integer.Parse(value.ToLower().Replace("0x", "").Replace("&h", ""), System.Globalization.NumberStyles.HexNumber)
+                    Return Integer.Parse(value.ToLower().Replace("0x", "").Replace("&h", "").TrimEnd("h"c), System.Globalization.NumberStyles.HexNumber)
                 Catch e As Exception
                     Return -1
                 End Try
@@ -62,7 +63,7 @@ Public Class Number
     End Function
 
     Public Shared Function IsFloat(value As String) As Boolean
-        Return New Regex("^-?\d+.?,?\d*$").Match(value).Success
+        Return New Regex("^-?\d+\.?,?\d*$").Match(value).Success
     End Function
 
     Public Shared Function BxValPlus(value As String) As Double
@@ -425,6 +426,7 @@ Public Class Number
             System.Double.TryParse(FrequencyString, System.Globalization.NumberStyles.Any, CultureInfo.GetCultureInfo("en-US"), dblResult)
             ' Period in nanoseconds is 1e9 divided by the frequency in Hz, e.g. "1MHz" gives 1000
             ' and "3kHz" gives 333333.
+            If dblResult = 0 Then Return -1
             Return CLng((1 / (dblResult * lngFactor)) * 1000000000)
         End If
     End Function
