@@ -21,10 +21,11 @@ Public Class AddressDataList
         Next
 
         For Each kvp As KeyValuePair(Of Integer, Byte) In Me
+            pos = kvp.Key
             byteData(pos) = kvp.Value
         Next
 
-        Return Nothing
+        Return byteData
     End Function
 
     ''' <summary>
