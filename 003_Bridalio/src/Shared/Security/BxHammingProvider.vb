@@ -358,7 +358,7 @@ Public Class BxHammingProvider
 		' after GetHamming has set the buffer and the cursor.
 		value = (CInt(mData_buf(mBytePosition + 3)) << 24) + (CInt(mData_buf(mBytePosition + 2)) << 16) + (CInt(mData_buf(mBytePosition + 1)) << 8) + (CInt(mData_buf(mBytePosition + 0)))
 		mBytePosition += 4
-		Return CType(value, UInt32)
+		Return CLng(value) And &HFFFFFFFFL
     End Function
 #End Region
 
