@@ -83,7 +83,12 @@ Public Class ChecksumProvider
                 Return "TO-BIG (max 1 Gbit)"
             End If
             Dim data(CInt(inputStream.Length - 1)) As Byte
-            inputStream.Read(data, 0, data.Length)
+            Dim totalRead As Integer = 0
+            Do While totalRead < data.Length
+                Dim bytesRead As Integer = inputStream.Read(data, totalRead, data.Length - totalRead)
+                If bytesRead <= 0 Then Exit Do
+                totalRead += bytesRead
+            Loop
             hash = hashProvider.ComputeHash(data, 0, data.Length)
         End If
 
