@@ -92,18 +92,21 @@ Namespace [Shared].Text
         ''' </summary>
         ''' <param name="obj">The object against this instance is compared</param>
         ''' <returns>True if the two objects are equal otherwise False</returns>
-        ''' <remarks>If you compare it with objects of an other type an exception will thrown (use equals(other as BxRawTextSpan) instead).
-        ''' don't expect the same bevaviour if you call both methods (this methode only work to the offset !!!)</remarks>
+        ''' <remarks>If you compare it with objects of an other type False is returned (use equals(other as BxRawTextSpan) instead).
+        ''' don't expect the same bevaviour if you call both methods (for plain positions this methode only work to the offset !!!)</remarks>
         Public Overloads Overrides Function Equals(ByVal obj As Object) As Boolean
-            ' Nothing throws instead of returning False.
-            If obj Is Nothing Then Throw New ArgumentNullException("obj")
+            ' Nothing returns False.
+            If obj Is Nothing Then Return False
 
-            ' Any object that is not a BxRawExactTextPosition raises InvalidCastException. Plain
-            ' positions and spans both pass this cast.
-            Dim other As BxRawExactTextPosition = CType(obj, BxRawExactTextPosition)
+            ' Spans are compared with all five values, like Equals(BxRawTextSpan).
+            Dim span As BxRawTextSpan = TryCast(obj, BxRawTextSpan)
+            If span IsNot Nothing Then Return Me.Equals(span)
+
+            ' Any object that is not a BxRawExactTextPosition returns False.
+            Dim other As BxRawExactTextPosition = TryCast(obj, BxRawExactTextPosition)
+            If other Is Nothing Then Return False
             ' This binds to the base overload that takes a BxRawExactTextPosition, so only line,
-            ' column and offset are compared. Two spans that differ only in Length or FilePath are
-            ' equal here but unequal through Equals(BxRawTextSpan).
+            ' column and offset are compared for plain positions.
             Return MyBase.Equals(other)
         End Function
 #End Region
