@@ -33,13 +33,8 @@ Public Class BxEasyLog
             Throw New NullReferenceException("The Property LoggingFolder must be set before the first use of the logger")
         End If
 
-        If Not System.IO.Directory.Exists(folderPath) Then
-            Throw New System.IO.IOException("logging folder does not exist")
-        End If
-
-
-        ' Environment variables are expanded and the path made absolute here, after the existence
-        ' check above.
+        ' Environment variables are expanded and the path made absolute here, before the existence
+        ' check below.
         Dim fp = folderPath
         fp = Environment.ExpandEnvironmentVariables(fp)
         fp = Path.GetFullPath(fp)
@@ -55,6 +50,10 @@ Public Class BxEasyLog
                     Directory.CreateDirectory(dir)
                 End If
             Next
+        End If
+
+        If Not System.IO.Directory.Exists(fp) Then
+            Throw New System.IO.IOException("logging folder does not exist")
         End If
 
 
