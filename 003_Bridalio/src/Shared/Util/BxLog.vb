@@ -121,7 +121,7 @@ Public Class BxLog
     ' IDisposable
     Protected Overridable Sub Dispose(disposing As Boolean)
         If Not Me.disposedValue Then
-            If disposing Then
+            If disposing AndAlso myWriter IsNot Nothing Then
                 If Not IsClosed Then myWriter.Close()
                 myWriter.Dispose()
             End If
