@@ -87,6 +87,19 @@ Public Class BxSingleInstanceController
         IO.File.WriteAllText(_lockFilePath, "ID=" & curentProcess.Id & ":ProcessName=" & curentProcess.ProcessName)
     End Sub
 
+    Private Function TryCreateLockFileExclusive() As Boolean
+        Dim curentProcess As Process = Process.GetCurrentProcess
+        Dim content As Byte() = Encoding.UTF8.GetBytes("ID=" & curentProcess.Id & ":ProcessName=" & curentProcess.ProcessName)
+        Try
+            Using fs As New FileStream(_lockFilePath, FileMode.CreateNew, FileAccess.Write, FileShare.Read)
+                fs.Write(content, 0, content.Length)
+            End Using
+        Catch ex As IOException When IO.File.Exists(_lockFilePath)
+            Return False
+        End Try
+        Return True
+    End Function
+
     Private Function ReadMetadataFromLockfile() As Boolean
 
 
@@ -131,9 +144,12 @@ Public Class BxSingleInstanceController
 
         Dim result As Boolean
         If Not IO.File.Exists(_lockFilePath) Then
-            CreateLockFile()
-            SetupArgumentsIPC()
-            result = True
+            If TryCreateLockFileExclusive() Then
+                SetupArgumentsIPC()
+                result = True
+            Else
+                result = False
+            End If
         ElseIf ReadMetadataFromLockfile() AndAlso LockProcessExists() Then
             result = False
         Else
