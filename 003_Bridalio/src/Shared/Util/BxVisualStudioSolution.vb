@@ -30,7 +30,9 @@ Public Class BxVisualStudioSolution
         Dim matches As MatchCollection = Regex.Matches(configs, "^\s*(?<name>[^|]+)", RegexOptions.Multiline)
 
         For Each m As Match In matches
-            result.Add(m.Groups.Item("name").Value)
+            If Not result.Contains(m.Groups.Item("name").Value) Then
+                result.Add(m.Groups.Item("name").Value)
+            End If
         Next
 
         Return result.ToArray
