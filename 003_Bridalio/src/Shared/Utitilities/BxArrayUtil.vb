@@ -9,7 +9,7 @@ Namespace [Shared].Utitilities
 
         ''' <summary>For comparing large buffers as fast as possible. This function comes from msvcrt.dll. "The two buffers are equal if the return value is zero."
         ''' From: http://stackoverflow.com/questions/5491219/convert-from-c-code-to-vb-interop-strcpy</summary>
-        <DllImport("msvcrt.dll", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)> _
+        <DllImport("msvcrt.dll", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True, CallingConvention:=CallingConvention.Cdecl)> _
         Public Shared Function memcmp(ByVal b1() As Byte, ByVal b2() As Byte, ByVal count As IntPtr) As Integer
         End Function
 
@@ -109,7 +109,7 @@ Namespace [Shared].Utitilities
         ''' <summary>Sets all array values to a given value. Much faster since on larger arrays it is not "for"-looped. This is done in the unamanged area by Copying values to the destination.</summary>
         ''' <exception cref="ArgumentNullException">Raises if anArray is nothing.</exception>
         Public Overloads Shared Sub SetEachValue(Of T)(ByVal anArray As T(), aValue As T)
-            ' Buffer.BlockCopy only accepts arrays of primitive types and counts offsets in bytes.
+            ' Array.Copy accepts any element type and counts offsets in elements.
             If anArray Is Nothing Then Throw New ArgumentNullException("anArray")
 
             'prefill a 1 KB array with the sample value
@@ -126,11 +126,11 @@ Namespace [Shared].Utitilities
             lastSlotCount -= anArray.Length Mod prefillArrayLength
 
             'copy the prefill array in the last slot of the array
-            System.Buffer.BlockCopy(prefillArray, 0, anArray, lastSlotCount, anArray.Length - lastSlotCount)
+            System.Array.Copy(prefillArray, 0, anArray, lastSlotCount, anArray.Length - lastSlotCount)
 
             'copy-paste the prefillArray into anArray
             For i As Integer = 0 To lastSlotCount - prefillArrayLength Step prefillArrayLength
-                System.Buffer.BlockCopy(prefillArray, 0, anArray, i, prefillArrayLength)
+                System.Array.Copy(prefillArray, 0, anArray, i, prefillArrayLength)
             Next
         End Sub
 
