@@ -130,7 +130,7 @@ Public Class BxWeb
             httpWReq.ContentLength = postdatabin.Length
             ' 50000 ms, i.e. 50 seconds.
             httpWReq.Timeout = 50000
-            httpWReq.Proxy = Nothing
+            httpWReq.Proxy = proxy
 
             Using requestStream As Stream = httpWReq.GetRequestStream()
                 requestStream.Write(postdatabin, 0, postdatabin.Length)
@@ -152,6 +152,9 @@ Public Class BxWeb
             Return New BxWebResponse(response.StatusCode, responseString, response.Server, response.StatusDescription, response.ResponseUri.ToString, timer.Elapsed)
         Catch ex As WebException
             timer.Stop()
+            If ex.Response IsNot Nothing Then
+                ex.Response.Close()
+            End If
             Return New BxWebResponse(ex, timer.Elapsed)
         End Try
     End Function
@@ -164,6 +167,8 @@ Public Class BxWeb
         Dim timer As Stopwatch = New Stopwatch()
         timer.Start()
 
+        Dim request As HttpWebRequest = CType(WebRequest.Create(url), HttpWebRequest)
+
         Dim files() As BxUploadFile = _
             {New BxUploadFile(filePath)}
 
@@ -173,7 +178,7 @@ Public Class BxWeb
         End If
 
         Try
-            Dim result As HttpWebResponse = BxHttpUploadHelper.Upload(CType(WebRequest.Create(url), HttpWebRequest), files, formdata)
+            Dim result As HttpWebResponse = BxHttpUploadHelper.Upload(request, files, formdata)
 
             Dim responseString As String = ""
             Using respstream As Stream = result.GetResponseStream()
