@@ -110,6 +110,14 @@ Public Class BxHttpUploadHelper
                     part.Data.Dispose()
                 End If
             Next
+            'file streams not yet wrapped in a part are closed as well.
+            If files IsNot Nothing Then
+                For Each upfile As BxUploadFile In files
+                    If upfile IsNot Nothing AndAlso upfile.Data IsNot Nothing Then
+                        upfile.Data.Dispose()
+                    End If
+                Next
+            End If
             Throw ex
         End Try
     End Function
