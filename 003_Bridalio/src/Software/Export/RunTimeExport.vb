@@ -38,8 +38,8 @@ Namespace Software.Export
                 code.AppendLine("   Private DefaultSettings As New System.Collections.ObjectModel.ReadOnlyCollection(Of SettingItem)(New SettingItem() { _")
                 For count As Integer = 0 To ids.Rows.Count - 1
                     ' Each row becomes New SettingItem(id, type, "value"). DefaultValue is placed
-                    ' between quotes unchanged, so it must be valid inside a VB string literal.
-                    code.Append("     New SettingItem(" & CStr(ids.Rows(count)("id")) & ", " & CStr(ids.Rows(count)("Type")) & ", """ & CStr(ids.Rows(count)("value")) & """)")
+                    ' between quotes with quote and line-break characters written as VB escapes.
+                    code.Append("     New SettingItem(" & CStr(ids.Rows(count)("id")) & ", " & CStr(ids.Rows(count)("Type")) & ", """ & ToVbStringBody(CStr(ids.Rows(count)("value"))) & """)")
                     ' A line continuation follows every item except the last, so the closing "})"
                     ' comes directly after it.
                     If count <> ids.Rows.Count - 1 Then
@@ -61,5 +61,20 @@ Namespace Software.Export
         Public Sub New(ByVal db As SqLiteDb)
             Me.db = db
         End Sub
+
+        Private Shared Function ToVbStringBody(ByVal value As String) As String
+            Dim sb As New StringBuilder
+            For Each c As Char In value
+                Select Case AscW(c)
+                    Case 34
+                        sb.Append("""""")
+                    Case 10, 13, &H85, &H201C, &H201D, &H2028, &H2029
+                        sb.Append(""" & Microsoft.VisualBasic.ChrW(" & AscW(c) & ") & """)
+                    Case Else
+                        sb.Append(c)
+                End Select
+            Next
+            Return sb.ToString()
+        End Function
     End Class
 End Namespace
