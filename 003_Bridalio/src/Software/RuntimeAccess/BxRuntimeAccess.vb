@@ -110,7 +110,7 @@ Namespace Software.RuntimeAccess
                     cmd.CommandText = "BEGIN EXCLUSIVE TRANSACTION"
                     cmd.ExecuteNonQuery()
 
-                    cmd.CommandText = "Replace INTO SettingsValue (SettingID, UserId, Value) VALUES (@1, @2, @3);"
+                    cmd.CommandText = "Replace INTO SettingsValue (SettingID, UserId, Value, Type) VALUES (@1, @2, @3, COALESCE((SELECT Type FROM SettingsValue WHERE SettingID = @1 AND UserID = @2), 0));"
                     For Each pair As KeyValuePair(Of Integer, String) In _SettingsLookup
                         ' The Value column is NOT NULL. Throwing here leaves the loop before
                         ' COMMIT, and the exception is caught below.
@@ -245,7 +245,7 @@ Namespace Software.RuntimeAccess
                     ' currentUserID must already be set by CheckUserID. It is an Integer, so only
                     ' a number is concatenated into the SQL.
                     cmd.CommandText = "SELECT SettingID, Value FROM SettingsValue WHERE UserID == " & currentUserID
-                    Dim reader = cmd.ExecuteReader()
+                    Using reader = cmd.ExecuteReader()
                     Dim settingsid As Integer
                     Dim value As String
 
@@ -262,6 +262,7 @@ Namespace Software.RuntimeAccess
                             _SettingsLookup.Add(settingsid, value)
                         End If
                     End While
+                    End Using
                 End Using
             End If
         End Sub
@@ -367,6 +368,7 @@ Namespace Software.RuntimeAccess
                 Next
 
                 ' Recording the current ExportNumber makes the next load skip this handling.
+                logger.AppendLine("DELETE FROM Exports WHERE Nummer >= " & ExportNumber & ";")
                 logger.AppendLine("INSERT INTO Exports (Nummer,UserID,Datum) VALUES (" & ExportNumber & ", " & currentUserID & ", datetime('now'));")
                 ' The queued inserts and the Exports row run as one multi-statement command after
                 ' all deletes.
