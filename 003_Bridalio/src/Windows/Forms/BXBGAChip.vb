@@ -15,6 +15,7 @@ Public Class BxBGAChip
     Private myPins As New List(Of BxBgaPin)
     Private myColumnHeader As New List(Of BxBGAHeader)
     Private myRowHeader As New List(Of BxBGAHeader)
+    Private myDefaultPinColor As System.Drawing.Color
 
     ''' <summary>
     ''' Indexed with Mod 2, so header colors alternate between neighbouring rows and columns.
@@ -43,6 +44,7 @@ Public Class BxBGAChip
         Do While myPins.Count < pinCount
 
             Dim pin As New BxBgaPin(Me, Host, Point.Empty)
+            myDefaultPinColor = pin.Backcolor
             myPins.Add(pin)
             AddHandler pin.TextChanged, AddressOf OnPinTextChanged
 
@@ -112,6 +114,8 @@ Public Class BxBGAChip
                     pin.Backcolor = Color.FromArgb(255, 233, 180)
                 ElseIf xOdd Then
                     pin.Backcolor = Color.FromArgb(254, 247, 230)
+                Else
+                    pin.Backcolor = myDefaultPinColor
                 End If
 
                 Me.Items.Add(pin)
