@@ -24,6 +24,7 @@ Namespace Windows.Forms
 
     Public Sub New(ByVal aHost As IBxUIHost, ByVal bounds As Rectangle)
       MyBase.New(bounds)
+      myHost = aHost
     End Sub
 
     Protected Overridable Sub OnHost_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles myHost.MouseClick
