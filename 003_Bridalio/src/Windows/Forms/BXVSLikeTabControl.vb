@@ -205,13 +205,14 @@ Partial Public Class BxVSLikeTabControl
     End Sub
 
     Private Sub PaintButtonText(ByVal e As PaintEventArgs)
-        Dim Format As StringFormat = New StringFormat(StringFormatFlags.NoWrap)
+        Using Format As StringFormat = New StringFormat(StringFormatFlags.NoWrap)
         Format.LineAlignment = StringAlignment.Center
         Format.Alignment = StringAlignment.Near
 
         For t As Integer = 0 To myPages.Count - 1
             e.Graphics.DrawString(myPages(t).Text, SystemFonts.MenuFont, SystemBrushes.MenuText, New RectangleF(12, 4 + (t * 32), 116, 34), Format)
         Next
+        End Using
     End Sub
 
     ''' <summary>
@@ -307,7 +308,10 @@ Partial Public Class BxVSLikeTabControl
             ' The page is read before the base removal, because afterwards this index refers to a
             ' different page.
             Me(index).SetOwner(Nothing)
+            If owner IsNot Nothing AndAlso index = owner.SelectedIndex Then owner.SelectedIndex = -1
             MyBase.RemoveItem(index)
+            ' A page removed before the active one moves the active page one index down.
+            If owner IsNot Nothing AndAlso index < owner.myActiveTabIndex Then owner.myActiveTabIndex -= 1
             If owner IsNot Nothing Then owner.Invalidate()
         End Sub
         Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As BXVSLikeTabPage)
@@ -324,6 +328,7 @@ Partial Public Class BxVSLikeTabControl
             For Each item As BXVSLikeTabPage In Me
                 item.SetOwner(Nothing)
             Next
+            If owner IsNot Nothing Then owner.SelectedIndex = -1
             MyBase.ClearItems()
             If owner IsNot Nothing Then owner.Invalidate()
         End Sub
