@@ -31,7 +31,9 @@ Public Class BxAllowedNumberBaseTypeEditor
 
         End If
 
-        Return editor.SelectedValue
+        Dim result As Object = editor.SelectedValue
+        editor.Dispose()
+        Return result
     End Function
 
 
