@@ -21,6 +21,8 @@ Namespace Windows.Forms
                 ' Without ResetAbort the abort rethrows after this catch; resetting lets the
                 ' worker finish as cancelled.
                 System.Threading.Thread.ResetAbort()
+            Finally
+                myWorkerThread = Nothing
             End Try
 
         End Sub
