@@ -11,14 +11,17 @@ Public Class BxBugReportDialog
 
     Private myException As Exception = Nothing
 
+    Private myShowExitApplicationButton As Boolean = False
+
     <DefaultValue(False)> _
     Public Property ShowExitApplicationButton() As Boolean
         Get
-            ' This follows the button's visibility, which the designer sets to hidden, matching
+            ' This keeps the requested value, which starts hidden as the designer sets it, matching
             ' DefaultValue(False).
-            Return ExitApplicationButton.Visible
+            Return myShowExitApplicationButton
         End Get
         Set(ByVal value As Boolean)
+            myShowExitApplicationButton = value
             Me.ExitApplicationButton.Visible = value
         End Set
     End Property
@@ -66,6 +69,7 @@ Public Class BxBugReportDialog
                         Me.AttachmentsListBox.Items.Add(file)
                     End If
                 Next
+                SubjectTextbox_TextChanged(Me, EventArgs.Empty)
             End If
         End Using
     End Sub
@@ -91,6 +95,7 @@ Public Class BxBugReportDialog
     Private Sub ListBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles AttachmentsListBox.KeyDown
         If e.KeyCode = Keys.Delete Then
             AttachmentsListBox.Items.Remove(AttachmentsListBox.SelectedItem)
+            SubjectTextbox_TextChanged(Me, EventArgs.Empty)
         End If
     End Sub
 
