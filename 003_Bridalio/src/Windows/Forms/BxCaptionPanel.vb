@@ -264,11 +264,11 @@ Public Class BxCaptionPanel
         DrawNormalStyleCaption(e.Graphics, captionColor)
 
         ' Outline lines are drawn only when there is a surface area below the caption. They use
-        ' CaptionRightColor.
+        ' SurfaceOutlineColor.
         If (Me.Height > mCaptionHeight) Then
-            Using pen As New Pen(mCaptionRightColor)
+            Using pen As New Pen(mSurfaceOutlineColor)
                 e.Graphics.DrawLine(pen, 0, mCaptionHeight, Me.ClientSize.Width, mCaptionHeight) 'line below caption
-                e.Graphics.DrawLine(pen, 0, mCaptionCurveRadius, 0, Me.Height) 'left line below caption
+                e.Graphics.DrawLine(pen, 0, mCaptionHeight, 0, Me.Height) 'left line below caption
                 e.Graphics.DrawLine(pen, Me.Width - 1, CaptionHeight, Me.Width - 1, Me.Height) 'right line below caption
                 e.Graphics.DrawLine(pen, 0, Me.Height - 1, Me.Width - 1, Me.Height - 1) 'bottom line below caption
             End Using
@@ -300,13 +300,13 @@ Public Class BxCaptionPanel
             End If
 
             'right line
-            captionPath.AddLine(Me.Width, mCaptionCurveRadius - captionTop, Me.Width, CaptionHeight)
+            captionPath.AddLine(Me.Width, mCaptionCurveRadius + captionTop, Me.Width, CaptionHeight)
 
             'bottom line
             captionPath.AddLine(Me.Width, CaptionHeight, 0, CaptionHeight)
 
             'left line
-            captionPath.AddLine(0, CaptionHeight, 0, mCaptionCurveRadius - captionTop)
+            captionPath.AddLine(0, CaptionHeight, 0, mCaptionCurveRadius + captionTop)
 
             If (mCaptionCurveRadius > 0) Then
                 'top-left arc
@@ -321,9 +321,11 @@ Public Class BxCaptionPanel
 
             ' Vertical mode puts CaptionLeftColor at the top of the band and CaptionRightColor at
             ' the bottom.
-            Using br As New Drawing2D.LinearGradientBrush(rect, mCaptionLeftColor, mCaptionRightColor, Drawing2D.LinearGradientMode.Vertical)
-                g.FillPath(br, captionPath)
-            End Using
+            If (rect.Width > 0 AndAlso rect.Height > 0) Then
+                Using br As New Drawing2D.LinearGradientBrush(rect, mCaptionLeftColor, mCaptionRightColor, Drawing2D.LinearGradientMode.Vertical)
+                    g.FillPath(br, captionPath)
+                End Using
+            End If
             g.SmoothingMode = sm
         End Using
 
@@ -352,6 +354,7 @@ Public Class BxCaptionPanel
 
 
         xPos = 10 + textOffsetX
+        textWidth = Math.Max(0.0F, Me.Width - xPos)
         textHeight = mCaptionHeight - captionTop
         ' The text starts 4 px below the top of the band, and its height is the rest of the
         ' caption.
@@ -390,12 +393,16 @@ Public Class BxCaptionPanel
         If (Me.Enabled) Then
 
             ' Draw the text within the given drawing area.
-            g.DrawString(Me.CaptionText, Me.Font, New SolidBrush(capcolor), drawRect, format)
+            Using brush As New SolidBrush(capcolor)
+                g.DrawString(Me.CaptionText, Me.Font, brush, drawRect, format)
+            End Using
+            format.Dispose()
 
             Return drawRect
         Else
             ' A disabled panel always draws its text in GrayText, whatever colour was passed in.
             g.DrawString(Me.CaptionText, Me.Font, SystemBrushes.GrayText, drawRect, format)
+            format.Dispose()
             Return drawRect
         End If
 
