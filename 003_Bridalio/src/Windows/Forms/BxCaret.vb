@@ -44,7 +44,7 @@ Namespace Windows.Forms
 					caretBounds.X = caretBounds.X - 1
 					caretBounds.Width = caretBounds.Width + 2
 
-					If myLocation.X < 20 Then
+					If myBounds.X < 20 Then
 						caretBounds.Y = caretBounds.Y + 1
 					End If
 				End If
@@ -98,7 +98,7 @@ Namespace Windows.Forms
 				Return myBounds.Size
 			End Get
 			Set(ByVal value As Size)
-				If mySize <> value Then
+				If myBounds.Size <> value Then
 					myBounds.Size = value
 					If myOwner IsNot Nothing Then
 						myOwner.Invalidate()
