@@ -20,7 +20,7 @@ Public Class BxColorCombobox
 
 
     ''' <summary>
-    ''' This needs a selected item, because the getter casts SelectedItem. The list is filled only
+    ''' The getter needs a selected item, because it casts SelectedItem. The list is filled only
     ''' once the handle exists.
     ''' </summary>
     <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden), _
@@ -32,7 +32,8 @@ Public Class BxColorCombobox
         Set(ByVal value As Color)
             ' Color equality also compares names, so Color.Red and Color.FromArgb(255, 0, 0) are
             ' unequal here. The loop below compares channels, so it does match them.
-            If Me.SelectedColor = value Then Return
+            If SelectedItem IsNot Nothing AndAlso Me.SelectedColor = value Then Return
+            Dim OldIndex As Integer = SelectedIndex
 
             ' Finde ob die Farbe übereinstimmt
             Dim Index As Integer, Found As Boolean, ItemColor As Color
@@ -58,7 +59,7 @@ Public Class BxColorCombobox
                 SelectedIndex = Items.Count - 1
             End If
 
-            RaiseEvent SelectedColorChanged(Me, EventArgs.Empty)
+            If Found AndAlso SelectedIndex = OldIndex Then RaiseEvent SelectedColorChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
