@@ -41,6 +41,7 @@ Public Class BxCounter
         End Using
 
         e.Graphics.DrawString(mytext, Me.Font, Brushes.White, New RectangleF(0, 0, Me.Width, Me.Height), s)
+        s.Dispose()
         e.Graphics.EndContainer(OrigCont)
         ' y is six pixels above the middle. For example, a height of 117 gives 52.5, which rounds
         ' to the even 52.
@@ -54,6 +55,7 @@ Public Class BxCounter
         Using br As New SolidBrush(Color.FromArgb(10, Me.BackColor))
             e.Graphics.FillRectangle(br, 0, y, Me.Width, Me.Height - y)
         End Using
+        MyBase.OnPaint(e)
 
 
     End Sub
