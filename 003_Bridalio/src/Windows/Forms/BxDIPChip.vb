@@ -17,7 +17,7 @@ Namespace Windows.Forms
             If aPinCount Mod 2 <> 0 Then
                 Throw New ArgumentException("DIL Pincount has to be eval", "aPinCount")
             End If
-            Me.HorizontalPinCount = aPinCount \ 2
+            Me.VerticalPinCount = aPinCount \ 2
         End Sub
         Private myAllowResize As Boolean
         Public Property AllowPinResize() As Boolean
