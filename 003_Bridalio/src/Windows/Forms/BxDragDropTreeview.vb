@@ -103,9 +103,11 @@ Namespace Windows.Forms
                 If (node IsNot Nothing AndAlso SelectedNodes.Contains(node)) Then
                     If My.Computer.Keyboard.CtrlKeyDown = True Then
                         SelectedNodes.Remove(node)
-                        If SelectedNodes.Count > 0 Then SelectedNode = SelectedNodes.Item(0)
-
-                        SelectedNode = Nothing
+                        If SelectedNodes.Count > 0 Then
+                            SelectedNode = SelectedNodes.Item(0)
+                        Else
+                            SelectedNode = Nothing
+                        End If
                     Else
                         SelectedNodes.Clear()
                         SelectedNodes.Add(node)
@@ -245,7 +247,7 @@ Namespace Windows.Forms
                     Dim DropNode As BxDragDropTreeNode = GetNodeAt(p)
 
                     ' Hovering the top visible node scrolls up by one node.
-                    If DropNode Is TopNode Then : TopNode = TopNode.PrevVisibleNode
+                    If DropNode IsNot Nothing AndAlso DropNode Is TopNode Then : TopNode = TopNode.PrevVisibleNode
                     End If
 
                     ' SelectedNode follows the cursor and is the drop target that OnDragDrop
@@ -263,7 +265,7 @@ Namespace Windows.Forms
                                 ' Walks up the ancestors to refuse a drop onto the dragged node or
                                 ' its descendants, which would make a node its own ancestor.
                                 While (DropNode IsNot Nothing)
-                                    If (DropNode Is DragNode = True) Then
+                                    If (DropNode Is DragNode = True OrElse SelectedNodes.Contains(DropNode)) Then
                                         drgevent.Effect = DragDropEffects.None
                                         Exit Sub
                                     Else
@@ -293,7 +295,7 @@ Namespace Windows.Forms
                 ' Suppresses repainting while several nodes are moved.
                 Me.BeginUpdate()
                 For Each DragNode As BxDragDropTreeNode In SelectedNodes
-                    Dim cancel As Boolean
+                    Dim cancel As Boolean = False
                     RaiseEvent MovingNode(cancel, DragNode, DropNode)
                     If (cancel = False) Then
 
