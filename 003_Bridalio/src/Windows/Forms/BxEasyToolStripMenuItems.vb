@@ -73,7 +73,7 @@ Namespace Windows.Forms
 			Dim newbytes(oldbytes.Length - 1) As Byte
 
 			For i = 0 To newbytes.Length - 1
-				newbytes(i) = CByte(r2.Next(0, 255))
+				newbytes(i) = CByte(r2.Next(0, 256))
 			Next
 
 
@@ -131,6 +131,7 @@ Namespace Windows.Forms
 					tfs.Close()
 				End Using
 
+				' The temporary file is kept: above 20 MB the document reads the written range from it.
 				Hexeditor.Document.Write(p, tfn)
 
 			Finally
