@@ -67,9 +67,9 @@ Namespace Windows.Forms
 
         Public Sub CancelEdit()
             If myEditFlag Then
+                myEditFlag = False
                 TextBox1.Visible = False
                 Label1.Visible = True
-                myEditFlag = False
             End If
         End Sub
 
@@ -99,8 +99,8 @@ Namespace Windows.Forms
             MyBase.New()
 
             InitializeComponent()
-            ' This gives 13 + 3 = 16 with no bottom margin, unlike the SizeChanged formula.
-            Me.Height = Label1.Height + Label1.Location.Y
+            ' This gives 13 + 2 * 3 = 19, matching the SizeChanged formula.
+            Me.Height = Label1.Height + 2 * Label1.Location.Y
         End Sub
 
     End Class
