@@ -60,7 +60,7 @@ Namespace Windows.Forms
             Get
                 ' With no selection this returns an empty string, even in editable styles where
                 ' the text box may hold typed text.
-                If SelectedIndex = -1 Then
+                If SelectedIndex = -1 OrElse SelectedIndex >= Items.Count Then
                     Return String.Empty
                 ElseIf (myComboboxStyle = ComboBoxStyle.DropDownList) Then
                     Return Items(SelectedIndex).ToString
@@ -556,12 +556,12 @@ Namespace Windows.Forms
 
 
         Public Sub CloseDropDown()
-            ' CloseDropDown only clears the Pressed flag. The list is actually closed by
-            ' myStateChanged, and only when the previous state was exactly Pressed. When Pressed
-            ' is not set, nothing happens.
+            ' CloseDropDown clears the Pressed flag and then closes the list directly, since
+            ' opening does not set Pressed.
             If (State And BxState.Pressed) = BxState.Pressed Then
                 State = State And Not BxState.Pressed
             End If
+            InternalCloseDropDown()
         End Sub
 
         Protected Sub InternalCloseDropDown()
@@ -573,6 +573,7 @@ Namespace Windows.Forms
                 End If
                 myDropList.ClosePopup()
                 myDropList.Dispose()
+                myDropList.OwnerCombobox = Nothing
                 RaiseEvent DropDownClosed(Me, EventArgs.Empty)
 
             End If
@@ -680,9 +681,9 @@ Namespace Windows.Forms
                     Next
                 End If
             End If
-            ' A selection at index 1 or above is set to -1 when the text no longer matches its
+            ' A selection at index 0 or above is set to -1 when the text no longer matches its
             ' item, ignoring case. This also raises no SelectedIndexChanged.
-            If SelectedIndex > 0 Then
+            If SelectedIndex >= 0 Then
                 If Not Text.Equals(Items(SelectedIndex).ToString, StringComparison.OrdinalIgnoreCase) Then
                     mySelectedIndex = -1
                 End If
@@ -860,7 +861,7 @@ Namespace Windows.Forms
                         For Each entry In myComboBox.Items
 
                             Dim mysize As SizeF = myGFX.MeasureString(entry.ToString, Me.Font)
-                            If myMaximumWidth < mysize.Width Then
+                            If myMaximumWidth < mysize.Width + VScrollBar1.Width + 10 Then
                                 ' Width is the widest text plus scroll bar plus 10. Example: 180
                                 ' px of text and a 17 px bar give 207.
                                 myMaximumWidth = mysize.Width + VScrollBar1.Width + 10
@@ -1001,12 +1002,14 @@ Namespace Windows.Forms
                     Return False
                 ElseIf keyData = Keys.Enter Then
                     ' The popup is closed before the host's Enter/Escape handlers run.
-                    ClosePopup()
-                    myComboBox.RaiseReturnKeyDown()
+                    Dim hostCombobox As BxFastCombobox(Of T) = myComboBox
+                    hostCombobox.InternalCloseDropDown()
+                    hostCombobox.RaiseReturnKeyDown()
                     Return False
                 ElseIf keyData = Keys.Escape Then
-                    ClosePopup()
-                    myComboBox.RaiseEscapeKeyDown()
+                    Dim hostCombobox As BxFastCombobox(Of T) = myComboBox
+                    hostCombobox.InternalCloseDropDown()
+                    hostCombobox.RaiseEscapeKeyDown()
                     Return False
                 Else
                     Return MyBase.IsInputKey(keyData)
