@@ -69,7 +69,7 @@ Namespace Windows.Forms
                 Me.SelectAll()
             End If
         End Sub
-        Private Sub myCombobox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub myCombobox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles myCombobox.SelectedIndexChanged
             Me.SelectAll()
         End Sub
     End Class
