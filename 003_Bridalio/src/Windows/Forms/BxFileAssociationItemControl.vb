@@ -123,7 +123,10 @@ Namespace Windows.Forms
             If String.IsNullOrEmpty(mFileAssociation.IconFilePath) = False AndAlso New System.IO.FileInfo(mFileAssociation.IconFilePath).Exists Then
                 picIconImage.BackColor = Color.Magenta
                 Dim ic As Icon = System.Drawing.Icon.ExtractAssociatedIcon(mFileAssociation.IconFilePath)
+                Dim oldImage As System.Drawing.Image = picIconImage.Image
                 picIconImage.Image = ic.ToBitmap
+                ic.Dispose()
+                If oldImage IsNot Nothing Then oldImage.Dispose()
             End If
         End Sub
 
