@@ -74,7 +74,7 @@ Namespace Windows.Forms
                 If (mGlobalEnabled = value = False) Then
                     mGlobalEnabled = value
                     If mGlobalEnabled = True Then
-                        mTimer.Enabled = False
+                        mTimer.Enabled = True
                     End If
                 End If
             End Set
@@ -132,10 +132,15 @@ Namespace Windows.Forms
         ''' <summary>
         ''' Records the file's current write time for this editor, adding an entry if none matches
         ''' by path (ignoring case) and instance. An empty name or a missing file records nothing,
-        ''' yet the Finally block still restarts polling.
+        ''' yet polling is still restarted.
         ''' </summary>
         Private Shared Sub EndFileOperation(ByVal aObservedItem As Bridalio.Shared.IObservedItem, ByVal FileName As String)
             If String.IsNullOrEmpty(FileName) = True Then
+                If mGlobalEnabled = True AndAlso mPendlingOperations <= 0 Then
+                    mPendlingOperations = 0
+                    mTimer.Interval = 1000
+                    mTimer.Enabled = True
+                End If
             Else
                 Try
                     Dim aFileInfo As New System.IO.FileInfo(FileName)
