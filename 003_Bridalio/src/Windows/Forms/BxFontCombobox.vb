@@ -71,8 +71,8 @@ Partial Public Class BxFontCombobox
         End Get
         Set(ByVal value As Font)
             ' Setting the family or size can raise SelectedFontChanged through FontStyleChanged,
-            ' while setting Checked raises no Click. The last line therefore stores the given font
-            ' itself.
+            ' while setting Checked raises no Click. The last lines therefore store the given font
+            ' itself and raise the event for it.
             If value Is Nothing OrElse value Is mSelectedFont Then Return
 
             SelectedFontFamily = value.FontFamily
@@ -90,6 +90,7 @@ Partial Public Class BxFontCombobox
             Me.mCheckUnderline.Checked = (value.Style And FontStyle.Underline) = FontStyle.Underline
 
             mSelectedFont = value
+            OnSelectedFontChanged(EventArgs.Empty)
         End Set
     End Property
 
@@ -123,6 +124,7 @@ Partial Public Class BxFontCombobox
     End Sub
 
     Protected Overrides Sub OnResize(ByVal e As EventArgs)
+        MyBase.OnResize(e)
         ' Resize can fire from InitializeComponent before the child controls exist.
         If Me.mFontCombo Is Nothing OrElse Me.mFontSize Is Nothing Then Return
 
