@@ -100,6 +100,7 @@ Public Class BxGDILabel
             ' Drawing into the client rectangle wraps long text at its width.
             e.Graphics.DrawString(myLabelText, Me.Font, br, Me.ClientRectangle, sf)
         End Using
+        sf.Dispose()
 
         e.Graphics.EndContainer(state)
     End Sub
