@@ -350,7 +350,7 @@ Public Class BxGdiButton
                     myImagebounds.X = myButtonBounds.Right - myImagebounds.Width - 2
                     myImagebounds.Y = myButtonBounds.Y + 2
                     myButtonTextBounds = myButtonBounds
-                    myButtonTextBounds.Width = myButtonBounds.X - myImagebounds.X
+                    myButtonTextBounds.Width = myImagebounds.X - myButtonBounds.X
                 Case ContentAlignment.MiddleCenter
                     myImagebounds.X = myButtonBounds.X + (myButtonBounds.Width \ 2) - (myImagebounds.Width \ 2)
                     myImagebounds.Y = myButtonBounds.Y + (myButtonBounds.Height \ 2) - (myImagebounds.Height \ 2)
@@ -366,7 +366,7 @@ Public Class BxGdiButton
                     myImagebounds.X = myButtonBounds.Right - myImagebounds.Width - 2
                     myImagebounds.Y = myButtonBounds.Y + (myButtonBounds.Height \ 2) - (myImagebounds.Height \ 2)
                     myButtonTextBounds = myButtonBounds
-                    myButtonTextBounds.Width = myButtonBounds.X - myImagebounds.X
+                    myButtonTextBounds.Width = myImagebounds.X - myButtonBounds.X
                 Case ContentAlignment.BottomLeft
                     myImagebounds.X = myButtonBounds.X + 2
                     myImagebounds.Y = myButtonBounds.Bottom - 2 - myImagebounds.Height
@@ -380,12 +380,12 @@ Public Class BxGdiButton
 
 
                     myButtonTextBounds = myButtonBounds
-                    myButtonTextBounds.Height = myButtonBounds.X - myImagebounds.Top
+                    myButtonTextBounds.Height = myImagebounds.Top - myButtonBounds.Y
                 Case ContentAlignment.BottomRight
                     myImagebounds.X = myButtonBounds.Right - myImagebounds.Width - 2
                     myImagebounds.Y = myButtonBounds.Bottom - 2 - myImagebounds.Height
                     myButtonTextBounds = myButtonBounds
-                    myButtonTextBounds.Width = myButtonBounds.X - myImagebounds.X
+                    myButtonTextBounds.Width = myImagebounds.X - myButtonBounds.X
             End Select
         Else
             myButtonTextBounds = myButtonBounds
@@ -1052,7 +1052,9 @@ Public Class BxGdiButton
     ''' </summary>
     Public Sub LanguageChanged(ByVal sender As Object) Implements ILanguageObserver.LanguageChanged
         Bridalio.Localizer.StringProvider.UpdateControl(Me)
-        Title = Bridalio.Localizer.StringProvider.GetStringByID(myTitleStringID, False)
+        If Not myTitleStringID = -1 Then
+            Title = Bridalio.Localizer.StringProvider.GetStringByID(myTitleStringID, False) & If(myWithTitleColon, ":", "")
+        End If
     End Sub
 
 #End Region
@@ -1082,14 +1084,16 @@ Public Class BxGdiButton
     ''' <summary>
     ''' Pressed is shown first and then painted by DoEvents, and the 20 ms sleep keeps it visible
     ''' before the handlers run. DoEvents processes pending messages, so other input handlers can
-    ''' run inside this call. With RaiseClickedOnButtonClicked set, OnClick runs a second time
+    ''' run inside this call. With RaiseClickedOnButtonClicked set, OnClick runs only
     ''' through the ButtonClicked handler.
     ''' </summary>
     Public Sub PerformClick() Implements IButtonControl.PerformClick
         ButtonState.AddState(BxState.Pressed)
         System.Windows.Forms.Application.DoEvents()
         System.Threading.Thread.Sleep(20)
-        OnClick(EventArgs.Empty)
+        If Not RaiseClickedOnButtonClicked Then
+            OnClick(EventArgs.Empty)
+        End If
         RaiseEvent ButtonClicked(Me, EventArgs.Empty)
         ButtonState.RemoveState(BxState.Pressed)
     End Sub
