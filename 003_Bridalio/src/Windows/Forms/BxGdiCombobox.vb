@@ -178,6 +178,10 @@ Public Class BxGdiCombobox
 
         Public Sub Clear() Implements System.Collections.Generic.ICollection(Of Object).Clear
             Me.myList.Clear()
+            ' Reset without SelectedIndexChanged: ChooseProgrammer clears and refills the list and
+            ' then selects its programmer again, which the event would first reset to Nothing.
+            myComboButton.mySelectedIndex = -1
+            IndexOfHotItem = -1
         End Sub
 
         Public Function Contains(ByVal item As Object) As Boolean Implements System.Collections.Generic.ICollection(Of Object).Contains
@@ -203,7 +207,10 @@ Public Class BxGdiCombobox
         End Property
 
         Public Function Remove(ByVal item As Object) As Boolean Implements System.Collections.Generic.ICollection(Of Object).Remove
-            Return myList.Remove(item)
+            Dim index As Integer = myList.IndexOf(item)
+            Dim removed As Boolean = myList.Remove(item)
+            If (removed) Then AdjustSelectionAfterRemove(index)
+            Return removed
         End Function
         Public Function GetEnumeratorObject() As System.Collections.Generic.IEnumerator(Of Object)
             Return myList.GetEnumerator
@@ -233,6 +240,16 @@ Public Class BxGdiCombobox
 
         Public Sub RemoveAt(ByVal index As Integer) Implements System.Collections.Generic.IList(Of Object).RemoveAt
             myList.RemoveAt(index)
+            AdjustSelectionAfterRemove(index)
+        End Sub
+
+        Private Sub AdjustSelectionAfterRemove(ByVal index As Integer)
+            If (index < 0) Then Return
+            If (index = myComboButton.SelectedIndex) Then
+                myComboButton.SelectedIndex = -1
+            ElseIf (index < myComboButton.SelectedIndex) Then
+                myComboButton.SelectedIndex -= 1
+            End If
         End Sub
 
 
