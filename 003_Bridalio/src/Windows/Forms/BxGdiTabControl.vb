@@ -72,7 +72,7 @@ Namespace Windows.Forms
         End If
         rect.Width = Me.Width
         '... Filling
-        e.Graphics.Clip = New Region(e.Bounds)
+        e.Graphics.SetClip(e.Bounds)
         Using back As New SolidBrush(Color.FromArgb(253, 251, 249))
             e.Graphics.FillRectangle(back, rect)
         End Using
@@ -114,12 +114,18 @@ Namespace Windows.Forms
                 closeButtonRect.Offset(-4, -4)
                 closeButtonRect.Width += 8
                 closeButtonRect.Height += 8
-                e.Graphics.DrawImage(My.Resources.Close_Button_hot_19x19_32, closeButtonRect)
+                Using img As Image = My.Resources.Close_Button_hot_19x19_32
+                    e.Graphics.DrawImage(img, closeButtonRect)
+                End Using
             Else
                 If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
-                    e.Graphics.DrawImage(My.Resources.Close_Button_11x11_32, closeButtonRect)
+                    Using img As Image = My.Resources.Close_Button_11x11_32
+                        e.Graphics.DrawImage(img, closeButtonRect)
+                    End Using
                 Else
-                    e.Graphics.DrawImage(My.Resources.Close_Button_inactive_11x11_32, closeButtonRect)
+                    Using img As Image = My.Resources.Close_Button_inactive_11x11_32
+                        e.Graphics.DrawImage(img, closeButtonRect)
+                    End Using
                 End If
             End If
         End Using
@@ -172,7 +178,7 @@ Namespace Windows.Forms
     ''' </summary>
     Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
         MyBase.OnMouseUp(e)
-        If myhotCloseButtonIndex >= 0 Then
+        If myhotCloseButtonIndex >= 0 AndAlso e.Button = MouseButtons.Left Then
             Dim ce As New System.ComponentModel.CancelEventArgs(False)
             RaiseEvent BeforeClosingTab(Me, ce)
             If Not ce.Cancel Then
@@ -189,6 +195,7 @@ Namespace Windows.Forms
                             Me.SelectedIndex = myhotCloseButtonIndex
                         End If
                     End If
+                    myhotCloseButtonIndex = -1
                 End If
             End If
         End If
