@@ -206,7 +206,7 @@ Namespace Hardware
                                 ' all rows on this chip
                                 value = (Int(csds.ChipWorkData.GetActivChipMemory.BlockStructure.Blocks.Count * csds.ChipWorkData.GetActivChipMemory.WordsPerBlock / csds.ChipWorkData.GetActivChipMemory.WordsPerPage)).ToString
                             Else
-                                value = (Int(csds.ChipWorkData.ChipWorkDataSettings.UserAreaNumberOfBlocks * csds.ChipWorkData.GetActivChipMemory.WordsPerBlock / csds.ChipWorkData.GetActivChipMemory.WordsPerPage)).ToString
+                                value = (Int((csds.ChipWorkData.ChipWorkDataSettings.UserAreaStartBlock + csds.ChipWorkData.ChipWorkDataSettings.UserAreaNumberOfBlocks) * csds.ChipWorkData.GetActivChipMemory.WordsPerBlock / csds.ChipWorkData.GetActivChipMemory.WordsPerPage)).ToString
                             End If
 
                         Case BxCsParameter.WaitTimeAfterPowerUp
