@@ -75,7 +75,7 @@ Public Class BxCsALU
                             Exit Function
                         Else
                             'Skip all tokens which are consumed by the new function call
-                            TokenPosition += Tokens - 3
+                            TokenPosition = Tokens - 2
                         End If
                     End If
             End Select
