@@ -101,7 +101,7 @@ Namespace Hardware
                                 If cs.TokenizerPosition < 0 Then
                                     cs.TokenizerPosition = cs.Code.Length - 1
                                 End If
-                                TokenStartPosition = cs.TokenizerPosition
+                                TokenStartPosition = cs.TokenizerPosition + 1
                                 TokenState = BxCsTokenType.[New]
                             Case Else
                                 EndDetectionFlag = True
