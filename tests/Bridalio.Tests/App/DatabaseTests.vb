@@ -45,6 +45,11 @@ Namespace App
                 Assert.Equal(2, sel.GetDataInteger(True))
                 sel.SqlWhere.Add("ID = {0}", 1)
                 Assert.Equal(-1, sel.GetDataInteger(True))
+                ' A condition left empty at the end of the list adds no dangling AND.
+                sel.SqlWhere.Clear()
+                sel.SqlWhere.Add("ID = {0}", 2)
+                sel.SqlWhere.Add("")
+                Assert.Equal(2, sel.GetDataInteger(True))
             Finally
                 SqLiteDb.SearchDirs.Remove(dir)
             End Try
