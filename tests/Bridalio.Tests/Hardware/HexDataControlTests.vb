@@ -50,6 +50,33 @@ Namespace Hardware
             End Try
         End Sub
 
+        ''' <summary>
+        ''' A preview of the value editor over the file's original data, switched off again, gives back
+        ''' the bytes as they were before it, an earlier edit included.
+        ''' </summary>
+        <Fact>
+        Public Sub APreviewOverOriginalDataIsUndoneToTheEditedBytes()
+            Dim file As String = Path.Combine(Path.GetTempPath(), "hw-" & Guid.NewGuid().ToString("N") & ".hex")
+            IO.File.WriteAllText(file, ":0400000001020304F2" & vbLf & ":00000001FF" & vbLf)
+            Dim control As BxHexDataControl = ShowControl(BxSoftwareProduct.ProgExpress)
+            Try
+                control.LoadFileIntoEditor(False, file, HexFileFormat.Intel, 0, False)
+                Dim editor = control.ActiveHexEditor
+                editor.Document.Write(1, New Byte() {99}, 0, 1)
+                editor.SelectionManager.Select(0, 3)
+                Dim valueEditor As New BxHexDataEdit()
+                valueEditor.rbnActualData.Checked = False
+                valueEditor.rbnOriginalData.Checked = True
+                valueEditor.ActiveHexEditorDocument = DirectCast(editor.Parent, BxHexDataDocument)
+                valueEditor.tbValue.Value = 10      ' shown at once, as the preview is on
+                valueEditor.cboPreview.Checked = False
+                Assert.Equal(New Byte() {1, 99, 3, 4}, {editor.Document(0), editor.Document(1), editor.Document(2), editor.Document(3)})
+            Finally
+                CloseWindowOf(control)
+                IO.File.Delete(file)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub TheEditMenuIsThereWithADocumentOpen()
             Dim control As BxHexDataControl = ShowControl(BxSoftwareProduct.ProgExpress)
