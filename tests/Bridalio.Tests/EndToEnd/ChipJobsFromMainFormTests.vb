@@ -285,6 +285,30 @@ Namespace EndToEnd
         End Sub
 
         <Fact>
+        Public Sub HexEditorReadsTheChipIntoTheActiveEditorInPlaceOfItsDocument()
+            Dim data As Byte() = Pattern(&H20000, 19)
+            Array.Copy(data, Device.Socket.Memory, data.Length)
+            Remote("-mode hexeditor -closealldocuments -open " & BinaryFile("old.bin", Pattern(16, 1)))
+            Dim dialogs As Integer = fx.Dialogs.Count
+            fx.Answer = DialogResult.Yes
+            fx.Run(Sub(f)
+                       Dim editor As BxHexDataControl = fx.Panel(Of BxHexDataControl)()
+                       editor.AutoIdentifyChipButton.PerformClick()
+                       dialogs = fx.Dialogs.Count
+                       editor.ReadJobReadIntoActiveEditorButton.PerformClick()
+                       editor.ReadButton.PerformClick()
+                   End Sub)
+            fx.Answer = DialogResult.OK
+            WaitFor(Function() fx.Panel(Of BxHexDataControl)().ActiveHexEditor.Document.ByteCount = data.Length AndAlso fx.Panel(Of BxHexDataControl)().ActiveHexEditor.Enabled)
+            Assert.Equal(dialogs, fx.Dialogs.Count)
+            fx.Run(Sub(f)
+                       Dim editor = fx.Panel(Of BxHexDataControl)().ActiveHexEditor
+                       Assert.Single(editor.Parent.Parent.Controls.OfType(Of BxHexDataDocument)())
+                       Assert.Equal({data(0), data(&H1FFFF)}, {editor.Document(0), editor.Document(&H1FFFF)})
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub UnsupportedChipIsRefusedWithTheCodesMessage()
             Remote("-mode program -selectchipvariant " & Flash29F010Plcc & " -selectfile " & BinaryFile("a.bin", Pattern(16, 1)))
             Remote("-run")
