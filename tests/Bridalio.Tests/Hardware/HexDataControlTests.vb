@@ -122,5 +122,26 @@ Namespace Hardware
             End Try
         End Sub
 
+        <Fact>
+        Public Sub ComparingAShorterFileListsEveryByteItLacks()
+            App.AppTestEnvironment.UseBuiltDatabases()
+            Dim expectedFile As String = Path.GetTempFileName()
+            Dim readFile As String = Path.GetTempFileName()
+            IO.File.WriteAllBytes(expectedFile, {1, 2, 3, 4, 5, 0, 0, 0})
+            IO.File.WriteAllBytes(readFile, {1, 2, 3, 4, 5})
+            Dim diff As New DiffControl()
+            Try
+                Using expected As New BXIO.BxBinaryDocument(expectedFile), read As New BXIO.BxBinaryDocument(readFile)
+                    diff.SetBytesPerWord(1)
+                    Assert.False(diff.DetectDifferences(expected, read, False))
+                    Assert.Equal("3", diff.L_Differences.Text)
+                End Using
+            Finally
+                diff.Dispose()
+                IO.File.Delete(expectedFile)
+                IO.File.Delete(readFile)
+            End Try
+        End Sub
+
     End Class
 End Namespace

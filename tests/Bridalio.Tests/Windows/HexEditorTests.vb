@@ -160,6 +160,25 @@ Namespace Windows
         End Sub
 
         <Fact>
+        Public Sub FindReplaceDialogReplacesLittleEndianWordsInPlace()
+            mEditor.SetBytesPerWordButSmart(2)
+            mEditor.ByteOrder = BxTypes.BxByteOrder.LittleEndian
+            Dim dlg = Bridalio.Hardware.HexEditorFindReplaceForm.GetInstance(mEditor)
+            dlg.Show()
+            Try
+                dlg.rbnSearchWithinBinaryCode.Checked = True
+                dlg.txtSearch.Text = "0201"
+                dlg.txtReplaceWith.Text = "BBAA"
+                WhenShown(Of BxForm)(Sub(box) box.AcceptButton.PerformClick(), Application.ProductName)
+                dlg.btnReplaceAll.PerformClick()
+                ' Word &H0201 is stored as 01 02 and becomes AA BB in its place.
+                Assert.Equal(New Byte() {&HFF, &HFF, &HAA, &HBB, 3, 4, &HFF, 5}, Bytes())
+            Finally
+                dlg.Close()
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub GoesToFirstAndNextNonFFByte()
             mEditor.SetCaretToFirstNotFFPos()
             Assert.Equal(2L, mEditor.Caret.Offset)
