@@ -47,6 +47,21 @@ Namespace Hardware
         End Sub
 
         <Fact>
+        Public Sub ChipsAtTheRootLevelAreTheSelectedChip()
+            Dim tree As ChipTreeView = ShowTree("29F 010", Sub(t)
+                                                              t.TechnologyButton.PerformClick()
+                                                              t.ManufacturerButton.PerformClick()
+                                                          End Sub)
+            Try
+                Assert.Equal({"AM29F010"}, Texts(tree.TV_Chips.Nodes))
+                tree.TV_Chips.SelectedNode = tree.TV_Chips.Nodes(0)
+                Assert.Equal(2, tree.GetSelectedChipID())
+            Finally
+                CloseWindowOf(tree)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub ProgrammerFilterHidesVariantsItDoesNotSupport()
             ' The BX40 (programmer 3, hardware 02.06) does not support the PLCC variant; the BX48 does.
             Dim tree As ChipTreeView = ShowTree("29F010", Sub(t)
