@@ -22,7 +22,7 @@ Namespace [Shared].BXIO
       Dim lineBreak As Boolean = True
       Dim currentIndex As Integer = offset
       Dim tekFormat As HexFileFormat = HexFileFormat.Tektronix
-      While currentIndex < length AndAlso tekFormat = HexFileFormat.Tektronix
+      While currentIndex < offset + length AndAlso tekFormat = HexFileFormat.Tektronix
         Dim [byte] As Byte = buffer(currentIndex)
         If (([byte] >= &H30) AndAlso ([byte] <= &H39)) OrElse (([byte] >= &H41) AndAlso ([byte] <= &H46)) OrElse (([byte] >= &H61) AndAlso ([byte] <= &H66)) Then		'(0 - 9, A - F, a - f)
           If lineBreak Then
