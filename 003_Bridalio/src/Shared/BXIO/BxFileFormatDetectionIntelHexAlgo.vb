@@ -19,7 +19,7 @@ Namespace [Shared].BXIO
       Dim newLine As Boolean = True
       Dim i As Integer = offset
       Dim currentFormat As HexFileFormat = HexFileFormat.Intel
-      While (i < length) AndAlso (currentFormat = HexFileFormat.Intel)
+      While (i < offset + length) AndAlso (currentFormat = HexFileFormat.Intel)
         Select Case buffer(i)
           Case &H9 '= Tab
             ' A tab or space is only allowed before the colon.
