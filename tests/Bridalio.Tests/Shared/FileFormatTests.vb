@@ -80,6 +80,29 @@ Namespace [Shared]
         End Sub
 
         <Fact>
+        Public Sub EdgeRecordsLoadWhereTheyBelong()
+            Dim path As String = TempFile(".hex")
+            Try
+                ' Segment 0x1000 puts offset 0xFFFF at 0x1FFFF, the last byte of the segment.
+                IO.File.WriteAllText(path, ":020000021000EC" & vbCrLf & ":01FFFF00AA57" & vbCrLf & ":00000001FF" & vbCrLf)
+                Using doc As BxBinaryDocument = BxInOutIntelHex.LoadIntelHexFile(path, 0, Nothing)
+                    Assert.Equal(&H20000L, doc.Length)
+                    Assert.Equal(CByte(&HAA), doc.ReadAll()(&H1FFFF))
+                End Using
+
+                ' A blank JEDEC file has no L field at all.
+                IO.File.Delete(path)
+                Dim blank(19) As Byte
+                BxFileIO.SaveFile(path, HexFileFormat.Jedec, blank, blank.Length)
+                Using doc As BxBinaryDocument = BxFileIO.LoadFile(path, HexFileFormat.Jedec)
+                    Assert.Equal(blank, doc.ReadAll())
+                End Using
+            Finally
+                IO.File.Delete(path)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub UnknownFormatFallsBackToBinary()
             Assert.Equal(HexFileFormat.Unknown, BxFileFormatDetection.GetHexFileFormat(TempFile(".hex")))
             Dim path As String = TempFile(".dat")

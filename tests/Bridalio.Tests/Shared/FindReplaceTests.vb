@@ -22,6 +22,21 @@ Namespace [Shared]
         End Sub
 
         <Fact>
+        Public Sub FindNextMovesOnAndReplaceKeepsDollarsInFullText()
+            Dim searcher As New BxTextSearcher With {.Text = "a;b;"}
+            Dim options As New BxFindReplaceOptions With {.SearchPattern = ";", .ReplacePattern = "$0", .FindReplaceMethod = SearchAlgorithm.FullText}
+            Assert.Equal(1L, searcher.Find(options).Offset)
+            Assert.Equal(3L, searcher.Find(options).Offset)
+            ' The hit that ends the text is passed, so the search wraps to the first one.
+            Dim wrapped = searcher.Find(options)
+            Assert.Equal(1L, wrapped.Offset)
+            Assert.True(wrapped.Rounded)
+
+            Assert.Equal(2, searcher.ReplaceAll(options))
+            Assert.Equal("a$0b$0", searcher.Text)
+        End Sub
+
+        <Fact>
         Public Sub BytesAreFoundForwardAndBackward()
             Dim data As Byte() = {1, 2, 3, 1, 2, 3, 4}
             Dim search As New BxBinarySearch()
