@@ -191,6 +191,9 @@ Public Class BxWeb
             Return New BxWebResponse(result.StatusCode, responseString, result.Server, result.StatusDescription, result.ResponseUri.ToString, timer.Elapsed)
         Catch ex As WebException
             timer.Stop()
+            If ex.Response IsNot Nothing Then
+                ex.Response.Close()
+            End If
             Return New BxWebResponse(ex, timer.Elapsed)
         End Try
     End Function
