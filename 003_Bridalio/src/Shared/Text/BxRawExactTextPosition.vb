@@ -124,14 +124,13 @@ Namespace [Shared].Text
         ''' </summary>
         ''' <param name="obj">The object against this instance is compared</param>
         ''' <returns>True if the two objects are equal otherwise False</returns>
-        ''' <remarks>If you compare it with objects of an other type an exception will thrown (use equals(other as BxRawExactTextPosition) instead).
+        ''' <remarks>If you compare it with objects of an other type False is returned (use equals(other as BxRawExactTextPosition) instead).
         ''' don't expect the same bevaviour if you call both methods </remarks>
         Public Overloads Overrides Function Equals(ByVal obj As Object) As Boolean
-            If obj Is Nothing Then Throw New ArgumentNullException("obj")
-
-            ' Any object that is not a position raises InvalidCastException. A BxRawTextSpan
+            ' Nothing, or any object that is not a position, returns False. A BxRawTextSpan
             ' passes the cast and is compared without its length.
-            Dim other As BxRawExactTextPosition = CType(obj, BxRawExactTextPosition)
+            Dim other As BxRawExactTextPosition = TryCast(obj, BxRawExactTextPosition)
+            If other Is Nothing Then Return False
             ' other is declared as BxRawExactTextPosition, so this binds to the typed overload
             ' above rather than recursing.
             Return Equals(other)
