@@ -121,14 +121,12 @@ Namespace [Shared].Text
         ''' </summary>
         ''' <param name="obj">The object against this instance is compared</param>
         ''' <returns>True if the two objects are equal otherwise False</returns>
-        ''' <remarks>If you compare it with objects of an other type an exception will thrown (use equals(other as BxRawTextPosition) instead).
+        ''' <remarks>If you compare it with objects of an other type False is returned (use equals(other as BxRawTextPosition) instead).
         ''' don't expect the same bevaviour if you call both methods </remarks>
         Public Overloads Overrides Function Equals(ByVal obj As Object) As Boolean
-            ' Nothing throws instead of returning False.
-            If obj Is Nothing Then Throw New ArgumentNullException("obj")
-
-            ' Any object that is not a BxRawTextPosition raises InvalidCastException.
-            Dim other As BxRawTextPosition = CType(obj, BxRawTextPosition)
+            ' Nothing, or any object that is not a BxRawTextPosition, returns False.
+            Dim other As BxRawTextPosition = TryCast(obj, BxRawTextPosition)
+            If other Is Nothing Then Return False
             ' This binds to the typed overload, so the comparison covers line and column only.
             Return Equals(other)
         End Function
