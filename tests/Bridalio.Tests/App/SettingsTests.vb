@@ -79,5 +79,35 @@ Namespace App
             Assert.Equal(0, Settings.ProgExpress.AutoLoadAndSave.AutoLoadOption)
             Assert.False(RuntimeAccess.BxRuntimeAccess.SettingsLookup.ContainsKey(999))
         End Sub
+
+        ''' <summary>
+        ''' A value the user saved keeps its type, so an older export keeps the value; a settings file
+        ''' that a newer export has already marked still loads, and is marked with this export again.
+        ''' </summary>
+        <Fact>
+        Public Sub ASavedValueOutlivesAnOlderExportAndANewerExportStillLoads()
+            Settings.Load()
+            Settings.ProgExpress.AutoLoadAndSave.AutoLoadOption = 2
+            Settings.Save()
+            For Each statement As String In {"UPDATE Exports SET Nummer = 51;", "INSERT INTO Exports (Nummer, UserID, Datum) VALUES (53, 0, datetime('now'));"}
+                Using con As New SQLiteConnection("Data Source=" & SettingsFile)
+                    con.Open()
+                    Using cmd = con.CreateCommand()
+                        cmd.CommandText = statement
+                        cmd.ExecuteNonQuery()
+                    End Using
+                End Using
+                RestartSettings()
+                Settings.Load()
+                Assert.Equal(2, Settings.ProgExpress.AutoLoadAndSave.AutoLoadOption)
+            Next
+            Using con As New SQLiteConnection("Data Source=" & SettingsFile)
+                con.Open()
+                Using cmd = con.CreateCommand()
+                    cmd.CommandText = "SELECT max(Nummer) FROM Exports"
+                    Assert.Equal(52L, CLng(cmd.ExecuteScalar()))
+                End Using
+            End Using
+        End Sub
     End Class
 End Namespace
