@@ -125,6 +125,10 @@ Namespace Windows
             Assert.Equal(8L, found.Offset)
             mEditor.Replace(options, 0)
             Assert.Equal("one two ONE", System.Text.Encoding.ASCII.GetString(Bytes()))
+            ' An odd count of hex digits is no byte string: "6F6" finds nothing, not the "o" of 6F.
+            Dim binary As New BxFindReplaceOptions() With {.SearchPattern = "6F6", .FindReplaceMethod = SearchAlgorithm.Binary, .SearchCaseSensitive = True, .BytesPerWord = 1}
+            Dim hit = New Bridalio.Hardware.ByteSearcher(mEditor.Document).Find(binary, 0)
+            Assert.True(hit Is Nothing OrElse Not hit.Success)
         End Sub
 
         <Fact>
