@@ -32,6 +32,18 @@ Namespace Windows
         End Sub
 
         <Fact>
+        Public Sub MessageBoxButtonClicksOnce()
+            Using f As New Form(), b As New BxGdiButton() With {.RaiseClickedOnButtonClicked = True}
+                f.Controls.Add(b)
+                f.Show()
+                Dim clicks As Integer = 0
+                AddHandler b.Click, Sub() clicks += 1
+                b.PerformClick()
+                Assert.Equal(1, clicks)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub PasswordDialogTakesOnlyNonBlankPasswords()
             Dim okEnabledWhenBlank As Boolean = True
             HexEditorTests.WhenShown(Of BxPasswordDialog)(

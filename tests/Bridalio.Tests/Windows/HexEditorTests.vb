@@ -329,6 +329,26 @@ Namespace Windows
             Assert.Equal(New Byte() {9, 9}, Bytes())
         End Sub
 
+        ' Polling goes on after a file operation of an editor without a file, and after the
+        ' observer is switched off and on again.
+        <Fact>
+        Public Sub KeepsWatchingAfterAnUnsavedEditorsFileOperation()
+            Using unsaved As New BxHexeditor()
+                BxFileChangeObserver.StartFileOperation()
+                BxFileChangeObserver.EndFileOperation(unsaved)
+            End Using
+            ReloadsAFileChangedOutsideWhenTheUserAgrees()
+        End Sub
+
+        <Fact>
+        Public Sub KeepsWatchingWhenSwitchedOnAgain()
+            BxFileChangeObserver.GlobalEnabled = False
+            Dim ticked As Date = Now.AddSeconds(1.5)
+            WaitUntil(Function() Now > ticked)
+            BxFileChangeObserver.GlobalEnabled = True
+            ReloadsAFileChangedOutsideWhenTheUserAgrees()
+        End Sub
+
         <Fact>
         Public Sub CopiesFormattedTextAndSaves()
             mEditor.SelectionManager.Select(2, 2)
