@@ -184,6 +184,8 @@ Namespace EndToEnd
             Dim chooser As ChooseProgrammer = Nothing
             fx.Run(Sub(f) chooser = fx.Panel(Of ProcessControl)().ChooseProgrammerControl)
             Assert.Equal(Device.SerialNumber, chooser.SelectedBxProgrammer.SerialNumber)
+            fx.Run(Sub(f) chooser.RefreshButton.PerformClick())
+            Assert.Equal(Device.SerialNumber, chooser.SelectedBxProgrammer.SerialNumber)
             Device.IsConnected = False
             fx.Run(Sub(f) chooser.RefreshButton.PerformClick())
             Assert.Contains(StringProvider.Strings.Programmer.NoBridalioProgrammerDetected, fx.Dialogs.Last())
