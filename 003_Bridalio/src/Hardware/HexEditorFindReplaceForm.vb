@@ -209,8 +209,8 @@ Public Class HexEditorFindReplaceForm
             ArraySwap.Swap(replaceBytes, Options.BytesPerWord)
         End If
 
-        'Search
-        If String.IsNullOrEmpty(Options.SearchPattern) Then
+        'Search; a replace pattern that is no byte string replaces nothing
+        If String.IsNullOrEmpty(Options.SearchPattern) OrElse (replaceBytes.Length = 0 AndAlso Options.ReplacePattern <> "") Then
             mHexEditor.EndUpdate()
             Return BxFindReplaceResult.Successless
         Else
