@@ -177,6 +177,13 @@ Namespace Windows
                 dlg.btnReplaceAll.PerformClick()
                 ' Word &H0201 is stored as 01 02 and becomes AA BB in its place.
                 Assert.Equal(New Byte() {&HFF, &HFF, &HAA, &HBB, 3, 4, &HFF, 5}, Bytes())
+                ' A replacement with an odd count of hex digits is no byte string: it replaces nothing.
+                mEditor.SetBytesPerWordButSmart(1)
+                dlg.txtSearch.Text = "AABB"
+                dlg.txtReplaceWith.Text = "BBA"
+                WhenShown(Of BxForm)(Sub(box) box.AcceptButton.PerformClick(), Application.ProductName)
+                dlg.btnReplaceAll.PerformClick()
+                Assert.Equal(New Byte() {&HFF, &HFF, &HAA, &HBB, 3, 4, &HFF, 5}, Bytes())
             Finally
                 dlg.Close()
             End Try
