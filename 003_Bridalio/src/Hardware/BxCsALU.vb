@@ -248,12 +248,8 @@ Public Class BxCsALU
                     If Token = "<<" OrElse Token = ">>" OrElse _
                        Token = "<<=" OrElse Token = ">>=" Then
                         If OperandType = BxCsOperandType.Variable Then
-                            If Token = "<<=" OrElse Token = ">>=" Then
-                                ' The shift register is the operand read after the operator.
-                                WorkingCommand.InsertRegister2(WorkingVariable)
-                            Else
-                                WorkingCommand.InsertRegister2(WorkingVariable)
-                            End If
+                            ' The shift register is the operand read after the operator.
+                            WorkingCommand.InsertRegister2(WorkingVariable)
                         Else
                             ' A constant shift count is stored as one byte, so it must not exceed
                             ' 255.
