@@ -51,22 +51,26 @@ Public Class ChooseProgrammer
                 LanguageChanged(Me)
                 RaiseEvent ProgrammerSelectionChanged(Me, mSelectedBxProgrammer)
 
-                Dim index As Integer = 0
-
-                ' Finds the item whose Tag is the programmer. With no match, for example when the
-                ' value is Nothing, SelectedIndex is left as it was.
-                For Each Item In Me.BxGdiCombobox1.ComboboxItems
-                    If Not TypeOf Item Is Forms.RibbonStyle.BxRibbonButtonComboBoxItem Then Continue For
-                    If CType(Item, Forms.RibbonStyle.BxRibbonButtonComboBoxItem).Tag Is mSelectedBxProgrammer Then
-                        If Me.BxGdiCombobox1.ComboboxItems.Count < index Then Exit For
-                        Me.BxGdiCombobox1.SelectedIndex = index
-                        Exit For
-                    End If
-                    index += 1
-                Next
+                ShowSelectedProgrammerInList()
             End If
         End Set
     End Property
+
+    Private Sub ShowSelectedProgrammerInList()
+        Dim index As Integer = 0
+
+        ' Finds the item whose Tag is the programmer. With no match, for example when the
+        ' value is Nothing, SelectedIndex is left as it was.
+        For Each Item In Me.BxGdiCombobox1.ComboboxItems
+            If Not TypeOf Item Is Forms.RibbonStyle.BxRibbonButtonComboBoxItem Then Continue For
+            If CType(Item, Forms.RibbonStyle.BxRibbonButtonComboBoxItem).Tag Is mSelectedBxProgrammer Then
+                If Me.BxGdiCombobox1.ComboboxItems.Count < index Then Exit For
+                Me.BxGdiCombobox1.SelectedIndex = index
+                Exit For
+            End If
+            index += 1
+        Next
+    End Sub
 
     ' Eine änderung der Programmenzahl soll so behandelt werden wie, wenn ein
     ' anderers Gerät ausgewählt wurde.
@@ -94,12 +98,7 @@ Public Class ChooseProgrammer
         ' The list is rebuilt only after the selection has been settled.
         FillComboBoxWithActiveProgrammers()
         ' The rebuilt list has no item chosen, so the settled selection is shown again.
-        For i As Integer = 0 To BxGdiCombobox1.ComboboxItems.Count - 1
-            If CType(BxGdiCombobox1.ComboboxItems(i), Forms.RibbonStyle.BxRibbonButtonComboBoxItem).Tag Is mSelectedBxProgrammer Then
-                BxGdiCombobox1.SelectedIndex = i
-                Exit For
-            End If
-        Next
+        ShowSelectedProgrammerInList()
     End Sub
 
     Public Property RefreshButtonVisible() As Boolean
