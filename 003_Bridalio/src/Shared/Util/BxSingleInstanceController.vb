@@ -81,15 +81,18 @@ Public Class BxSingleInstanceController
             IO.File.Delete(_lockFilePath)
         End If
 
-        Dim curentProcess As Process = Process.GetCurrentProcess
-        ' The format "ID=<pid>:ProcessName=<name>" must match the pattern read back in
-        ' ReadMetadataFromLockfile.
-        IO.File.WriteAllText(_lockFilePath, "ID=" & curentProcess.Id & ":ProcessName=" & curentProcess.ProcessName)
+        IO.File.WriteAllText(_lockFilePath, LockFileText())
     End Sub
 
-    Private Function TryCreateLockFileExclusive() As Boolean
+    ' The format "ID=<pid>:ProcessName=<name>" must match the pattern read back in
+    ' ReadMetadataFromLockfile.
+    Private Shared Function LockFileText() As String
         Dim curentProcess As Process = Process.GetCurrentProcess
-        Dim content As Byte() = Encoding.UTF8.GetBytes("ID=" & curentProcess.Id & ":ProcessName=" & curentProcess.ProcessName)
+        Return "ID=" & curentProcess.Id & ":ProcessName=" & curentProcess.ProcessName
+    End Function
+
+    Private Function TryCreateLockFileExclusive() As Boolean
+        Dim content As Byte() = Encoding.UTF8.GetBytes(LockFileText())
         Try
             Using fs As New FileStream(_lockFilePath, FileMode.CreateNew, FileAccess.Write, FileShare.Read)
                 fs.Write(content, 0, content.Length)
