@@ -21,10 +21,6 @@ Public Class BxChipOptions
     ''' Kept so that reset can rebuild the memory controls with the same availability flag.
     ''' </summary>
     Private mDataSourceAvailableOrNotRequired As Boolean
-    ''' <summary>
-    ''' Kept so that reset can rebuild the memory controls in the mode this form was built with.
-    ''' </summary>
-    Private mShownForCodeSnippetProgrammer As Boolean
 
     Private mDB As DBAccess
 
@@ -43,8 +39,6 @@ Public Class BxChipOptions
     End Sub
 
     Public Shared Function ShowChipOptionForm(ByVal ChipVariantID As Integer, ByVal ChipOptionSettings As BxChipOptionSettings, ByVal DataSource As Object, ByVal CalledFromProcessControlMode As ProcessControlMode, ByVal ForCodeSnippetProgrammer As Boolean) As BxChipOptionSettings
-        mForCodeSnippetProgrammer = ForCodeSnippetProgrammer
-
         ' A variant ID below 1 means no chip is selected. The caller gets its settings back
         ' unchanged, even if they are Nothing.
         If ChipVariantID < 1 Then
@@ -97,7 +91,7 @@ Public Class BxChipOptions
 
     Private Sub ShowOptionSet(ByVal ChipOptionSettings As BxChipOptionSettings, ByVal DataSourceAvailableOrNotRequired As Boolean, ByVal ForCodeSnippetProgrammer As Boolean)
         mDataSourceAvailableOrNotRequired = DataSourceAvailableOrNotRequired
-        mShownForCodeSnippetProgrammer = ForCodeSnippetProgrammer
+        mForCodeSnippetProgrammer = ForCodeSnippetProgrammer
 
         If ChipOptionSettings IsNot Nothing Then
             mChipVariantID = ChipOptionSettings.ChipWorkDataSettings.ChipVariantID
@@ -397,16 +391,15 @@ Public Class BxChipOptions
     End Function
 
     ''' <summary>
-    ''' Shared across all instances; it holds the value passed to the latest ShowChipOptionForm
-    ''' call.
+    ''' Kept so that reset can rebuild the memory controls in the mode this form was built with.
     ''' </summary>
-    Private Shared mForCodeSnippetProgrammer As Boolean
+    Private mForCodeSnippetProgrammer As Boolean
     ''' <summary>
     ''' Reset rebuilds the controls from default settings for the same chip variant without closing
     ''' the form.
     ''' </summary>
     Private Sub btnReset_Click(sender As Object, e As EventArgs) Handles btnReset.Click
-        Me.ShowOptionSet(New BxChipOptionSettings(mChipVariantID), mDataSourceAvailableOrNotRequired, mShownForCodeSnippetProgrammer)
+        Me.ShowOptionSet(New BxChipOptionSettings(mChipVariantID), mDataSourceAvailableOrNotRequired, mForCodeSnippetProgrammer)
     End Sub
 End Class
 End Namespace
