@@ -84,7 +84,6 @@ Public Class BxProgrammerTestGUI
                 BxMsgBox.ShowDialog(msg)
             End If
 
-            PB_Progress.Visible = False
             Finally
                 BxGdiButton1.Enabled = True
                 BxGdiButton2.Enabled = True
