@@ -11,11 +11,6 @@ Namespace Windows.Forms
         ''' </summary>
         Private Shared sharedPinModes() As String
 
-        ''' <summary>
-        ''' The font last created by OnDrawingStateChange, released when it is replaced.
-        ''' </summary>
-        Private ownedFont As Font
-
         Public Sub New(ByVal host As IBxUIHost, ByVal layoutArea As Rectangle, _
                        ByVal text As String)
             MyBase.New(host, layoutArea, text)
@@ -31,17 +26,12 @@ Namespace Windows.Forms
         Protected Overrides Sub OnDrawingStateChange(ByVal state As BxUIState)
 
             MyBase.OnDrawingStateChange(state)
-            Dim oldFont As Font = Me.myFont
             If state.Contains(DrawItemState.HotLight) Then
                 ' Hovering underlines the text. Any other state restores the regular style.
-                Me.myFont = New Font(Me.myFont, FontStyle.Underline)
+                SetFontStyle(FontStyle.Underline)
             Else
-                Me.myFont = New Font(Me.myFont, FontStyle.Regular)
+                SetFontStyle(FontStyle.Regular)
             End If
-            If oldFont IsNot Nothing AndAlso oldFont Is Me.ownedFont Then
-                oldFont.Dispose()
-            End If
-            Me.ownedFont = Me.myFont
             If (Not Me.Host Is Nothing) Then
                 Me.Host.Invalidate()
             End If

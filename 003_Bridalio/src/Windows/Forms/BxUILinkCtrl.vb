@@ -17,21 +17,15 @@ Namespace Windows.Forms
             MyBase.ForeColor = Color.Blue
         End Sub
 
-        Private ownedFont As Font
-
         Protected Overrides Sub OnDrawingStateChange(ByVal state As BxUIState)
 
             ' Hover underlines the text; any other state resets it to regular, which also drops
             ' bold or italic.
-            Dim oldFont As Font = myFont
             If state.Contains(System.Windows.Forms.DrawItemState.HotLight) Then
-                myFont = New Font(myFont, FontStyle.Underline)
+                SetFontStyle(FontStyle.Underline)
             Else
-                myFont = New Font(myFont, FontStyle.Regular)
+                SetFontStyle(FontStyle.Regular)
             End If
-            ' Only the font made here is released; a font set through Font belongs to the caller.
-            If oldFont IsNot Nothing AndAlso oldFont Is ownedFont Then oldFont.Dispose()
-            ownedFont = myFont
 
             ' Repaints the whole host so the style change becomes visible.
             If Host IsNot Nothing Then

@@ -31,6 +31,18 @@ Namespace Windows.Forms
       End Set
     End Property
 
+    ''' <summary>
+    ''' Replaces myFont with a copy in the given style. Only a font made here is released when it is
+    ''' replaced; a font set through Font belongs to the caller.
+    ''' </summary>
+    Protected Sub SetFontStyle(ByVal style As FontStyle)
+      Dim oldFont As Font = myFont
+      myFont = New Font(myFont, style)
+      If oldFont IsNot Nothing AndAlso oldFont Is myStyledFont Then oldFont.Dispose()
+      myStyledFont = myFont
+    End Sub
+    Private myStyledFont As Font
+
     Public Property FontSize() As Single
       Get
         Return myFont.Size
