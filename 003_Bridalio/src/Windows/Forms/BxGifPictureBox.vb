@@ -34,9 +34,9 @@ Namespace Windows.Forms
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get
             Dim cp As CreateParams = MyBase.CreateParams
-            ' &H20 is WS_EX_TRANSPARENT. Assigning it replaces every other extended style from the
+            ' &H20 is WS_EX_TRANSPARENT. It is added to the extended styles from the
             ' base.
-            cp.ExStyle = &H20
+            cp.ExStyle = cp.ExStyle Or &H20
             Return cp
         End Get
     End Property
@@ -49,7 +49,7 @@ Namespace Windows.Forms
 #Region "Properties"
     Overloads Property Size() As Size
         Get
-            If Not m_Image Is Nothing Then Size = m_Image.Size
+            If Not m_Image Is Nothing Then Size = m_Image.Size Else Size = MyBase.Size
         End Get
         Set(ByVal Value As Size)
             If Not m_Image Is Nothing Then MyBase.Size = m_Image.Size
@@ -81,7 +81,7 @@ Namespace Windows.Forms
         Set(ByVal Value As Int32)
             ' Alter Typ Der Frame Zuweisung
             If Value > FrameCount Then Value = 0
-            If Value >= 0 And Value <= FrameCount Then
+            If Not m_Image Is Nothing AndAlso Value >= 0 And Value <= FrameCount Then
                 m_intActiveFrame = Value
                 m_Image.SelectActiveFrame(m_FrameDimension, Value)
                 RaiseEvent ActiveFrameNumber(Value)
@@ -105,6 +105,13 @@ Namespace Windows.Forms
     End Function
     Private Sub GifTimer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles GifTimer.Elapsed
         ActiveFrame = ActiveFrame + 1
+    End Sub
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            GifTimer.Stop()
+            GifTimer.Dispose()
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 #End Region
 #Region "Wie immer beim onpaint des BMP"
