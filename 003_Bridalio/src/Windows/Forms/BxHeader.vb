@@ -28,14 +28,16 @@ Public Class BxHeader
 
         ' Nun das obere Bild zeichnen
         Dim offset As Integer = 0
-        Dim abstand As Integer = My.Resources.HeaderTop.Width
+        Using top As Image = My.Resources.HeaderTop
+        Dim abstand As Integer = top.Width
 
         ' Tiles until the control width is covered. With a width of 500 and a 64-pixel image, 8
         ' copies are drawn and the last is clipped.
         While Not offset >= Width
-            pevent.Graphics.DrawImageUnscaled(My.Resources.HeaderTop, offset, 0)
+            pevent.Graphics.DrawImageUnscaled(top, offset, 0)
             offset += abstand
         End While
+        End Using
 
 
     End Sub
@@ -44,19 +46,22 @@ Public Class BxHeader
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
 
 
-        e.Graphics.DrawImageUnscaled(My.Resources.Bridalio, 5, 12)
+        Using logo As Image = My.Resources.Bridalio
+            e.Graphics.DrawImageUnscaled(logo, 5, 12)
+        End Using
 
         ' Only ProgStudio adds a product image. Other values show just the logo.
         Select Case Product
 
             Case BxProducts.ProgStudio
 
-                Dim i As Image = My.Resources.DeveloperSoftware
+                Using i As Image = My.Resources.DeveloperSoftware
                 Dim p As Point
                 ' Right-aligned with the same 5-pixel margin that the logo keeps on the left.
-                p = New Point(Width - (My.Resources.DeveloperSoftware.Width + 5), 12)
+                p = New Point(Width - (i.Width + 5), 12)
 
-                e.Graphics.DrawImage(My.Resources.DeveloperSoftware, p.X, p.Y, i.Width, i.Height)
+                e.Graphics.DrawImage(i, p.X, p.Y, i.Width, i.Height)
+                End Using
 
         End Select
 
