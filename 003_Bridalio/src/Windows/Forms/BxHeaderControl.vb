@@ -146,6 +146,7 @@ Public Class BxHeaderControl
         Set(ByVal value As Color)
             If myTitleColor <> value Then
                 myTitleColor = value
+                Me.mySpacerPanel.Invalidate()
             End If
         End Set
     End Property
@@ -188,10 +189,13 @@ Public Class BxHeaderControl
         If mRenderer.ContentGradientHeight = 0 Then
             ' ContentGradientHeight 0 stretches the gradient over everything below the header. For
             ' example, a height of 200 gives a rectangle from y=26 that is 173 pixels high.
-            Dim GradientRectangle As New Rectangle(Me.mLeftPaintOffset, 26, Me.Width - 1 - Me.mLeftPaintOffset, Me.Height - 27)
-            Using b As New LinearGradientBrush(GradientRectangle, Me.mRenderer.ColorContentGradientTop, Me.mRenderer.ColorContentGradientBottom, LinearGradientMode.Vertical)
-                e.Graphics.FillRectangle(b, GradientRectangle)
-            End Using
+            Dim gradientTop As Integer = If(HideHeader, 0, 26)
+            Dim GradientRectangle As New Rectangle(Me.mLeftPaintOffset, gradientTop, Me.Width - 1 - Me.mLeftPaintOffset, Me.Height - 1 - gradientTop)
+            If GradientRectangle.Height > 0 Then
+                Using b As New LinearGradientBrush(GradientRectangle, Me.mRenderer.ColorContentGradientTop, Me.mRenderer.ColorContentGradientBottom, LinearGradientMode.Vertical)
+                    e.Graphics.FillRectangle(b, GradientRectangle)
+                End Using
+            End If
         Else
             ' A fixed-height gradient starts at y=25, and the area below it is filled with the
             ' bottom colour. For example, a height of 192 ends at y=217.
