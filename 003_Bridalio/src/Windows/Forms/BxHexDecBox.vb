@@ -146,7 +146,7 @@ Public Class BxHexDecBox
         Get
             ' Values above Int32.MaxValue read back as Int32.MaxValue, for example 3000000000
             ' gives 2147483647.
-            Return CInt(Math.Min(mValue, Int32.MaxValue))
+            Return CInt(Math.Max(Math.Min(mValue, Int32.MaxValue), Int32.MinValue))
         End Get
         Set(ByVal Value As Int32)
             mValueChangeFromExtern = True
@@ -159,7 +159,7 @@ Public Class BxHexDecBox
     Public Property ByteValue() As Byte
         Get
             ' Values above 255 read back as 255.
-            Return CByte(Math.Min(mValue, Byte.MaxValue))
+            Return CByte(Math.Max(Math.Min(mValue, Byte.MaxValue), Byte.MinValue))
         End Get
         Set(ByVal Value As Byte)
             mValueChangeFromExtern = True
@@ -259,16 +259,16 @@ Public Class BxHexDecBox
         ' moving.
         Select Case e.KeyData
             Case Keys.Up
-                mValue -= 1
+                mValue = CLng(Math.Max(Math.Min(CDec(mValue) - 1, mMaxValue), mMinValue))
                 e.Handled = True
             Case Keys.Down
-                mValue += 1
+                mValue = CLng(Math.Max(Math.Min(CDec(mValue) + 1, mMaxValue), mMinValue))
                 e.Handled = True
             Case Keys.PageUp
-                mValue -= 256
+                mValue = CLng(Math.Max(Math.Min(CDec(mValue) - 256, mMaxValue), mMinValue))
                 e.Handled = True
             Case Keys.PageDown
-                mValue += 256
+                mValue = CLng(Math.Max(Math.Min(CDec(mValue) + 256, mMaxValue), mMinValue))
                 e.Handled = True
         End Select
 
@@ -304,16 +304,16 @@ Public Class BxHexDecBox
 
         ' Moves a typed "0x" to the front, for example "120x" becomes "0x12".
         If Text.ToUpper.Contains("0X") = True Then
-            Text = "0x" + Text.Replace("0x", "")
+            Text = "0x" + System.Text.RegularExpressions.Regex.Replace(Text, "0x", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         End If
 
         If Text.ToUpper.Contains("&H") = True Then
-            Text = "&H" + Text.Replace("&H", "")
+            Text = "&H" + System.Text.RegularExpressions.Regex.Replace(Text, "&H", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         End If
 
         ' Moves lowercase h to the end, for example "1h2" becomes "12h". A caret at the end is
         ' stepped back to stay before the suffix.
-        If Text.ToUpper.Contains("H") = True Then
+        If Text.ToUpper.Replace("&H", "").Contains("H") = True Then
             Text = Text.Replace("h", "") + "h"
             If lastCursorPos = Text.Length Then lastCursorPos -= 1
         End If
@@ -358,7 +358,10 @@ Public Class BxHexDecBox
 
         End Select
 
-        If valid <> ValidateResultsEnum.Valid And MakeHexDecBoxValid Then mValue = tmp
+        If valid <> ValidateResultsEnum.Valid And MakeHexDecBoxValid Then
+            mValue = tmp
+            UpdateText()
+        End If
 
         Return tmp
     End Function
