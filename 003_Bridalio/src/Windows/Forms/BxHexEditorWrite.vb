@@ -16,10 +16,10 @@ Namespace Windows.Forms
 			' A write running past the end first pads the document with mfillEmptyValue. For
 			' example, ByteCount 100, offset 95, length 10 gives deltaLen 5: five bytes are
 			' appended and mOldLength becomes 100.
-			Dim deltaLen As Integer = CInt(Me.mDocumentOffset + mLength - m_Owner.Document.ByteCount)
+			Dim deltaLen As Long = Me.mDocumentOffset + mLength - m_Owner.Document.ByteCount
 			If deltaLen > 0 Then
 				Me.mOldLength = m_Owner.Document.ByteCount
-				Me.mHugeFileDocument.Insert(Me.mHugeFileDocument.ByteCount, mfillEmptyValue, deltaLen)
+				Me.mHugeFileDocument.Insert(Me.mHugeFileDocument.ByteCount, mfillEmptyValue, CInt(deltaLen))
 			End If
 			' Must follow the padding so the read covers the full mLength.
 			Me.mHugeFileDocument.Read(Me.mDocumentOffset, Me.mOldData, 0, Me.mLength)
