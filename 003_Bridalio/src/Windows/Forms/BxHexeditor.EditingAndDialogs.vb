@@ -419,6 +419,9 @@ Partial Public Class BxHexeditor
         RemoveProgressMessage()
         Invalidate()
         Enabled = True
+        If e.Error IsNot Nothing Then
+            Throw New System.Reflection.TargetInvocationException(e.Error)
+        End If
     End Sub
 
     Sub StartCancelableHeavyLoadProgress(ByVal callback As HeavyLoadProgress, Optional argument As Object = Nothing)
@@ -456,14 +459,14 @@ Partial Public Class BxHexeditor
     End Sub
 
     Public Sub OpenSwapDataRangeDialog()
-        Dim dlg As New ExchangeBlockDialog
+        Using dlg As New ExchangeBlockDialog
         Dim range As String = Me.SelectionManager.GetRangeString()
         Dim startAddress As Long = Me.SelectionManager.SelectedSpanOffsetBased.First
         Dim endAddress As Long = Me.SelectionManager.SelectedSpanOffsetBased.Last
 
         dlg.LblRange.Text = range
-        ' Pre-fills the target with the end of the current selection.
-        dlg.BxNumberBox1.Value = CULng(endAddress) 'Automatische Auswahl des zu tauchenden Bereichs
+        ' Pre-fills the target with the offset just past the end of the current selection.
+        dlg.BxNumberBox1.Value = CULng(endAddress + 1) 'Automatische Auswahl des zu tauchenden Bereichs
 
         If dlg.ShowDialog = DialogResult.OK Then
 
@@ -480,10 +483,11 @@ Partial Public Class BxHexeditor
                 Dim DocumentSelectionReplacement As IUndoableBxAction = Me.CreateModification(oldDocumentBuffer, newSelectionBuffer, CInt(dlg.BxNumberBox1.Value), "", BxHexeditorDocumentModificationType.Replace, Caret.Position, Caret.Position)
                 Dim selectionDocumentReplacement As IUndoableBxAction = Me.CreateModification(newSelectionBuffer, oldDocumentBuffer, Me.SelectionManager.SelectedSpanOffsetBased.First, "", BxHexeditorDocumentModificationType.Replace, Caret.Position, Caret.Position)
 
-                DocumentSelectionReplacement.Execute()
-                selectionDocumentReplacement.Execute()
+                Document.AddAndExecute(DocumentSelectionReplacement)
+                Document.AddAndExecute(selectionDocumentReplacement)
             End If
         End If
+        End Using
 
     End Sub
 
@@ -521,7 +525,7 @@ Partial Public Class BxHexeditor
         Me.BtnCopy.Enabled = CanCopy()
         Me.BtnPaste.Enabled = CanPaste()
         Me.BtnDelete.Enabled = CanDelete()
-        Me.BtnSelectAll.Enabled = Me.CanSelect()
+        Me.BtnSelectAll.Enabled = Me.CanSelectAll()
         Me.BtnManualSelect.Enabled = Me.CanSelectAll()
         Me.BtnCalculateChecksum.Enabled = Me.CanCopy()
         Me.BtnFillSelection.Enabled = Me.CanCut()
