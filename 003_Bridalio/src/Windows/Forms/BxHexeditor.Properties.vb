@@ -453,7 +453,7 @@ Namespace Windows.Forms
                 Return Me.myWordsPerLineValue
             End Get
             Set(ByVal value As Integer)
-                If Me.WordsPerPage <> value Then
+                If Me.myWordsPerLineValue <> value Then
                     Me.myWordsPerLineValue = value
                     RaiseEvent WordsPerLineChanged(Me, EventArgs.Empty)
 
