@@ -242,7 +242,7 @@ Namespace Windows.Forms
                     e.Graphics.DrawImageUnscaled(cachedimage, 0, 0)
                     Return
                 End If
-                If cachedimage IsNot Nothing AndAlso cachedimage.Width = Width AndAlso cachedimage.Height = Height Then
+                If cachedimage IsNot Nothing Then
                     cachedimage.Dispose()
                     cachedimage = Nothing
                 End If
@@ -424,7 +424,13 @@ Namespace Windows.Forms
         Public Sub SetCaretToPreviousNotFFPos()
             Cursor = Cursors.WaitCursor
             Try
-                Dim address As Long = OffsetToAddress(Document.PreviousNFF)
+                Dim offset As Long = Document.PreviousNFF
+                ' -1 means no byte other than FF was found before the current position.
+                If offset = -1 Then
+                    BxMsgBox.ShowDialog(String.Format(StringProvider.Strings.SearchReplaceAndFilter.XNotFound, "!FF"))
+                    Return
+                End If
+                Dim address As Long = OffsetToAddress(offset)
                 SelectionManager.Select(address, 0)
             Finally
                 Cursor = Cursors.Default
@@ -501,10 +507,11 @@ Namespace Windows.Forms
             End If
             myDocumentName = documentName
 
-            ' Any exception from printing is caught here, so the caller receives no error.
+            ' Any exception from printing is passed on to the caller.
             Try
                 printdocument.Print()
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 #End Region
@@ -783,8 +790,8 @@ Namespace Windows.Forms
                 ' The low and high words of lParam are read as signed 16-bit values so that the
                 ' -1,-1 marker for a keyboard-opened menu can be detected. A mouse-opened menu
                 ' carries screen coordinates instead.
-                Dim lowWord As Int16 = BitConverter.ToInt16(BitConverter.GetBytes(m.LParam.ToInt32), 0)
-                Dim highWord As Int16 = BitConverter.ToInt16(BitConverter.GetBytes(m.LParam.ToInt32), 2)
+                Dim lowWord As Int16 = BitConverter.ToInt16(BitConverter.GetBytes(m.LParam.ToInt64), 0)
+                Dim highWord As Int16 = BitConverter.ToInt16(BitConverter.GetBytes(m.LParam.ToInt64), 2)
                 Dim pos As Point = PointToClient(New Point(lowWord, highWord))
                 ContextMenuOpenedByKeyboard = (lowWord = -1 AndAlso highWord = -1)
             End If
