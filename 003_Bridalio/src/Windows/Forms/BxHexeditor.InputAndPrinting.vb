@@ -119,7 +119,7 @@ Namespace Windows.Forms
                     ' Scrolls right so the caret plus two characters of margin fits left of the
                     ' vertical scrollbar. If the value is above Maximum, the setter throws and the
                     ' scroll position stays as it was.
-                    m_HorizontalScrollbar.Value = Math.Max(0, m_HorizontalScrollbar.Value + (Caret.ClientBounds.X - (ClientSize.Width - myVerticalScrollbar.Width) + 2 * CharSize.Width))
+                    m_HorizontalScrollbar.Value = Math.Max(0, m_HorizontalScrollbar.Value + (Caret.ClientBounds.Right - (ClientSize.Width - myVerticalScrollbar.Width) + 2 * CharSize.Width))
                 Catch ex As Exception
 
                 End Try
@@ -720,7 +720,7 @@ Namespace Windows.Forms
                 ' Printing a selection starts at the beginning of the selection's line, so rows
                 ' keep the same alignment as the editor.
                 myAddress = AddressToOffset(SelectionManager.LineAddressOfSelectionStart)
-                myMaxAddress = SelectionManager.LastAddress
+                myMaxAddress = SelectionManager.SelectedSpanOffsetBased.Last
             Else
                 myAddress = 0
                 myMaxAddress = Document.ByteCount
