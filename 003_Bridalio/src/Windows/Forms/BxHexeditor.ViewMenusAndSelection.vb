@@ -101,7 +101,7 @@ Namespace Windows.Forms
 #Region "Public Methods"
 
     Private Sub Set_EditorType(ByVal value As UIViewType, ByVal editor As UIEditView)
-      Dim fullname As String = LeftEditorType.[GetType]().FullName
+      Dim fullname As String = editor.[GetType]().FullName
       Dim isRightEdit As Boolean = editor Is RightEditor
 
       ' Delta and percent views need a file on disk. Without a file name the user must save first,
@@ -127,6 +127,8 @@ Namespace Windows.Forms
       If value = UIViewType.Bars OrElse value = UIViewType.TextByte OrElse value = UIViewType.TextWord Then
         If fullname = GetType(UITextEditor).FullName Then
           DirectCast(editor, UITextEditor).PaintCharsAsBars = (value = UIViewType.Bars)
+          DirectCast(editor, UITextEditor).Fixed8BitEncoding = (value = UIViewType.TextByte)
+          RaiseEvent EditorTypeChanged(Me, EventArgs.Empty)
           Exit Sub
         End If
 
@@ -264,7 +266,7 @@ Namespace Windows.Forms
     End Sub
 
     Private Sub AddressContextMenu_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddressContextMenu.VisibleChanged
-      If Me.Visible = False Then
+      If AddressContextMenu.Visible = False Then
         AddressContextMenu.Tag = Nothing
       End If
     End Sub
