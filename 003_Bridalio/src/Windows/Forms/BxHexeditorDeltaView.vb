@@ -119,16 +119,14 @@ Namespace Windows.Forms
                 Dim deltaEntry As IBxBinaryDocumentMetaInfoDelta = Me.myDocument.DeltaList.Next
                 Dim i As Integer = 0
 
-                ' The body runs before the test, so the first entry is drawn. The sentinel is
+                ' Each entry before the sentinel is drawn in turn. The sentinel is
                 ' drawn as the last cell.
-                Do
+                Do Until deltaEntry.IsSentinel
                     PaintDelta(e, i, deltaEntry.Backcolor, deltaEntry.ID)
                     i += 1
                     deltaEntry = deltaEntry.Next
-                    If deltaEntry.IsSentinel Then
-                        PaintDelta(e, i, deltaEntry.Backcolor, deltaEntry.ID)
-                    End If
-                Loop Until deltaEntry.IsSentinel
+                Loop
+                PaintDelta(e, i, deltaEntry.Backcolor, deltaEntry.ID)
             End If
         End Sub
 
