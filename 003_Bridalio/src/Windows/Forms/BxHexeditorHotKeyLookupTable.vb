@@ -458,10 +458,9 @@ Namespace Windows.Forms
             ' The delta is positive when the document grows and negative when it shrinks.
             m_DocumentLengthDelta = insertedBytes - deletedBytes
             If Not m_DocumentLengthDelta = 0 Then
-                ' When the length changes, only growth counts as dirty. Inserting 5 and deleting 2
-                ' gives (start, 3). Deleting 4 and inserting 1 gives delta -3 and a range of
-                ' length 0.
-                m_DirtyRange = New [Shared].BxTypes.BxLongSpan(startoffset, Math.Max(m_DocumentLengthDelta, 0L))
+                ' When the length changes, every byte from the start to the end of the longer of
+                ' the old and new document shifts, so that whole span is dirty.
+                m_DirtyRange = New [Shared].BxTypes.BxLongSpan(startoffset, Math.Max(Math.Max(oldDocumentLength, oldDocumentLength + m_DocumentLengthDelta) - startoffset, 0L))
             Else
                 ' An overwrite keeps the length the same, so the larger count marks the span.
                 ' Overwriting 4 bytes gives (start, 4).
