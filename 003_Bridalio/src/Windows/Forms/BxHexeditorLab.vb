@@ -31,6 +31,7 @@ Public Class BxHexeditorLab
         Dim msg As String = String.Format(format, args)
 
         ' Wenn das anzuzeigende Muster vporhanden ist
+        Try
         If (IncludeComboBox.Checked AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(msg, IncludePattern.Text)) Then
             ' A filtered-out message becomes the empty string. The caller drops empty messages, so
             ' a message that formats to empty is never shown either.
@@ -40,6 +41,10 @@ Public Class BxHexeditorLab
         If (ExcludeCheckBox.Checked AndAlso System.Text.RegularExpressions.Regex.IsMatch(msg, ExcludePattern.Text)) Then
             msg = String.Empty
         End If
+
+        Catch ex As ArgumentException
+            ' A pattern that is not yet a valid expression leaves the message as it is so far.
+        End Try
 
         Return msg
     End Function
