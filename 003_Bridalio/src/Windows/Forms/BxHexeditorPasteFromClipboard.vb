@@ -86,8 +86,8 @@ Namespace Windows.Forms
 
 
             'recaret again and remove both pasted data and selection represented by clipdata respectively oldSelectedData
-            m_Owner.FocusedEditor.SetCaret(m_OldSeletionSpan.First + m_ClipData.Length)
-            Dim selectStart As Long = m_Owner.OffsetToAddress(m_OldSeletionSpan.First + m_ClipData.Length)
+            m_Owner.FocusedEditor.SetCaret(m_OldSeletionSpan.First + m_OldSelectedData.Length)
+            Dim selectStart As Long = m_Owner.OffsetToAddress(m_OldSeletionSpan.First + m_OldSelectedData.Length)
             m_Owner.SelectionManager.Select(selectStart, 0)
 
             m_Owner.InternalDocument.RaiseDocumentChangedEvent(New BxHexeditorDocumentChangedEventArgs(m_OldSeletionSpan.First, oldByteCount, m_ClipData.Length, m_OldSelectedData.Length _
