@@ -43,9 +43,20 @@ Public Class BxHexeditorSpanCollection
     ''' <param name="index"></param>
     ''' <remarks></remarks>
     Protected Overrides Sub RemoveItem(ByVal index As Integer)
-        ' Replacing an item through the indexer goes through SetItem, which is not overridden
-        ' here, so that raises no SpanCollectionChanged.
+        ' Replacing an item through the indexer goes through SetItem, which is overridden
+        ' below and also raises SpanCollectionChanged.
         MyBase.RemoveItem(index)
+        RaiseEvent SpanCollectionChanged(Me, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
+    ''' wird ausgelöst, wenn ein Element der Liste ersetzt wird.
+    ''' </summary>
+    ''' <param name="index"></param>
+    ''' <param name="item"></param>
+    ''' <remarks></remarks>
+    Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As BxHexeditorSpan)
+        MyBase.SetItem(index, item)
         RaiseEvent SpanCollectionChanged(Me, EventArgs.Empty)
     End Sub
 End Class
