@@ -298,7 +298,7 @@ Namespace Windows.Forms
             ' afterwards, so it sits on top.
             If (e.ClipRectangle.IntersectsWith(OuterBounds)) Then
                 Dim cliprect As Rectangle = e.ClipRectangle
-                cliprect.IntersectsWith(OuterBounds)
+                cliprect.Intersect(OuterBounds)
                 Dim ePaint As New PaintEventArgs(e.Graphics, cliprect)
 
                 PaintBackground(ePaint)
