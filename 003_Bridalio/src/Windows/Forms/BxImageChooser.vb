@@ -41,15 +41,17 @@ Public Class BxImageChooser
       Return mySelectedIndex
     End Get
     Set(ByVal value As Integer)
-      ' This compares the requested value, so a request past either end still raises
-      ' SelectedIndexChanged though the clamped index stays the same.
-      If mySelectedIndex <> value Then
-        If myImageList Is Nothing OrElse myImageList.Images.Count = 0 Then
-          mySelectedIndex = -1
-        Else
-          ' Clamped into range: with 3 images, 5 becomes 2 and -1 becomes 0.
-          mySelectedIndex = Math.Max(0, Math.Min(Me.myImageList.Images.Count - 1, value))
-        End If
+      ' This compares the clamped value, so a request past either end raises no
+      ' SelectedIndexChanged when the clamped index stays the same.
+      Dim newIndex As Integer
+      If myImageList Is Nothing OrElse myImageList.Images.Count = 0 Then
+        newIndex = -1
+      Else
+        ' Clamped into range: with 3 images, 5 becomes 2 and -1 becomes 0.
+        newIndex = Math.Max(0, Math.Min(Me.myImageList.Images.Count - 1, value))
+      End If
+      If mySelectedIndex <> newIndex Then
+        mySelectedIndex = newIndex
 
         UpdatePictureBox()
 
@@ -74,11 +76,13 @@ Public Class BxImageChooser
 
 
   Private Sub UpdatePictureBox()
+    Dim oldImage As Image = Me.PictureBox1.Image
     If Me.SelectedIndex = -1 Then
       Me.PictureBox1.Image = Nothing
     Else
       Me.PictureBox1.Image = Me.myImageList.Images(Me.SelectedIndex)
     End If
+    If oldImage IsNot Nothing Then oldImage.Dispose()
   End Sub
 
 End Class
