@@ -82,11 +82,15 @@ Public Class BxImageListBox
             If e.Index >= 0 Then
                 ' Items that are not a BxImageListBoxItem fail the cast and are drawn with their
                 ' plain ToString.
-                e.Graphics.DrawString(Items(e.Index).ToString, e.Font, New SolidBrush(e.ForeColor), myRect.Left, myRect.Top)
+                Using fallbackBrush As Brush = New SolidBrush(e.ForeColor)
+                    e.Graphics.DrawString(Items(e.Index).ToString, e.Font, fallbackBrush, myRect.Left, myRect.Top)
+                End Using
             Else
                 ' An index of -1 is passed when there is nothing to draw, and then the list box
                 ' Text is drawn instead.
-                e.Graphics.DrawString(Me.Text, e.Font, New SolidBrush(e.ForeColor), myRect.Left, myRect.Top)
+                Using fallbackBrush As Brush = New SolidBrush(e.ForeColor)
+                    e.Graphics.DrawString(Me.Text, e.Font, fallbackBrush, myRect.Left, myRect.Top)
+                End Using
             End If
         End Try
 
