@@ -17,6 +17,7 @@ Namespace Windows.Forms
 
 		Private mStringID As Integer
 		Private mWithColon As Boolean
+		Private mOwnFont As Font
 
 #End Region
 
@@ -85,6 +86,10 @@ Namespace Windows.Forms
 		Protected Overrides Sub Dispose(ByVal disposing As Boolean)
 			StringProvider.RemoveControl(Me)
 			MyBase.Dispose(disposing)
+			If disposing AndAlso mOwnFont IsNot Nothing Then
+				mOwnFont.Dispose()
+				mOwnFont = Nothing
+			End If
 		End Sub
 
 		Public Function GetStringID() As Integer Implements IBxControl.GetStringID
@@ -100,14 +105,21 @@ Namespace Windows.Forms
 			If AutoHideUnderline Then
 				' The new font keeps the family, size and other style bits such as Bold. Only the
 				' underline bit is set, and it is cleared again on leave.
-				Me.Font = New Font(Me.Font, Me.Font.Style Or System.Drawing.FontStyle.Underline)
+				ReplaceOwnFont(Me.Font.Style Or System.Drawing.FontStyle.Underline)
 			End If
+		End Sub
+
+		Private Sub ReplaceOwnFont(ByVal style As FontStyle)
+			Dim oldFont As Font = mOwnFont
+			mOwnFont = New Font(Me.Font, style)
+			Me.Font = mOwnFont
+			If oldFont IsNot Nothing Then oldFont.Dispose()
 		End Sub
 
 		Protected Overrides Sub OnMouseLeave(ByVal e As System.EventArgs)
 			MyBase.OnMouseLeave(e)
 			If AutoHideUnderline Then
-				Me.Font = New Font(Me.Font, Me.Font.Style And Not System.Drawing.FontStyle.Underline)
+				ReplaceOwnFont(Me.Font.Style And Not System.Drawing.FontStyle.Underline)
 			End If
 		End Sub
 #End Region
