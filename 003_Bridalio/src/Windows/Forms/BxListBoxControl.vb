@@ -32,6 +32,8 @@ Public Class BxListBoxControl(Of T)
 
         ' Add any initialization after the InitializeComponent() call.
 
+        ListBox1.DrawMode = DrawMode.OwnerDrawVariable
+
         myStringFormat = DirectCast(System.Drawing.StringFormat.GenericDefault.Clone, StringFormat)
 
         ' Centres the text vertically in each 22-pixel item row.
