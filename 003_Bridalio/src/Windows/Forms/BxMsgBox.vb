@@ -238,7 +238,7 @@ Namespace Windows.Forms
             ' no image gives 12 + 40 + 12 + 28 + 30 = 122.
             Dim calcHeight As Int32 = t.Top
 
-            f1 = MeasureString(t.Text, t.Font.Name, t.Font.Size, boundsWidth)
+            f1 = MeasureString(t.Text, t.Font.Name, t.Font.Size, formWidth - t.Left - 12)
             Dim requiredHeight As Single = f1.Height
             If image Is Nothing = False Then
                 requiredHeight = Math.Max(requiredHeight, image.Height)
@@ -334,6 +334,7 @@ Namespace Windows.Forms
             If ckb IsNot Nothing Then
                 _mCheckBoxResult = ckb.Checked
             End If
+            f.Dispose()
             Return res
         End Function
 
