@@ -101,6 +101,7 @@ Namespace Windows.Forms
                 ' Only a single allowed flag changes the base. None, or a combined value, passes
                 ' this test but matches no case and is ignored.
                 If (AllowedBases And value) = value Then
+                    Dim aOldBase As Integer = myNumberBase
                     Select Case value
                         Case BxAllowedNumberBase.Binary
                             NumberBase = 2
@@ -111,6 +112,9 @@ Namespace Windows.Forms
                         Case BxAllowedNumberBase.Hexadecimal
                             NumberBase = 16
                     End Select
+                    If myNumberBase <> aOldBase Then
+                        FadeText(True)
+                    End If
                 End If
             End Set
         End Property
@@ -151,7 +155,7 @@ Namespace Windows.Forms
         <Category("Data")>
         <DisplayName("Maximum (abs)")>
         <CLSCompliant(False)>
-        <DefaultValue(GetType(ULong), "2147483648")>
+        <DefaultValue(GetType(ULong), "2147483647")>
         <Browsable(True)>
         <Description("Gibt die maximal erlaubte Zahl an. Erlaubt sind Werte von 0 bis 18.446.744.073.709.551.615")>
         Public Property Maximum As ULong
@@ -728,7 +732,7 @@ Namespace Windows.Forms
 
 
             If ShowMouseButton Then
-                Dim aMouseFont As New Font("Wingdings", 11, FontStyle.Regular, GraphicsUnit.Point)
+                Using aMouseFont As New Font("Wingdings", 11, FontStyle.Regular, GraphicsUnit.Point)
                 aTextBounds = myMouseButtonBounds
                 aTextBounds.Y += 2 ' Nach unten verschieben
 
@@ -737,6 +741,7 @@ Namespace Windows.Forms
                 Else
                     e.Graphics.DrawString("8", aMouseFont, SystemBrushes.GrayText, aTextBounds, aFormat)
                 End If
+                End Using
             End If
 
             PaintText(e)
@@ -764,9 +769,9 @@ Namespace Windows.Forms
             MyBase.OnLeave(e)
             State = State And Not BxState.Focused
             ' Empty text is not kept after focus leaves; it becomes 0 or Minimum. With the default
-            ' limits and base, it becomes "-80000000".
+            ' limits, it becomes 0.
             If String.IsNullOrEmpty(NumberText) Then
-                If AllowMinus AndAlso Minimum > 0 Then
+                If AllowMinus AndAlso Minimum <= 0 Then
                     Value = 0
                 Else
                     LongValue = Minimum
@@ -916,14 +921,13 @@ Namespace Windows.Forms
             Dim PasteKeys As Keys = Keys.Control Or Keys.V
 
 
-            ' The Right key code contains every bit of the Left key code, so Shift+Right must be
-            ' tested before Shift+Left or it would be taken as Shift+Left. These two tests mask
-            ' the key data, so extra modifiers such as Control still match.
-            If (keyData And ShiftRight) = ShiftRight Then
+            ' These two tests compare the key code and the Shift bit, so extra modifiers such as
+            ' Control still match.
+            If (keyData And Keys.KeyCode) = Keys.Right AndAlso (keyData And Keys.Shift) = Keys.Shift Then
 
                 ShiftRightKeyCombo_Pressed()
                 Return True
-            ElseIf (keyData And ShiftLeft) = ShiftLeft Then
+            ElseIf (keyData And Keys.KeyCode) = Keys.Left AndAlso (keyData And Keys.Shift) = Keys.Shift Then
                 ShiftLeftKeyCombo_Pressed()
                 Return True
             ElseIf keyData = Keys.Right Then
@@ -1180,8 +1184,8 @@ Namespace Windows.Forms
 
 
         Private Sub DoChangeBase(oldBase As Integer, base As Integer)
-            ' Fading out leaves ForeColor at alpha 0. ChangeBase_Pressed brings it back with
-            ' FadeText(True) after the switch.
+            ' Fading out leaves ForeColor at alpha 0. ChangeBase_Pressed and the CurrentBase
+            ' setter bring it back with FadeText(True) after the switch.
             FadeText(False)
 
             ' The sign is kept apart from the magnitude and put back in front of the converted
@@ -1344,6 +1348,9 @@ Namespace Windows.Forms
 
         Private Sub ShiftHomeCombo_Pressed()
             If myCaretIndex <> 0 Then
+                If SelectionLength = 0 Then
+                    mySelectionStart = CaretIndex
+                End If
                 ' The length is set so the selection runs from the anchor back to index 0.
                 setSelectionLength(-mySelectionStart)
                 CaretIndex = 0
@@ -1353,6 +1360,9 @@ Namespace Windows.Forms
 
         Private Sub ShiftEndCombo_Pressed()
             If myCaretIndex <> NumberText.Length Then
+                If SelectionLength = 0 Then
+                    mySelectionStart = CaretIndex
+                End If
                 setSelectionLength(SelectionLength + NumberText.Length - myCaretIndex)
                 CaretIndex = NumberText.Length
                 RaiseEvent SelectionChanged(Me, EventArgs.Empty)
@@ -1651,7 +1661,7 @@ Namespace Windows.Forms
             ' "-80000001" has magnitude 2147483649, which is above 2147483648, so it is replaced
             ' by "-80000000".
             If MinusSignIsSet Then
-                If aNumber > AbsolutMinimum Then
+                If aNumber > AbsolutMinimum OrElse (Not MinimumIsNegative AndAlso AbsolutMinimum > 0) Then
                     SetCurrentAbsNumber(AbsolutMinimum, MinimumIsNegative)
                     ShowErrorFlash(Strings.Common.Information, Strings.Numbers.Messages.SetToMinimumValue, ToolTipIcon.Info)
                 End If
@@ -1695,12 +1705,12 @@ Namespace Windows.Forms
             If Not MinusSignIsSet Then
                 If Value > 0 Then
                     Value -= 1UL
-                ElseIf Value = 0 AndAlso Minimum > 0 Then
+                ElseIf Value = 0 AndAlso Minimum < 0 Then
                     LongValue = -1
                 End If
             Else
-                If Value < Minimum Then
-                    Value += 1UL
+                If Value < AbsolutMinimum Then
+                    SetCurrentAbsNumber(Value + 1UL, True)
                 End If
             End If
             SelectAll()
@@ -1721,7 +1731,7 @@ Namespace Windows.Forms
                 ElseIf Value = 0 Then
                     LongValue = 1
                 Else
-                    Value -= 1UL
+                    SetCurrentAbsNumber(Value - 1UL, True)
                 End If
             End If
             SelectAll()
