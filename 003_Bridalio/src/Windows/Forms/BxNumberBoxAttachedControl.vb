@@ -83,12 +83,31 @@ Public Class BxNumberboxAttachedControl
 
 
     Private myNumberbox As BxNumberBox
+    Private myTopLevel As Control
+
+    Private Sub DetachTopLevel()
+        If myTopLevel IsNot Nothing Then
+            RemoveHandler myTopLevel.LocationChanged, AddressOf SubTopLevelControlChangedLocation
+            myTopLevel = Nothing
+        End If
+    End Sub
+
+    Protected Overrides Sub OnFormClosed(ByVal e As System.Windows.Forms.FormClosedEventArgs)
+        DetachTopLevel()
+        MyBase.OnFormClosed(e)
+    End Sub
+
+    Private Sub BxNumberboxAttachedControl_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        DetachTopLevel()
+    End Sub
+
     Public Property NumberBox() As BxNumberBox
         Get
             Return myNumberbox
         End Get
         Set(ByVal value As BxNumberBox)
             If myNumberbox IsNot value Then
+                DetachTopLevel()
                 myNumberbox = value
             End If
 
@@ -109,7 +128,9 @@ Public Class BxNumberboxAttachedControl
             myPoint.Y += myNumberbox.Height
             Location = myPoint
 
-            AddHandler myNumberbox.TopLevelControl.LocationChanged, _
+            DetachTopLevel()
+            myTopLevel = myNumberbox.TopLevelControl
+            AddHandler myTopLevel.LocationChanged, _
                         AddressOf SubTopLevelControlChangedLocation
 
         End If
