@@ -46,8 +46,7 @@ Public Class BxOnOffButton
 
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(e)
-        Dim myrenderer As New System.Windows.Forms.VisualStyles.VisualStyleRenderer(System.Windows.Forms.VisualStyles.VisualStyleElement.Button.PushButton.Normal)
-        myrenderer.DrawBackground(e.Graphics, Me.ClientRectangle)
+        System.Windows.Forms.ButtonRenderer.DrawButton(e.Graphics, Me.ClientRectangle, System.Windows.Forms.VisualStyles.PushButtonState.Normal)
         Dim myrec2 As Rectangle = Me.ClientRectangle
         myrec2.Inflate(-2, -2)
         Dim mycolor As Color = Color.Red
@@ -66,7 +65,7 @@ Public Class BxOnOffButton
         If Me.TurnedOn Then
             mybutrec.X = Me.Width - mybutrec.Width
         End If
-        myrenderer.DrawBackground(e.Graphics, mybutrec)
+        System.Windows.Forms.ButtonRenderer.DrawButton(e.Graphics, mybutrec, System.Windows.Forms.VisualStyles.PushButtonState.Normal)
     End Sub
 
 #End Region
