@@ -200,9 +200,9 @@ Public Class BxOpenFtpFileDialog
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Dim s As String = InputBox("Gib bitte den Namen für den neuen Ordner ein.", "Neuer Ordner")
         If Not String.IsNullOrEmpty(s) Then
-            ' The name is appended directly, so the current URI has to end with "/" for the folder
-            ' to be created inside it.
-            If BxFtpClient.CreateFtpDirectory(InitialFtpUri & s, myCredential) Then
+            ' The name is appended after the current URI, with a "/" added when it is missing, so
+            ' the folder is created inside it.
+            If BxFtpClient.CreateFtpDirectory(If(InitialFtpUri.EndsWith("/"), InitialFtpUri, InitialFtpUri & "/") & s, myCredential) Then
                 UpdateDirectory()
             Else
                 MsgBox("Der Ordner konnte hier nicht erstellt werden.")
