@@ -17,6 +17,7 @@ Namespace Windows.Forms
         ' === Properties ===================================================================================
 
         Private myBorderSide As AnchorStyles
+        Private myPinWidth As Integer
 
         Public Property BorderSide() As AnchorStyles
             Get
@@ -24,10 +25,10 @@ Namespace Windows.Forms
             End Get
             Set(ByVal value As AnchorStyles)
                 ' A side change rebuilds every shape. The pin number is recovered by parsing the
-                ' caption text, so that caption must stay an integer. The width passed is -1.
+                ' caption text, so that caption must stay an integer. The stored pin width is passed.
                 If value <> myBorderSide Then
                     myBorderSide = value
-                    SetupPin(Integer.Parse(Me.captionPad.Text), Me.Text, -1)
+                    SetupPin(Integer.Parse(Me.captionPad.Text), Me.Text, myPinWidth)
                 End If
             End Set
         End Property
@@ -90,6 +91,7 @@ Namespace Windows.Forms
             ' All shapes are replaced, including the combobox. Because textPad is declared
             ' WithEvents, the TextChanged handler moves to the new instance.
             Items.Clear()
+            myPinWidth = pinwidth
 
             ' create shapes
             Dim contactPadRect As New Rectangle(Origin, New Size(pinwidth, 12))
