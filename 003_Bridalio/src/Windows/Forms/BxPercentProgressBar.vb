@@ -188,8 +188,10 @@ Partial Public Class BxPercentProgressBar : Inherits UserControl
                     r.Height -= 1
                     r.Width -= 1
 
-                    Using borderPen As New Pen(New LinearGradientBrush(r, Color.FromArgb(255, 55, 112, 153), Color.FromArgb(200, 87, 155, 205), 180))
-                        e.Graphics.DrawRectangle(borderPen, r)
+                    Using borderBrush As New LinearGradientBrush(r, Color.FromArgb(255, 55, 112, 153), Color.FromArgb(200, 87, 155, 205), 180)
+                        Using borderPen As New Pen(borderBrush)
+                            e.Graphics.DrawRectangle(borderPen, r)
+                        End Using
                     End Using
                 End Using
 
@@ -203,7 +205,7 @@ Partial Public Class BxPercentProgressBar : Inherits UserControl
         Dim MyText As String
 
         ' aligh and trimming settings
-        Dim stringFormat As StringFormat = DirectCast(StringFormat.GenericDefault.Clone(), StringFormat)
+        Using stringFormat As StringFormat = DirectCast(StringFormat.GenericDefault.Clone(), StringFormat)
         ' Only the clone is changed, which leaves the shared GenericDefault instance as it was.
         stringFormat.LineAlignment = StringAlignment.Center
         stringFormat.Alignment = StringAlignment.Center
@@ -238,6 +240,7 @@ Partial Public Class BxPercentProgressBar : Inherits UserControl
             e.Graphics.DrawString(MyText, txtFont, Brushes.Black, rect, stringFormat)
 
             myPaintingCounter -= 1
+        End Using
         End Using
     End Sub
 
