@@ -53,7 +53,12 @@ Namespace Windows.Forms
 
         ' Clicks the popup open
         Public Sub ShowPopup(ByVal refControl As Control, ByVal position As Point)
-            ' A new drop-down is created on every call.
+            ' A new drop-down is created on every call; the previous one is released first.
+            ' Its items are cleared beforehand so that disposing it does not dispose this control.
+            If myPopup IsNot Nothing Then
+                myPopup.Items.Clear()
+                myPopup.Dispose()
+            End If
             myPopup = New ToolStripDropDown
             myPopup.Margin = Padding.Empty
             myPopup.Padding = Padding.Empty
