@@ -33,13 +33,13 @@ Public Class BxProductBackground
             Exit Sub
         End If
 
-        Dim MyImage As Image = My.Resources.Resources.ProductHeaderBackground
+        Using MyImage As Image = My.Resources.Resources.ProductHeaderBackground
 
         ' The header band is as tall as the header image and spans the full width, with the image
         ' tiled across it.
         Dim TopPartRectangle = New Rectangle(Point.Empty, New Size(ClientSize.Width, MyImage.Height))
 
-        Using texture As New TextureBrush(CType(My.Resources.Resources.ProductHeaderBackground, Image))
+        Using texture As New TextureBrush(MyImage)
             pevent.Graphics.FillRectangle(texture, TopPartRectangle)
         End Using
 
@@ -56,6 +56,7 @@ Public Class BxProductBackground
             TopPartRectangle.Height = ClientSize.Height - TopPartRectangle.X
             pevent.Graphics.FillRectangle(bgBrush, TopPartRectangle)
         End Using
+        End Using
     End Sub
 
     <DebuggerStepThrough()> _
@@ -63,14 +64,18 @@ Public Class BxProductBackground
         If _Product = BxProducts.ProgStudio Then
 
             ' Drawn at a fixed 600 by 400 from the origin, however large the panel is.
-            e.Graphics.DrawImage(My.Resources.Resources.ProgStudioStartPage, 0, 0, 600, 400)
+            Using startImg As Image = My.Resources.Resources.ProgStudioStartPage
+                e.Graphics.DrawImage(startImg, 0, 0, 600, 400)
+            End Using
 
             Exit Sub
         End If
         ' else
         If _Product = BxProducts.ProgStudioCommunity Then
 
-            e.Graphics.DrawImage(My.Resources.Resources.ProgStudioStartPageCommunity, 0, 0, 600, 400)
+            Using startImg As Image = My.Resources.Resources.ProgStudioStartPageCommunity
+                e.Graphics.DrawImage(startImg, 0, 0, 600, 400)
+            End Using
 
             Exit Sub
         End If
@@ -97,6 +102,8 @@ Public Class BxProductBackground
                 e.Graphics.DrawImage(prodNameImg, 20 + prodLogo.Width, 40 - (prodNameImg.Height \ 2), prodNameImg.Width, prodNameImg.Height)
             End If
         End If
+        If prodLogo IsNot Nothing Then prodLogo.Dispose()
+        If prodNameImg IsNot Nothing Then prodNameImg.Dispose()
     End Sub
 End Class
 End Namespace
