@@ -135,7 +135,7 @@ Namespace Windows.Forms
 
         Public ReadOnly Property Offset() As Long
             Get
-                Return MyRichtexteditor1.SelectionStart - MyRichtexteditor1.SelectionLength
+                Return MyRichtexteditor1.SelectionStart
             End Get
         End Property
 
@@ -173,6 +173,7 @@ Namespace Windows.Forms
             ' Every load and save in this class is wrapped in StartFileOperation and
             ' EndFileOperation. Keep that wrapping around any new file access.
             BxFileChangeObserver.StartFileOperation()
+            Try
 
             ' LoadFile without a format reads rich text and fails on other content, so any failure
             ' is retried as plain text. A failure in the retry propagates to the caller.
@@ -189,13 +190,16 @@ Namespace Windows.Forms
             mFilename = filename
             SetModifiedFlag(False)
 
-            BxFileChangeObserver.EndFileOperation(Me)
+            Finally
+                BxFileChangeObserver.EndFileOperation(Me)
+            End Try
 
         End Sub
 
         Public Sub LoadFile(ByVal filename As String, ByVal format As RichTextBoxStreamType)
 
             BxFileChangeObserver.StartFileOperation()
+            Try
 
             MyRichtexteditor1.LoadFile(filename, format)
 
@@ -203,7 +207,9 @@ Namespace Windows.Forms
             mFilename = filename
             SetModifiedFlag(False)
 
-            BxFileChangeObserver.EndFileOperation(Me)
+            Finally
+                BxFileChangeObserver.EndFileOperation(Me)
+            End Try
 
         End Sub
 
@@ -211,13 +217,16 @@ Namespace Windows.Forms
         Public Sub Save(ByVal filename As String) Implements IEditor.Save
 
             BxFileChangeObserver.StartFileOperation()
+            Try
 
             MyRichtexteditor1.SaveFile(filename)
             mOriginalText = MyRichtexteditor1.Text
             mFilename = filename
             SetModifiedFlag(False)
 
-            BxFileChangeObserver.EndFileOperation(Me)
+            Finally
+                BxFileChangeObserver.EndFileOperation(Me)
+            End Try
 
         End Sub
 
