@@ -15,6 +15,7 @@ Public Class BxSandbarCombobox
       ' The container hosts the ComboBox created here, and the Combobox property casts it back.
       MyBase.New(New ComboBox())
       AddHandler Combobox.DropDown, AddressOf OnComboboxDropDown
+      AddHandler Combobox.SelectedIndexChanged, AddressOf OnComboboxSelectedIndexChanged
     End Sub
 
     ''' <summary>Zugriff auf die oben angelegte ComboBox</summary>
@@ -36,6 +37,10 @@ Public Class BxSandbarCombobox
 
     ''' <summary>Angewählter Index hat sich geändert</summary>
    Public Event SelectedIndexChanged As EventHandler
+
+    Private Sub OnComboboxSelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+      RaiseEvent SelectedIndexChanged(Me, e)
+    End Sub
 
   End Class
 End Namespace
