@@ -12,7 +12,7 @@ Namespace Windows.Forms
     ''' <summary>Neues NumericUpDown für SandBar erzeugen</summary>
     Public Sub New()
       MyBase.New(New NumericUpDown())
-      SandbarNumericUpDown.BackColor = System.Drawing.Color.Transparent
+      SandbarNumericUpDown.BackColor = System.Drawing.SystemColors.Window
     End Sub
 
         ''' <summary>Zugriff auf das oben angelegte NumericUpDown</summary>
