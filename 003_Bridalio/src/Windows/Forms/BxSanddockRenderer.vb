@@ -18,8 +18,8 @@ Public Class BxSanddockRenderer
 	''' </summary>
 	<DebuggerStepThrough()> _
 	Private Shared Sub DrawTabStrip(ByVal graphics1 As Graphics, ByVal bounds As Rectangle, ByVal image1 As Image, ByVal text1 As String, ByVal font1 As Font, ByVal gradientStartColor As Color, ByVal gradientEndColor As Color, ByVal documentBorderColor As Color, ByVal innerShadowColor As Color, ByVal outerShadowBorderColor As Color, ByVal isTabActive As Boolean, ByVal xOffsetTop As Integer, ByVal xOffsetBottom As Integer, ByVal flags1 As TextFormatFlags, ByVal drawFocusRect As Boolean)
-		' The container keeps antialiasing from reaching the caller; it is closed at the end of
-		' the If below.
+		' The container keeps antialiasing from reaching the caller; it is closed after the If
+		' below.
 		Dim state As GraphicsContainer = graphics1.BeginContainer()
 		graphics1.SmoothingMode = SmoothingMode.AntiAlias
 
@@ -153,13 +153,14 @@ Public Class BxSanddockRenderer
 				textBounds.X += 5
 
 				' GenericTypographic adds no padding around the text; centring is vertical only.
-				Dim stringFormat1 As StringFormat = CType(StringFormat.GenericTypographic.Clone, StringFormat)
+				Using stringFormat1 As StringFormat = CType(StringFormat.GenericTypographic.Clone, StringFormat)
 				stringFormat1.LineAlignment = StringAlignment.Center
 
 				Using drawFont As New Font(font1, fontStyle)
 					Using foreBrush As Brush = New SolidBrush(foreColor)
 						graphics1.DrawString(text1, drawFont, foreBrush, textBounds, stringFormat1)
 					End Using
+				End Using
 				End Using
 				' Content ends
 
@@ -175,8 +176,8 @@ Public Class BxSanddockRenderer
 
 				ControlPaint.DrawFocusRectangle(graphics1, rc)
 			End If
-			graphics1.EndContainer(state)
 		End If
+		graphics1.EndContainer(state)
 	End Sub
 	#End Region
 	#Region "Protected Internal Methods Overridden"
