@@ -122,11 +122,11 @@ Public Class BxSearchDialog
         SearchTextbox.Focus()
     End Sub
     ''' <summary>
-    ''' With HideOnClose the close is cancelled, so this instance and its entries survive. The owner
+    ''' With HideOnClose a close by the user is cancelled, so this instance and its entries survive. The owner
     ''' is activated in both cases.
     ''' </summary>
     Private Sub BxSearchDialog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        If HideOnClose Then
+        If HideOnClose AndAlso e.CloseReason = System.Windows.Forms.CloseReason.UserClosing Then
             Me.Hide()
             e.Cancel = True
         End If
