@@ -169,19 +169,27 @@ Friend Class BxSearchDialogOptions
     End Sub
 
     Private Sub BxLabel1_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles BxLabel1.MouseEnter
-        Me.BxLabel1.Font = New Font(Me.Font, FontStyle.Underline)
+        SetLabelFont(FontStyle.Underline)
         Me.BxLabel1.ForeColor = Color.Blue
     End Sub
     Private Sub BxLabel1_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles BxLabel1.MouseLeave
-        Me.BxLabel1.Font = New Font(Me.Font, FontStyle.Regular)
+        SetLabelFont(FontStyle.Regular)
         Me.BxLabel1.ForeColor = SystemColors.ControlText
     End Sub
     Private Sub BxLabel1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles BxLabel1.MouseDown
         Expanded = Not Expanded
     End Sub
 
+    Private Sub SetLabelFont(ByVal style As FontStyle)
+        Dim oldFont As Font = Me._labelFont
+        Me._labelFont = New Font(Me.Font, style)
+        Me.BxLabel1.Font = Me._labelFont
+        If oldFont IsNot Nothing Then oldFont.Dispose()
+    End Sub
+
     Private _expanded As Boolean = True
     Private _expandedHeight As Integer
+    Private _labelFont As Font
 End Class
 
 
