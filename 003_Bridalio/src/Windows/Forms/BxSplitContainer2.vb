@@ -4,7 +4,7 @@ Public Class BxSplitContainer2
   Inherits SplitContainer
 
   ''' <summary>
-  ''' Screen X at press. -1 means no drag is in progress, and OnMouseMove tests for that.
+  ''' Screen X at press (screen Y in horizontal orientation). -1 means no drag is in progress, and OnMouseMove tests for that.
   ''' </summary>
   Private _startX As Integer = -1
   Private _RealtimeResize As Boolean = False
@@ -69,7 +69,7 @@ Public Class BxSplitContainer2
       Me.Capture = True
       Dim rect As Rectangle = GetSplitterRectangle()
       rect.Location = Me.PointToScreen(rect.Location)
-      _startX = MousePosition.X
+      _startX = If(Me.Orientation = System.Windows.Forms.Orientation.Vertical, MousePosition.X, MousePosition.Y)
       If (RealtimeResize) Then
         Me.Invalidate()
       End If
@@ -84,12 +84,14 @@ Public Class BxSplitContainer2
       Me.Capture = False
       If Not RealtimeResize Then
         ' Without RealtimeResize the move is applied once, on release. Example: distance 150,
-        ' press at screen X 400, release at 430 gives 180. This happens only in vertical
-        ' orientation, and never below Panel1MinSize.
+        ' press at screen X 400, release at 430 gives 180. In horizontal orientation screen Y
+        ' is used instead, and never below Panel1MinSize.
         Dim movedByPixel% = Control.MousePosition.X - _startX
 
         If (Me.Orientation = System.Windows.Forms.Orientation.Vertical) Then
           Me.SplitterDistance() = Math.Max(Me.Panel1MinSize, SplitterDistance + movedByPixel)
+        Else
+          Me.SplitterDistance() = Math.Max(Me.Panel1MinSize, SplitterDistance + Control.MousePosition.Y - _startX)
         End If
       Else
         Me.Invalidate()
@@ -114,10 +116,10 @@ Public Class BxSplitContainer2
       End If
 
       If _startX >= 0 Then
-        Dim panel1MinPoint As Point = Me.PointToScreen(New Point(Me.Panel1MinSize, 0))
+        Dim panel1MinPoint As Point = Me.PointToScreen(New Point(Me.Panel1MinSize, Me.Panel1MinSize))
         ' Right limit in client units is Width - Panel2MinSize - SplitterWidth. Example: 500 - 25
         ' - 4 = 471.
-        Dim panel2MaxPoint As Point = Me.PointToScreen(New Point(Me.Width - Me.Panel2MinSize - Me.SplitterWidth, 0))
+        Dim panel2MaxPoint As Point = Me.PointToScreen(New Point(Me.Width - Me.Panel2MinSize - Me.SplitterWidth, Me.Height - Me.Panel2MinSize - Me.SplitterWidth))
         Dim newRect As Rectangle = GetSplitterRectangle()
         newRect.Location = Me.PointToScreen(newRect.Location)
         Dim movedByPixel% = Control.MousePosition.X - _startX
@@ -125,14 +127,18 @@ Public Class BxSplitContainer2
 
         ' _startX + movedByPixel is the current cursor X. It is clamped in screen coordinates
         ' between both limits.
-        newRect.X = Math.Max(panel1MinPoint.X, Math.Min(panel2MaxPoint.X, _startX + movedByPixel))
+        If (Me.Orientation = System.Windows.Forms.Orientation.Vertical) Then
+          newRect.X = Math.Max(panel1MinPoint.X, Math.Min(panel2MaxPoint.X, _startX + movedByPixel))
+        Else
+          newRect.Y = Math.Max(panel1MinPoint.Y, Math.Min(panel2MaxPoint.Y, Control.MousePosition.Y))
+        End If
 
         Dim npt As Point = newRect.Location
 
         ' Without RealtimeResize nothing moves until the mouse is released.
         If (RealtimeResize) Then
           Dim pt As Point = Me.PointToClient(npt)
-          Me.SplitterDistance = pt.X
+          Me.SplitterDistance = If(Me.Orientation = System.Windows.Forms.Orientation.Vertical, pt.X, pt.Y)
         End If
       End If
     Else
@@ -143,7 +149,7 @@ Public Class BxSplitContainer2
   Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
     MyBase.OnMouseEnter(e)
     If (IsSplitterFixed = False) Then
-      ' The cursor is chosen by orientation, while the drag itself uses only X.
+      ' The cursor is chosen by orientation, as is the axis the drag uses.
       If (Me.Orientation = System.Windows.Forms.Orientation.Vertical) Then
         Me.Cursor = Cursors.SizeWE
       Else
