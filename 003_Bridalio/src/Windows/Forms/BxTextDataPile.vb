@@ -81,6 +81,12 @@ Namespace Windows.Forms
                 layoutControll.Add(secondElement)
 
             Else
+                For Each oldLabel As BxLinkLabel In myLinkLabelList
+                    RemoveHandler oldLabel.Click, AddressOf ItemLabelClicked
+                    Dim oldFont As Font = oldLabel.Font
+                    oldLabel.Dispose()
+                    oldFont.Dispose()
+                Next
                 myLinkLabelList.Clear()
                 ' Runs zero times for zero or one entry.
                 For listCount As Integer = 1 To myTextDataCollection.Count - 1
@@ -88,7 +94,10 @@ Namespace Windows.Forms
                     newLabel.ForeColor = Color.White
                     newLabel.LinkColor = Color.FromArgb(&HFF, 15, 15, 15)
                     newLabel.Font = New Font(newLabel.Font, FontStyle.Regular)
+                    Dim regularFont As Font = newLabel.Font
                     newLabel.AutoHideUnderline = True
+                    ' AutoHideUnderline gives the label a font of its own, so the one made above is dropped.
+                    If newLabel.Font IsNot regularFont Then regularFont.Dispose()
                     newLabel.AutoSize = False
                     ' The label keeps its data view in Tag so a click can bring that view to the
                     ' front.
@@ -172,7 +181,8 @@ Namespace Windows.Forms
             Dim aDataView As BxTextDataView = DirectCast(sender, BxLinkLabel).Tag
             myTextDataCollection.Remove(aDataView)
             myTextDataCollection.Insert(0, aDataView)
-            LayoutAll()
+            ' Deferred, as the layout disposes the clicked label, which is still handling its click.
+            Me.BeginInvoke(New MethodInvoker(AddressOf LayoutAll))
         End Sub
 
         Private Sub PresentationTextChanged(ByVal sender As Object, ByVal e As EventArgs)
