@@ -36,6 +36,7 @@ Public Class BxTextDataViewCollection
         Return New ReadOnlyCollection(Of BxTextDataView)(myTextDataViews)
     End Function
     Private myVisibleViewCount As Integer
+    Private myRequestedViewCount As Integer
 
         ''' <summary>
         ''' Number of visible views. Set the value to zero to automatically calculate the number of view from the available space
@@ -45,8 +46,9 @@ Public Class BxTextDataViewCollection
             Return myVisibleViewCount
         End Get
         Set(ByVal value As Integer)
-            If value <> myVisibleViewCount Then
-                myVisibleViewCount = value
+            If value <> myRequestedViewCount Then
+                myRequestedViewCount = value
+                LayoutViews()
             End If
         End Set
     End Property
@@ -152,14 +154,14 @@ Public Class BxTextDataViewCollection
         ' With the designer sizes this is 801 - 24 - 24 = 753, and 753 \ 250 gives 3 columns. A
         ' ColumnWidth of zero makes the division below throw.
         Dim availableWidth As Integer = Me.Width - Padding.Left - Padding.Right - Me.LeftPanel.Width - Me.RightPanel.Width
-        Dim maxViewCount As Integer = availableWidth \ Me.ColumnWidth
+        Dim maxViewCount As Integer = If(myRequestedViewCount > 0, myRequestedViewCount, availableWidth \ Me.ColumnWidth)
         Dim lastVisibleViewCount As Integer = myVisibleViewCount
         myVisibleViewCount = Math.Min(maxViewCount, myTextDataViews.Count)
 
         If myTextDataViews.Count < Me.VisibleViewCount Then
             myFirstViewIndex = 0
-        ElseIf Me.FirstViewIndex > myTextDataViews.Count - myVisibleViewCount Then
-            myFirstViewIndex = Math.Max(0, myTextDataViews.Count - myVisibleViewCount)
+        ElseIf Me.FirstViewIndex > myTextDataViews.Count - Math.Max(1, myVisibleViewCount) Then
+            myFirstViewIndex = Math.Max(0, myTextDataViews.Count - Math.Max(1, myVisibleViewCount))
         End If
 
         Dim controls As New List(Of Control)
