@@ -8,7 +8,7 @@ Namespace Windows.Forms
         Inherits TextBox
 
         ''' <summary>
-        ''' Value that Escape restores; stays Nothing until the first text change or validation.
+        ''' Value that Escape restores; stays Nothing until the box is entered, its text first changes, or it is validated.
         ''' </summary>
         Private lastValidatedText As String
 
@@ -38,6 +38,14 @@ Namespace Windows.Forms
         Protected Overrides Sub OnValidated(ByVal e As System.EventArgs)
             MyBase.OnValidated(e)
             lastValidatedText = Me.Text
+        End Sub
+
+        Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
+            MyBase.OnEnter(e)
+            ' Take the text held on entry as the baseline, before any typing changes it.
+            If lastValidatedText Is Nothing AndAlso Not Me.Text Is Nothing Then
+                lastValidatedText = Me.Text
+            End If
         End Sub
 
         Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
