@@ -10,7 +10,7 @@ Namespace Windows.Forms
   Inherits ToolStripDropDownButton
   Implements ILanguageObserver
 
-  Private myStringID As Integer
+  Private myStringID As Integer = -1
 
   <Category("Lokalisierung")> _
   <DefaultValue(-1)> _
