@@ -20,7 +20,10 @@ Namespace Windows.Forms
     Return myShowColumn
    End Get
    Set(ByVal value As Boolean)
-    myShowColumn = value
+    If value <> myShowColumn Then
+     myShowColumn = value
+     LanguageChanged(Me)
+    End If
    End Set
   End Property
 
