@@ -144,7 +144,9 @@ Public Class BxToolStripRenderer
 		' The check bitmap is drawn at the image location unless the item's Tag reads "NOIMG"; no
 		' other check mark is painted.
 		If (e.Item.Tag Is Nothing) OrElse (e.Item.Tag.ToString() <> "NOIMG") Then
-			e.Graphics.DrawImage(My.Resources.checkbox_16x16_32, e.ImageRectangle.Location)
+			Using checkImage As Image = My.Resources.checkbox_16x16_32
+				e.Graphics.DrawImage(checkImage, e.ImageRectangle.Location)
+			End Using
 		End If
 	End Sub
 
@@ -178,8 +180,10 @@ Public Class BxToolStripRenderer
 		If Not [Shared].Utitilities.BxOSInfo.IsLinuxOrMacOS() Then
 			Dim arrowX As Integer = e.Item.Width - 10
 			Dim arrowY As Integer = CInt(e.Item.Height / 2 - 1)
-			e.Graphics.DrawImage(My.Resources.toolbar_dropdown_arrow, arrowX, arrowY, 5, _
-			3)
+			Using arrowImage As Image = My.Resources.toolbar_dropdown_arrow
+				e.Graphics.DrawImage(arrowImage, arrowX, arrowY, 5, _
+				3)
+			End Using
 		End If
 	End Sub
 
@@ -318,7 +322,9 @@ Public Class BxToolStripRenderer
 			' Checked menu items show the check bitmap instead of their own image.
 			If castedMenu.Checked Then
 				' special code for the checked items
-				e.Graphics.DrawImage(My.Resources.checkbox_16x16_32, e.ImageRectangle.Location)
+				Using checkImage As Image = My.Resources.checkbox_16x16_32
+					e.Graphics.DrawImage(checkImage, e.ImageRectangle.Location)
+				End Using
 			Else
 				MyBase.OnRenderItemImage(e)
 			End If
