@@ -46,6 +46,7 @@ Namespace Windows.Forms
     Public Sub New(ByVal host As IBxUIHost, ByVal origin As Point)
       MyBase.New(origin)
       myGroupElements = New BxUIElementCollection(host)
+      myHost = host
     End Sub
 
     Protected Overridable Sub OnHost_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles myHost.MouseClick
