@@ -128,6 +128,7 @@ Namespace Windows.Forms
     Private Sub RemoveComboboxEditor()
       Host.RemoveControl(myCombobox)
       myCombobox.Parent = Nothing
+      myCombobox.Dispose()
     End Sub
 
     Protected Overrides Sub OnTextChanged()
