@@ -57,8 +57,11 @@ Namespace Windows.Forms
   Private Sub myEditControl_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles myTextEditControl.LostFocus
    ' Skips the commit when the box is already being disposed.
    If (myTextEditControl.Disposing = False) Then
-    Me.Text = myTextEditControl.Text
-    If (Not Me.Host Is Nothing) Then Me.Host.RemoveControl(myTextEditControl)
+    Dim box As TextBox = myTextEditControl
+    Me.Text = box.Text
+    If (Not Me.Host Is Nothing) Then Me.Host.RemoveControl(box)
+    If myTextEditControl Is box Then myTextEditControl = Nothing
+    box.Dispose()
    End If
   End Sub
 
