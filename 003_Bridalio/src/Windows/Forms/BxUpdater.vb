@@ -26,7 +26,7 @@ Namespace Windows.Forms
         Public Sub CheckForUpdatesAvailable(ByVal Product As BxProducts)
             'get component version infos from server and store it in a list as background
             'job.
-            mBackgroundWorker.RunWorkerAsync()
+            mBackgroundWorker.RunWorkerAsync(Product)
         End Sub
 
 
@@ -43,7 +43,7 @@ Namespace Windows.Forms
 
             'build the component collection of the product, then request the
             'version info file from the server
-            CreateProductComponentCollection(BxProducts.ProgExpress)
+            CreateProductComponentCollection(CType(e.Argument, BxProducts))
 
         End Sub
 
@@ -54,6 +54,8 @@ Namespace Windows.Forms
 
             Dim CompInfo As BxComponentVersionInfo
             Dim Path As String = Application.StartupPath
+
+            ProductVersionInfo.Clear()
 
             Select Case Product
 
@@ -110,7 +112,7 @@ Namespace Windows.Forms
 
         Private Shared Function ReadVersionAndUrl(ByVal onlineInfoTextLines As String(), ByVal aLineIndex As Integer, ByVal value As BxComponentVersionInfoOnline) As Integer
 
-            Do While aLineIndex <> onlineInfoTextLines.Length AndAlso (value.OnlineVersion Is Nothing OrElse value.OnlineUrl Is Nothing)
+            Do While aLineIndex + 1 < onlineInfoTextLines.Length AndAlso (value.OnlineVersion Is Nothing OrElse value.OnlineUrl Is Nothing)
                 aLineIndex += 1
                 If onlineInfoTextLines(aLineIndex).StartsWith("#Version:", StringComparison.OrdinalIgnoreCase) Then
                     value.OnlineVersion = Trim(onlineInfoTextLines(aLineIndex).Substring("#Version:".Length))
@@ -212,6 +214,8 @@ Namespace Windows.Forms
 
             Dim Lines() As String
             Dim tb As New TextBox
+
+            If e.Error IsNot Nothing OrElse e.Cancelled Then Exit Sub
 
             tb.Text = e.Result
 
@@ -365,7 +369,7 @@ Namespace Windows.Forms
                 Dim InstalledVersionDate As Date = CDate(InstalledVersion)
                 If CDate(OnlineVersion) > InstalledVersionDate Then Return True
 
-            Catch ex As FormatException
+            Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is InvalidCastException
 
                 'no dates, so compare the versions part by part
                 If String.IsNullOrEmpty(OnlineVersion) OrElse String.IsNullOrEmpty(InstalledVersion) Then
