@@ -3,6 +3,7 @@ Namespace Windows.Forms
 Partial Public Class BxWebLabel
 
     Private myURL As String
+    Private myFont As Font
 
     Public Sub New()
     End Sub
@@ -32,11 +33,23 @@ Partial Public Class BxWebLabel
 
     Private Sub BxWebLabel_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.MouseEnter
         ' Or and And Not change only the underline bit, so the other style flags are kept.
-        Font = New Font(Font, Font.Style Or FontStyle.Underline)
+        ApplyFontStyle(Font.Style Or FontStyle.Underline)
+    End Sub
+
+    Private Sub ApplyFontStyle(ByVal style As FontStyle)
+        Dim oldFont As Font = myFont
+        Dim newFont As New Font(Font, style)
+        Font = newFont
+        If Font Is newFont Then
+            myFont = newFont
+            If oldFont IsNot Nothing Then oldFont.Dispose()
+        Else
+            newFont.Dispose()
+        End If
     End Sub
 
     Private Sub BxWebLabel_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
-        Font = New Font(Font, Font.Style And Not FontStyle.Underline)
+        ApplyFontStyle(Font.Style And Not FontStyle.Underline)
     End Sub
 End Class
 End Namespace
