@@ -190,7 +190,9 @@ Namespace Windows.Forms
         Dim imageBound = xBounds
         ' Shrinks the 16x16 hit area back to the 10x10 image box.
         imageBound.Inflate(-3, -3)
-        g.DrawImage(My.Resources.close_tab_10x10, imageBound)
+        Using closeImage = My.Resources.close_tab_10x10
+          g.DrawImage(closeImage, imageBound)
+        End Using
       End If
 
       Using sf As New StringFormat
