@@ -34,11 +34,12 @@ Namespace Windows.Forms
                 Return m_Value
             End Get
             Set(ByVal Value As Long)
-                If Value = m_Value Then Return
                 ' Stored value is clamped to 0 .. Maximum - LargeChange + 1, so the last page ends
                 ' at Maximum; e.g. Maximum 100, LargeChange 10 gives 0..91. If that upper bound is
                 ' below 0, the result is 0.
-                m_Value = Math.Max(Math.Min(Value, Me.Maximum - m_LargeChange + 1), 0)
+                Value = Math.Max(Math.Min(Value, Me.Maximum - m_LargeChange + 1), 0)
+                If Value = m_Value Then Return
+                m_Value = Value
                 UpdateElementBounds()
                 OnValueChanged(EventArgs.Empty)
                 Me.Invalidate()
@@ -86,6 +87,7 @@ Namespace Windows.Forms
             Set(ByVal Value As Long)
                 If m_Maximum = Value Then Return
                 m_Maximum = Value
+                Me.Value = Me.Value
                 UpdateElementBounds()
                 Me.Invalidate(m_midElementBounds)
             End Set
