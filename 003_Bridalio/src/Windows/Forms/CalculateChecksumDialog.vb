@@ -68,8 +68,8 @@ Public Class CalculateChecksumDialog
         End Select
 
 
-        Me.Cursor = System.Windows.Forms.Cursors.Default
         TextBox1.Text = ChecksumProvider.CalculateChecksum(Algo, Bytes)
+        Me.Cursor = System.Windows.Forms.Cursors.Default
 
 
     End Sub
