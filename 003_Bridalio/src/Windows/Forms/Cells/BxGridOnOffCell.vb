@@ -44,7 +44,7 @@ Namespace Windows.Forms.Cells
             Set(ByVal Value As String)
                 ' Any text other than "off" (in any case) switches on, including an empty string.
                 ' Nothing throws here.
-                Enabled = Not Value.Equals("off", System.StringComparison.OrdinalIgnoreCase)
+                Enabled = Not String.Equals(Value, "off", System.StringComparison.OrdinalIgnoreCase)
             End Set
         End Property
         Public Overrides Sub Draw(ByVal context As RenderingContext, ByVal clip As System.Drawing.Rectangle, ByVal translation As System.Drawing.Point)
