@@ -20,9 +20,12 @@ Namespace Windows.Forms.Cells
 
 		Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As AbstractCell)
 			' Detaches the replaced cell. The base SetItem does not pass through InsertItem, so
-			' the new cell is not linked or hooked here.
+			' the new cell is linked and hooked here.
 			RemoveHandler Me.Item(index).CellValueChanged, AddressOf CellValueChanged
 			MyBase.SetItem(index, item)
+			item.Grid = myHostRow.Grid
+			item._row = myHostRow
+			AddHandler item.CellValueChanged, AddressOf CellValueChanged
 		End Sub
 
 		Protected Overrides Sub RemoveItem(ByVal index As Integer)
