@@ -15,19 +15,19 @@ Namespace Windows.Forms.Cells
 		''' Shared by every check box cell. Draw and the Value setter reassign it from this cell's
 		''' value before it is used.
 		''' </summary>
-		Private Shared Renderer As New VisualStyleRenderer (VisualStyleElement.Button.CheckBox.UncheckedNormal)
+		Private Shared Renderer As VisualStyleRenderer
 
 		Private CheckBoxBounds As Rectangle
 
 		''' <summary>
-		''' Gives equality only, not an order: 0 for another check box cell with the same value, -1
-		''' in every other case.
+		''' Orders check box cells by value, unchecked before checked; -1 for any other kind of
+		''' object.
 		''' </summary>
 		Public Overrides Function CompareTo(ByVal obj As Object) As Integer
 			Dim otherCell As FastCheckBoxCell = TryCast(obj, FastCheckBoxCell)
 			Dim result As Integer
-			If otherCell IsNot Nothing AndAlso otherCell.Value = Value Then
-				result = 0
+			If otherCell IsNot Nothing Then
+				result = Value.CompareTo(otherCell.Value)
 			Else
 				result = -1
 			End If
@@ -41,12 +41,15 @@ Namespace Windows.Forms.Cells
 
 			DrawBackground (context)
 
-			If mValue Then
-				Renderer = New VisualStyleRenderer (VisualStyleElement.Button.CheckBox.CheckedNormal)
-			Else
-				Renderer = New VisualStyleRenderer (VisualStyleElement.Button.CheckBox.UncheckedNormal)
+			Dim check As Size = Size.Empty
+			If VisualStyleRenderer.IsSupported Then
+				If mValue Then
+					Renderer = New VisualStyleRenderer (VisualStyleElement.Button.CheckBox.CheckedNormal)
+				Else
+					Renderer = New VisualStyleRenderer (VisualStyleElement.Button.CheckBox.UncheckedNormal)
+				End If
+				check = Renderer.GetPartSize(context.Graphics, ThemeSizeType.True)
 			End If
-			Dim check As Size = Renderer.GetPartSize(context.Graphics, ThemeSizeType.True)
 
 			' Centres the glyph in clip; e.g. clip 100x20 at 0,0 with a 13x13 glyph gives X 43.5
 			' and Y 3.5, which CInt rounds to 44 and 4.
@@ -95,10 +98,12 @@ Namespace Windows.Forms.Cells
 				' with Nothing as its args, then the row is notified.
 				If mValue <> value Then
 					mValue = value
-					If mValue Then
-						Renderer = New VisualStyleRenderer (VisualStyleElement.Button.CheckBox.CheckedNormal)
-					Else
-						Renderer = New VisualStyleRenderer (VisualStyleElement.Button.CheckBox.UncheckedNormal)
+					If VisualStyleRenderer.IsSupported Then
+						If mValue Then
+							Renderer = New VisualStyleRenderer (VisualStyleElement.Button.CheckBox.CheckedNormal)
+						Else
+							Renderer = New VisualStyleRenderer (VisualStyleElement.Button.CheckBox.UncheckedNormal)
+						End If
 					End If
 					Draw()
 					RaiseEvent ValueChanged(Me, Nothing)
