@@ -14,8 +14,9 @@ Namespace Windows.Forms.Cells
 		Private DropdownBounds As Rectangle
 
 		Public Overrides Function CompareTo(ByVal obj As Object) As Integer
-			' Never reports equality, not even with itself.
-			Return -1
+			' Orders cells by their text; anything that is not a text cell counts as empty text.
+			Dim theOther As FastTextCell = TryCast(obj, FastTextCell)
+			Return String.Compare(Me.Text, If(theOther Is Nothing, Nothing, theOther.Text), StringComparison.CurrentCulture)
 		End Function
 
 		Public Overrides Sub Draw(ByVal context As RenderingContext, ByVal theBounds As Rectangle, ByVal translation As Point)
@@ -141,7 +142,9 @@ Namespace Windows.Forms.Cells
 						End If
 						' Passes the DataRow itself; the SelectedValue setter finds it by
 						' reference and stores its ValueMember column.
-						Me.SelectedValue = myDataTable.Rows(value)
+						If value >= 0 Then
+							Me.SelectedValue = myDataTable.Rows(value)
+						End If
 					ElseIf myList IsNot Nothing Then
 						If value > myList.Count Then
 							Throw New IndexOutOfRangeException
@@ -193,7 +196,9 @@ Namespace Windows.Forms.Cells
 							' Other values are found through a filter expression; e.g. ValueMember
 							' "Id" and value 3 give "Id = 3". The first match wins; no match gives
 							' index -1 and the exception below.
-							Dim TheFilteredRows() As DataRow = aTable.Select(String.Format("{0} = {1}", ValueMember, value.ToString))
+							Dim theKeyText As String = value.ToString
+							If TypeOf value Is String Then theKeyText = "'" & theKeyText.Replace("'", "''") & "'"
+							Dim TheFilteredRows() As DataRow = aTable.Select(String.Format("{0} = {1}", ValueMember, theKeyText))
 
 							If TheFilteredRows.Length > 0 Then
 								aRow = TheFilteredRows(0)
@@ -412,6 +417,8 @@ Namespace Windows.Forms.Cells
 				Application.DoEvents()
 				myNestedCombobox.Visible = False
 				Grid.Controls.Remove(myNestedCombobox)
+				Dim theOldCombobox As ComboBox = myNestedCombobox
+				Grid.BeginInvoke(New MethodInvoker(AddressOf theOldCombobox.Dispose))
 				myNestedCombobox = Nothing
 			End If
 		End Sub
