@@ -56,7 +56,10 @@ Namespace Windows.Forms.Cells
 			mydatePicker.Bounds = Bounds
 			' The picker is 6 pixels shorter than the cell.
 			mydatePicker.Height -= 6
-			DirectCast(mydatePicker, DateTimePicker).Value = Me.SelectedDate
+			' A date outside the picker's range leaves the picker on its own initial value.
+			If Me.SelectedDate >= mydatePicker.MinDate AndAlso Me.SelectedDate <= mydatePicker.MaxDate Then
+				DirectCast(mydatePicker, DateTimePicker).Value = Me.SelectedDate
+			End If
 			mydatePicker.Visible = True
 			Grid.Controls.Add(mydatePicker)
 			' Registered in the grid's editor list as well as its controls.
