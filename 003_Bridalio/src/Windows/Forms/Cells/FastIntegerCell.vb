@@ -261,10 +261,12 @@ Public Class FastIntegerCell
                 If Regex.IsMatch(Text, "^[0-9A-Fa-f]+$") Then
                     ' HexNumber parsing reads eight digits as two's complement, so "FFFFFFFF"
                     ' becomes -1 and is clamped to 0.
-                    Me.Value = Me.GetInBoundValue(Int32.Parse(Me.Text, Globalization.NumberStyles.HexNumber))
+                    If Not Int32.TryParse(Me.Text, Globalization.NumberStyles.HexNumber, Nothing, v) Then v = Int32.MaxValue
+                    Me.Value = Me.GetInBoundValue(v)
                 ElseIf Regex.IsMatch(Text, "^[0-9A-Fa-f]+[hH]$") Then
-                    Me.Value = Me.GetInBoundValue(Int32.Parse(Me.Text.Substring(0, Me.Text.Length - 1),
-                            Globalization.NumberStyles.HexNumber))
+                    If Not Int32.TryParse(Me.Text.Substring(0, Me.Text.Length - 1),
+                            Globalization.NumberStyles.HexNumber, Nothing, v) Then v = Int32.MaxValue
+                    Me.Value = Me.GetInBoundValue(v)
                 Else
                     Draw()
                 End If
