@@ -26,6 +26,11 @@ Public Class FastTextCell
 	Private Shared ImageCacheInitilized As Boolean
 
 	''' <summary>
+	''' the image list the cache was filled from
+	''' </summary>
+	Private Shared imageCacheList As ImageList
+
+	''' <summary>
 	''' Set only when the mouse goes down on a row that is already selected. The first click on a
 	''' row selects it, and only a later click opens the editor.
 	''' </summary>
@@ -200,11 +205,11 @@ Public Class FastTextCell
 
 				'on a row the masterdetail-cell has a virtual size over more cells. the own cell draws itself. therefor it layout it self to the size of the own cell
 				Me.LayoutCore(context.Graphics, Me.Bounds)
-
-				'reset transformation matrix
-				context.Graphics.EndContainer(state)
 			End If
 		End If
+
+		'reset transformation matrix
+		context.Graphics.EndContainer(state)
 	End Sub
 
 	''' <summary>
@@ -258,6 +263,7 @@ Public Class FastTextCell
 		' The width is the measured text width, capped by the 1000 x 200 limit, not the space left
 		' in the cell.
 		Me.myTextBounds.Width = fieldSize.Width
+		f.Dispose()
 
 		'Calculate selection boundrs
 		Me.mySelectionBounds = bounds
@@ -277,10 +283,11 @@ Public Class FastTextCell
 		Dim imageIndexToDraw As Int32
 		If Not Me.Grid.ImageList Is Nothing Then
 			If Me.ImageIndex >= 0 OrElse Not String.IsNullOrEmpty(Me.ImageKey) Then
-				' The cache is Shared. It is filled once, from the first grid that draws a glyph,
-				' and later images or other grids' lists are not picked up. New Image(n) {} gives
+				' The cache is Shared. It is refilled whenever the drawing grid's image list or its
+				' image count differs from the cached one. New Image(n) {} gives
 				' n + 1 slots.
-				If Not FastTextCell.ImageCacheInitilized Then
+				If Not FastTextCell.ImageCacheInitilized OrElse FastTextCell.imageCacheList IsNot Me.Grid.ImageList OrElse FastTextCell.imageCache.Length <> Me.Grid.ImageList.Images.Count + 1 Then
+					FastTextCell.imageCacheList = Me.Grid.ImageList
 					FastTextCell.imageCache = New Image(Me.Grid.ImageList.Images.Count) {}
 					imageIndexToDraw = 0
 					While imageIndexToDraw < Me.Grid.ImageList.Images.Count
@@ -314,7 +321,7 @@ Public Class FastTextCell
 	Private Sub DrawText(context As RenderingContext, f As Font, aFontstyle As FontStyle)
 		'Draw Cell RichText
 		'define NET-GDI-Font
-		Using aFont As Font = New Font(Me.Grid.Font, aFontstyle)
+		Using aFont As Font = New Font(f, aFontstyle)
 			Dim drawRect As Rectangle = Me.TextBounds
 			drawRect.Height -= 1
 			'correction for bold style italic and bolditalic
@@ -343,7 +350,7 @@ Public Class FastTextCell
 					stringFormat.FormatFlags = StringFormatFlags.NoWrap
 					stringFormat.Trimming = StringTrimming.EllipsisCharacter
 					' Draw text
-					context.Graphics.DrawString(Me.Text, aFont, Brushes.Black, drawRect2, stringFormat)
+					context.Graphics.DrawString(Me.Text, aFont, If(Me.Readonly, Brushes.DimGray, Brushes.Black), drawRect2, stringFormat)
 				End Using
 			End If
 		End Using
@@ -479,7 +486,7 @@ Public Class FastTextCell
 		Dim cmpCell As FastTextCell = TryCast(obj, FastTextCell)
 		Dim result As Integer
 		If cmpCell IsNot Nothing Then
-			result = myText.CompareTo(cmpCell.myText)
+			result = String.Compare(myText, cmpCell.myText)
 			If Me.Grid.SortingOrder = System.Windows.Forms.SortOrder.Descending Then
 				result *= -1
 			End If
