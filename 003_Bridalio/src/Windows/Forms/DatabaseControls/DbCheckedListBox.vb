@@ -29,9 +29,17 @@ Public Class DbCheckedListBox
     <CLSCompliant(False)> _
     Public Sub AddItemsBySqlSelect(ByVal db As SqLiteDb, ByVal sql As String)
         Dim t As DataTable = db.GetDataTable(sql)
+        For Each itm As CheckBox In mItems
+            RemoveHandler itm.CheckedChanged, AddressOf Me.OnCheckChanged
+        Next
         mItems.Clear()
+        Dim oldControls(Me.Controls.Count - 1) As Control
+        Me.Controls.CopyTo(oldControls, 0)
         ' This also removes Panel1, which the designer placed in the control.
         Me.Controls.Clear()
+        For Each old As Control In oldControls
+            old.Dispose()
+        Next
         For Each row As DataRow In t.Rows
             Dim c As Boolean
             ' Any non-null Checked value checks the box, including 0 or False; only NULL leaves it
