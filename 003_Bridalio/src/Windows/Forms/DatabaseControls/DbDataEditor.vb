@@ -205,12 +205,12 @@ Namespace Windows.Forms.DatabaseControls
                     Return False
                 ElseIf result = MsgBoxResult.Yes Then
                     'Save first
-                    SaveToDbLegacy()
+                    If Not SaveToDb() Then Return False
                 End If
             End If
 
             ' Set data
-            mDataID = DataID
+            SetDataID(DataID)
 
             ' Get folder id
             If mUsesFolders Then
@@ -240,12 +240,12 @@ Namespace Windows.Forms.DatabaseControls
 
         Public Function CopyDataByForgettingDataID() As Boolean
             ' Forget the data id
-            mDataID = -1
+            SetDataID(-1)
             ' Without this, SaveToDb would reject the copy as "No modifications".
             Modified = True
 
             ' Call the legacy copy function
-            CopyDataByForgettingDataIDLegacy()
+            Return CopyDataByForgettingDataIDLegacy()
         End Function
         Protected Overridable Function CopyDataByForgettingDataIDLegacy() As Boolean
             Return False
