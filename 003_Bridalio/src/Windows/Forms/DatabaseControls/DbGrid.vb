@@ -271,7 +271,7 @@ Public Property ShowNewButton() As Boolean
 
             ' The editor's Node tells SaveToDB where to place the new record's node: the selected
             ' folder, the parent of a selected record (Nothing for a top-level record, which then
-            ' goes to the root), or TopNode when nothing is selected.
+            ' goes to the root), or Nothing (the root) when nothing is selected.
             If Me.BxTreeView.SelectedNode IsNot Nothing Then
                 If Me.BxTreeView.SelectedNode.IsFolder Then
                     'Wenn Ordner in den Ordner
@@ -281,7 +281,7 @@ Public Property ShowNewButton() As Boolean
                     e3.DbDataEditor.Node = Me.BxTreeView.SelectedNode.Parent
                 End If
             Else
-                e3.DbDataEditor.Node = Me.BxTreeView.TopNode
+                e3.DbDataEditor.Node = Nothing
             End If
 
         Else
@@ -364,7 +364,11 @@ Public Property ShowNewButton() As Boolean
     Private Sub TreeView_AfterCollapse(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles BxTreeView.AfterCollapse
 
         ' hier in der DB festhalten, dass der Knoten zugeklappt ist
-        Dim SqlStatement As String = "DELETE FROM FolderExpanded WHERE FolderID = " & DirectCast(e.Node, BxDragDropTreeNode).FolderID & " AND UserID = " & ActivGridSet.mDb.User.UserId
+        Dim UserID As Integer
+        If ActivGridSet.mDb.User IsNot Nothing Then
+            UserID = ActivGridSet.mDb.User.UserId
+        End If
+        Dim SqlStatement As String = "DELETE FROM FolderExpanded WHERE FolderID = " & DirectCast(e.Node, BxDragDropTreeNode).FolderID & " AND UserID = " & UserID
         ActivGridSet.mDb.ExecuteSqlStatement(SqlStatement)
 
     End Sub
@@ -393,9 +397,11 @@ Public Property ShowNewButton() As Boolean
         Dim Folder As Integer = DirectCast(e.Node, BxDragDropTreeNode).FolderID
 
         Dim SqlStatement As String
+        Dim UserID As Integer
         If ActivGridSet.mDb.User Is Nothing Then
             SqlStatement = "SELECT * FROM FolderExpanded WHERE FolderID = " & Folder
         Else
+            UserID = ActivGridSet.mDb.User.UserId
             SqlStatement = "SELECT * FROM FolderExpanded WHERE FolderID = " & Folder & " AND UserID = " & ActivGridSet.mDb.User.UserId
         End If
 
@@ -407,7 +413,7 @@ Public Property ShowNewButton() As Boolean
             SqlStatement = "INSERT INTO FolderExpanded"
             SqlStatement &= " (FolderID, UserID)"
             SqlStatement &= " VALUES"
-            SqlStatement &= " (" & Folder & ", " & ActivGridSet.mDb.User.UserId & ")"
+            SqlStatement &= " (" & Folder & ", " & UserID & ")"
 
             ActivGridSet.mDb.ExecuteSqlStatement(SqlStatement)
 
@@ -730,7 +736,7 @@ Public Property ShowNewButton() As Boolean
         ' The combobox is hidden only with exactly one grid set. With zero or several it stays
         ' visible.
         ComboBoxItem1.Combobox.Visible = mGridSets.Count <> 1 'Combobox not visible if only 1 item in the box
-        If ComboBoxItem1.Combobox.SelectedItem Is Nothing Then
+        If ComboBoxItem1.Combobox.SelectedItem Is Nothing AndAlso ComboBoxItem1.Combobox.Items.Count > 0 Then
             ' Setting the index raises SelectedIndexChanged, which sets ActivGridSet and loads the
             ' tree, so the first AddGridSet already fills the view.
             ComboBoxItem1.Combobox.SelectedIndex = 0 'Select first item if first time visible
@@ -758,6 +764,9 @@ Public Property ShowNewButton() As Boolean
 
         ' Show stored selected Node
         If StoredSelectedNode IsNot Nothing Then
+            StoredSelectedNode = FindNodeLike(Me.BxTreeView.Nodes, StoredSelectedNode)
+        End If
+        If StoredSelectedNode IsNot Nothing Then
             Me.BxTreeView.SelectedNode = StoredSelectedNode
             StoredSelectedNode.EnsureVisible()
             Me.BxTreeView.TopNode = StoredSelectedNode
@@ -772,6 +781,18 @@ Public Property ShowNewButton() As Boolean
 #End Region
 
 #Region "Private Methods TreeView Functions"
+
+    Private Function FindNodeLike(ByVal Nodes As TreeNodeCollection, ByVal Node As BxDragDropTreeNode) As BxDragDropTreeNode
+        For Each n As TreeNode In Nodes
+            Dim bn As BxDragDropTreeNode = TryCast(n, BxDragDropTreeNode)
+            If bn IsNot Nothing AndAlso bn.IsFolder = Node.IsFolder AndAlso If(bn.IsFolder, bn.FolderID = Node.FolderID, bn.DataID = Node.DataID) Then
+                Return bn
+            End If
+            Dim found As BxDragDropTreeNode = FindNodeLike(n.Nodes, Node)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
 
     ''' <summary>
     ''' Add FolderNode to TreeView
@@ -1158,11 +1179,15 @@ Public Property ShowNewButton() As Boolean
 
     Private Sub CloseDocumentIfOpen(ByVal node As BxDragDropTreeNode)
 
+        If Me.SandDockManager Is Nothing Then Exit Sub
+
         Dim DockControls() As SOLNOZO.SandDock.DockControl = Me.SandDockManager.GetDockControls()
 
         For Each DC As SOLNOZO.SandDock.DockControl In DockControls
-            ' Matches by reference against the Tag of each dock control.
-            If DC.Tag Is node Then
+            ' Matches by the record shown in each document's editor.
+            Dim DbDe As DbDataEditor = Nothing
+            If DC.Controls.Count > 0 Then DbDe = TryCast(DC.Controls(0), DbDataEditor)
+            If DbDe IsNot Nothing AndAlso DbDe.Node IsNot Nothing AndAlso node.DataIsEqualTo(DbDe.Node) Then
                 DC.Close()
             End If
         Next
@@ -1179,6 +1204,10 @@ Public Property ShowNewButton() As Boolean
             ' Children are deleted before the folder row itself. The list is copied first because
             ' each Delete call removes its node from node.Nodes, and changing a collection while
             ' enumerating it over the live collection would throw.
+            ' The content is loaded first so a collapsed folder's placeholder is replaced by its
+            ' records and subfolders.
+            node.Nodes.Clear()
+            ShowFolderContent(node, node.FolderID, Nothing)
             For Each ChildNode As BxDragDropTreeNode In node.Nodes.Cast(Of BxDragDropTreeNode)().ToList()
                 Delete(ChildNode)
             Next
