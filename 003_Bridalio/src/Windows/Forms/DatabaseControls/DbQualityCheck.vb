@@ -14,10 +14,10 @@ Public Class DbQualityCheck
         Dim OriginalDbSize As Long = fi.Length
 
         'check for unused content in database
+        mDb.ExecuteSqlStatement("DELETE FROM ChipVariant WHERE ChipID NOT IN (Select ChipID From Chip)")
         mDb.ExecuteSqlStatement("DELETE FROM PinConnect WHERE PinConnectID NOT IN (SELECT PinConnectID FROM ChipVariant)")
         mDb.ExecuteSqlStatement("DELETE FROM PinConnection WHERE PinConnectID NOT IN (SELECT PinConnectID FROM ChipVariant)")
         mDb.ExecuteSqlStatement("DELETE FROM ChipMemory WHERE ChipID NOT IN (Select ChipID From Chip)")
-        mDb.ExecuteSqlStatement("DELETE FROM ChipVariant WHERE ChipID NOT IN (Select ChipID From Chip)")
         ' Both conditions must hold, so a value is kept if its ChipMemoryID still exists or its
         ' method has MethodType 0.
         mDb.ExecuteSqlStatement("DELETE FROM ChipParameterValue WHERE ChipMemoryID NOT IN (Select ChipMemoryID From ChipMemory) AND MethodID NOT IN (Select MethodID From ChipMethod WHERE MethodType = 0)")
