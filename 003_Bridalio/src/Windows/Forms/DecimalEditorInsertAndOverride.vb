@@ -53,13 +53,13 @@ Namespace Windows.Forms
           Return {b}
         Case 2 : Dim w As UInt16
           If Not UInt16.TryParse(strRepresentation, w) Then Return New Byte() {}
-          Return BitConverter.GetBytes(w)
+          Return StrRepresentationOfNumberToBytes(strRepresentation)
         Case 4 : Dim up As UInt32
           If Not UInt32.TryParse(strRepresentation, up) Then Return New Byte() {}
-          Return BitConverter.GetBytes(up)
+          Return StrRepresentationOfNumberToBytes(strRepresentation)
         Case 8 : Dim quad As UInt64
           If Not UInt64.TryParse(strRepresentation, quad) Then Return New Byte() {}
-          Return BitConverter.GetBytes(quad)
+          Return StrRepresentationOfNumberToBytes(strRepresentation)
         Case Else : Throw New NotSupportedException("Unable to create as byte representation for wordlength other than 1,2,4,8 bytes")
       End Select
     End Function
