@@ -55,11 +55,12 @@ Namespace Windows.Forms
                 visualRenderer.PaintButtonBorder(args, myBrowseButtonBounds, BxState.Normal)
                 ' The format is cloned so that setting its alignment leaves the shared
                 ' GenericDefault instance unchanged.
-                Dim sf As StringFormat = DirectCast(StringFormat.GenericDefault.Clone, StringFormat)
+                Using sf As StringFormat = DirectCast(StringFormat.GenericDefault.Clone, StringFormat)
 
-                sf.LineAlignment = StringAlignment.Center
-                sf.Alignment = StringAlignment.Center
-                context.Graphics.DrawString("...", Me.Grid.Font, Brushes.Black, myBrowseButtonBounds, sf)
+                    sf.LineAlignment = StringAlignment.Center
+                    sf.Alignment = StringAlignment.Center
+                    context.Graphics.DrawString("...", Me.Grid.Font, Brushes.Black, myBrowseButtonBounds, sf)
+                End Using
 
             End Using
         End Sub
