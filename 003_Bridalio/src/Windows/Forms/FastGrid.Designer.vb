@@ -3,7 +3,13 @@ Partial Class FastGrid
     Inherits System.Windows.Forms.UserControl
 
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
-        MyBase.Dispose(disposing)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
     End Sub
 
     'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
