@@ -328,9 +328,6 @@ Namespace Windows.Forms
             If mShowRowHeaders Then
                 totalWidth += RowHeaderWidth
             End If
-            If VerticalScrollbar.Visible Then
-                totalWidth -= VerticalScrollbar.Width
-            End If
             Return totalWidth
         End Function
 
@@ -504,12 +501,16 @@ Namespace Windows.Forms
                     ' The shared edge is held at least 20 px right of this column's left edge and
                     ' at least 20 px left of the next column's right edge.
                     Dim newLeft As Integer = mResizeColumnCanditate.X + 20
-                    Dim newRight As Integer = Math.Max(newLeft, Math.Min(location.X, mResizeColumnCanditate.NextColumn.Bounds.Right - 20))
-                    mResizeColumnCanditate.Width = newRight - mResizeColumnCanditate.X
-                    Dim nextBoundsRight As Integer = mResizeColumnCanditate.Bounds.Right
+                    If mResizeColumnCanditate.NextColumn Is Nothing Then
+                        mResizeColumnCanditate.Width = Math.Max(location.X, newLeft) - mResizeColumnCanditate.X
+                    Else
+                        Dim nextBoundsRight As Integer = mResizeColumnCanditate.NextColumn.Bounds.Right
+                        Dim newRight As Integer = Math.Max(newLeft, Math.Min(location.X, nextBoundsRight - 20))
+                        mResizeColumnCanditate.Width = newRight - mResizeColumnCanditate.X
 
-                    mResizeColumnCanditate.NextColumn.X = newRight
-                    mResizeColumnCanditate.NextColumn.Width = nextBoundsRight - newRight
+                        mResizeColumnCanditate.NextColumn.X = newRight
+                        mResizeColumnCanditate.NextColumn.Width = nextBoundsRight - newRight
+                    End If
             End Select
             UpdateVerticalScrollbar()
             UpdateHorizontalScrollbar()
@@ -871,7 +872,7 @@ Namespace Windows.Forms
                 ' 120 moves 120 px. The clamps keep Value in range because ScrollBar.Value throws
                 ' ArgumentOutOfRangeException outside Minimum to Maximum.
                 VerticalScrollbar.Value = Math.Max(0, VerticalScrollbar.Value - e.Delta)
-            ElseIf e.Delta < 0 Then
+            ElseIf e.Delta < 0 AndAlso VerticalScrollbar.Visible Then
                 VerticalScrollbar.Value = Math.Min(VerticalScrollbar.Maximum - VerticalScrollbar.LargeChange, VerticalScrollbar.Value - e.Delta)
             End If
             MyBase.OnMouseWheel(e)
@@ -963,7 +964,7 @@ Namespace Windows.Forms
 
 
         Private Sub CloseAllTextEditors()
-            For index As Integer = 0 To mFastTextEditors.Count - 1
+            For index As Integer = mFastTextEditors.Count - 1 To 0 Step -1
                 CloseTextEditor(mFastTextEditors(index), False, True)
             Next
         End Sub
@@ -1424,7 +1425,7 @@ Namespace Windows.Forms
             End Sub
 
             Protected Overrides Sub ClearItems()
-                For Each lCell As Cells.FastTextCell In Items
+                For Each lCell As Cells.AbstractCell In Items
                     lCell.State = lCell.State And (Not BxState.Selected)
                 Next
                 MyBase.ClearItems()
@@ -1433,7 +1434,7 @@ Namespace Windows.Forms
 
             Public Sub RemoveAllWithoutMe(ByVal row As FastRow)
                 For i As Integer = Items.Count - 1 To 0 Step -1
-                    If Not Me(i) Is row Then
+                    If row Is Nothing OrElse Not row.Cells.Contains(Me(i)) Then
                         RemoveItem(i)
                     End If
                 Next
