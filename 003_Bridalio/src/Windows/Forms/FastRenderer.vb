@@ -110,6 +110,7 @@ Namespace Windows.Forms
 			format.Trimming = StringTrimming.EllipsisCharacter
 			format.Alignment = StringAlignment.Near
 			format.LineAlignment = StringAlignment.Center
+			format.Dispose()
 
 			Dim boldFont As Font = column.Grid.Font
 			graphics.SmoothingMode = SmoothingMode.AntiAlias
