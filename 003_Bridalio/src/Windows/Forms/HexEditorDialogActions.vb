@@ -66,9 +66,9 @@ Namespace Windows.Forms
 					Exit Sub
 				End If
 
-				' The 65536-byte pattern buffer holds whole words. Math.Min trims the last copy;
-				' with wordlen 3, 65536 = 3*21845+1, so the last copy is 1 byte.
-				Dim fillBuffer(&HFFFF) As Byte
+				' The pattern buffer is 65536 bytes rounded down to whole words, so every block
+				' starts on a word boundary; with wordlen 3 it holds 3*21845 bytes.
+				Dim fillBuffer(65536 - 65536 Mod wordlen - 1) As Byte
 				Dim i As Integer
 				Dim upper = fillBuffer.GetUpperBound(0)
 				For i = 0 To upper Step wordlen
@@ -82,8 +82,8 @@ Namespace Windows.Forms
 					Dim counter = Span.AbsLength
 					Dim blockEnd = Span.Last
 					Dim blockStart = Span.First
-					Dim total = Span.Length
-					' Writes proceed in 65536-byte blocks, and the final block writes only the
+					Dim total = Span.AbsLength
+					' Writes proceed in buffer-sized blocks, and the final block writes only the
 					' remaining counter bytes.
 					While counter > 0
 						If counter > fillBuffer.Length Then
@@ -215,9 +215,22 @@ Namespace Windows.Forms
 						' with no undo entry.
 						If selectionMgr.SelectedSpanOffsetBased.AbsLength > 10485760 Then
 							Dim start = selectionMgr.SelectedSpanOffsetBased.First
-							For x = 0 To Math.Abs(selectionMgr.SelectedSpanOffsetBased.Length) - 1
-								i(targetPosition + x) = i(start + x)
-							Next
+							Dim count = Math.Abs(selectionMgr.SelectedSpanOffsetBased.Length)
+							If targetPosition > start Then
+								' Bytes past the document end are appended first, then the rest
+								' is copied from the end so no source byte is overwritten unread.
+								Dim inside = Math.Min(count, doc.ByteCount - targetPosition)
+								For x = inside To count - 1
+									i(targetPosition + x) = i(start + x)
+								Next
+								For x = inside - 1 To 0 Step -1
+									i(targetPosition + x) = i(start + x)
+								Next
+							Else
+								For x = 0 To count - 1
+									i(targetPosition + x) = i(start + x)
+								Next
+							End If
 							Dim newadr As Long = Hexeditor.OffsetToAddress(targetPosition)
 							selectionMgr.Select(newadr, Math.Abs(selectionMgr.SelectionLength))
 							Return
@@ -239,8 +252,10 @@ Namespace Windows.Forms
 					ElseIf dlg.RadioInsert.Checked Then
 
 						If selectionMgr.SelectedSpanOffsetBased.AbsLength > 10485760 Then
+							Dim srcFirst = selectionMgr.SelectedSpanOffsetBased.First
 							For x = 0 To selectionMgr.SelectedSpanOffsetBased.AbsLength - 1
-								i.Insert(targetPosition + x, i(selectionMgr.SelectedSpanOffsetBased.First + x))
+								Dim src = srcFirst + x
+								i.Insert(targetPosition + x, i(If(src >= targetPosition, src + x, src)))
 							Next
 							Dim newadr2 As Long = Hexeditor.OffsetToAddress(targetPosition)
 							selectionMgr.Select(newadr2, Math.Abs(selectionMgr.SelectionLength))
