@@ -87,6 +87,7 @@ Public Class BxHexeditorChangeWordsPerLine
 
         Private m_Increase As Boolean
         Private m_owner As BxHexeditor
+        Private m_Changed As Boolean
 
         Public Overrides ReadOnly Property CanUndo() As Boolean
             Get
@@ -95,6 +96,7 @@ Public Class BxHexeditorChangeWordsPerLine
         End Property
 
         Public Overrides Sub Execute()
+            Me.m_Changed = Me.m_Increase OrElse Me.m_owner.WordsPerLine > 1
             If Me.m_Increase Then
                 Me.m_owner.WordsPerLine = Math.Max(Me.m_owner.WordsPerLine, Me.m_owner.WordsPerLine + 1)
             Else
@@ -108,6 +110,7 @@ Public Class BxHexeditorChangeWordsPerLine
         End Sub
 
         Public Overrides Sub Undo()
+            If Not Me.m_Changed Then Return
             If Me.m_Increase Then
                 ' Undo applies the opposite step with the same floor of one word per line.
                 Me.m_owner.WordsPerLine = Math.Max(1, Me.m_owner.WordsPerLine - 1)
