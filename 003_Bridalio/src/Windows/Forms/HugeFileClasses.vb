@@ -135,9 +135,9 @@ Public Class BxHexeditorModificationClass
         ' would cut into the newly inserted bytes.
         Me.m_Document.Remove(Me.m_StartOffset, Me.m_DeletionLength)
         Me.m_Document.Insert(Me.m_StartOffset, Me.m_InsertedData)
-        ' Taken from the array lengths, not m_DeletionLength, so a deletion built from a length
-        ' only with empty arrays yields 0 here.
-        Me.m_LengthDelta = Me.m_InsertedData.Length - Me.m_DeletedData.Length
+        ' Taken from the stored lengths, so a deletion built from a length only with empty arrays
+        ' still reports the removed byte count here.
+        Me.m_LengthDelta = Me.m_InsertedDataLength - Me.m_DeletionLength
 
         '// invalidate this area only
         Dim Area As [Shared].BxTypes.BxLongSpan
