@@ -207,7 +207,7 @@ Public Class Editor
                         If (Not stringNames.Contains(stringName)) Then
                             stringNames.Add(stringName)
                         End If
-                        Dim output As String = CStr(row.Item(3))
+                        Dim output As String = CStr(row.Item(3)).Replace("""", """""").Replace(vbCrLf, """ & vbCrLf & """).Replace(vbCr, """ & vbCr & """).Replace(vbLf, """ & vbLf & """)
                         write.WriteLine(String.Format("        Me(BxUpdaterLanguage.{0}).Add(BxUpdaterStringID.{1}, ""{2}"")", language, stringName, output))
                     Next
                     write.WriteLine("    End Sub")
