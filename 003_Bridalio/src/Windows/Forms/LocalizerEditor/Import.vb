@@ -75,13 +75,13 @@ Public Class Import
             FileLine = txtImport.Lines(I)
 
             ' Auf Zeilenumbrüche in Translations prüfen
-            If FileLine.Contains(Chr(9) & Chr(34)) Then
+            If FileLine.StartsWith(Chr(34)) OrElse FileLine.Contains(Chr(9) & Chr(34)) Then
                 ' Der Spaltentrenner ist Chr(9). Über Anführungszeichen kann ein Text mit Zeilenumbrüchen
                 ' eingefügt werden.
-                Do
+                Do While FileLine.Split(Chr(34)).Length Mod 2 = 0
                     I += 1
                     FileLine = FileLine & Environment.NewLine & txtImport.Lines(I)
-                Loop Until FileLine.Contains(Chr(34) & Chr(9))
+                Loop
             End If
 
             ' Leere Zeilen ignorieren
@@ -139,8 +139,10 @@ Public Class Import
             End Select
 
             ' " rausfiltern
+            Dim Quoted As Boolean = Translation.StartsWith(Chr(34)) AndAlso Translation.EndsWith(Chr(34))
             If Translation.StartsWith(Chr(34)) Then Translation = Translation.Substring(1)
             If Translation.EndsWith(Chr(34)) Then Translation = Translation.Substring(0, Translation.Length - 1)
+            If Quoted Then Translation = Translation.Replace(Chr(34) & Chr(34), Chr(34))
 
             sql = "SELECT String FROM Localization WHERE LanguageID = " & LanguageID & " AND StringID = " & StringID
             ' Nothing means no row exists. A whitespace-only result means a row exists but is
