@@ -391,7 +391,7 @@ Namespace Windows.Forms
         End Function
 
         <DllImport("user32.dll", CharSet:=CharSet.Auto, SetLastError:=True)> _
-        Public Shared Function EndPaint(ByVal hwnd As IntPtr, ByVal lpPaint As PAINTSTRUCT) As Boolean
+        Public Shared Function EndPaint(ByVal hwnd As IntPtr, <[In]()> ByRef lpPaint As PAINTSTRUCT) As Boolean
         End Function
 
 #Region "Constructor"
