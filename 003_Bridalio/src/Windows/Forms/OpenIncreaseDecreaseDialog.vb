@@ -65,6 +65,15 @@ Public Class OpenIncreaseDecreaseDialog
     End Function
 
     ''' <summary>
+    ''' Converts a computed value to ULong, limited to the range 0 to maxValue.
+    ''' </summary>
+    Private Shared Function ClampToWord(ByVal newValue As Double, ByVal maxValue As ULong) As ULong
+        If (newValue <= 0) Then Return 0UL
+        If (newValue >= CDbl(maxValue)) Then Return maxValue
+        Return CType(newValue, ULong)
+    End Function
+
+    ''' <summary>
     ''' Reads the first wordLen bytes of buf with BitConverter, so in the machine's byte order. The
     ''' new value is written back into the same bytes. buf must hold at least 8 bytes, because
     ''' BitConverter.GetBytes of a ULong returns 8 bytes.
@@ -77,7 +86,7 @@ Public Class OpenIncreaseDecreaseDialog
             Case BxTypes.BxWordLength.Int8
                 oldVal = buf(0)
                 If (isPercentValue) Then
-                    val = CType(GetProcentualValue(value, rounding, oldVal), ULong)
+                    val = ClampToWord(GetProcentualValue(value, rounding, oldVal), 255UL)
                 Else
                     ' The sum is done in Decimal so that a negative value cannot wrap the unsigned
                     ' type. Old 250 + 10 gives 260, which is clamped to 255. Old 3 - 5 gives -2,
@@ -87,25 +96,31 @@ Public Class OpenIncreaseDecreaseDialog
             Case BxTypes.BxWordLength.Int16
                 oldVal = BitConverter.ToUInt16(buf, 0)
                 If (isPercentValue) Then
-                    val = CType(GetProcentualValue(value, rounding, oldVal), ULong)
+                    val = ClampToWord(GetProcentualValue(value, rounding, oldVal), 65535UL)
                 Else
                     val = CType(Math.Max(0, Math.Min(CType(oldVal, Decimal) + value, 65535D)), ULong)
                 End If
             Case BxTypes.BxWordLength.Int32
                 oldVal = BitConverter.ToUInt32(buf, 0)
                 If (isPercentValue) Then
-                    val = CType(GetProcentualValue(value, rounding, oldVal), ULong)
+                    val = ClampToWord(GetProcentualValue(value, rounding, oldVal), 4294967295UL)
                 Else
                     val = CType(Math.Max(0, Math.Min(CType(oldVal, Decimal) + value, 4294967295D)), ULong)
                 End If
             Case BxTypes.BxWordLength.Int64
                 oldVal = BitConverter.ToUInt64(buf, 0)
                 If (isPercentValue) Then
-                    val = CType(GetProcentualValue(value, rounding, oldVal), ULong)
+                    val = ClampToWord(GetProcentualValue(value, rounding, oldVal), ULong.MaxValue)
                 Else
                     val = CType(Math.Max(0, Math.Min(CType(oldVal, Decimal) + value, CType(ULong.MaxValue, Decimal))), ULong)
                 End If
             Case BxTypes.BxWordLength.Int24
+                oldVal = BitConverter.ToUInt32(buf, 0) And &HFFFFFFUI
+                If (isPercentValue) Then
+                    val = ClampToWord(GetProcentualValue(value, rounding, oldVal), 16777215UL)
+                Else
+                    val = CType(Math.Max(0, Math.Min(CType(oldVal, Decimal) + value, 16777215D)), ULong)
+                End If
         End Select
 
         ' Only the low wordLen bytes of the 8-byte result are copied back. wordLen is used here as
@@ -127,7 +142,7 @@ Public Class OpenIncreaseDecreaseDialog
         Dim watch As New BxStopWatch()
         watch.Start()
 
-        For i As Long = span.First To span.Last - wordlen Step wordlen
+        For i As Long = span.First To span.Last - wordlen + 1 Step wordlen
             'read bytes from huge file
             Array.Clear(temp, 0, temp.Length)
             document.Read(i, temp, 0, wordlen)
