@@ -40,7 +40,7 @@ Public Class OpenSwapBytesDialog
                 ' temp holds exactly one pair of words.
                 Dim temp(2 * wordlength - 1) As Byte
                 'read bytes from document
-                For i As Long = span.First To span.Last - 1 - wordlength Step 2 * wordlength
+                For i As Long = span.First To span.First + span.AbsLength - 1 - wordlength Step 2 * wordlength
                     document.Read(i, temp, 0, temp.Length)
                     ' The second word of the pair is written first, at i, and the first word then
                     ' goes directly after it.
