@@ -128,7 +128,10 @@ Public Class QualityCheck
         Sprachen = mDb.GetDataTable(sql)
 
         For Each rw As DataRow In Sprachen.Rows
-            If rw("Name").ToString = "English" Then EnglishVX = CInt(rw("Number"))
+            If String.Equals(rw("Name").ToString, "English", StringComparison.OrdinalIgnoreCase) Then EnglishVX = CInt(rw("Number"))
+        Next
+
+        For Each rw As DataRow In Sprachen.Rows
             sb.AppendLine(" Sprache: " & rw("Name").ToString)
             sb.AppendLine(" - Lokalisierungen: " & rw("Number").ToString)
             ' Coverage is this language's count divided by the English count, so 450 over 500
