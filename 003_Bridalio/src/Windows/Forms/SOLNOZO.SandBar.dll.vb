@@ -119,7 +119,7 @@ Namespace Windows.Forms
 		Public Overrides Sub DrawMenuSeparator(graphics As Graphics, bounds As Rectangle, marginWidth As Integer, rightToLeft As Boolean)
 			' The left-to-right case starts at marginWidth+1 measured from x=0, not from
 			' bounds.Left.
-			Using pen As New Pen(New Drawing2D.LinearGradientBrush(bounds, BackgroundGradientColor2, BackgroundGradientColor1, Drawing2D.LinearGradientMode.Horizontal))
+			Using gradientBrush As New Drawing2D.LinearGradientBrush(bounds, BackgroundGradientColor2, BackgroundGradientColor1, Drawing2D.LinearGradientMode.Horizontal), pen As New Pen(gradientBrush)
 				If rightToLeft Then
 					graphics.DrawLine(pen, bounds.Left, bounds.Y + 1, bounds.Right - marginWidth - 1, bounds.Y + 1)
 				Else
