@@ -122,7 +122,7 @@ Namespace Windows.Forms.Selection
             'Check if there is a selected row
             If Not _grid.SelectedAndFocusedRow Is Nothing Then
                 'This has been cut out EARLIER
-                If Not _cuttedRow Is Nothing Then
+                If Not _cuttedRow Is Nothing AndAlso _cuttedRow IsNot _grid.SelectedAndFocusedRow Then
                     'Keep a copy in case it is wanted
                     _copyRow = TryCast(_cuttedRow.Clone, FastRow)
                     'Remove the cut row from the tree
