@@ -72,6 +72,7 @@ Public Class SetSelectionDialog
     ''' than in the constructor.
     ''' </summary>
     Protected Overrides Sub OnShown(ByVal e As System.EventArgs)
+        MyBase.OnShown(e)
 
         'Select number, so the user can enter a value without selecting the number first
         Me.BxNumberBox1.SelectAll()
