@@ -39,7 +39,7 @@ Public Class BxSplashscreen
 
 
     Shared Sub OpenSplashScreen(ByVal value As BxProducts)
-        If (sSplashscreen Is Nothing) Then
+        If (sSplashThread Is Nothing) Then
             Product = value
             ' The splash gets its own STA thread because Windows Forms needs STA. It is a
             ' background thread, so an open splash does not keep the process alive.
@@ -139,6 +139,10 @@ Public Class BxSplashscreen
     End Sub
 
     Shared Sub CloseForm()
+        ' Waits while a requested splash is still creating its window on the splash thread.
+        Do While sSplashThread IsNot Nothing AndAlso sSplashThread.IsAlive AndAlso (sSplashscreen Is Nothing OrElse Not sSplashscreen.IsHandleCreated)
+            Thread.Sleep(10)
+        Loop
         ' Only call while a splash is open; with none open this line throws
         ' NullReferenceException.
         sSplashscreen.Close()
@@ -155,6 +159,7 @@ Public Class BxSplashscreen
         Try
             InitializeComponent()
         Catch ex As Exception
+            Throw
         End Try
         ' Labels werden nicht automatisch übersetzt, weil die Übersetzungsmethode schon benötigt wird, bevor die Sprache geladen wird.
         ' Daher hier übersetzen.
@@ -285,7 +290,7 @@ Public Class BxSplashscreenProgressbar
 
     Protected Overrides Sub OnPaintBackground(ByVal pevent As PaintEventArgs)
         MyBase.OnPaintBackground(pevent)
-        Using hgPen As New Pen(New Drawing2D.LinearGradientBrush(ClientRectangle, Color.FromArgb(255, 236, 225, 201), Color.Black, Drawing2D.LinearGradientMode.Vertical))
+        Using hgBrush As New Drawing2D.LinearGradientBrush(ClientRectangle, Color.FromArgb(255, 236, 225, 201), Color.Black, Drawing2D.LinearGradientMode.Vertical), hgPen As New Pen(hgBrush)
             For Each xPos In mSkalaXpos
                 pevent.Graphics.DrawLine(hgPen, xPos, 0, xPos, Me.Height)
             Next
