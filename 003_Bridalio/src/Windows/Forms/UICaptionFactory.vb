@@ -47,9 +47,9 @@ Namespace Windows.Forms
                 Dim wordsPerLine As Integer = hexeditor.WordsPerLine
                 sb.Append(" "c)
                 For i = 0 To wordsPerLine - 1
-                    ' This reduces to i - AbsolutLineIndent, and negatives wrap into
+                    ' This reduces to i - AbsolutLineIndent \ BytesPerWord, and negatives wrap into
                     ' 0..wordsPerLine-1.
-                    Dim label As Integer = wordsPerLine - (wordsPerLine - (i - hexeditor.AbsolutLineIndent))
+                    Dim label As Integer = wordsPerLine - (wordsPerLine - (i - hexeditor.AbsolutLineIndent \ hexeditor.BytesPerWord))
                     If label < 0 Then
                         label = label Mod wordsPerLine
                         If (label < 0) Then label = label + wordsPerLine
@@ -100,8 +100,8 @@ Namespace Windows.Forms
                 Dim wordsPerLine As Integer = hexeditor.WordsPerLine
                 For i = 0 To wordsPerLine - 1
                     ' \ binds tighter than -, so the indent is converted to words first. Example:
-                    ' indent 4, bpw 2, 8 words, i=0 → -2 And 255 = 254, Mod 8 = 6.
-                    sb.Append(RSet(m_Prefix & (((i - hexeditor.AbsolutLineIndent \ hexeditor.BytesPerWord) And 255) Mod wordsPerLine).ToString("X2"), Owner.CharsPerWord))
+                    ' indent 4, bpw 2, 8 words, i=0 → -2 Mod 8 = -2, + 8 = 6, Mod 8 = 6.
+                    sb.Append(RSet(m_Prefix & ((((i - hexeditor.AbsolutLineIndent \ hexeditor.BytesPerWord) Mod wordsPerLine) + wordsPerLine) Mod wordsPerLine).ToString("X2"), Owner.CharsPerWord))
                 Next
             End If
             Dim retval As String = sb.ToString
