@@ -143,7 +143,7 @@ Namespace Windows.Forms
         End Function
 
         Public Function AddressToMouseCoords(ByVal aAddress As Long) As Point
-            Me.Hexeditor.AddressToOffset(aAddress)
+            Return Me.OffsetToMouseCoords(Me.Hexeditor.AddressToOffset(aAddress))
         End Function
 
         Public Overridable Function DirtyRangeToClipRectangle(ByVal dirtyRange As BxLongSpan) As Rectangle
@@ -320,7 +320,7 @@ Namespace Windows.Forms
         Public Function LineNumberToOffset(ByVal aLineNumber As Long) As Long
             'postive Indent   (av=12,bpl=16): hier:    34  - normal: -4
             'negative Indent  (av=-4,bpl=16): hier:    28  - normal: 36
-            Dim lInd As Long = Me.Hexeditor.AbsolutLineIndent * Me.Hexeditor.BytesPerWord
+            Dim lInd As Long = Me.Hexeditor.AbsolutLineIndent
 
             If aLineNumber = 0 Then
                 Return 0
