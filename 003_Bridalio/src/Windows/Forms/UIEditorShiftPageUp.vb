@@ -20,8 +20,8 @@ Namespace Windows.Forms
         Dim offset = Math.Min(car.Address + 1, Me.Document.WordCount)
         sm.Select(offset, -p - 1)
         'es ist kein Offset möglich der Kleiner sien kann Als 0
-      ElseIf sm.SelectionLength > 0 AndAlso sm.SelectionLength - p < 0 Then
-        ' A forward selection shorter than a page flips. The start moves up one and the length
+      ElseIf sm.SelectionLength > 0 AndAlso sm.SelectionLength - p <= 0 Then
+        ' A forward selection no longer than a page flips. The start moves up one and the length
         ' becomes length - p - 1.
         Dim newSelectionStart As Long = hed.SelectionManager.SelectionStart + 1
         Dim newSelectionLength As Long = sm.SelectionLength - p - 1
