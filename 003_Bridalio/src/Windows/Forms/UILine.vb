@@ -93,7 +93,7 @@ Namespace Windows.Forms
                 Dim bpl As Int32 = edt.BytesPerLine
                 If Me.LineOffset < 0 Then
                     offs = 0
-                    bpl = CInt(bpl + Me.LineOffset)
+                    bpl = CInt(Math.Max(bpl + Me.LineOffset, 0))
                 End If
                 Dim data(bpl - 1) As Byte
                 Dim n = edt.Document.ReadFromOriginal(data, offs, 0, data.Length)
