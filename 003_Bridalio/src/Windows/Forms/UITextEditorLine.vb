@@ -44,7 +44,9 @@ Namespace Windows.Forms
                     item(i) = pad
                 Next
             End If
-            If myTextEditor.Hexeditor.ByteOrder = [Shared].BxTypes.BxByteOrder.LittleEndian Then
+            ' Word encodings decode little-endian words, so big-endian words are reversed; 8-bit chars
+            ' follow the display, which shows little-endian words from their highest byte.
+            If (myTextEditor.Hexeditor.ByteOrder = [Shared].BxTypes.BxByteOrder.BigEndian) Xor myTextEditor.Fixed8BitEncoding Then
                 'endianess reversing has to be done word-wise.
                 Dim lastIndex As Integer = item.Length - 1
                 For wordStart As Integer = 0 To lastIndex Step bytesPerChar
