@@ -115,8 +115,8 @@ Namespace Windows.Forms
 		End Sub
 
 		Public Sub Toogle()
-			' State 2 means both opening and fully open, so either case closes.
-			If (Me.State = 2) Then
+			' State 2 means both opening and fully open, and 1 is fully open after OpenFast, so these close.
+			If (Me.State = 2 OrElse Me.State = 1) Then
 				Me.Close()
 			Else
 				Me.Open()
