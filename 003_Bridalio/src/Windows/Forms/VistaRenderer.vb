@@ -629,7 +629,7 @@ Namespace Windows.Forms
                  New Single() {0.0F, 0.0F, 1.0F, 0.0F, 0.0F}, _
                  New Single() {0.0F, 0.0F, 0.0F, theNormalizedAlpha, 0.0F}, _
                  New Single() {0.0F, 0.0F, 0.0F, 0.0F, 1.0F}}
-            Dim attributes As New System.Drawing.Imaging.ImageAttributes()
+            Using attributes As New System.Drawing.Imaging.ImageAttributes()
             attributes.SetColorMatrix(New System.Drawing.Imaging.ColorMatrix(colorMatrix))
 
             ' 32 bpp ARGB so the result can hold the reduced alpha. The returned bitmap belongs to
@@ -643,6 +643,7 @@ Namespace Windows.Forms
                 g.DrawImage(aImage, theDestRect, 0, 0, aImage.Width, aImage.Height, GraphicsUnit.Pixel, attributes)
             End Using
             Return theBitMap
+            End Using
         End Function
 
 #Region " ComboBox"
@@ -660,12 +661,12 @@ Namespace Windows.Forms
                 'only draw button
                 If (VisualStyleRenderer.IsSupported) Then
                     Dim theVisualStyleRenderer As VisualStyleRenderer = Nothing
-                    ' First match wins: Disabled, then Hot, then exactly None or exactly Pressed.
+                    ' First match wins: Disabled, then Hot, then any other state draws normal.
                     If ((theState And BxState.Disabled) = BxState.Disabled) Then
                         theVisualStyleRenderer = New VisualStyleRenderer(VisualStyleElement.Button.PushButton.Disabled)
                     ElseIf ((theState And BxState.Hot) = BxState.Hot) Then
                         theVisualStyleRenderer = New VisualStyleRenderer(VisualStyleElement.Button.PushButton.Hot)
-                    ElseIf (theState = BxState.None OrElse theState = BxState.Pressed) Then
+                    Else
                         'BxState.Pressed because the button is always pressed
                         theVisualStyleRenderer = New VisualStyleRenderer(VisualStyleElement.Button.PushButton.Normal)
                     End If
