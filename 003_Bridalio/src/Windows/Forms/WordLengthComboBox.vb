@@ -53,6 +53,7 @@ Public Class WordLengthComboBox
 
     Public Sub LanguageChanged(sender As Object) Implements ILanguageObserver.LanguageChanged
         Dim byteString As String = StringProvider.Strings.Common.Byte_
+        Dim previousIndex As Integer = Math.Max(MyBase.SelectedIndex, 0)
 
         BeginUpdate()
 
@@ -63,9 +64,9 @@ Public Class WordLengthComboBox
 
         EndUpdate()
 
-        ' Rebuilding the list drops the previous choice, so after a language change the selection
-        ' is always back to 1 byte.
-        MyBase.SelectedIndex = 0
+        ' Rebuilding the list drops the previous choice, so it is restored after a language change
+        ' (1 byte when nothing was selected yet).
+        MyBase.SelectedIndex = previousIndex
     End Sub
 
 End Class
