@@ -314,6 +314,18 @@ Namespace Windows
         End Sub
 
         <Fact>
+        Public Sub SwapsBlockWithTheBytesAfterIt()
+            mEditor.SelectionManager.Select(2, 2)
+            WhenShown(Of ExchangeBlockDialog)(Sub(dlg) dlg.BxRibbonButton1.PerformClick())
+            mEditor.OpenSwapDataRangeDialog()
+            Assert.Equal(New Byte() {&HFF, &HFF, 3, 4, 1, 2, &HFF, 5}, Bytes())
+            While mEditor.CanUndo
+                mEditor.Undo()
+            End While
+            Assert.Equal(New Byte() {&HFF, &HFF, 1, 2, 3, 4, &HFF, 5}, Bytes())
+        End Sub
+
+        <Fact>
         Public Sub ComputesChecksumOfSelection()
             mEditor.SelectionManager.Select(2, 4)
             Dim shown As String = Nothing
