@@ -90,6 +90,17 @@ Namespace Windows
         End Sub
 
         <Fact>
+        Public Sub DecimalDigitTypedOverBigEndianWordsKeepsTheirOrder()
+            mEditor.ToggleDecimalHexadecimalView()
+            mEditor.SetBytesPerWordButSmart(2)
+            mEditor.ByteOrder = BxTypes.BxByteOrder.BigEndian
+            mEditor.SelectionManager.Select(1, 1)
+            mEditor.SendCmdKey(Keys.D1)
+            ' The word becomes 10000, &H2710, high byte first.
+            Assert.Equal(New Byte() {&HFF, &HFF, &H27, &H10, 3, 4, &HFF, 5}, Bytes())
+        End Sub
+
+        <Fact>
         Public Sub ReadonlyEditorKeepsItsBytes()
             mEditor.Readonly = True
             mEditor.SelectionManager.Select(2, 2)
