@@ -200,6 +200,23 @@ Namespace Windows
             End Try
         End Sub
 
+        ' The text view shows one char per word, or one per byte in the hex view's byte order.
+        <Fact>
+        Public Sub TextViewDecodesLittleEndianWords()
+            File.WriteAllBytes(mPath, System.Text.Encoding.Unicode.GetBytes("AB"))
+            mEditor.Load(mPath)
+            mEditor.SetBytesPerWordButSmart(2)
+            mEditor.ByteOrder = BxTypes.BxByteOrder.LittleEndian
+            Dim textView = DirectCast(mEditor.RightEditor, UITextEditor)
+            Dim line As UILine = textView.Lines(0)
+            textView.Fixed8BitEncoding = False
+            line.Invalidate()
+            Assert.Equal("AB", New String(line.Chars.Select(Function(c) c.Ch).ToArray()))
+            textView.Fixed8BitEncoding = True
+            line.Invalidate()
+            Assert.Equal(".A.B", New String(line.Chars.Select(Function(c) c.Ch).ToArray()))
+        End Sub
+
         <Fact>
         Public Sub GoesToFirstAndNextNonFFByte()
             mEditor.SetCaretToFirstNotFFPos()
@@ -228,6 +245,18 @@ Namespace Windows
                 End Sub)
             mEditor.OpenManualSelectionDialog()
             Assert.Equal(New Byte() {2, 3, 4}, mEditor.SelectionManager.SelectedBytes)
+        End Sub
+
+        ' Shift+PageUp undoes Shift+PageDown as Shift+Up undoes Shift+Down: the caret's word stays selected.
+        <Fact>
+        Public Sub ShiftPageUpFlipsAPageLongSelection()
+            File.WriteAllBytes(mPath, New Byte(4095) {})
+            mEditor.Load(mPath)
+            mEditor.SelectionManager.Select(0, 0)
+            mEditor.SendCmdKey(Keys.Shift Or Keys.PageDown)
+            mEditor.SendCmdKey(Keys.Shift Or Keys.PageUp)
+            Assert.Equal(-1L, mEditor.SelectionManager.SelectionLength)
+            Assert.Equal(New Byte() {0}, mEditor.SelectionManager.SelectedBytes)
         End Sub
 
         <Fact>
