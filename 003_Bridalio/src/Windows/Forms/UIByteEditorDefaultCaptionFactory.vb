@@ -46,9 +46,9 @@ Namespace Windows.Forms
 				Dim wordsPerLine As Integer = hexeditor.WordsPerLine
 				sb.Append(" "c)
 				For i = 0 To wordsPerLine - 1
-                    ' This reduces to i - AbsolutLineIndent, and negatives wrap into
-                    ' 0..wordsPerLine-1. Example: 8 words, indent 3, i=0 → -3 → 5.
-                    Dim label As Integer = wordsPerLine - (wordsPerLine - (i - hexeditor.AbsolutLineIndent))
+                    ' This reduces to i - AbsolutLineIndent \ BytesPerWord, and negatives wrap into
+                    ' 0..wordsPerLine-1. Example: 8 words, indent 3 words, i=0 → -3 → 5.
+                    Dim label As Integer = wordsPerLine - (wordsPerLine - (i - hexeditor.AbsolutLineIndent \ hexeditor.BytesPerWord))
                     If label < 0 Then
                         label = label Mod wordsPerLine
                         If label < 0 Then label = label + wordsPerLine
