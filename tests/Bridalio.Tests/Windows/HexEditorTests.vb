@@ -333,6 +333,19 @@ Namespace Windows
         End Sub
 
         <Fact>
+        Public Sub ScrollingStepsANegativeValueAndKeepsItsSign()
+            Using dlg As New IncreaseDecreaseDialog()
+                Dim wheel = GetType(BxNumberBox).GetMethod("OnMouseWheel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                dlg.BxNumberBox1.LongValue = -5
+                wheel.Invoke(dlg.BxNumberBox1, {New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120)})
+                Assert.Equal(-4L, dlg.BxNumberBox1.LongValue)
+                wheel.Invoke(dlg.BxNumberBox1, {New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120)})
+                wheel.Invoke(dlg.BxNumberBox1, {New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120)})
+                Assert.Equal(-6L, dlg.BxNumberBox1.LongValue)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub SwapsBytesOfWords()
             mEditor.SelectionManager.Select(2, 4)
             WhenShown(Of SwapSelectionContentDialog)(Sub(dlg) dlg.BxRibbonButton1.PerformClick())
