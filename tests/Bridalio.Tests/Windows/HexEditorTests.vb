@@ -236,6 +236,16 @@ Namespace Windows
         End Sub
 
         <Fact>
+        Public Sub EnlargingTheWindowKeepsTheLastPageFull()
+            File.WriteAllBytes(mPath, New Byte(4095) {})
+            mEditor.Load(mPath)
+            mEditor.TopLine = mEditor.Document.LineCount
+            mForm.Height += 200
+            Dim bar = mEditor.VerticalScrollBar
+            Assert.Equal(bar.Maximum - bar.LargeChange + 1, mEditor.TopLine)
+        End Sub
+
+        <Fact>
         Public Sub SelectsRangeByAddress()
             WhenShown(Of BxHexeditorSelectDialog)(
                 Sub(dlg)
