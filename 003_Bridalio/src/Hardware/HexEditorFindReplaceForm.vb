@@ -384,12 +384,14 @@ Public Class HexEditorFindReplaceForm
     End Sub
 
     ''' <summary>
-    ''' Closing only hides the form, so the shared instance stays usable for the next GetInstance
-    ''' call.
+    ''' Closing by the user only hides the form, so the shared instance stays usable for the next
+    ''' GetInstance call.
     ''' </summary>
     Private Sub HexEditorFindReplaceForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Me.Hide()
-        e.Cancel = True
+        If e.CloseReason = CloseReason.UserClosing Then
+            Me.Hide()
+            e.Cancel = True
+        End If
     End Sub
 
     Private Sub C_SearchWithinSelection_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSearchWithinSelection.CheckedChanged
