@@ -499,9 +499,13 @@ Public Class ChooseFile
             If Me.mFileName IsNot Nothing AndAlso File.Exists(Me.mFileName) Then
                 If Me.inInfoBounds OrElse Me.FurtherInformation Then
                     ' The 20x20 glow image at 20,26 sits centered over the 16x16 icon at 22,28.
-                    e.Graphics.DrawImage(My.Resources.information3_blue_glow_20x20, 20, 26, 20, 20)
+                    Using glow As Image = My.Resources.information3_blue_glow_20x20
+                        e.Graphics.DrawImage(glow, 20, 26, 20, 20)
+                    End Using
                 Else
-                    e.Graphics.DrawImage(My.Resources.information3_blue16x16, 22, 28, 16, 16)
+                    Using icon As Image = My.Resources.information3_blue16x16
+                        e.Graphics.DrawImage(icon, 22, 28, 16, 16)
+                    End Using
                 End If
 
                 Dim rot As Color = Color.FromArgb(255, 255, 189, 105)
@@ -516,7 +520,9 @@ Public Class ChooseFile
                         r.Height -= 1
                         ProgExpressRenderer.GetInstance.PaintButtonBackground(e, r, BxState.Hot)
                     End If
-                    e.Graphics.DrawImage(My.Resources.calculator_16x16_32, Me.ChecksumButton)
+                    Using calculator As Image = My.Resources.calculator_16x16_32
+                        e.Graphics.DrawImage(calculator, Me.ChecksumButton)
+                    End Using
                 End If
             End If
         End If

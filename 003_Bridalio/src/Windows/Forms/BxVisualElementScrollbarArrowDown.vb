@@ -46,9 +46,11 @@ Namespace Windows.Forms
 
 			' Centres the bitmap with integer halves. A 17-wide button and a 7-wide image give an
 			' X offset of 8 - 3 = 5.
-			Dim ptStart As New Point(MyBase.Bounds.Location.X + (MyBase.Bounds.Width \ 2 - My.Resources.ArrowDown.Width \ 2), MyBase.Bounds.Location.Y + (MyBase.Bounds.Height \ 2 - My.Resources.ArrowDown.Height \ 2))
+			Using arrow As Image = My.Resources.ArrowDown
+			Dim ptStart As New Point(MyBase.Bounds.Location.X + (MyBase.Bounds.Width \ 2 - arrow.Width \ 2), MyBase.Bounds.Location.Y + (MyBase.Bounds.Height \ 2 - arrow.Height \ 2))
 
-			e.Graphics.DrawImageUnscaled(My.Resources.ArrowDown, ptStart)
+			e.Graphics.DrawImageUnscaled(arrow, ptStart)
+			End Using
 		End Sub
 
 	End Class

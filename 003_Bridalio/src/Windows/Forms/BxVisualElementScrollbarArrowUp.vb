@@ -42,14 +42,16 @@ Namespace Windows.Forms
 		Protected Overrides Sub PaintWithoutVisualStyle(ByVal e As System.Windows.Forms.PaintEventArgs)
 			MyBase.PaintWithoutVisualStyle(e)
 
+			Using arrow As Image = My.Resources.ArrowUp
 			Dim ptStart As Point = MyBase.Bounds.Location
 
 			' Integer halves centre the image. A 16-high button and a 7-high image put it 8 - 3 =
 			' 5 pixels down.
-			ptStart.X = ptStart.X + (MyBase.Bounds.Width \ 2 - My.Resources.ArrowUp.Width \ 2)
-			ptStart.Y = ptStart.Y + (MyBase.Bounds.Height \ 2 - My.Resources.ArrowUp.Height \ 2)
+			ptStart.X = ptStart.X + (MyBase.Bounds.Width \ 2 - arrow.Width \ 2)
+			ptStart.Y = ptStart.Y + (MyBase.Bounds.Height \ 2 - arrow.Height \ 2)
 
-			e.Graphics.DrawImageUnscaled(My.Resources.ArrowUp, ptStart)
+			e.Graphics.DrawImageUnscaled(arrow, ptStart)
+			End Using
 		End Sub
 
 	End Class
