@@ -34,7 +34,7 @@ Namespace Windows.Forms
 					If myAutoHideUnterline Then
 						' Turning the option on strips the underline at once, so it shows only on
 						' hover. Turning it off leaves the current style as it is.
-						Me.Font = New Font(Me.Font, Me.Font.Style And Not System.Drawing.FontStyle.Underline)
+						ReplaceOwnFont(Me.Font.Style And Not System.Drawing.FontStyle.Underline)
 					End If
 				End If
 			End Set
