@@ -293,6 +293,27 @@ Namespace Windows
             Assert.Equal(&HFF, mEditor.Document(0))
         End Sub
 
+        ' Over 10 MiB the fill is written in blocks; each block goes on with the 3-byte pattern.
+        <Fact>
+        Public Sub FillsALargeSelectionWithWholeWords()
+            ' As a save does, so the file observer does not ask to reload the rewritten file while it loads.
+            BxFileChangeObserver.StartFileOperation()
+            File.WriteAllBytes(mPath, New Byte(10485761) {})
+            mEditor.Load(mPath)
+            mEditor.SetBytesPerWordButSmart(3)
+            mEditor.SelectionManager.Select(0, 10485762 \ 3)
+            WhenShown(Of SetSelectionDialog)(
+                Sub(dlg)
+                    dlg.BxNumberBox1.Value = &HAB
+                    dlg.BxRibbonButton1.PerformClick()
+                End Sub)
+            WhenShown(Of Form)(Sub(box) box.DialogResult = DialogResult.Yes, Application.ProductName)
+            mEditor.OpenFillSelectionDialog()
+            For offset = 65532 To 65540
+                Assert.Equal({&HAB, 0, 0}(offset Mod 3), mEditor.Document(offset))
+            Next
+        End Sub
+
         <Fact>
         Public Sub FillsSelectionWithSequence()
             mEditor.SelectionManager.Select(0, 4)
@@ -340,6 +361,23 @@ Namespace Windows
                 End Sub)
             mEditor.OpenIncreaseDecreaseDialog()
             Assert.Equal(New Byte() {&HFF, &HFF, 6, 7, 3, 4, &HFF, 5}, Bytes())
+        End Sub
+
+        ' A percent change stops at the word's limits: 255 + 100% stays 255, and -200% gives 0.
+        <Fact>
+        Public Sub PercentChangeStaysWithinTheWord()
+            mEditor.SelectionManager.Select(1, 2)
+            For Each percent As Long In {100, -200}
+                WhenShown(Of IncreaseDecreaseDialog)(
+                    Sub(dlg)
+                        dlg.RadioPercent.Checked = True
+                        dlg.BxNumberBox1.LongValue = percent
+                        dlg.BxRibbonButton1.PerformClick()
+                    End Sub)
+                mEditor.OpenIncreaseDecreaseDialog()
+                If percent > 0 Then Assert.Equal(New Byte() {&HFF, &HFF, 2, 2, 3, 4, &HFF, 5}, Bytes())
+            Next
+            Assert.Equal(New Byte() {&HFF, 0, 0, 2, 3, 4, &HFF, 5}, Bytes())
         End Sub
 
         <Fact>
