@@ -69,7 +69,7 @@ Public Class BxSplitContainer2
       Me.Capture = True
       Dim rect As Rectangle = GetSplitterRectangle()
       rect.Location = Me.PointToScreen(rect.Location)
-      _startX = If(Me.Orientation = System.Windows.Forms.Orientation.Vertical, MousePosition.X, MousePosition.Y)
+      _startX = MousePositionOnAxis()
       If (RealtimeResize) Then
         Me.Invalidate()
       End If
@@ -77,6 +77,13 @@ Public Class BxSplitContainer2
       MyBase.OnMouseDown(e)
     End If
   End Sub
+
+  ''' <summary>
+  ''' Screen position of the mouse on the axis the splitter moves along: X when vertical, Y when horizontal.
+  ''' </summary>
+  Private Function MousePositionOnAxis() As Integer
+    Return If(Me.Orientation = System.Windows.Forms.Orientation.Vertical, MousePosition.X, MousePosition.Y)
+  End Function
 
   Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
     MyBase.OnMouseUp(e)
@@ -86,13 +93,9 @@ Public Class BxSplitContainer2
         ' Without RealtimeResize the move is applied once, on release. Example: distance 150,
         ' press at screen X 400, release at 430 gives 180. In horizontal orientation screen Y
         ' is used instead, and never below Panel1MinSize.
-        Dim movedByPixel% = Control.MousePosition.X - _startX
+        Dim movedByPixel% = MousePositionOnAxis() - _startX
 
-        If (Me.Orientation = System.Windows.Forms.Orientation.Vertical) Then
-          Me.SplitterDistance() = Math.Max(Me.Panel1MinSize, SplitterDistance + movedByPixel)
-        Else
-          Me.SplitterDistance() = Math.Max(Me.Panel1MinSize, SplitterDistance + Control.MousePosition.Y - _startX)
-        End If
+        Me.SplitterDistance() = Math.Max(Me.Panel1MinSize, SplitterDistance + movedByPixel)
       Else
         Me.Invalidate()
       End If
@@ -122,15 +125,15 @@ Public Class BxSplitContainer2
         Dim panel2MaxPoint As Point = Me.PointToScreen(New Point(Me.Width - Me.Panel2MinSize - Me.SplitterWidth, Me.Height - Me.Panel2MinSize - Me.SplitterWidth))
         Dim newRect As Rectangle = GetSplitterRectangle()
         newRect.Location = Me.PointToScreen(newRect.Location)
-        Dim movedByPixel% = Control.MousePosition.X - _startX
+        Dim movedByPixel% = MousePositionOnAxis() - _startX
 
 
-        ' _startX + movedByPixel is the current cursor X. It is clamped in screen coordinates
+        ' _startX + movedByPixel is the current cursor X (Y when horizontal). It is clamped in screen coordinates
         ' between both limits.
         If (Me.Orientation = System.Windows.Forms.Orientation.Vertical) Then
           newRect.X = Math.Max(panel1MinPoint.X, Math.Min(panel2MaxPoint.X, _startX + movedByPixel))
         Else
-          newRect.Y = Math.Max(panel1MinPoint.Y, Math.Min(panel2MaxPoint.Y, Control.MousePosition.Y))
+          newRect.Y = Math.Max(panel1MinPoint.Y, Math.Min(panel2MaxPoint.Y, _startX + movedByPixel))
         End If
 
         Dim npt As Point = newRect.Location
