@@ -12,8 +12,8 @@ Namespace Windows.Forms.Cells
 		Public Event ValueChanged As EventHandler(Of FastBinCellValueChangedEventArgs)
 
 		''' <summary>
-		''' Shared by every check box cell. Draw and the Value setter reassign it from this cell's
-		''' value before it is used.
+		''' Shared by every check box cell. Draw reassigns it from this cell's value before it is
+		''' used.
 		''' </summary>
 		Private Shared Renderer As VisualStyleRenderer
 
@@ -98,13 +98,6 @@ Namespace Windows.Forms.Cells
 				' with Nothing as its args, then the row is notified.
 				If mValue <> value Then
 					mValue = value
-					If VisualStyleRenderer.IsSupported Then
-						If mValue Then
-							Renderer = New VisualStyleRenderer (VisualStyleElement.Button.CheckBox.CheckedNormal)
-						Else
-							Renderer = New VisualStyleRenderer (VisualStyleElement.Button.CheckBox.UncheckedNormal)
-						End If
-					End If
 					Draw()
 					RaiseEvent ValueChanged(Me, Nothing)
 					RaiseCellValueChangedEvent()
