@@ -508,11 +508,7 @@ Namespace Windows.Forms
             myDocumentName = documentName
 
             ' Any exception from printing is passed on to the caller.
-            Try
-                printdocument.Print()
-            Catch ex As Exception
-                Throw
-            End Try
+            printdocument.Print()
         End Sub
 #End Region
 

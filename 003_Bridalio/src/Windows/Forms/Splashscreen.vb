@@ -156,11 +156,7 @@ Public Class BxSplashscreen
         ' This switch is shared, so it turns the cross-thread check off for every control in the
         ' process, not only for this form.
         System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
-        Try
-            InitializeComponent()
-        Catch ex As Exception
-            Throw
-        End Try
+        InitializeComponent()
         ' Labels werden nicht automatisch übersetzt, weil die Übersetzungsmethode schon benötigt wird, bevor die Sprache geladen wird.
         ' Daher hier übersetzen.
         StringProvider.RemoveControl(Me.lblProductInfo)
