@@ -47,21 +47,7 @@ Namespace Windows.Forms
       ' an empty array.
       Dim strRepresentation = CStr(num) & New String("0"c, ed.CharsPerWord - 1)
 
-      Select Case hed.BytesPerWord
-        Case 1 : Dim b As Byte
-          If Not Byte.TryParse(strRepresentation, b) Then Return New Byte() {}
-          Return {b}
-        Case 2 : Dim w As UInt16
-          If Not UInt16.TryParse(strRepresentation, w) Then Return New Byte() {}
-          Return StrRepresentationOfNumberToBytes(strRepresentation)
-        Case 4 : Dim up As UInt32
-          If Not UInt32.TryParse(strRepresentation, up) Then Return New Byte() {}
-          Return StrRepresentationOfNumberToBytes(strRepresentation)
-        Case 8 : Dim quad As UInt64
-          If Not UInt64.TryParse(strRepresentation, quad) Then Return New Byte() {}
-          Return StrRepresentationOfNumberToBytes(strRepresentation)
-        Case Else : Throw New NotSupportedException("Unable to create as byte representation for wordlength other than 1,2,4,8 bytes")
-      End Select
+      Return StrRepresentationOfNumberToBytes(strRepresentation)
     End Function
 
 
