@@ -216,21 +216,16 @@ Namespace Windows.Forms
 						If selectionMgr.SelectedSpanOffsetBased.AbsLength > 10485760 Then
 							Dim start = selectionMgr.SelectedSpanOffsetBased.First
 							Dim count = Math.Abs(selectionMgr.SelectedSpanOffsetBased.Length)
-							If targetPosition > start Then
-								' Bytes past the document end are appended first, then the rest
-								' is copied from the end so no source byte is overwritten unread.
-								Dim inside = Math.Min(count, doc.ByteCount - targetPosition)
-								For x = inside To count - 1
-									i(targetPosition + x) = i(start + x)
-								Next
-								For x = inside - 1 To 0 Step -1
-									i(targetPosition + x) = i(start + x)
-								Next
-							Else
-								For x = 0 To count - 1
-									i(targetPosition + x) = i(start + x)
-								Next
-							End If
+							' For a target after the start, bytes past the document end are appended first, then
+							' the rest is copied from the end so no source byte is overwritten unread; a target
+							' before the start copies every byte forwards.
+							Dim inside = If(targetPosition > start, Math.Min(count, doc.ByteCount - targetPosition), 0)
+							For x = inside To count - 1
+								i(targetPosition + x) = i(start + x)
+							Next
+							For x = inside - 1 To 0 Step -1
+								i(targetPosition + x) = i(start + x)
+							Next
 							Dim newadr As Long = Hexeditor.OffsetToAddress(targetPosition)
 							selectionMgr.Select(newadr, Math.Abs(selectionMgr.SelectionLength))
 							Return
