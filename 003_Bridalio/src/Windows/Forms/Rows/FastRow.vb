@@ -658,13 +658,11 @@ Public Class FastRow
       For Each myFastRow As FastRow In Me.SubRows
         myRow.SubRows.Add(CType(myFastRow.Clone, FastRow))
       Next
-      ' Text cells and other cloneable cells are copied; any other cell becomes a new cell of its
+      ' Cloneable cells (the text cells) are copied; any other cell becomes a new cell of its
       ' type with the same check box value or text (an on/off cell's text is its state), so every
       ' cell keeps its column.
       For Each myCell As Cells.AbstractCell In Me.Cells
-        If TypeOf myCell Is Cells.FastTextCell Then
-          myRow.Cells.Add(CType(DirectCast(myCell, Cells.FastTextCell).Clone, Cells.FastTextCell))
-        ElseIf TypeOf myCell Is ICloneable Then
+        If TypeOf myCell Is ICloneable Then
           myRow.Cells.Add(CType(DirectCast(myCell, ICloneable).Clone, Cells.AbstractCell))
         ElseIf TypeOf myCell Is Cells.FastCheckBoxCell Then
           myRow.Cells.Add(DirectCast(myCell, Cells.FastCheckBoxCell).Value, myCell.Readonly)
