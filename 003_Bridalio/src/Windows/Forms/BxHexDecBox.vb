@@ -259,21 +259,29 @@ Public Class BxHexDecBox
         ' moving.
         Select Case e.KeyData
             Case Keys.Up
-                mValue = CLng(Math.Max(Math.Min(CDec(mValue) - 1, mMaxValue), mMinValue))
+                StepValue(-1)
                 e.Handled = True
             Case Keys.Down
-                mValue = CLng(Math.Max(Math.Min(CDec(mValue) + 1, mMaxValue), mMinValue))
+                StepValue(1)
                 e.Handled = True
             Case Keys.PageUp
-                mValue = CLng(Math.Max(Math.Min(CDec(mValue) - 256, mMaxValue), mMinValue))
+                StepValue(-256)
                 e.Handled = True
             Case Keys.PageDown
-                mValue = CLng(Math.Max(Math.Min(CDec(mValue) + 256, mMaxValue), mMinValue))
+                StepValue(256)
                 e.Handled = True
         End Select
 
 
         MyBase.OnKeyDown(e)
+    End Sub
+
+    ''' <summary>
+    ''' Moves the value by delta, held within mMinValue..mMaxValue. The sum is taken in Decimal so
+    ''' that a step past the ends of Long cannot overflow.
+    ''' </summary>
+    Private Sub StepValue(ByVal delta As Integer)
+        mValue = CLng(Math.Max(Math.Min(CDec(mValue) + delta, mMaxValue), mMinValue))
     End Sub
 
     Protected Overrides Sub OnKeyUp(ByVal e As System.Windows.Forms.KeyEventArgs)
