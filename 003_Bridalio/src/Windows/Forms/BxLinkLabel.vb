@@ -34,7 +34,7 @@ Namespace Windows.Forms
 					If myAutoHideUnterline Then
 						' Turning the option on strips the underline at once, so it shows only on
 						' hover. Turning it off leaves the current style as it is.
-						ReplaceOwnFont(Me.Font.Style And Not System.Drawing.FontStyle.Underline)
+						ReplaceOwnFont(Me, mOwnFont, New Font(Me.Font, Me.Font.Style And Not System.Drawing.FontStyle.Underline))
 					End If
 				End If
 			End Set
@@ -105,21 +105,29 @@ Namespace Windows.Forms
 			If AutoHideUnderline Then
 				' The new font keeps the family, size and other style bits such as Bold. Only the
 				' underline bit is set, and it is cleared again on leave.
-				ReplaceOwnFont(Me.Font.Style Or System.Drawing.FontStyle.Underline)
+				ReplaceOwnFont(Me, mOwnFont, New Font(Me.Font, Me.Font.Style Or System.Drawing.FontStyle.Underline))
 			End If
 		End Sub
 
-		Private Sub ReplaceOwnFont(ByVal style As FontStyle)
-			Dim oldFont As Font = mOwnFont
-			mOwnFont = New Font(Me.Font, style)
-			Me.Font = mOwnFont
-			If oldFont IsNot Nothing Then oldFont.Dispose()
+		''' <summary>
+		''' Shows newFont on target and keeps it in ownFont, releasing the font kept there before. A
+		''' font that target does not take over, as one equal to its own, is released instead.
+		''' </summary>
+		Friend Shared Sub ReplaceOwnFont(ByVal target As Control, ByRef ownFont As Font, ByVal newFont As Font)
+			Dim oldFont As Font = ownFont
+			target.Font = newFont
+			If target.Font Is newFont Then
+				ownFont = newFont
+				If oldFont IsNot Nothing Then oldFont.Dispose()
+			Else
+				newFont.Dispose()
+			End If
 		End Sub
 
 		Protected Overrides Sub OnMouseLeave(ByVal e As System.EventArgs)
 			MyBase.OnMouseLeave(e)
 			If AutoHideUnderline Then
-				ReplaceOwnFont(Me.Font.Style And Not System.Drawing.FontStyle.Underline)
+				ReplaceOwnFont(Me, mOwnFont, New Font(Me.Font, Me.Font.Style And Not System.Drawing.FontStyle.Underline))
 			End If
 		End Sub
 #End Region

@@ -169,22 +169,15 @@ Friend Class BxSearchDialogOptions
     End Sub
 
     Private Sub BxLabel1_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles BxLabel1.MouseEnter
-        SetLabelFont(FontStyle.Underline)
+        BxLinkLabel.ReplaceOwnFont(Me.BxLabel1, Me._labelFont, New Font(Me.Font, FontStyle.Underline))
         Me.BxLabel1.ForeColor = Color.Blue
     End Sub
     Private Sub BxLabel1_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles BxLabel1.MouseLeave
-        SetLabelFont(FontStyle.Regular)
+        BxLinkLabel.ReplaceOwnFont(Me.BxLabel1, Me._labelFont, New Font(Me.Font, FontStyle.Regular))
         Me.BxLabel1.ForeColor = SystemColors.ControlText
     End Sub
     Private Sub BxLabel1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles BxLabel1.MouseDown
         Expanded = Not Expanded
-    End Sub
-
-    Private Sub SetLabelFont(ByVal style As FontStyle)
-        Dim oldFont As Font = Me._labelFont
-        Me._labelFont = New Font(Me.Font, style)
-        Me.BxLabel1.Font = Me._labelFont
-        If oldFont IsNot Nothing Then oldFont.Dispose()
     End Sub
 
     Private _expanded As Boolean = True

@@ -33,23 +33,11 @@ Partial Public Class BxWebLabel
 
     Private Sub BxWebLabel_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.MouseEnter
         ' Or and And Not change only the underline bit, so the other style flags are kept.
-        ApplyFontStyle(Font.Style Or FontStyle.Underline)
-    End Sub
-
-    Private Sub ApplyFontStyle(ByVal style As FontStyle)
-        Dim oldFont As Font = myFont
-        Dim newFont As New Font(Font, style)
-        Font = newFont
-        If Font Is newFont Then
-            myFont = newFont
-            If oldFont IsNot Nothing Then oldFont.Dispose()
-        Else
-            newFont.Dispose()
-        End If
+        BxLinkLabel.ReplaceOwnFont(Me, myFont, New Font(Font, Font.Style Or FontStyle.Underline))
     End Sub
 
     Private Sub BxWebLabel_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
-        ApplyFontStyle(Font.Style And Not FontStyle.Underline)
+        BxLinkLabel.ReplaceOwnFont(Me, myFont, New Font(Font, Font.Style And Not FontStyle.Underline))
     End Sub
 End Class
 End Namespace
