@@ -142,7 +142,7 @@ Partial Public Class BxHexDataControl
             ' In this product the variant is first cleared to -1, so the following call always
             ' starts from a cleared state.
             If My.Application.Info.ProductName = "Prog-Production" Then
-                SelectedProgrammer.SetChipVariant(-1, "")
+                SelectedProgrammer.SetChipVariant(BxConst.InvalidChipVariantID, "")
             End If
 
             SelectedProgrammer.SetChipVariant(ChipVariantID, ChipVariantName)
@@ -265,7 +265,7 @@ Partial Public Class BxHexDataControl
         Catch ex As Exception
             ' Clearing the chip variant makes the next run set it again from -1.
             StopButton.Enabled = False
-            If SelectedProgrammer IsNot Nothing Then SelectedProgrammer.SetChipVariant(-1, "")
+            If SelectedProgrammer IsNot Nothing Then SelectedProgrammer.SetChipVariant(BxConst.InvalidChipVariantID, "")
             Windows.Forms.BxMsgBox.ShowDialog(ex.Message)
             Return False
         End Try

@@ -368,7 +368,7 @@ Partial Public Class BxHexDataControl
         Dim saveChipVariantName As String = mChipVariantName
         ' The ID -1 and the name "Update" only last until the next line, which restores the saved
         ' pair.
-        SetChipVariant(-1, "Update")
+        SetChipVariant(BxConst.InvalidChipVariantID, "Update")
         SetChipVariant(saveChipVariantID, saveChipVariantName)
     End Sub
 
