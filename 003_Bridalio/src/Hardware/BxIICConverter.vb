@@ -101,12 +101,12 @@ Public Class BxIICConverter
 
         ' Success is judged only by standard error being empty. Standard output is shown
         ' only on failure.
-        Dim strOutput As String = Hex2BixProcess.StandardError.ReadToEnd
+        Dim strStdErr As String = Hex2BixProcess.StandardError.ReadToEnd
         Dim strStdOut As String = stdOutTask.Result
         Hex2BixProcess.WaitForExit()
 
-        If strOutput <> "" Then
-            MsgBox(strStdOut & System.Environment.NewLine & strOutput)
+        If strStdErr <> "" Then
+            MsgBox(strStdOut & System.Environment.NewLine & strStdErr)
             Return False
         Else
             Return True
