@@ -123,18 +123,18 @@ Namespace Hardware
       'Erwartet 2 byte Argument +Kanal & Speed
       Dim inputbuffer(0) As Byte
       Dim result(ActualChannelCount - 1) As Double
-      Dim cus As Integer = 0
+      Dim channelOffset As Integer = 0
 
       Do
         ' At most 24 channels go in one request; 48 channels take two 27-byte requests.
-        Dim lSingleMessageChannels As Integer = Math.Min(ActualChannelCount - cus, 24)
+        Dim lSingleMessageChannels As Integer = Math.Min(ActualChannelCount - channelOffset, 24)
         Dim outputbuffer(2 + lSingleMessageChannels) As Byte
 
         outputbuffer(0) = &H20 ' CommandBytes.MeasureVoltageDispatch
         outputbuffer(1) = Speed  'Meas Speed
 
         For i = 0 To lSingleMessageChannels - 1
-          outputbuffer(2 + i) = Channels(cus + i)
+          outputbuffer(2 + i) = Channels(channelOffset + i)
         Next
 
         ' Each request is command byte, speed, channel bytes and a trailing &HAA.
@@ -151,11 +151,11 @@ Namespace Hardware
 
         For i = 0 To lSingleMessageChannels - 1
           ' raw / 4096 * 4.096 * 8 equals raw * 0.008 V, so a raw value of 1000 reads as 8.000 V.
-          result(cus + i) = (CInt(inputbuffer((i * 2) + 1)) * 256 + CInt(inputbuffer((i * 2) + 2))) / 4096 * 4.096 * 8
+          result(channelOffset + i) = (CInt(inputbuffer((i * 2) + 1)) * 256 + CInt(inputbuffer((i * 2) + 2))) / 4096 * 4.096 * 8
         Next
 
-        cus += lSingleMessageChannels
-      Loop While cus < ActualChannelCount
+        channelOffset += lSingleMessageChannels
+      Loop While channelOffset < ActualChannelCount
 
       Return result
     End Function
