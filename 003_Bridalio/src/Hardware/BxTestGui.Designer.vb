@@ -28,7 +28,7 @@ Partial Class BxTestGui
     Me.cboMeasurementSpeed = New System.Windows.Forms.ComboBox
     Me.lblMeasurementSpeed = New System.Windows.Forms.Label
     Me.btnSendTest = New Bridalio.Windows.Forms.RibbonStyle.BxRibbonButton
-    Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+    Me.MeasurementTimer = New System.Windows.Forms.Timer(Me.components)
     Me.Label2 = New System.Windows.Forms.Label
     Me.numMeasurementChannel = New System.Windows.Forms.NumericUpDown
     Me.lblDatenString = New System.Windows.Forms.Label
@@ -108,7 +108,7 @@ Partial Class BxTestGui
     Me.btnSendTest.TitleFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold)
     Me.btnSendTest.UseVisualStyleBackColor = True
     '
-    'Timer1
+    'MeasurementTimer
     '
     '
     'Label2
@@ -161,7 +161,7 @@ Partial Class BxTestGui
   Friend WithEvents cboMeasurementSpeed As System.Windows.Forms.ComboBox
   Friend WithEvents lblMeasurementSpeed As System.Windows.Forms.Label
   Friend WithEvents btnSendTest As Bridalio.Windows.Forms.RibbonStyle.BxRibbonButton
-  Friend WithEvents Timer1 As System.Windows.Forms.Timer
+  Friend WithEvents MeasurementTimer As System.Windows.Forms.Timer
   Friend WithEvents Label2 As System.Windows.Forms.Label
   Friend WithEvents numMeasurementChannel As System.Windows.Forms.NumericUpDown
   Friend WithEvents lblDatenString As System.Windows.Forms.Label

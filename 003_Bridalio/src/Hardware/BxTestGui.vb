@@ -32,11 +32,11 @@ Namespace Hardware
         btnSendTest.Text = "Starte Messungen"
       End If
       mMeasuring = Not mMeasuring
-      Timer1.Enabled = mMeasuring
+      MeasurementTimer.Enabled = mMeasuring
     End Sub
 
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+    Private Sub MeasurementTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MeasurementTimer.Tick
 
       Dim channelcount As Integer = 48
 
@@ -47,7 +47,7 @@ Namespace Hardware
 
       ' The timer is off while measuring, so DoEvents cannot start an overlapping tick. If
       ' MeasureValue throws, it stays off.
-      Timer1.Enabled = False
+      MeasurementTimer.Enabled = False
 
       For i = 0 To channelcount - 1
         channelArray(i) = CByte(i)
@@ -62,7 +62,7 @@ Namespace Hardware
 
       lblResult.Text = ausgabestring
       Application.DoEvents()
-      Timer1.Enabled = mMeasuring
+      MeasurementTimer.Enabled = mMeasuring
     End Sub
 
     ''' <summary>
