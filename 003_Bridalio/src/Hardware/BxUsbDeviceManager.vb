@@ -244,16 +244,16 @@ Public Class BxUsbDeviceManager
         ' The report list is emptied and rebuilt from the current collection on every scan.
         Bridalio.Shared.Web.BxReport.ProgrammerList.Clear()
 
-        Dim PazString As String = ""
+        Dim ProgrammerListText As String = ""
         ' die Programmeliste für die Bug-Datei erstellen
         For Each bxp As BXProgrammer In BXProgrammerCollection.Singleton()
-            PazString &= bxp.ToString(Bridalio.Shared.BxLevelOfDetail.Full) & vbCrLf
+            ProgrammerListText &= bxp.ToString(Bridalio.Shared.BxLevelOfDetail.Full) & vbCrLf
 
             Bridalio.Shared.Web.BxReport.ProgrammerList.Add(bxp.DeviceName, bxp.FirmwareVersion, bxp.SerialNumber)
         Next
 
         ' The text is replaced completely on each scan, not appended to.
-        Bridalio.Shared.BxHardwareInfo.ConnectedProgrammerList = PazString
+        Bridalio.Shared.BxHardwareInfo.ConnectedProgrammerList = ProgrammerListText
 
         Cursor.Current = Cursors.Default
     End Function
