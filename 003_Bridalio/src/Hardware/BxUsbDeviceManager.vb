@@ -123,12 +123,12 @@ Public Class BxUsbDeviceManager
     ''' example, "BX32"&amp;"0005" gives the key "BX320005", which is placed before "BX480001".
     ''' </summary>
     Friend Sub AddProgrammerToCollection(ByVal Programmer As BXProgrammer)
-        Dim LLName As String = Programmer.DeviceName & Programmer.SerialNumber
+        Dim NewSortKey As String = Programmer.DeviceName & Programmer.SerialNumber
         Dim Coll As BXProgrammerCollection = BXProgrammerCollection.Singleton
         For i As Integer = 0 To Coll.Count - 1
             Dim p As BxProgrammer = Coll.Item(i)
-            Dim RLName As String = p.DeviceName & p.SerialNumber
-            If LLName < RLName Then
+            Dim ItemSortKey As String = p.DeviceName & p.SerialNumber
+            If NewSortKey < ItemSortKey Then
                 Coll.Insert(i, Programmer)
                 Exit Sub
             End If
