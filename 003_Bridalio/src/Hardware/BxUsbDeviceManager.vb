@@ -381,8 +381,7 @@ Public Class BxUsbDeviceManager
 
     ''' <summary>
     ''' Overwrites the file. The collection is rescanned first so the file lists the devices present
-    ''' right now. Sections are numbered from 0, for example "[BxDevice 0]", "[BxDevice 1]". The
-    ''' local Count hides the Count property here.
+    ''' right now. Sections are numbered from 0, for example "[BxDevice 0]", "[BxDevice 1]".
     ''' </summary>
     Public Sub SaveDeviceInfoFile(ByVal Filename As String)
         Using sw As New System.IO.StreamWriter(Filename)
@@ -392,9 +391,9 @@ Public Class BxUsbDeviceManager
         ' Written after the rescan, so it matches the number of sections that follow.
         sw.WriteLine("Count=" & Coll.Count)
         sw.WriteLine()
-        Dim Count As Integer
+        Dim DeviceNumber As Integer
         For Each bxp As BXProgrammer In Coll
-            sw.WriteLine(String.Format("[BxDevice {0}]", Count))
+            sw.WriteLine(String.Format("[BxDevice {0}]", DeviceNumber))
             sw.WriteLine("Name=" & bxp.DeviceName)
             sw.WriteLine("Serial number=" & bxp.SerialNumber)
             sw.WriteLine("Firmware version=" & bxp.FirmwareVersion)
@@ -405,7 +404,7 @@ Public Class BxUsbDeviceManager
             sw.WriteLine("Device ID=" & bxp.ProgrammerID)
             sw.WriteLine("Device USB channel=" & bxp.UsbChannelNumber)
             sw.WriteLine()
-            Count += 1
+            DeviceNumber += 1
         Next
         sw.Close()
         End Using
