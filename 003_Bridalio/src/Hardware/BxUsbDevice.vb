@@ -563,7 +563,7 @@ Public MustInherit Class BxUsbDevice
         Dim returnData(63) As Byte
         BX48MainMCandFPGAPowerDown()
         UsbConnection.usb_send_bulk(BxUsbPipes.HardwareDataOut, command, command.Length)
-        Dim result As Boolean = False
+        Dim failed As Boolean = False
         Dim count, tempHighestPercent As Integer
         Do
             If UsbConnection.usb_get_bulk(BxUsbPipes.HardwareDataIn, returnData, returnData.Length) = 2 AndAlso returnData(0) = &HE1 Then
@@ -584,14 +584,14 @@ Public MustInherit Class BxUsbDevice
                     Case 90
                         Exit Do
                     Case Else
-                        result = True
+                        failed = True
                         Exit Do
                 End Select
             End If
         Loop
         BX48StartPowerUpSequence()
-        ' result is True on failure, so it is inverted for the return value.
-        Return Not result
+        ' failed is inverted for the return value.
+        Return Not failed
     End Function
 
     ''' <summary>
@@ -609,7 +609,7 @@ Public MustInherit Class BxUsbDevice
         ' processed bytes.
         BxArrayUtil.BitReverser(fileContent)
         Dim tempHighestPercent As Integer
-        Dim result As Boolean
+        Dim failed As Boolean
         Do
             programmData(0) = &HE2
             programmData(1) = CByte((Offset >> 24) And 255)
@@ -623,7 +623,7 @@ Public MustInherit Class BxUsbDevice
             ' Any reply other than exactly &HE2, &H5A stops the loop; power-up still runs and
             ' False is returned.
             If UsbConnection.usb_get_bulk(BxUsbPipes.HardwareDataIn, returnData, returnData.Length) <> 2 OrElse returnData(0) <> &HE2 Or returnData(1) <> &H5A Then
-                result = True
+                failed = True
                 Exit Do
             End If
             If Progressbar IsNot Nothing Then
@@ -638,7 +638,7 @@ Public MustInherit Class BxUsbDevice
             Offset += 32
         Loop Until Offset >= ByteCount
         BX48StartPowerUpSequence()
-        Return Not result
+        Return Not failed
     End Function
 
     Public Function Bx48FpgaConfigurationMemoryRead(Optional ByVal Offset As Integer = 0, Optional ByVal ByteCount As Integer = 524288) As Byte()
