@@ -63,12 +63,9 @@ Public Class BxNandChipControl
 
     Public Property InvalidBlockManagment() As BxInvalidBlockManagement
         Get
-            Dim Result As BxInvalidBlockManagement
             ' Unlike NandSpareAreaUsage, this has no fallback, so an item must be selected before
             ' it is read.
-            Result = CType(DirectCast(cboInvalidBlockManagement.SelectedItem, Bridalio.[Shared].BxIdObject).ID, BxInvalidBlockManagement)
-
-            Return Result
+            Return CType(DirectCast(cboInvalidBlockManagement.SelectedItem, Bridalio.[Shared].BxIdObject).ID, BxInvalidBlockManagement)
         End Get
         Set(ByVal value As BxInvalidBlockManagement)
             For Each o As Object In cboInvalidBlockManagement.Items
