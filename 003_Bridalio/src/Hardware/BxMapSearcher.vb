@@ -732,7 +732,7 @@ Public Class BxMapRemoverWrongManufacturer
 
     Protected Friend Overrides Sub StartAnalyserTool()
         Dim iMapIndex As Integer = 0
-        Dim iBoschProbability, iSiemensProbability, iMaxProbability As Integer
+        Dim iBoschProbability, iSiemensProbability, iUnspecifiedProbability As Integer
         Dim oMapInPosition As BxEngineMap
         For iMapIndex = 0 To mEngineControlData.GetEngineMapCount - 1
             oMapInPosition = mEngineControlData.GetEngineMap(iMapIndex)
@@ -743,7 +743,7 @@ Public Class BxMapRemoverWrongManufacturer
                     iSiemensProbability += oMapInPosition.ProbabilityTotal
                 Case BxEngineControlManufacturer.NotSpecified
                     ' Maps without a recognised manufacturer are summed here.
-                    iMaxProbability += oMapInPosition.ProbabilityTotal
+                    iUnspecifiedProbability += oMapInPosition.ProbabilityTotal
             End Select
         Next
 
@@ -753,9 +753,9 @@ Public Class BxMapRemoverWrongManufacturer
         ' and drops the unspecified maps too. Otherwise nothing is removed. These sums use Integer
         ' arithmetic, which throws OverflowException on overflow unless overflow checks are turned
         ' off.
-        If iBoschProbability > (iSiemensProbability + iMaxProbability) * 10 Then
+        If iBoschProbability > (iSiemensProbability + iUnspecifiedProbability) * 10 Then
             SelectedManufacturerToKeep = BxEngineControlManufacturer.Bosch
-        ElseIf iSiemensProbability > (iBoschProbability + iMaxProbability) * 10 Then
+        ElseIf iSiemensProbability > (iBoschProbability + iUnspecifiedProbability) * 10 Then
             SelectedManufacturerToKeep = BxEngineControlManufacturer.Siemens
         End If
 
