@@ -83,32 +83,32 @@ Namespace Hardware
             ' zeiger steht auf Reihenzähler + checksumme (Reihen+1)
             Dim iCols As Integer = mEngineControlData.GetValue(HeaderStartByteAddress + 1 + iRows + 2)
             If (iCols >= MinCols And iCols <= MaxCols) Then
-              Dim Iii As Integer
+              Dim iAddress As Integer
               If iCols <= 16 Then
                 iCheckSum = 256
-                Iii = HeaderStartByteAddress + 2 + 1 + iRows + iCols
+                iAddress = HeaderStartByteAddress + 2 + 1 + iRows + iCols
                 ' A column block that reaches the end of the data leaves the map unchanged.
-                If Iii >= mEngineControlData.GetDataLength Then Return EngineMap
-                For i = HeaderStartByteAddress + 2 + iRows + 2 To Iii
+                If iAddress >= mEngineControlData.GetDataLength Then Return EngineMap
+                For i = HeaderStartByteAddress + 2 + iRows + 2 To iAddress
                   iCheckSum = iCheckSum - mEngineControlData.GetValue(i)
                 Next
                 ' Map data starts right after the column values, at rows+cols+4.
-                Iii = HeaderStartByteAddress + 1 + iRows + 2 + iCols + 1
+                iAddress = HeaderStartByteAddress + 1 + iRows + 2 + iCols + 1
               Else
                 ' More than 16 columns is treated as a one-column map starting at rows+2.
                 iCols = 1
-                Iii = HeaderStartByteAddress + 1 + iRows + 2 + iCols + 1 - 3
+                iAddress = HeaderStartByteAddress + 1 + iRows + 2 + iCols + 1 - 3
               End If
 
               ' For one-column maps the column sum is not checked.
               If iCheckSum >= 0 Or iCols = 1 Then   ' erster wert muss checksumme sein
                 If EngineMap Is Nothing Then
                   ' A new map takes the map type that is current on the shared data.
-                  EngineMap = New BxEngineMap(mEngineControlData.ActualMapType, Iii, iCols, iRows, "MnM")
+                  EngineMap = New BxEngineMap(mEngineControlData.ActualMapType, iAddress, iCols, iRows, "MnM")
                 Else
                   ' A known map must start exactly where the header implies, otherwise it stays
                   ' unmatched.
-                  If EngineMap.MapStartWordAddress <> Iii Then Return EngineMap
+                  If EngineMap.MapStartWordAddress <> iAddress Then Return EngineMap
                 End If
 
 
