@@ -63,21 +63,21 @@ Partial Public Class BxHexDataControl
     End Sub
 
     Private Sub OpenChipBrowser()
-        Dim b As ChipBrowser = ChipBrowser.GetInstance()
+        Dim Browser As ChipBrowser = ChipBrowser.GetInstance()
         If TestAndRefreshProgrammerSelection() Then
-            b.ShowChipsForProgrammerID = SelectedProgrammer.ProgrammerID
-            b.ShowChipsForProgrammerHardwareVersion = SelectedProgrammer.HardwareVersion
+            Browser.ShowChipsForProgrammerID = SelectedProgrammer.ProgrammerID
+            Browser.ShowChipsForProgrammerHardwareVersion = SelectedProgrammer.HardwareVersion
         Else
             ' Fallback values passed to the browser when no programmer is selected.
-            b.ShowChipsForProgrammerID = -1
-            b.ShowChipsForProgrammerHardwareVersion = "01.00"
+            Browser.ShowChipsForProgrammerID = -1
+            Browser.ShowChipsForProgrammerHardwareVersion = "01.00"
         End If
-        b.UpdateView()
+        Browser.UpdateView()
 
-        If b.ShowDialog() = DialogResult.OK Then
+        If Browser.ShowDialog() = DialogResult.OK Then
             FillComboBoxWithLastUsedChips()
-            SetChipVariant(b.ChipVariantID, b.ManufacturerAndChipName)
-            DisplayChipName(b.ManufacturerAndChipName, True)
+            SetChipVariant(Browser.ChipVariantID, Browser.ManufacturerAndChipName)
+            DisplayChipName(Browser.ManufacturerAndChipName, True)
             RefreshSocketImage()
         End If
     End Sub
