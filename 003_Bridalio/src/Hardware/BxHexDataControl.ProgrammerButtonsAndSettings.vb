@@ -115,10 +115,10 @@ Partial Public Class BxHexDataControl
     End Sub
 
     Private Sub SerialNumbersButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SerialNumbersButton.Click, SerialNumbersButton2.Click
-        Dim b As SerialNumbers = New SerialNumbers()
-        b.ShowSerialNumberSet(mSerialNumberSet)
-        If b.ShowDialog() = DialogResult.OK Then
-            mSerialNumberSet = b.GetSerialNumberSet()
+        Dim SerialNumbersDialog As SerialNumbers = New SerialNumbers()
+        SerialNumbersDialog.ShowSerialNumberSet(mSerialNumberSet)
+        If SerialNumbersDialog.ShowDialog() = DialogResult.OK Then
+            mSerialNumberSet = SerialNumbersDialog.GetSerialNumberSet()
         End If
     End Sub
 
