@@ -671,8 +671,8 @@ Partial Public Class BxHexDataControl
     End Sub
 
     Private Sub DocumentsPanel_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DocumentsPanel.DragDrop
-        Dim s() As String = CType(e.Data.GetData(DataFormats.FileDrop, False), String())
-        For Each File As String In s
+        Dim DroppedFiles() As String = CType(e.Data.GetData(DataFormats.FileDrop, False), String())
+        For Each File As String In DroppedFiles
             ' Each dropped path is opened with format auto-detection.
             OpenFile(File, HexFileFormat.Auto)
         Next
