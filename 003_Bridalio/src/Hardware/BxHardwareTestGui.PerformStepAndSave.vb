@@ -24,20 +24,20 @@ Partial Public Class BxHardwareTestGui
 
             ' Unlisted sockets stay "". Only VPP, VCC and GND states are routed through this
             ' array; logic levels are set later by latch writes.
-            For loop1 As Integer = 0 To 47
-                TestBoardPinState(loop1) = ""
+            For PinIndex As Integer = 0 To 47
+                TestBoardPinState(PinIndex) = ""
             Next
 
             ' The loop is 1-based while PinState is 0-based, hence the -1 on both sides.
-            For loop1 As Integer = 1 To mTestProgrammer.PinCount
-                Select Case HardwareTestStep.PinState(loop1 - 1)
+            For PinNumber As Integer = 1 To mTestProgrammer.PinCount
+                Select Case HardwareTestStep.PinState(PinNumber - 1)
 
                     Case BxHardwareTestPinState.VPP
-                        TestBoardPinState(loop1 - 1 + PinOffset) = "VPP"
+                        TestBoardPinState(PinNumber - 1 + PinOffset) = "VPP"
                     Case BxHardwareTestPinState.VCC
-                        TestBoardPinState(loop1 - 1 + PinOffset) = "VCC"
+                        TestBoardPinState(PinNumber - 1 + PinOffset) = "VCC"
                     Case BxHardwareTestPinState.GND
-                        TestBoardPinState(loop1 - 1 + PinOffset) = "GND"
+                        TestBoardPinState(PinNumber - 1 + PinOffset) = "GND"
                 End Select
             Next
             ' Pin drivers are switched off before new routing and voltages are applied for this
@@ -607,21 +607,21 @@ Partial Public Class BxHardwareTestGui
             Dim TestBoardSockets As Byte() = New Byte(mTestProgrammer.PinCount - 1) {}
             Dim TestBoardPins As Double() = New Double(mTestProgrammer.PinCount - 1) {}
 
-            For loop1 As Integer = 0 To mTestProgrammer.PinCount - 1 Step 1
-                TestBoardSockets(loop1) = CByte(loop1 + PinOffset + 1)
+            For PinIndex As Integer = 0 To mTestProgrammer.PinCount - 1 Step 1
+                TestBoardSockets(PinIndex) = CByte(PinIndex + PinOffset + 1)
             Next
 
             TestBoardPins = BxUsbDeviceManager.Singleton.BXT48.MeasureValue(TestBoardSockets, CByte(5))
 
-            For loop1 As Integer = 0 To mTestProgrammer.PinCount - 1
+            For PinIndex As Integer = 0 To mTestProgrammer.PinCount - 1
                 ' The measured value is stored on the step itself, so a later save writes it out
                 ' with the limits.
-                HardwareTestStep.PinVoltage(loop1).MeasuredValue = TestBoardPins(loop1)
+                HardwareTestStep.PinVoltage(PinIndex).MeasuredValue = TestBoardPins(PinIndex)
                 ' Bounds are inclusive, so a value equal to MinValue or MaxValue passes. There is
                 ' no early exit, so every failing pin is reported, and the reported pin number is
                 ' 1-based on the programmer, not the board socket.
-                If HardwareTestStep.PinVoltage(loop1).MeasuredValue < HardwareTestStep.PinVoltage(loop1).MinValue Or HardwareTestStep.PinVoltage(loop1).MeasuredValue > HardwareTestStep.PinVoltage(loop1).MaxValue Then
-                    txtTestResults.Text &= "Fehler bei '" & HardwareTestStep.TestName & "'! Pin " & CStr(loop1 + 1) & " fehlerhaft!" & Environment.NewLine
+                If HardwareTestStep.PinVoltage(PinIndex).MeasuredValue < HardwareTestStep.PinVoltage(PinIndex).MinValue Or HardwareTestStep.PinVoltage(PinIndex).MeasuredValue > HardwareTestStep.PinVoltage(PinIndex).MaxValue Then
+                    txtTestResults.Text &= "Fehler bei '" & HardwareTestStep.TestName & "'! Pin " & CStr(PinIndex + 1) & " fehlerhaft!" & Environment.NewLine
                     TestOk = False
                 End If
             Next
@@ -658,9 +658,9 @@ Partial Public Class BxHardwareTestGui
             sw.WriteLine(" WaitTimeBeforeMeasurement: " & TestStep.WaitTimeBeforeMeasurement.ToString)
             ' The number of pins written follows the length of PinState, not PinCount. PinVoltage
             ' must be at least as long.
-            For loop1 As Integer = 0 To TestStep.PinState.GetUpperBound(0)
+            For PinIndex As Integer = 0 To TestStep.PinState.GetUpperBound(0)
                 ' Each line has the form " Pin: n, State, Min, Max, Measured", with n 1-based.
-                sw.WriteLine(" Pin: " & CStr(loop1 + 1) & ", " & TestStep.PinState(loop1).ToString & ", " & Replace(TestStep.PinVoltage(loop1).MinValue.ToString, ",", ".") & ", " & Replace(TestStep.PinVoltage(loop1).MaxValue.ToString, ",", ".") & ", " & Replace(TestStep.PinVoltage(loop1).MeasuredValue.ToString, ",", "."))
+                sw.WriteLine(" Pin: " & CStr(PinIndex + 1) & ", " & TestStep.PinState(PinIndex).ToString & ", " & Replace(TestStep.PinVoltage(PinIndex).MinValue.ToString, ",", ".") & ", " & Replace(TestStep.PinVoltage(PinIndex).MaxValue.ToString, ",", ".") & ", " & Replace(TestStep.PinVoltage(PinIndex).MeasuredValue.ToString, ",", "."))
             Next
             LineIndex = LineIndex + 1
         Next
