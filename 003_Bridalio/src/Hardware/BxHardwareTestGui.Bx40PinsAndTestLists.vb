@@ -61,13 +61,13 @@ Namespace Hardware
             ' The drivers are switched off first, so the new masks do not start from the previous
             ' pin state.
             UC_Programmer.SelectedBxProgrammer.DeactivatePinDriver(True)
-            Dim tmpPC As New BxPinConnectionBx3240
-            tmpPC.VPPMaskOn = PinVPPMask
-            tmpPC.VCCMaskOn = PinVCCMask
-            tmpPC.VCCMaskOn2 = PinVCCMask2
+            Dim PinConnection As New BxPinConnectionBx3240
+            PinConnection.VPPMaskOn = PinVPPMask
+            PinConnection.VCCMaskOn = PinVCCMask
+            PinConnection.VCCMaskOn2 = PinVCCMask2
             ' The cast throws if the selected programmer is not a BxProgrammerBX3248. The Catch
             ' below shows that error.
-            CType(UC_Programmer.SelectedBxProgrammer, BxProgrammerBX3248).BX3240PinConnect(0, tmpPC, 8, "Eprom")
+            CType(UC_Programmer.SelectedBxProgrammer, BxProgrammerBX3248).BX3240PinConnect(0, PinConnection, 8, "Eprom")
             ' Voltages are set after the pins are connected and before the VPP driver is enabled.
             BX40SetVoltages()
             ' The VPP driver is only enabled when at least one VPP pin is selected.
