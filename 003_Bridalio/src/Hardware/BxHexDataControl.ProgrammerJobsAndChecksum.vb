@@ -185,9 +185,9 @@ Partial Public Class BxHexDataControl
                         ' The editor's document is removed and a new one is built on the same tab
                         ' page. The assignment at 165 requires mHexEditorLiveReadTarget to be set
                         ' by then.
-                        Dim ntp As TabPage = TryCast(ActiveHexDataDocument.Parent, TabPage)
-                        ntp.Controls.Remove(ActiveHexDataDocument)
-                        NewHexEditor(ntp, True)
+                        Dim DocumentTabPage As TabPage = TryCast(ActiveHexDataDocument.Parent, TabPage)
+                        DocumentTabPage.Controls.Remove(ActiveHexDataDocument)
+                        NewHexEditor(DocumentTabPage, True)
                     Else
                         mHexEditorLiveReadTarget = ActiveHexEditor
                     End If
