@@ -145,14 +145,14 @@ Namespace Hardware
                     End If
 
                     ' The masks are passed as built, with no check against each other.
-                    Dim pinConn1 As New BxPinConnectionBx3240
-                    pinConn1.VPPMaskOn = pinstatus
-                    pinConn1.VCCMaskOn = pinstatusVcc
-                    pinConn1.VCCMaskOn2 = pinstatusVcc2
+                    Dim pinConnection As New BxPinConnectionBx3240
+                    pinConnection.VPPMaskOn = pinstatus
+                    pinConnection.VCCMaskOn = pinstatusVcc
+                    pinConnection.VCCMaskOn2 = pinstatusVcc2
 
                     ' DirectCast requires the selected programmer to be a BxProgrammerBX3248
                     ' instance; any other type raises InvalidCastException here.
-                    DirectCast(UC_Programmer.SelectedBxProgrammer, BxProgrammerBX3248).BX3240PinConnect(0L, pinConn1, 8, "Eprom")
+                    DirectCast(UC_Programmer.SelectedBxProgrammer, BxProgrammerBX3248).BX3240PinConnect(0L, pinConnection, 8, "Eprom")
                     ' Pins are routed first, then the voltages are set, and the VPP driver is
                     ' switched on last.
                     BX32SetVoltages()
