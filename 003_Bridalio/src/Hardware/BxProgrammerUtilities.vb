@@ -159,12 +159,12 @@ Public Class BxProgrammerUtilities
         SqlStr &= "   AND cv.ChipVariantID = " & ChipVariantID
         ' Keeps the returned blocks in ascending start address order.
         SqlStr &= " ORDER BY cb.StartAddress"
-        Dim db As DataTable = mDb.GetDataTable(SqlStr)
+        Dim BlockTable As DataTable = mDb.GetDataTable(SqlStr)
         ' No rows gives Nothing rather than an empty array, so callers must check for it.
-        If db.Rows.Count > 0 Then
-            Dim Blocks(db.Rows.Count - 1) As BxBlock
+        If BlockTable.Rows.Count > 0 Then
+            Dim Blocks(BlockTable.Rows.Count - 1) As BxBlock
             Dim Cnt As Integer = 0
-            For Each Row As DataRow In db.Rows
+            For Each Row As DataRow In BlockTable.Rows
                 ' Setting fields on array elements in place relies on BxBlock being a structure.
                 Blocks(Cnt).BlockName = Row("BlockName").ToString
                 ' A DBNull address throws InvalidCastException.
