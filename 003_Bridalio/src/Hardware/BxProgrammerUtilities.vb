@@ -607,11 +607,11 @@ Public Class BxProgrammerUtilities
 
         ' Handle special chip sockets
         Dim SqlStr As String = "SELECT pc.PositionPin1, pc.PinCount FROM ChipVariant cv, PinConnection pc WHERE cv.ChipVariantID = " & ChipVariantID & " AND cv.PinConnectID = pc.PinConnectID"
-        Dim Dbo As DataTable = mDb.GetDataTable(SqlStr)
-        If Dbo.Rows.Count > 0 Then
+        Dim ResultTable As DataTable = mDb.GetDataTable(SqlStr)
+        If ResultTable.Rows.Count > 0 Then
             ' A positive PositionPin1 adds the special placing note, but only for the BX32P. Only
             ' the first row is used.
-            If CType(Dbo.Rows(0)("PositionPin1"), Integer) > 0 Then
+            If CType(ResultTable.Rows(0)("PositionPin1"), Integer) > 0 Then
                 If GetProgrammerModelFromID(ProgrammerID) = BxDeviceModel.BX32P Then
                     RtStr = Strings.Chip.Common.SpecialChipPlacing
                 End If
@@ -619,12 +619,12 @@ Public Class BxProgrammerUtilities
         End If
 
         SqlStr = "SELECT c.CommentsUser, ps.CommentsUser FROM Chip c, ChipVariant cv, ProgSupport ps WHERE c.ChipID = cv.ChipID AND cv.ChipVariantID = " & ChipVariantID & " AND cv.ChipVariantID = ps.ChipVariantID AND ps.ProgrammerID = " & ProgrammerID
-        Dbo = mDb.GetDataTable(SqlStr)
-        If Not (Dbo.Rows.Count <= 0) Then
-            Dim CommentToShow1 As String = Dbo.Rows(0)("CommentsUser").ToString
+        ResultTable = mDb.GetDataTable(SqlStr)
+        If Not (ResultTable.Rows.Count <= 0) Then
+            Dim CommentToShow1 As String = ResultTable.Rows(0)("CommentsUser").ToString
             ' CommentsUser1 must match the name the data table gives the second selected
             ' CommentsUser column.
-            Dim CommentToShow2 As String = Dbo.Rows(0)("CommentsUser1").ToString
+            Dim CommentToShow2 As String = ResultTable.Rows(0)("CommentsUser1").ToString
             ' Each non-empty comment ends with a line break. The result is an empty string when
             ' nothing applies.
             If CommentToShow1 <> "" Then RtStr &= CommentToShow1 & Environment.NewLine
