@@ -340,7 +340,7 @@ Namespace Hardware
                     DisplayChipName(Strings.Chip.Process.PleaseChooseAChip, False)
                 End If
             Else
-                If LastUsed.LastUsedChips.GetInstance.GetLastUsedID > -1 Then
+                If LastUsed.LastUsedChips.GetInstance.GetLastUsedID > BxConst.InvalidChipVariantID Then
                     SetChipVariant(LastUsed.LastUsedChips.GetInstance.GetLastUsedID, LastUsed.LastUsedChips.GetInstance.GetLastUsedString)
                     DisplayChipName(LastUsed.LastUsedChips.GetInstance.GetLastUsedString, True)
                 Else

@@ -456,7 +456,7 @@ Public Class BxProgrammerSocketMeasurement
                 DisplayChipName(Localizer.StringProvider.Strings.Chip.Process.PleaseChooseAChip)
             End If
         Else
-            If LastUsed.LastUsedChips.GetInstance.GetLastUsedID > -1 Then
+            If LastUsed.LastUsedChips.GetInstance.GetLastUsedID > BxConst.InvalidChipVariantID Then
                 ChipVariantID = (LastUsed.LastUsedChips.GetInstance.GetLastUsedID)
                 DisplayChipName(LastUsed.LastUsedChips.GetInstance.GetLastUsedString)
             Else
