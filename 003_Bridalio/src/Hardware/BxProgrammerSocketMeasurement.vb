@@ -305,9 +305,9 @@ Public Class BxProgrammerSocketMeasurement
         SelectedProgrammer.UsbConnection.usb_get_bulk(BxUsbPipes.ReadDataIn, usb_get_message, 32)
 
         ' Nine channels of two bytes each, high byte first, starting at response byte 2.
-        For ioi As Integer = 0 To 8
-            Dim dblVoltage As Double = ((CType(usb_get_message(2 + (ioi * 2)), Integer) << 8) + usb_get_message(3 + (ioi * 2))) / 1024 * ReferenceVoltage_mV / ProgrammableGainAmplifier
-            Select Case ioi
+        For channel As Integer = 0 To 8
+            Dim dblVoltage As Double = ((CType(usb_get_message(2 + (channel * 2)), Integer) << 8) + usb_get_message(3 + (channel * 2))) / 1024 * ReferenceVoltage_mV / ProgrammableGainAmplifier
+            Select Case channel
                 Case 0
                     dblVoltage = dblVoltage * 1
                     Me.Text = "Channel 1 - GND Shunt: "
@@ -338,7 +338,7 @@ Public Class BxProgrammerSocketMeasurement
                     Me.Text = ""
 
             End Select
-            If ioi = 8 Then
+            If channel = 8 Then
                 Dim temperature As Double = ((dblVoltage - 776) / 2.86)
             End If
         Next
