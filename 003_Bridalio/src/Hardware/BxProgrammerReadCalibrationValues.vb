@@ -13,15 +13,15 @@ Namespace Hardware
                 Throw New ArgumentException("Programmer")
             End If
 
-            Dim Endpoint1(0) As Byte
+            Dim CommandBuffer(0) As Byte
             ' Reply layout: byte 2 is the version, bytes 4 to 6 are single values, bytes 7 to 10
             ' are two 16-bit values, then three 48-byte tables run from byte 11 to 154.
             Dim ReadData(257) As Byte
             Dim CalibrationData(47) As Byte
             Dim OutputString As String
 
-            Endpoint1(0) = 160
-            Programmer.UsbConnection.usb_send_bulk(BxUsbPipes.MethodDataOut, Endpoint1, Endpoint1.Length)
+            CommandBuffer(0) = 160
+            Programmer.UsbConnection.usb_send_bulk(BxUsbPipes.MethodDataOut, CommandBuffer, CommandBuffer.Length)
             Programmer.UsbConnection.usb_get_bulk(BxUsbPipes.ReadDataIn, ReadData, ReadData.Length)
             OutputString = "Internal calibration information: " & Environment.NewLine
             OutputString &= "Calibration version: 1." & CStr(ReadData(2)) & Environment.NewLine
