@@ -51,9 +51,9 @@ Public Class BxLogControl
         Me.SaveButton.Enabled = membersavailable
         Me.ClearButton.Enabled = membersavailable
         ' The counts are copied into the shared statistics instance on every change.
-        Dim ps As Bridalio.Windows.Forms.BxProgExpressStatistics = Bridalio.Windows.Forms.BxProgExpressStatistics.Instance
-        ps.PassedChips = LogView.PassCounter
-        ps.FailedChips = LogView.FailCounter
+        Dim Statistics As Bridalio.Windows.Forms.BxProgExpressStatistics = Bridalio.Windows.Forms.BxProgExpressStatistics.Instance
+        Statistics.PassedChips = LogView.PassCounter
+        Statistics.FailedChips = LogView.FailCounter
     End Sub
 
     Private Sub SaveButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
