@@ -158,16 +158,16 @@ Partial Public Class BxHexDataControl
         SwapBlocksButton.Enabled = isActiveHexeditor
         ' The close buttons depend on how many documents are open, not on isActiveHexeditor, so
         ' they stay usable for the live-read editor too.
-        Dim Data As BxHexDataDocument() = GetAllHexeditorDocuments()
-        Dim noHexeditorsLeft As Boolean = Data.Length <= 0
+        Dim OpenDocuments As BxHexDataDocument() = GetAllHexeditorDocuments()
+        Dim noHexeditorsLeft As Boolean = OpenDocuments.Length <= 0
         CloseButton.Enabled = Not noHexeditorsLeft
         CloseButton2.Enabled = Not noHexeditorsLeft
         PrintBtn.Enabled = Not noHexeditorsLeft
         CloseAllDocumentsButton.Enabled = Not noHexeditorsLeft
         CloseAllDocumentsButton2.Enabled = Not noHexeditorsLeft
         ' Closing all other documents needs at least two open documents.
-        CloseAllOtherDocumentsButton.Enabled = Data.Length > 1
-        CloseAllOtherDocumentsButton2.Enabled = Data.Length > 1
+        CloseAllOtherDocumentsButton.Enabled = OpenDocuments.Length > 1
+        CloseAllOtherDocumentsButton2.Enabled = OpenDocuments.Length > 1
         GotoFirstNotFFButton.Enabled = isActiveHexeditor
         GotoFirstNotFFButton2.Enabled = isActiveHexeditor
         GotoNextNotFFButton.Enabled = isActiveHexeditor
