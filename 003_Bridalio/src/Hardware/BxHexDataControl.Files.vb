@@ -294,8 +294,8 @@ Namespace Hardware
         ''' </summary>
         Private Sub ChooseProgrammer(ByVal sender As Object, ByVal e As System.EventArgs)
             If TypeOf sender Is ToolStripMenuItem Then
-                Dim parent = DirectCast(sender, ToolStripMenuItem)
-                mSelectedProgrammer = TryCast(parent.Tag, BXProgrammer)
+                Dim clickedItem = DirectCast(sender, ToolStripMenuItem)
+                mSelectedProgrammer = TryCast(clickedItem.Tag, BXProgrammer)
             ElseIf TypeOf sender Is BXProgrammer Then
                 mSelectedProgrammer = TryCast(sender, BXProgrammer)
             End If
@@ -362,10 +362,10 @@ Namespace Hardware
         End Sub
 
         Friend Sub OpenFileEvent(ByVal sender As Object, ByVal e As System.EventArgs)
-            Dim parent = TryCast(sender, ToolStripMenuItem)
-            If parent Is Nothing Then Exit Sub
+            Dim clickedItem = TryCast(sender, ToolStripMenuItem)
+            If clickedItem Is Nothing Then Exit Sub
             ' The menu item text is the full file path.
-            OpenFile(parent.Text, mSelectedFileFormat)
+            OpenFile(clickedItem.Text, mSelectedFileFormat)
         End Sub
 
         Friend Sub OpenFile(ByVal FileName As String, ByVal FileFormat As HexFileFormat)
