@@ -303,10 +303,10 @@ Namespace Hardware
             For Each menuItem As ToolStripItem In DevicesButton.DropDownItems
                 ' DropDownItems must hold only ToolStripMenuItems here, because DirectCast throws
                 ' on any other item, such as a separator.
-                Dim tsmi = DirectCast(menuItem, ToolStripMenuItem)
+                Dim deviceItem = DirectCast(menuItem, ToolStripMenuItem)
                 ' Exactly the items whose Tag is the selected programmer get a check mark, and all
                 ' others are unchecked.
-                tsmi.Checked = menuItem.Tag Is SelectedProgrammer
+                deviceItem.Checked = menuItem.Tag Is SelectedProgrammer
             Next
 
             CheckValidOperations()
