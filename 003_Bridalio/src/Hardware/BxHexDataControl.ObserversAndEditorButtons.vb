@@ -280,12 +280,12 @@ Partial Public Class BxHexDataControl
     ''' Returns True when the tab must stay open. That happens only if the user wants to save an
     ''' unnamed document and then cancels the save dialog.
     ''' </summary>
-    Private Function Before_Closing_Hexeditor(ByVal theHexeditor As BxHexDataDocument) As Boolean
+    Private Function Before_Closing_Hexeditor(ByVal theDocument As BxHexDataDocument) As Boolean
 
         Dim cancelClosing As Boolean = False
 
-        If theHexeditor IsNot Nothing Then
-            Dim editor As IEditor = theHexeditor.HexEditor
+        If theDocument IsNot Nothing Then
+            Dim editor As IEditor = theDocument.HexEditor
 
             If editor IsNot Nothing AndAlso editor.IsModified Then
                 Dim message As String = String.Format(StringProvider.Strings.Files.SaveModifications, editor.FileName)
@@ -327,18 +327,18 @@ Partial Public Class BxHexDataControl
 
     Private Sub BeforeClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles myDocumentTabControl.BeforeClosingTab
 
-        Dim theHexeditor As BxHexDataDocument
-        theHexeditor = Me.ActiveHexDataDocument
+        Dim theDocument As BxHexDataDocument
+        theDocument = Me.ActiveHexDataDocument
 
-        If theHexeditor IsNot Nothing Then
+        If theDocument IsNot Nothing Then
             ' The check runs against the active document, not against a tab passed in by the
             ' event.
-            e.Cancel = Me.Before_Closing_Hexeditor(theHexeditor)
+            e.Cancel = Me.Before_Closing_Hexeditor(theDocument)
 
             ' The file watch is removed only once the close is confirmed. A cancelled close keeps
             ' reacting to external changes of the file.
-            If theHexeditor IsNot Nothing And e.Cancel = False Then
-                Bridalio.Windows.Forms.BxFileChangeObserver.RemoveObservedItem(theHexeditor.HexEditor)
+            If theDocument IsNot Nothing And e.Cancel = False Then
+                Bridalio.Windows.Forms.BxFileChangeObserver.RemoveObservedItem(theDocument.HexEditor)
             End If
 
         End If
