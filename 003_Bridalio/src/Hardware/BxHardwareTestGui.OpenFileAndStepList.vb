@@ -109,7 +109,7 @@ Partial Public Class BxHardwareTestGui
         UpdateComboboxes()
     End Sub
 
-    Private Sub btnTestStepCopy_Activate(sender As Object, e As System.EventArgs) Handles CopyButton.Click
+    Private Sub CopyButton_Click(sender As Object, e As System.EventArgs) Handles CopyButton.Click
         If lstTestSteps.SelectedItem IsNot Nothing Then
             ' Änderungen vorher merken; ansonsten gehen diese bei der Kopie verloren
             CheckForModifiedSteps()
@@ -123,7 +123,7 @@ Partial Public Class BxHardwareTestGui
         End If
     End Sub
 
-    Private Sub btnTestStepUp_Activate(sender As Object, e As System.EventArgs) Handles TestUpButton.Click
+    Private Sub TestUpButton_Click(sender As Object, e As System.EventArgs) Handles TestUpButton.Click
         ' As with copying, pending edits are taken over before the step is removed and reinserted.
         CheckForModifiedSteps()
         If lstTestSteps.SelectedItem IsNot Nothing Then
@@ -141,7 +141,7 @@ Partial Public Class BxHardwareTestGui
         End If
     End Sub
 
-    Private Sub btnTestStepDown_Activate(sender As Object, e As System.EventArgs) Handles TestStepDownButton.Click
+    Private Sub TestStepDownButton_Click(sender As Object, e As System.EventArgs) Handles TestStepDownButton.Click
         CheckForModifiedSteps()
         If lstTestSteps.SelectedItem IsNot Nothing Then
             Dim StepIndex As Int32 = lstTestSteps.SelectedIndex

@@ -630,7 +630,7 @@ Partial Public Class BxHardwareTestGui
 
     End Function 'PerformTestStep
 
-    Private Sub btnTestSave_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
+    Private Sub SaveButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
 
         ' Cancelling the dialog leaves mTestFileName empty and writes nothing.
         If String.IsNullOrEmpty(mTestFileName) Then
@@ -677,7 +677,7 @@ Partial Public Class BxHardwareTestGui
     End Sub
 
 
-    Private Sub btnTestOpen_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenButton.Click
+    Private Sub OpenButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenButton.Click
 
     End Sub
 

@@ -78,7 +78,7 @@ Partial Public Class BxHardwareTestGui
 #End Region
 
 #Region "Event Methods - Testdurchlauf"
-    Private Sub btnTestStepPerform_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PerformTestButton.Click
+    Private Sub PerformTestButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PerformTestButton.Click
         Dim TestOK As Boolean
 
         'Sicherheitsabfrage
