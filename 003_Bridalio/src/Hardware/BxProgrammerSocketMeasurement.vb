@@ -80,7 +80,7 @@ Public Class BxProgrammerSocketMeasurement
         End Set
     End Property
 
-    Private Sub btnMeasurePins_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MeasurePinsButton.Click
+    Private Sub MeasurePinsButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MeasurePinsButton.Click
         Dim myPins(47) As Double
         If SelectedProgrammer Is Nothing Then
             MsgBox("Please select a Programmer first...")
@@ -385,7 +385,7 @@ Public Class BxProgrammerSocketMeasurement
 #Region "Choose Chip Methods"
 
 
-    Private Sub btnChipBrowser_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenChipBrowserButton.Click
+    Private Sub OpenChipBrowserButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenChipBrowserButton.Click
 
         Dim myChipBrowser As ChipBrowser = ChipBrowser.GetInstance
         Dim result As DialogResult
