@@ -445,7 +445,7 @@ Partial Public Class BxHexDataControl
     End Sub
 
 
-    Private Sub SelectionStartNumberbox_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles StatusSelectionStartNumberbox.Enter
+    Private Sub StatusSelectionStartNumberbox_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles StatusSelectionStartNumberbox.Enter
         StatusSelectionStartNumberbox.SelectAll()
     End Sub
 

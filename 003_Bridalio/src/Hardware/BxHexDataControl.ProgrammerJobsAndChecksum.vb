@@ -584,7 +584,7 @@ Partial Public Class BxHexDataControl
         End If
     End Sub
 
-    Private Sub SelectionEndNumberbox_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusSelectionEndNumberbox.Enter
+    Private Sub StatusSelectionEndNumberbox_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusSelectionEndNumberbox.Enter
         StatusSelectionEndNumberbox.SelectAll()
     End Sub
 
