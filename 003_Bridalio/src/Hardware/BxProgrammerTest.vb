@@ -9,25 +9,25 @@ Namespace Hardware
 
         Private mPinCount As Integer
         Private mProgrammerSerialNumber As String
-        Private mProgrammerTestSteps2 As Collection(Of BxProgrammerTestStep)
+        Private mProgrammerTestSteps As Collection(Of BxProgrammerTestStep)
 
         Private Sub New()
-            mProgrammerTestSteps2 = New Collection(Of BxProgrammerTestStep)
+            mProgrammerTestSteps = New Collection(Of BxProgrammerTestStep)
         End Sub
 
         Public Sub New(ByVal ProgrammerSerialNumber As String, ByVal PinCount As Integer)
-            mProgrammerTestSteps2 = New Collection(Of BxProgrammerTestStep)
+            mProgrammerTestSteps = New Collection(Of BxProgrammerTestStep)
             Me.mProgrammerSerialNumber = ProgrammerSerialNumber
             Me.mPinCount = PinCount
         End Sub
 
         Public Sub AddTest(ByVal ProgrammerTestStep As BxProgrammerTestStep)
-            mProgrammerTestSteps2.Add(ProgrammerTestStep)
+            mProgrammerTestSteps.Add(ProgrammerTestStep)
         End Sub
 
         Public ReadOnly Property ProgrammerTestSteps() As Collection(Of BxProgrammerTestStep)
             Get
-                Return mProgrammerTestSteps2
+                Return mProgrammerTestSteps
             End Get
         End Property
 
@@ -35,7 +35,7 @@ Namespace Hardware
         ''' Stops at the first step and pin outside its limits. With no steps the result is True.
         ''' </summary>
         Public Function CheckLimits(ByVal TestUncalibratedVoltages As Boolean) As Boolean
-            For Each Step1 As BxProgrammerTestStep In mProgrammerTestSteps2
+            For Each Step1 As BxProgrammerTestStep In mProgrammerTestSteps
                 For i As Integer = 1 To mPinCount
                     If Not Step1.CheckLimits(i, TestUncalibratedVoltages) Then
                         Return False
@@ -53,7 +53,7 @@ Namespace Hardware
             Dim ResultString As String = "ASIC" & ControlChars.Tab & "Test" & ControlChars.Tab
             Dim PinNo As Integer
             Dim Col As Integer
-            For Each Step1 As BxProgrammerTestStep In mProgrammerTestSteps2
+            For Each Step1 As BxProgrammerTestStep In mProgrammerTestSteps
                 ResultString &= Replace(Step1.ProgrammerTestType.ToString(), "_Uncalibrated", "") & " " & CStr(Step1.ExpectedVoltage) & "V" & ControlChars.Tab
             Next Step1
             ResultString &= Environment.NewLine
@@ -83,7 +83,7 @@ Namespace Hardware
 
                     If Pin = PinNo Then
                         ResultString &= ProgrammerSerialNumber & "-" & CStr(Col) & ControlChars.Tab & "Pin " & CStr(Pin) & ControlChars.Tab
-                        For Each Step1 As BxProgrammerTestStep In mProgrammerTestSteps2
+                        For Each Step1 As BxProgrammerTestStep In mProgrammerTestSteps
                             ' Deviation from the expected value: 5.1 V measured against 5.0 V
                             ' gives 2%.
                             ResultString &= System.Math.Round(((Step1.MeasuredVoltage(N) / Step1.ExpectedVoltage) - 1) * 100, 2).ToString() & "%" & ControlChars.Tab
@@ -124,7 +124,7 @@ Namespace Hardware
 
             For PinNumer As Integer = 1 To mPinCount
                 Dim PinFailed As Boolean = False
-                For Each Step1 As BxProgrammerTestStep In mProgrammerTestSteps2
+                For Each Step1 As BxProgrammerTestStep In mProgrammerTestSteps
                     Select Case Step1.ProgrammerTestType
                         ' These types print nothing per pin.
                         Case BxProgrammerTestType.IspSupplyVoltage
