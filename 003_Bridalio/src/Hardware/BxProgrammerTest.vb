@@ -35,13 +35,13 @@ Namespace Hardware
         ''' Stops at the first step and pin outside its limits. With no steps the result is True.
         ''' </summary>
         Public Function CheckLimits(ByVal TestUncalibratedVoltages As Boolean) As Boolean
-            For Each Step1 As BxProgrammerTestStep In mProgrammerTestSteps
+            For Each TestStep As BxProgrammerTestStep In mProgrammerTestSteps
                 For i As Integer = 1 To mPinCount
-                    If Not Step1.CheckLimits(i, TestUncalibratedVoltages) Then
+                    If Not TestStep.CheckLimits(i, TestUncalibratedVoltages) Then
                         Return False
                     End If
                 Next i
-            Next Step1
+            Next TestStep
             Return True
         End Function
 
@@ -53,9 +53,9 @@ Namespace Hardware
             Dim ResultString As String = "ASIC" & ControlChars.Tab & "Test" & ControlChars.Tab
             Dim PinNo As Integer
             Dim Col As Integer
-            For Each Step1 As BxProgrammerTestStep In mProgrammerTestSteps
-                ResultString &= Replace(Step1.ProgrammerTestType.ToString(), "_Uncalibrated", "") & " " & CStr(Step1.ExpectedVoltage) & "V" & ControlChars.Tab
-            Next Step1
+            For Each TestStep As BxProgrammerTestStep In mProgrammerTestSteps
+                ResultString &= Replace(TestStep.ProgrammerTestType.ToString(), "_Uncalibrated", "") & " " & CStr(TestStep.ExpectedVoltage) & "V" & ControlChars.Tab
+            Next TestStep
             ResultString &= Environment.NewLine
 
             For Pin As Integer = 51 To 75
@@ -83,10 +83,10 @@ Namespace Hardware
 
                     If Pin = PinNo Then
                         ResultString &= ProgrammerSerialNumber & "-" & CStr(Col) & ControlChars.Tab & "Pin " & CStr(Pin) & ControlChars.Tab
-                        For Each Step1 As BxProgrammerTestStep In mProgrammerTestSteps
+                        For Each TestStep As BxProgrammerTestStep In mProgrammerTestSteps
                             ' Deviation from the expected value: 5.1 V measured against 5.0 V
                             ' gives 2%.
-                            ResultString &= System.Math.Round(((Step1.MeasuredVoltage(N) / Step1.ExpectedVoltage) - 1) * 100, 2).ToString() & "%" & ControlChars.Tab
+                            ResultString &= System.Math.Round(((TestStep.MeasuredVoltage(N) / TestStep.ExpectedVoltage) - 1) * 100, 2).ToString() & "%" & ControlChars.Tab
                         Next
                         ResultString &= Environment.NewLine
                     End If
@@ -124,8 +124,8 @@ Namespace Hardware
 
             For PinNumer As Integer = 1 To mPinCount
                 Dim PinFailed As Boolean = False
-                For Each Step1 As BxProgrammerTestStep In mProgrammerTestSteps
-                    Select Case Step1.ProgrammerTestType
+                For Each TestStep As BxProgrammerTestStep In mProgrammerTestSteps
+                    Select Case TestStep.ProgrammerTestType
                         ' These types print nothing per pin.
                         Case BxProgrammerTestType.IspSupplyVoltage
                         Case BxProgrammerTestType.ProgrammerCurrent
@@ -140,7 +140,7 @@ Namespace Hardware
                              BxProgrammerTestType.VPP, BxProgrammerTestType.VPP_Uncalibrated
 
                             Dim Status As String
-                            If Step1.CheckLimits(PinNumer, Detailed) Then
+                            If TestStep.CheckLimits(PinNumer, Detailed) Then
                                 Status = "OK"
                             Else
                                 Status = "FAILED"
@@ -154,20 +154,20 @@ Namespace Hardware
                                     Result.AppendLine()
                                     Result.AppendLine("Pin " & PinNumer & ":")
                                 End If
-                                Result.AppendLine(String.Format(StepNotDetailed, " " & Step1.ProgrammerTestType.ToString(), Status, Step1.MeasuredVoltage(PinNumer)))
+                                Result.AppendLine(String.Format(StepNotDetailed, " " & TestStep.ProgrammerTestType.ToString(), Status, TestStep.MeasuredVoltage(PinNumer)))
                             End If
                         ' The 0.00% format multiplies by 100, so an error of 0.0123 prints as
                         ' 1.23%.
                         Case Else
-                            If TestOK = True Or Step1.CheckLimits(PinNumer, Detailed) = False Then
+                            If TestOK = True Or TestStep.CheckLimits(PinNumer, Detailed) = False Then
                                 If PinFailed = False Then
                                     PinFailed = True
                                     Result.AppendLine()
                                     Result.AppendLine("Pin " & PinNumer & ":")
                                 End If
                                 Dim Status As String
-                                Status = " " & Step1.ProgrammerTestType.ToString() & String.Format(" {0:0.0}V", Step1.ExpectedVoltage)
-                                Result.AppendLine(String.Format(StepDetailed, Status, Step1.ErrorInPercent(PinNumer), Step1.MeasuredVoltage(PinNumer)))
+                                Status = " " & TestStep.ProgrammerTestType.ToString() & String.Format(" {0:0.0}V", TestStep.ExpectedVoltage)
+                                Result.AppendLine(String.Format(StepDetailed, Status, TestStep.ErrorInPercent(PinNumer), TestStep.MeasuredVoltage(PinNumer)))
                             End If
                     End Select
                 Next
