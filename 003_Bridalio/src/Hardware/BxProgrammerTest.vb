@@ -123,7 +123,7 @@ Namespace Hardware
             Result.AppendLine(Bridalio.Localizer.StringProvider.WithColon(Localizer.StringProvider.Strings.Common.Date) & Now.Date)
 
             For PinNumer As Integer = 1 To mPinCount
-                Dim PinFailed As Boolean = False
+                Dim PinHeaderWritten As Boolean = False
                 For Each TestStep As BxProgrammerTestStep In mProgrammerTestSteps
                     Select Case TestStep.ProgrammerTestType
                         ' These types print nothing per pin.
@@ -149,8 +149,8 @@ Namespace Hardware
                             If TestOK = True Or Status = "FAILED" Then
                                 ' The pin header is written once, before the first line listed for
                                 ' that pin.
-                                If PinFailed = False Then
-                                    PinFailed = True
+                                If PinHeaderWritten = False Then
+                                    PinHeaderWritten = True
                                     Result.AppendLine()
                                     Result.AppendLine("Pin " & PinNumer & ":")
                                 End If
@@ -160,8 +160,8 @@ Namespace Hardware
                         ' 1.23%.
                         Case Else
                             If TestOK = True Or TestStep.CheckLimits(PinNumer, Detailed) = False Then
-                                If PinFailed = False Then
-                                    PinFailed = True
+                                If PinHeaderWritten = False Then
+                                    PinHeaderWritten = True
                                     Result.AppendLine()
                                     Result.AppendLine("Pin " & PinNumer & ":")
                                 End If
