@@ -133,11 +133,11 @@ Public Class BxHexDataDocument
             ' The bounds start inverted so the first word read sets both of them.
             min = max
             max = 0
-            Dim arr(selectedWordsCount - 1) As ULong
-            HexEditor.Document.ReadWords(startWord, arr, 0, selectedWordsCount, False)
-            For i As Integer = 0 To arr.Length - 1
-                min = Math.Min(min, arr(i))
-                max = Math.Max(max, arr(i))
+            Dim wordValues(selectedWordsCount - 1) As ULong
+            HexEditor.Document.ReadWords(startWord, wordValues, 0, selectedWordsCount, False)
+            For i As Integer = 0 To wordValues.Length - 1
+                min = Math.Min(min, wordValues(i))
+                max = Math.Max(max, wordValues(i))
             Next
         End If
         HexEditor.MinimumBarValue = min
