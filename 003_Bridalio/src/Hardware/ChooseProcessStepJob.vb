@@ -223,7 +223,7 @@ Public Class ChooseProcessStepJob
         If Me.Supported AndAlso Not C_UseInProcess.Checked Then  ' draw a line
             Dim TextWidth As Integer = CInt(Bridalio.Shared.BxDrawing.BxFontUtilities.MeasureStringWidth(Me.B_Process.Text, Me.B_Process))
             Dim leftStart As Integer = Me.B_Process.Image.Size.Width + 4
-            e.Graphics.DrawLine(Pens.Black, CInt(Me.B_Process.Location.X + leftStart), CInt(Me.Height / 2), B_Process.Location.X + leftStart + TextWidth, CInt(Me.Height / 2))
+            e.Graphics.DrawLine(Pens.Black, Me.B_Process.Location.X + leftStart, CInt(Me.Height / 2), B_Process.Location.X + leftStart + TextWidth, CInt(Me.Height / 2))
         End If
 
     End Sub

@@ -850,7 +850,7 @@ Public Class DBAccess
                 Dim UserParam As BxChipMethodParameterUserSpecific
                 For Each UserParam In ChipMethod.UserOptionMethodParameters
                     If UserParam.ParameterNumber = ParameterNumber Then
-                        Value = CInt(UserParam.UserValue).ToString
+                        Value = UserParam.UserValue.ToString
                         Exit For
                     End If
                 Next

@@ -157,8 +157,8 @@ Public Class ProcessControl
 
                 ' Registered only once as a device observer. Notify runs at once so the controls
                 ' pick up the current programmers.
-                If Not BxUsbDeviceManager.Singleton.Observers.Contains(CType(Me, iObserver)) Then
-                    BxUsbDeviceManager.Singleton.Observers.Add(CType(Me, iObserver))
+                If Not BxUsbDeviceManager.Singleton.Observers.Contains(Me) Then
+                    BxUsbDeviceManager.Singleton.Observers.Add(Me)
                 End If
 
                 Me.Notify(Me)
@@ -1717,7 +1717,7 @@ Public Class ProcessControl
                 ' together with Yes. It lasts for this control's life, while a No is asked again
                 ' every time.
                 If Me.myLastOverrideAnswer = DialogResult.None Then
-                    RetResult = BxMsgBox.ShowDialog(StrQuestion, MessageBoxButtons.YesNo, Nothing, MessageBoxDefaultButton.Button1, CType(StringProvider.Strings.Common.DoNotAskAgain, Object), Nothing, Nothing)
+                    RetResult = BxMsgBox.ShowDialog(StrQuestion, MessageBoxButtons.YesNo, Nothing, MessageBoxDefaultButton.Button1, StringProvider.Strings.Common.DoNotAskAgain, Nothing, Nothing)
                     If BxMsgBox.CheckBoxResult Then
                         If RetResult = DialogResult.Yes Then
                             Me.myLastOverrideAnswer = RetResult
