@@ -401,7 +401,7 @@ Friend Class ByteSearcher
             mKey = mArray(0)
 
             If myDocument IsNot Nothing Then
-Label1:
+NextCandidate:
                 ' With case ignored, a first byte in A-Z is also looked for in lowercase, at that
                 ' value plus 32.
                 If Not myOptions.SearchCaseSensitive AndAlso mArray(0) >= &H41 And mArray(0) <= &H5A Then
@@ -481,7 +481,7 @@ Label1:
                             If Not matched Then
                                 ' Too few bytes are left for the whole pattern, so the candidate
                                 ' moves one byte in the search direction and the search resumes at
-                                ' Label1.
+                                ' NextCandidate.
                                 If wordArray.Length - va - 1 < mArray.Length Then
                                     ' not anymore aligned!
                                     If Not myOptions.SearchUp Then
@@ -489,7 +489,7 @@ Label1:
                                     Else
                                         v_offset -= 1
                                     End If
-                                    GoTo Label1
+                                    GoTo NextCandidate
                                 Else
                                     ' Enough bytes remain, so matching restarts at the first
                                     ' pattern byte.
