@@ -600,20 +600,20 @@ Public Class JobLogView
                             Case BxProgrammerJob.ProgramVerify, BxProgrammerJob.ProgramOnly
                                 FastGrid1.BeginUpdate()
                                 For i As Integer = 0 To Programmer.ChipWorkData.HammingProvider.HammingErrorCount() - 1
-                                    Dim hum = Programmer.ChipWorkData.HammingProvider(i)
-                                    Select Case hum.ErrorType
+                                    Dim hammingError = Programmer.ChipWorkData.HammingProvider(i)
+                                    Select Case hammingError.ErrorType
                                         Case BxHammingErrorType.CorrectableOneBitError
-                                            Dim tn As New FastRow(String.Format(Strings.Chip.Errors.FixedBitErrorAt, Hex(hum.ErrorWordAddress)), "details")
+                                            Dim tn As New FastRow(String.Format(Strings.Chip.Errors.FixedBitErrorAt, Hex(hammingError.ErrorWordAddress)), "details")
                                             .tnProcessStep.SubRows.Add(tn)
-                                            Dim sub_tn As New FastRow(String.Format(Strings.Chip.Errors.FixedBitErrorChipValue, Hex(hum.ChipValue)), "")
+                                            Dim sub_tn As New FastRow(String.Format(Strings.Chip.Errors.FixedBitErrorChipValue, Hex(hammingError.ChipValue)), "")
                                             tn.SubRows.Add(sub_tn)
-                                            sub_tn = New FastRow(String.Format(Strings.Chip.Errors.FixedBitErrorCorrectedTo, Hex(hum.CorrectedValue)), "")
+                                            sub_tn = New FastRow(String.Format(Strings.Chip.Errors.FixedBitErrorCorrectedTo, Hex(hammingError.CorrectedValue)), "")
                                             tn.SubRows.Add(sub_tn)
                                         Case BxHammingErrorType.EccByteError
-                                            Dim tn As New FastRow(String.Format(Strings.Chip.Errors.EccErrorAt, Hex(hum.ErrorWordAddress)), "details")
+                                            Dim tn As New FastRow(String.Format(Strings.Chip.Errors.EccErrorAt, Hex(hammingError.ErrorWordAddress)), "details")
                                             .tnProcessStep.SubRows.Add(tn)
                                         Case BxHammingErrorType.UncorrectableError
-                                            Dim tn As New FastRow(String.Format(Strings.Chip.Errors.UncorrectableEccErrorFoundAt, Hex(hum.ErrorWordAddress)), "fail")
+                                            Dim tn As New FastRow(String.Format(Strings.Chip.Errors.UncorrectableEccErrorFoundAt, Hex(hammingError.ErrorWordAddress)), "fail")
                                             .tnProcessStep.SubRows.Add(tn)
                                         Case Else
                                     End Select
@@ -724,9 +724,9 @@ Public Class JobLogView
                         ' calculator. The "Calculating" row is rewritten by
                         ' backgroundWorker_ChecksumCompleted when it finishes.
                         Dim data() As Byte = binDoc.ReadAll()
-                        Dim t As New BxEPT1CRC16BackgroundCalculator(data, aCsRow, cs, crc32)
-                        AddHandler t.Completed, AddressOf backgroundWorker_ChecksumCompleted
-                        t.StartCalculation()
+                        Dim calculator As New BxEPT1CRC16BackgroundCalculator(data, aCsRow, cs, crc32)
+                        AddHandler calculator.Completed, AddressOf backgroundWorker_ChecksumCompleted
+                        calculator.StartCalculation()
                     End If
 
                     aCsRow = New FastRow("CRC-32: " & crc32, "certificate")
@@ -747,14 +747,14 @@ Public Class JobLogView
     ''' Packages without a FastRow target or a text cell are ignored.
     ''' </summary>
     Private Sub backgroundWorker_ChecksumCompleted(ByVal sender As Object, ByVal e As EventArgs)
-        Dim x As BxChecksumPackage = TryCast(e, BxChecksumPackage)
-        If x IsNot Nothing Then
-            If x.Target IsNot Nothing AndAlso TypeOf (x.Target) Is FastRow Then
-                Dim Node As FastRow = TryCast(x.Target, FastRow)
+        Dim checksumPackage As BxChecksumPackage = TryCast(e, BxChecksumPackage)
+        If checksumPackage IsNot Nothing Then
+            If checksumPackage.Target IsNot Nothing AndAlso TypeOf (checksumPackage.Target) Is FastRow Then
+                Dim Node As FastRow = TryCast(checksumPackage.Target, FastRow)
                 If Node IsNot Nothing Then
                     Dim firstCell As FastTextCell = TryCast(Node.Cells(0), FastTextCell)
                     If firstCell IsNot Nothing Then
-                        firstCell.Text = "EPT-1 CRC-16: " & x.ChipEPT1CRC16
+                        firstCell.Text = "EPT-1 CRC-16: " & checksumPackage.ChipEPT1CRC16
                     End If
                 End If
             End If
