@@ -238,11 +238,6 @@ Public Class JobLogView
         If GlobalProgrammerSettings.UpdateLog = False Then Exit Sub
 
         Dim Text As String
-        Dim sub_tn_sub_tn As TreeNode
-        Dim sub_tn As TreeNode
-
-        sub_tn = New TreeNode
-        sub_tn_sub_tn = New TreeNode
 
         Text = Programmer.DeviceName
         Dim grow As New FastRow(Text, "programmer")
@@ -280,18 +275,12 @@ Public Class JobLogView
         If GlobalProgrammerSettings.UpdateLog = False Then Exit Sub
 
         Dim Text As String
-        Dim tn As TreeNode
-        Dim sub_tn_sub_tn As TreeNode
-        Dim sub_tn As TreeNode
         Dim sqlSELECT As String
         Dim myTable As DataTable
         Dim myRow As DataRow
         Dim myChip As FastRow
         Dim myManufacturer As FastRow
         Dim myTechnology As FastRow
-
-        tn = New TreeNode
-        sub_tn_sub_tn = New TreeNode
 
 
         sqlSELECT = _
@@ -409,7 +398,6 @@ Public Class JobLogView
 
         With PLIT
             Dim tn As FastRow = .MainRow
-            Dim tn_subtn As New TreeNode
 
             Dim Text As String
             Dim ImageKey As String
