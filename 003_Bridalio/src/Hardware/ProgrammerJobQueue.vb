@@ -864,12 +864,12 @@ Namespace Hardware
                         Dim ChipMemory As BxChipMemory
                         Dim MethodParameters As Collection(Of BxChipMethodParameterUserSpecific)
 
-                        For i1 As Integer = 0 To mBxProgrammer.ChipWorkData.ChipData.ChipMemories.Count - 1
+                        For memoryIndex As Integer = 0 To mBxProgrammer.ChipWorkData.ChipData.ChipMemories.Count - 1
 
                             If mBxProgrammer.UsesCodeSnippets Then
-                                MethodParameters = mBxProgrammer.ChipWorkData.ChipData.ChipMemories(i1).ReadChipCodeSnippetMethod.UserOptionMethodParameters
+                                MethodParameters = mBxProgrammer.ChipWorkData.ChipData.ChipMemories(memoryIndex).ReadChipCodeSnippetMethod.UserOptionMethodParameters
                             Else
-                                MethodParameters = mBxProgrammer.ChipWorkData.ChipData.ChipMemories(i1).ReadChipMethod.UserOptionMethodParameters
+                                MethodParameters = mBxProgrammer.ChipWorkData.ChipData.ChipMemories(memoryIndex).ReadChipMethod.UserOptionMethodParameters
                             End If
 
                             For Each ReadChipParameter As BxChipMethodParameterUserSpecific In MethodParameters
@@ -878,13 +878,13 @@ Namespace Hardware
                                 ' name. A later program or verify job then uses the values read
                                 ' from the chip.
                                 If ReadChipParameter.ParameterNumber >= 512 Then ' option flags
-                                    ChipMemory = ChipOptionSettingsForReadingOptionFlags.ChipMemories(i1)
-                                    For i2 As Integer = 0 To ChipMemory.ChipMemoryMethods.Count - 1
+                                    ChipMemory = ChipOptionSettingsForReadingOptionFlags.ChipMemories(memoryIndex)
+                                    For methodIndex As Integer = 0 To ChipMemory.ChipMemoryMethods.Count - 1
 
                                         If mBxProgrammer.UsesCodeSnippets Then
-                                            MethodParameters = ChipOptionSettingsForReadingOptionFlags.ChipMemories(i1).ChipCodeSnippetMethods(i2).UserOptionMethodParameters
+                                            MethodParameters = ChipOptionSettingsForReadingOptionFlags.ChipMemories(memoryIndex).ChipCodeSnippetMethods(methodIndex).UserOptionMethodParameters
                                         Else
-                                            MethodParameters = ChipOptionSettingsForReadingOptionFlags.ChipMemories(i1).ChipMemoryMethods(i2).UserOptionMethodParameters
+                                            MethodParameters = ChipOptionSettingsForReadingOptionFlags.ChipMemories(memoryIndex).ChipMemoryMethods(methodIndex).UserOptionMethodParameters
 
                                         End If
 
