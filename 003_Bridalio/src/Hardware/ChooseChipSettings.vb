@@ -44,7 +44,7 @@ Public Class ChooseChipSettings
             If Not (mChipOptionSettings Is Nothing) Then
                 Return mChipOptionSettings.ChipWorkDataSettings.ChipVariantID
             Else
-                Return -1
+                Return BxConst.InvalidChipVariantID
             End If
         End Get
         Set(ByVal value As Integer)

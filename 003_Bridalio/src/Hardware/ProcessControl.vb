@@ -814,7 +814,7 @@ Public Class ProcessControl
 
         End If
 
-        Return -1
+        Return BxConst.InvalidChipVariantID
 
     End Function
 

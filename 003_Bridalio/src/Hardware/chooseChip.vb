@@ -189,7 +189,7 @@ Public Class ChooseChip
                 Return Programmer.ChipVariantId
             Else
                 BxMsgBox.ShowDialog(Strings.Programmer.PleaseChooseAConnectedProgrammer)
-                Return -1
+                Return BxConst.InvalidChipVariantID
             End If
         Finally
             'set default cursor to be sure it was set to wait cursor again
