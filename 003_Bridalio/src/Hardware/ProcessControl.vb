@@ -464,7 +464,7 @@ Public Class ProcessControl
     End Sub
 
 
-    Private Sub ChooseProgramChipControl_SelectionChanged(ByVal sender As Object) Handles ChooseDestinationChipControl.SelectionChanged
+    Private Sub ChooseDestinationChipControl_SelectionChanged(ByVal sender As Object) Handles ChooseDestinationChipControl.SelectionChanged
         Me.ShowValidOperations(True)
         Me.RefreshSocketImage(Me.ChooseDestinationChipControl.Programmer)
 
@@ -474,7 +474,7 @@ Public Class ProcessControl
         End If
     End Sub
 
-    Private Sub ChooseReadChipControl_SelectionChanged(ByVal sender As Object) Handles ChooseSourceChipControl.SelectionChanged
+    Private Sub ChooseSourceChipControl_SelectionChanged(ByVal sender As Object) Handles ChooseSourceChipControl.SelectionChanged
         Me.ShowValidOperations(True)
         Me.RefreshSocketImage(Me.ChooseSourceChipControl.Programmer)
         If Me.ChooseSettingsControl IsNot Nothing Then Me.ChooseSettingsControl.ChipVariantID = Me.ChooseSourceChipControl.ChipVariantID
