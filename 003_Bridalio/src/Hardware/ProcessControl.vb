@@ -860,9 +860,9 @@ Public Class ProcessControl
 
                     ' Every programmer in use must be ready before any queue is prepared. One
                     ' programmer that is not ready aborts the whole start.
-                    For intRtl = 0 To BxUsbDeviceManager.Singleton.Count - 1
+                    For programmerIndex = 0 To BxUsbDeviceManager.Singleton.Count - 1
 
-                        Dim CurrentBxProgrammer As BXProgrammer = BxUsbDeviceManager.Singleton.GetProgrammerFromCollection(intRtl)
+                        Dim CurrentBxProgrammer As BXProgrammer = BxUsbDeviceManager.Singleton.GetProgrammerFromCollection(programmerIndex)
 
                         If CurrentBxProgrammer.ProdControl.UsedInProduction Then
 
@@ -876,9 +876,9 @@ Public Class ProcessControl
 
                     ' Details are prepared for every listed programmer, used or not. Only used
                     ' ones are checked for a valid chip and counted.
-                    For intRtl = 0 To BxUsbDeviceManager.Singleton.Count - 1
+                    For programmerIndex = 0 To BxUsbDeviceManager.Singleton.Count - 1
 
-                        Dim CurrentBxProgrammer As BXProgrammer = BxUsbDeviceManager.Singleton.GetProgrammerFromCollection(intRtl)
+                        Dim CurrentBxProgrammer As BXProgrammer = BxUsbDeviceManager.Singleton.GetProgrammerFromCollection(programmerIndex)
 
 
                         If SendProcessDetailsToJobQueue(CurrentBxProgrammer) = False Then
@@ -1738,9 +1738,9 @@ Public Class ProcessControl
         ' of the destination control.
         If (Me.AppeareanceMode = ProcessControlMode.ProductionMode) And (BxUsbDeviceManager.Singleton.ProductionControlSpecifyChipEnabled = True) Then
 
-            For intRtl As Integer = 0 To BxUsbDeviceManager.Singleton.Count - 1
+            For programmerIndex As Integer = 0 To BxUsbDeviceManager.Singleton.Count - 1
 
-                Dim CurrentBxProgrammer As BXProgrammer = BxUsbDeviceManager.Singleton.GetProgrammerFromCollection(intRtl)
+                Dim CurrentBxProgrammer As BXProgrammer = BxUsbDeviceManager.Singleton.GetProgrammerFromCollection(programmerIndex)
 
                 If CurrentBxProgrammer.ProdControl.ValidateChipSelection = False Then
                     Return False
@@ -1759,9 +1759,9 @@ Public Class ProcessControl
         ' load file control.
         If Me.AppeareanceMode = ProcessControlMode.ProductionMode And BxUsbDeviceManager.Singleton.ProductionControlSpecifyFileEnabled Then
 
-            For intRtl As Integer = 0 To BxUsbDeviceManager.Singleton.Count - 1
+            For programmerIndex As Integer = 0 To BxUsbDeviceManager.Singleton.Count - 1
 
-                Dim CurrentBxProgrammer As BXProgrammer = BxUsbDeviceManager.Singleton.GetProgrammerFromCollection(intRtl)
+                Dim CurrentBxProgrammer As BXProgrammer = BxUsbDeviceManager.Singleton.GetProgrammerFromCollection(programmerIndex)
 
                 If CurrentBxProgrammer.ProdControl.ValidateFileSelection = False Then
                     Return False
@@ -2273,9 +2273,9 @@ Public Class ProcessControl
 
         If Me.AppeareanceMode = ProcessControlMode.ProductionMode Then
 
-            For intRtl As Integer = 0 To BxUsbDeviceManager.Singleton.Count - 1
+            For programmerIndex As Integer = 0 To BxUsbDeviceManager.Singleton.Count - 1
 
-                Dim CurrentBxProgrammer As BXProgrammer = BxUsbDeviceManager.Singleton.GetProgrammerFromCollection(intRtl)
+                Dim CurrentBxProgrammer As BXProgrammer = BxUsbDeviceManager.Singleton.GetProgrammerFromCollection(programmerIndex)
 
                 ' Only the first programmer in use drives the chip and settings controls, which
                 ' production mode always creates.
