@@ -1162,10 +1162,10 @@ Public Class ProcessControl
         End If
 
 
-        Dim TmpObject As ChooseProcessStepJob
-        TmpObject = TryCast(sender, ChooseProcessStepJob)
+        Dim ClickedProcessStepJob As ChooseProcessStepJob
+        ClickedProcessStepJob = TryCast(sender, ChooseProcessStepJob)
 
-        If Me.ValidateJobs(TmpObject.JobType) = False Then
+        If Me.ValidateJobs(ClickedProcessStepJob.JobType) = False Then
             RaiseEvent ProcessFinished(Me, EventArgs.Empty)
             Exit Sub
         End If
@@ -1192,7 +1192,7 @@ Public Class ProcessControl
 
                     Case ProcessControlMode.ChipCopy
 
-                        Select Case TmpObject.JobType
+                        Select Case ClickedProcessStepJob.JobType
 
                             Case BxProcessJob.VerifySourceChipSignature, BxProcessJob.ReadChipDataIntoBuffer, BxProcessJob.VerifySourceChipDataWithBuffer
                                 Me.ChooseProgrammerControl.SelectedBxProgrammer.JobQueue.AddToJobQueue(BxProcessJob.PinConnectionTestSourceChip, Nothing)
@@ -1220,7 +1220,7 @@ Public Class ProcessControl
 
                 Case ProcessControlMode.ChipCopy
 
-                    Select Case TmpObject.JobType
+                    Select Case ClickedProcessStepJob.JobType
 
                         Case BxProcessJob.VerifySourceChipSignature, BxProcessJob.ReadChipDataIntoBuffer, BxProcessJob.VerifySourceChipDataWithBuffer
                             Me.ChooseProgrammerControl.SelectedBxProgrammer.JobQueue.AddToJobQueue(BxProcessJob.IspSupplyVoltageTestSourceChip, Nothing)
@@ -1243,7 +1243,7 @@ Public Class ProcessControl
 
             Case ProcessControlMode.ChipProgramming
 
-                Select Case TmpObject.JobType
+                Select Case ClickedProcessStepJob.JobType
 
                     ' Program and verify work against the buffer, so the file is validated and
                     ' loaded first even when its own row is unticked.
@@ -1260,7 +1260,7 @@ Public Class ProcessControl
                         Me.ChooseProgrammerControl.SelectedBxProgrammer.JobQueue.AddToJobQueue(BxProcessJob.LoadFileIntoBuffer, TryCast(Me.JobPanel.Controls(0), ChooseProcessStepJob).PB_Progress)
 
                 End Select
-                Select Case TmpObject.JobType
+                Select Case ClickedProcessStepJob.JobType
 
                     Case BxProcessJob.ProgramChipDataWithBuffer
                         ' Index 4 is CheckChipIsEmpty in ChipProgramming order: load, signature,
@@ -1274,7 +1274,7 @@ Public Class ProcessControl
 
             Case ProcessControlMode.ChipCopy
 
-                Select Case TmpObject.JobType
+                Select Case ClickedProcessStepJob.JobType
 
                     Case BxProcessJob.VerifySourceChipDataWithBuffer
 
@@ -1289,7 +1289,7 @@ Public Class ProcessControl
                         Me.ChooseProgrammerControl.SelectedBxProgrammer.JobQueue.AddToJobQueue(BxProcessJob.ReadChipDataIntoBuffer, TryCast(Me.JobPanel.Controls(1), ChooseProcessStepJob).PB_Progress)
 
                         Me.ChooseProgrammerControl.SelectedBxProgrammer.JobQueue.AddToJobQueue(BxProcessJob.AskForDestinationChipAtChipCopy, Nothing)
-                        If TmpObject.JobType = BxProcessJob.ProgramChipDataWithBuffer Then
+                        If ClickedProcessStepJob.JobType = BxProcessJob.ProgramChipDataWithBuffer Then
                             ' Index 6 is CheckChipIsEmpty in ChipCopy order: three source rows,
                             ' then signature, unprotect, erase, blank check.
                             If TryCast(Me.JobPanel.Controls(6), ChooseProcessStepJob).Supported AndAlso TryCast(Me.JobPanel.Controls(6), ChooseProcessStepJob).Used Then
@@ -1301,7 +1301,7 @@ Public Class ProcessControl
                 End Select
 
             Case ProcessControlMode.ChipRead
-                Select Case TmpObject.JobType
+                Select Case ClickedProcessStepJob.JobType
 
                     Case BxProcessJob.VerifySourceChipDataWithBuffer, BxProcessJob.SaveBufferToFile, BxProcessJob.ShowBufferInHexEditor
 
@@ -1321,10 +1321,10 @@ Public Class ProcessControl
         ' The mode is switched before queuing, so the button already offers cancel while the queue
         ' runs.
         Me.ButtonModeStart = ButtonModeEnum.CancelAllRunningJobs
-        Me.ChooseProgrammerControl.SelectedBxProgrammer.JobQueue.AddToJobQueue(TmpObject.JobType, TmpObject.PB_Progress)
+        Me.ChooseProgrammerControl.SelectedBxProgrammer.JobQueue.AddToJobQueue(ClickedProcessStepJob.JobType, ClickedProcessStepJob.PB_Progress)
 
         ' A RequestChipWorkData handler may set Cancel, and the queue is then not started.
-        If TmpObject.JobType = BxProcessJob.ProgramChipDataWithBuffer Or TmpObject.JobType = BxProcessJob.VerifyDestinationChipDataWithBuffer Then
+        If ClickedProcessStepJob.JobType = BxProcessJob.ProgramChipDataWithBuffer Or ClickedProcessStepJob.JobType = BxProcessJob.VerifyDestinationChipDataWithBuffer Then
             Dim RequestChipWorkDataEventArgs As New RequestChipWorkDataEventArgs()
 
             RaiseEvent RequestChipWorkData(Me, RequestChipWorkDataEventArgs)
