@@ -447,7 +447,7 @@ Public Class DiffControl
         TimerMove.Enabled = False
     End Sub
 
-    Private Sub Timer_Next_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerMove.Tick
+    Private Sub TimerMove_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerMove.Tick
         ' CInt rounds the step, so the first fast ticks still move by one. For example, 1.1 and
         ' 1.21 both give 1, and 1.1^5 = 1.61 gives 2.
         Dim position As Integer = CInt(MoveStepWidth)
