@@ -369,8 +369,8 @@ Public Class HexEditorFindReplaceForm
             ' Selection length in words, counting one extra byte when the match is misaligned for
             ' the byte order. Two bytes per word, big-endian, offset 5 and text length 3 give
             ' ceil(4 / 2) = 2.
-            Dim iByteCountPerWord = CInt(Math.Ceiling((result.Text.Length + InsertTabOffset) / mHexEditor.BytesPerWord))
-            mHexEditor.SelectionManager.Select(Address, iByteCountPerWord)
+            Dim SelectionWordCount = CInt(Math.Ceiling((result.Text.Length + InsertTabOffset) / mHexEditor.BytesPerWord))
+            mHexEditor.SelectionManager.Select(Address, SelectionWordCount)
             mHexEditor.FocusedEditor.SetCaret(mHexEditor.Caret.Offset)
             mHexEditor.ForceCaretVisibility(BxVerticalAlignment.DontCare)
 
