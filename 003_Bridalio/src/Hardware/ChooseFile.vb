@@ -349,15 +349,15 @@ Public Class ChooseFile
 
 #Region "Trash"
 
-    Private Sub btnAutoIdentify_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseButton.MouseEnter
+    Private Sub BrowseButton_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseButton.MouseEnter
         BxGdiCombobox1.AddObjektState(BxState.Hot)
     End Sub
 
-    Private Sub btnAutoIdentify_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseButton.MouseHover
+    Private Sub BrowseButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseButton.MouseHover
         BxGdiCombobox1.AddObjektState(BxState.Hot)
     End Sub
 
-    Private Sub btnAutoIdentify_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseButton.MouseLeave
+    Private Sub BrowseButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseButton.MouseLeave
         BxGdiCombobox1.RemoveObjectState(BxState.Hot)
     End Sub
 
