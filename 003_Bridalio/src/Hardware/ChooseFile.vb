@@ -567,7 +567,7 @@ Public Class ChooseFile
     ''' or less gives "n/a, ". The number text gets the bit count, len * 8, and any {0} in the
     ''' combined text is filled with the localized byte word.
     ''' </summary>
-    Private Shared Function getStr(ByVal len As Long) As String
+    Private Shared Function GetSizeText(ByVal len As Long) As String
         Dim ret As String
         If len > 0 Then
             ret = String.Format("0-{0:X}h, ", len - 1)
@@ -803,7 +803,7 @@ Public Class ChooseFile
                         StartFileTypeCheck()
                     End If
                     fullname += ControlChars.NewLine
-                    fullname += String.Format("{0} {1}", Localizer.StringProvider.GetStringByID(1818, True), getStr(GetDataFileLength())) & ControlChars.NewLine
+                    fullname += String.Format("{0} {1}", Localizer.StringProvider.GetStringByID(1818, True), GetSizeText(GetDataFileLength())) & ControlChars.NewLine
                     fullname += Localizer.StringProvider.GetStringByID(1819, True) & " " & Me.FileTypeName & ControlChars.NewLine
                     Dim checksumName As String = GetChecksumName(Me.ChecksumAlgorithm)
                     fullname += Localizer.StringProvider.GetStringByID(1285, True) & " " & Me.Checksum & " ( " & checksumName & " )"
