@@ -268,10 +268,10 @@ Public Class ChooseFile
         ' disabled until the completion handler turns it back on in its Finally block.
         If Utitilities.BxOSInfo.IsLinux() Then
             ' A second request while a dialog is still open is ignored.
-            If BxBackgroundWorker1.IsBusy = False Then
+            If LoadDialogBackgroundWorker.IsBusy = False Then
                 Me.Enabled = False
                 Try
-                    BxBackgroundWorker1.RunWorkerAsync()
+                    LoadDialogBackgroundWorker.RunWorkerAsync()
 
                 Catch ex As Exception
                     Me.Enabled = True
@@ -295,9 +295,9 @@ Public Class ChooseFile
 
     Private Sub DoSave()
         If Utitilities.BxOSInfo.IsLinux() Then
-            If BxBackgroundWorker2.IsBusy = False Then
+            If SaveDialogBackgroundWorker.IsBusy = False Then
                 Me.Enabled = False
-                BxBackgroundWorker2.RunWorkerAsync()
+                SaveDialogBackgroundWorker.RunWorkerAsync()
             End If
             Exit Sub
         End If
@@ -873,13 +873,13 @@ Public Class ChooseFile
         Me.myFileTypeName = Localizer.StringProvider.Strings.Files.AnalyzeFile
         ' If a check is already running, no new one starts. Its result is marked valid only if it
         ' belongs to the file that is still selected.
-        If Me.BackgroundWorker1.IsBusy = False Then
+        If Me.FileTypeBackgroundWorker.IsBusy = False Then
             Me.myFileTypeFile = Me.mFileName
-            Me.BackgroundWorker1.RunWorkerAsync(Me.mFileName)
+            Me.FileTypeBackgroundWorker.RunWorkerAsync(Me.mFileName)
         End If
     End Sub
 
-    Private Sub FileTypeBackgroundWorker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+    Private Sub FileTypeBackgroundWorker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles FileTypeBackgroundWorker.DoWork
         Dim _file As String = CType(e.Argument, String)
         Dim fileType As HexFileFormat = BXIO.BxFileFormatDetection.GetHexFileFormat(_file)
         ' When detection gives no definite format, the file is shown as binary.
@@ -907,7 +907,7 @@ Public Class ChooseFile
         e.Result = mFdName
     End Sub
 
-    Private Sub FileTypeBackgroundWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+    Private Sub FileTypeBackgroundWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles FileTypeBackgroundWorker.RunWorkerCompleted
         If e.Error IsNot Nothing Then
             Me.myFileTypeName = "error"
             Me.myFileTypeNameValid = False
@@ -1121,7 +1121,7 @@ Public Class ChooseFile
         Me.Invalidate()
     End Sub
 
-    Private Sub BxBackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BxBackgroundWorker1.DoWork
+    Private Sub LoadDialogBackgroundWorker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles LoadDialogBackgroundWorker.DoWork
         ' The zenity process runs on this worker thread, which checks every 100 ms whether it has
         ' exited. Exit code 0 means a file was chosen.
         Using proc As Process = Process.Start(New ProcessStartInfo("zenity", "--file-selection --title='Prog-Express' --file-filter='All Files | *.*' --file-filter='Binary | *.bin *._51' --file-filter='Intel Hex | *.hex *.ihx' --file-filter='Motorola S-Record | *.mhx *.s19 *.mcd *.gcc *.tcd' ") With {.CreateNoWindow = False, .RedirectStandardError = True, .RedirectStandardOutput = True, .UseShellExecute = False})
@@ -1150,7 +1150,7 @@ Public Class ChooseFile
         Me.SetFileName(Me.FilePath)
     End Sub
 
-    Private Sub BxBackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BxBackgroundWorker1.RunWorkerCompleted
+    Private Sub LoadDialogBackgroundWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles LoadDialogBackgroundWorker.RunWorkerCompleted
         Try
             If e.Error Is Nothing Then
                 Dim strResult As String = e.Result
@@ -1167,7 +1167,7 @@ Public Class ChooseFile
     End Sub
 
 
-    Private Sub BxBackgroundWorker2_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BxBackgroundWorker2.DoWork
+    Private Sub SaveDialogBackgroundWorker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles SaveDialogBackgroundWorker.DoWork
         ' This is the same as the load worker, but with the --save switch.
         Using proc As Process = Process.Start(New ProcessStartInfo("zenity", "--file-selection --save --title='Prog-Express' --file-filter='All Files | *.*' --file-filter='Binary | *.bin *._51' --file-filter='Intel Hex | *.hex *.ihx' --file-filter='Motorola S-Record | *.mhx *.s19 *.mcd *.gcc *.tcd' ") With {.CreateNoWindow = False, .RedirectStandardError = True, .RedirectStandardOutput = True, .UseShellExecute = False})
         While proc.HasExited = False
@@ -1187,7 +1187,7 @@ Public Class ChooseFile
         End Using
     End Sub
 
-    Private Sub BxBackgroundWorker2_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BxBackgroundWorker2.RunWorkerCompleted
+    Private Sub SaveDialogBackgroundWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles SaveDialogBackgroundWorker.RunWorkerCompleted
         Try
             If e.Error Is Nothing Then
                 Dim strResult As String = e.Result

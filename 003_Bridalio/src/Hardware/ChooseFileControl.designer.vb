@@ -38,7 +38,7 @@ Partial Class ChooseFile
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
         Me.CopyChecksumBtn = New Windows.Forms.BxToolStripMenuItem()
         Me.ChecksumBackgroundWorker = New Windows.Forms.BxBackgroundWorker()
-        Me.BackgroundWorker1 = New System.ComponentModel.BackgroundWorker()
+        Me.FileTypeBackgroundWorker = New System.ComponentModel.BackgroundWorker()
         Me.OpenFileContextMenu = New Windows.Forms.BxWindowsFormsContextStrip()
         Me.BrowseBtn = New Windows.Forms.BxToolStripMenuItem()
         Me.OpenInExplorerBtn = New Windows.Forms.BxToolStripMenuItem()
@@ -62,8 +62,8 @@ Partial Class ChooseFile
         Me.BxGdiCombobox1 = New Windows.Forms.BxGdiCombobox()
         Me.ChooseFileMultiFileListCtrl1 = New Bridalio.Hardware.ChooseFileMultiFileListCtrl()
         Me.FileChangeTimer = New System.Windows.Forms.Timer(Me.components)
-        Me.BxBackgroundWorker1 = New Windows.Forms.BxBackgroundWorker()
-        Me.BxBackgroundWorker2 = New Windows.Forms.BxBackgroundWorker()
+        Me.LoadDialogBackgroundWorker = New Windows.Forms.BxBackgroundWorker()
+        Me.SaveDialogBackgroundWorker = New Windows.Forms.BxBackgroundWorker()
         Me.ChecksumContextmenu.SuspendLayout()
         Me.OpenFileContextMenu.SuspendLayout()
         Me.SuspendLayout()
@@ -179,7 +179,7 @@ Partial Class ChooseFile
         'ChecksumBackgroundWorker
         '
         '
-        'BackgroundWorker1
+        'FileTypeBackgroundWorker
         '
         '
         'OpenFileContextMenu
@@ -371,10 +371,10 @@ Partial Class ChooseFile
         '
         Me.FileChangeTimer.Interval = 1000
         '
-        'BxBackgroundWorker1
+        'LoadDialogBackgroundWorker
         '
         '
-        'BxBackgroundWorker2
+        'SaveDialogBackgroundWorker
         '
         '
         'ChooseFile
@@ -405,7 +405,7 @@ Partial Class ChooseFile
     Friend WithEvents CRC32ChecksumBtn As ChooseFileChksumMenuBtn
     Friend WithEvents EPT1ChecksumBtn As ChooseFileChksumMenuBtn
     Friend WithEvents ChecksumBackgroundWorker As Windows.Forms.BxBackgroundWorker
-    Friend WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker
+    Friend WithEvents FileTypeBackgroundWorker As System.ComponentModel.BackgroundWorker
     Friend WithEvents OpenFileContextMenu As Windows.Forms.BxWindowsFormsContextStrip
     Friend WithEvents BrowseBtn As Windows.Forms.BxToolStripMenuItem
     Friend WithEvents OpenInExplorerBtn As Windows.Forms.BxToolStripMenuItem
@@ -429,7 +429,7 @@ Partial Class ChooseFile
     Private WithEvents FileChangeTimer As System.Windows.Forms.Timer
     Friend WithEvents ChooseFileChksumMenuBtn1 As ChooseFileChksumMenuBtn
     Friend WithEvents Sum32ChecksumButton As ChooseFileChksumMenuBtn
-    Friend WithEvents BxBackgroundWorker1 As Windows.Forms.BxBackgroundWorker
-    Friend WithEvents BxBackgroundWorker2 As Windows.Forms.BxBackgroundWorker
+    Friend WithEvents LoadDialogBackgroundWorker As Windows.Forms.BxBackgroundWorker
+    Friend WithEvents SaveDialogBackgroundWorker As Windows.Forms.BxBackgroundWorker
 End Class
 End Namespace
