@@ -885,26 +885,26 @@ Public Class ChooseFile
         ' When detection gives no definite format, the file is shown as binary.
         If fileType = HexFileFormat.Auto OrElse fileType = HexFileFormat.Unknown Then fileType = HexFileFormat.Binary
         ' Formats without an entry below are shown by their enum name.
-        Dim mFdName As String = [Enum].GetName(GetType(HexFileFormat), fileType)
+        Dim typeName As String = [Enum].GetName(GetType(HexFileFormat), fileType)
         Select Case fileType
             Case HexFileFormat.AsciiSpace
-                mFdName = "ASCII Space"
+                typeName = "ASCII Space"
             Case HexFileFormat.Binary
-                mFdName = Localizer.StringProvider.Strings.Files.Extensions.BinaryFile
+                typeName = Localizer.StringProvider.Strings.Files.Extensions.BinaryFile
             Case HexFileFormat.Intel
-                mFdName = "Intel HEX"
+                typeName = "Intel HEX"
             Case HexFileFormat.Jedec
-                mFdName = "Jedec"
+                typeName = "Jedec"
             Case HexFileFormat.Motorola
-                mFdName = "Motorola S-Record ( SREC, S19 )"
+                typeName = "Motorola S-Record ( SREC, S19 )"
             Case HexFileFormat.StraightHex
-                mFdName = "Straight HEX"
+                typeName = "Straight HEX"
             Case HexFileFormat.Tektronix
-                mFdName = "Tektronix"
+                typeName = "Tektronix"
             Case HexFileFormat.TektronixExtended
-                mFdName = "Tektronix Ext."
+                typeName = "Tektronix Ext."
         End Select
-        e.Result = mFdName
+        e.Result = typeName
     End Sub
 
     Private Sub FileTypeBackgroundWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles FileTypeBackgroundWorker.RunWorkerCompleted
