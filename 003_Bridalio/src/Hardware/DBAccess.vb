@@ -70,9 +70,7 @@ Public Class DBAccess
 #Region " GetData Methods"
 
     Public Function GetDataTable(ByVal sql As String) As DataTable
-        Dim Result As DataTable
-        Result = mSqLiteDb.GetDataTable(sql)
-        Return Result
+        Return mSqLiteDb.GetDataTable(sql)
 
     End Function
 
@@ -110,9 +108,7 @@ Public Class DBAccess
 
         If table Is Nothing Then
         Else
-            Dim Row As DataRow
-            Row = table.NewRow()
-            table.Rows.Add(Row)
+            table.Rows.Add(table.NewRow())
         End If
 
     End Sub
