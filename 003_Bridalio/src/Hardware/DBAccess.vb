@@ -490,7 +490,7 @@ Public Class DBAccess
 
     Public Function GetChipVariantIsSupportedByProgrammer(ByVal ChipVariantID As Integer, ByVal ProgrammerID As Integer, ByVal ProgrammerHardwareVersion As String) As Boolean
 
-        Dim sql As String = GetDataString(" SELECT Usable" &
+        Dim UsableValue As String = GetDataString(" SELECT Usable" &
   "   FROM ChipVariant v, Progsupport ps, SupportState ss" &
   "  WHERE v.ChipVariantID = ps.ChipVariantID " &
   "   AND v.ChipVariantID = " & ChipVariantID &
@@ -500,9 +500,9 @@ Public Class DBAccess
         ' With test and debug features on, any Usable value of 1 or more counts; otherwise only
         ' exactly 1 does.
         If GlobalProgrammerSettings.AllowTestAndDebugFeatures Then
-            Return BxValPlus(sql) >= 1
+            Return BxValPlus(UsableValue) >= 1
         Else
-            Return BxValPlus(sql) = 1
+            Return BxValPlus(UsableValue) = 1
         End If
     End Function
 
