@@ -317,7 +317,6 @@ Partial Public Class ChipTreeView
                                   ByVal SqlFilter As String, _
                                   ByVal ParentNodeText As String) As DataTable
 
-        Dim Result As DataTable
         Dim ItemSelect As String
         Dim VisibleSupportStateCondition As String
 
@@ -444,8 +443,7 @@ Partial Public Class ChipTreeView
                 Return Nothing
         End Select
 
-        Result = mDb.GetDataTable(ItemSelect)
-        Return Result
+        Return mDb.GetDataTable(ItemSelect)
     End Function
 
     ''' <summary>
