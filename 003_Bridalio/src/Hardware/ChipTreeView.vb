@@ -229,30 +229,30 @@ Partial Public Class ChipTreeView
         ' walk stops there. Example: expanding chip 42 gives " cl.ManufacturerID <> n AND
         ' cl.ChipID = 42". Extension nodes match no case and are passed over.
         While ChipTreeNode IsNot Nothing
-            Dim ChipTreeItem2 As BxChipTreeItem = TryCast(ChipTreeNode.Tag, BxChipTreeItem)
-            If ChipTreeItem2 IsNot Nothing Then
-                Select Case ChipTreeItem2.ItemType
+            Dim ChipTreeNodeItem As BxChipTreeItem = TryCast(ChipTreeNode.Tag, BxChipTreeItem)
+            If ChipTreeNodeItem IsNot Nothing Then
+                Select Case ChipTreeNodeItem.ItemType
                     Case BxChipTreeItemType.Technology
                         If SqlFilterString <> "" Then
                             SqlFilterString = SqlFilterString & " AND "
                         End If
-                        SqlFilterString = SqlFilterString & " cl.TechnologyID = " & ChipTreeItem2.ItemID
+                        SqlFilterString = SqlFilterString & " cl.TechnologyID = " & ChipTreeNodeItem.ItemID
                     Case BxChipTreeItemType.Manufacturer
                         If SqlFilterString <> "" Then
                             SqlFilterString = SqlFilterString & " AND "
                         End If
-                        SqlFilterString = SqlFilterString & " cl.ManufacturerID = " & ChipTreeItem2.ItemID
+                        SqlFilterString = SqlFilterString & " cl.ManufacturerID = " & ChipTreeNodeItem.ItemID
                     Case BxChipTreeItemType.Chip
                         If SqlFilterString <> "" Then
                             SqlFilterString = SqlFilterString & " AND "
                         End If
-                        SqlFilterString = SqlFilterString & " cl.ChipID = " & ChipTreeItem2.ItemID
+                        SqlFilterString = SqlFilterString & " cl.ChipID = " & ChipTreeNodeItem.ItemID
                         Exit While
                     Case BxChipTreeItemType.ChipVariant
                         If SqlFilterString <> "" Then
                             SqlFilterString = SqlFilterString & " AND "
                         End If
-                        SqlFilterString = SqlFilterString & " cl.ChipVariantID = " & ChipTreeItem2.ItemID
+                        SqlFilterString = SqlFilterString & " cl.ChipVariantID = " & ChipTreeNodeItem.ItemID
                         Exit While
                 End Select
             End If
