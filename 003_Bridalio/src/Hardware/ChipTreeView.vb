@@ -703,7 +703,7 @@ Partial Public Class ChipTreeView
     ''' TextUpdate fires on user edits. Each keystroke turns the filter on and rebuilds the whole
     ''' tree.
     ''' </summary>
-    Private Sub T_Filter_KeyUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles FilterCombobox.TextUpdate
+    Private Sub FilterCombobox_TextUpdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles FilterCombobox.TextUpdate
         FilterButton.Checked = True
         UpdateView()
     End Sub
