@@ -127,7 +127,7 @@ Public Class BxEngineTunerControl
     ''' Runs on the worker thread. The buffer is a snapshot of the whole document, and the analyser
     ''' receives the worker and e so it can report progress and see cancellation.
     ''' </summary>
-    Private Sub backgroundWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles EngineMapSearchWorker.DoWork
+    Private Sub EngineMapSearchWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles EngineMapSearchWorker.DoWork
 
         Try
             Dim Worker = CType(sender, System.ComponentModel.BackgroundWorker)
@@ -170,7 +170,7 @@ Public Class BxEngineTunerControl
         End Try
     End Sub
 
-    Private Sub backgroundWorker_ProgressChanged(ByVal sender As Object, _
+    Private Sub EngineMapSearchWorker_ProgressChanged(ByVal sender As Object, _
         ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles EngineMapSearchWorker.ProgressChanged
         pbrProgress.Value = e.ProgressPercentage
     End Sub
@@ -179,7 +179,7 @@ Public Class BxEngineTunerControl
     ''' Runs on the UI thread. The button is reset first, so a restart below can switch it back to
     ''' the abort state.
     ''' </summary>
-    Private Sub backgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles EngineMapSearchWorker.RunWorkerCompleted
+    Private Sub EngineMapSearchWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles EngineMapSearchWorker.RunWorkerCompleted
         btnSearchEngineMaps.Tag = "start"
         btnSearchEngineMaps.Text = Bridalio.Localizer.StringProvider.Strings.HexEditor.Tuning.StartSearchingEngineMaps
         pbrProgress.Visible = False
