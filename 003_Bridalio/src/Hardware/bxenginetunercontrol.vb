@@ -39,7 +39,7 @@ Public Class BxEngineTunerControl
         End Set
     End Property
 
-    Private ReadOnly Property mActiveHexEditor() As BxHexeditor
+    Private ReadOnly Property ActiveHexEditor() As BxHexeditor
         Get
             If Not mHexEditorTabbedDocumentTag Is Nothing Then
                 Return mHexEditorTabbedDocumentTag.HexEditor
@@ -63,8 +63,8 @@ Public Class BxEngineTunerControl
     End Sub
 
     Private Sub btnChecksumAnalysing_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnChecksumAnalysing.ButtonClicked
-        Dim buffer(CInt(mActiveHexEditor.Document.ByteCount - 1)) As Byte
-        mActiveHexEditor.Document.Read(0, buffer, buffer.Length)
+        Dim buffer(CInt(ActiveHexEditor.Document.ByteCount - 1)) As Byte
+        ActiveHexEditor.Document.Read(0, buffer, buffer.Length)
 
         Dim checksumMatches(buffer.Length) As String
         Dim checksumMatchCount As Integer
@@ -90,7 +90,7 @@ Public Class BxEngineTunerControl
     End Sub
 
     Private Sub StartEngineMapSearch()
-        If Not mActiveHexEditor Is Nothing Then
+        If Not ActiveHexEditor Is Nothing Then
             ' UI anpassen
             btnSearchEngineMaps.Text = Bridalio.Localizer.StringProvider.Strings.HexEditor.Tuning.AbortSearchingEngineMaps
             btnSearchEngineMaps.Tag = "stop"
