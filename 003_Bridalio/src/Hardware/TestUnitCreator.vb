@@ -12,9 +12,9 @@ Public Class TestUnitCreator
         Dim PinConnText As New System.Text.StringBuilder
         Dim ChipCommand As Integer = 0
         Dim NumberOfBytes As Long
-        Dim Buff As Integer
+        Dim Index As Integer
         Dim ReadBlockSize As Integer
-        Dim tempByteArray() As Byte
+        Dim ParameterArray() As Byte
         NumberOfBytes = ChipWorkData.ChipData.TotalByteCount
         Dim PC As New BxPinConnectionBx3240(ChipWorkData, ProgrammerModell, "01.00")
         PinConnText.AppendLine("    MOV       SP,#080h            ; Stackpointer auf 80h")
@@ -53,13 +53,13 @@ Public Class TestUnitCreator
         ' Each step takes three bytes of internal RAM from 232: address high, address low, then
         ' the data low byte. Step 2 starts at 238, and eight steps fill 232 to 255. With zero
         ' steps nothing is emitted.
-        For Buff = 0 To ChipMethod.SequenceSteps - 1
-            PinConnText.AppendLine("    MOV R0, #232+" & Buff * 3)
-            PinConnText.AppendLine("    MOV @R0, #" & Format(Number.GetByteFromInteger(ChipMethod.SequenceAddress(Buff), 1), "X3") & "h")
+        For Index = 0 To ChipMethod.SequenceSteps - 1
+            PinConnText.AppendLine("    MOV R0, #232+" & Index * 3)
+            PinConnText.AppendLine("    MOV @R0, #" & Format(Number.GetByteFromInteger(ChipMethod.SequenceAddress(Index), 1), "X3") & "h")
             PinConnText.AppendLine("    INC R0")
-            PinConnText.AppendLine("    MOV @R0, #" & Format(Number.GetByteFromInteger(ChipMethod.SequenceAddress(Buff), 0), "X3") & "h")
+            PinConnText.AppendLine("    MOV @R0, #" & Format(Number.GetByteFromInteger(ChipMethod.SequenceAddress(Index), 0), "X3") & "h")
             PinConnText.AppendLine("    INC R0")
-            PinConnText.AppendLine("    MOV @R0, #" & Format(Number.GetByteFromInteger(ChipMethod.SequenceData(Buff), 0), "X3") & "h")
+            PinConnText.AppendLine("    MOV @R0, #" & Format(Number.GetByteFromInteger(ChipMethod.SequenceData(Index), 0), "X3") & "h")
             PinConnText.AppendLine()
         Next
         PinConnText.AppendLine(";Methodenparameter")
@@ -73,26 +73,26 @@ Public Class TestUnitCreator
         End If
 
         ' Indices up to 30 are read below, so the array needs at least 31 bytes.
-        tempByteArray = DB.GetChipParameterArray(ChipWorkData, ChipMethod, ChipCommand, NumberOfBytes, ProgrammerModell, BxUsbDeviceUtilities.GetLatestFirmwareVersion(5))
+        ParameterArray = DB.GetChipParameterArray(ChipWorkData, ChipMethod, ChipCommand, NumberOfBytes, ProgrammerModell, BxUsbDeviceUtilities.GetLatestFirmwareVersion(5))
         ' Written as an assembler comment, so the command byte has no effect in the test.
-        PinConnText.AppendLine("    ;MOV CommandByte,	#" & Format(tempByteArray(0), "X3") & "h")
-        PinConnText.AppendLine("    MOV MethodByte,	#" & Format(tempByteArray(1), "X3") & "h")
-        PinConnText.AppendLine("    MOV BitsPerAddress,	#" & Format(tempByteArray(2), "X3") & "h")
-        PinConnText.AppendLine("    MOV BytesPerPageH,	#" & Format(tempByteArray(3), "X3") & "h")
-        PinConnText.AppendLine("    MOV BytesPerPageL,	#" & Format(tempByteArray(4), "X3") & "h")
-        PinConnText.AppendLine("    MOV ChipAddress3,	#" & Format(tempByteArray(5), "X3") & "h")
-        PinConnText.AppendLine("    MOV ChipAddress2,	#" & Format(tempByteArray(6), "X3") & "h")
-        PinConnText.AppendLine("    MOV ChipAddress1,	#" & Format(tempByteArray(7), "X3") & "h")
-        PinConnText.AppendLine("    MOV ChipAddress0,	#" & Format(tempByteArray(8), "X3") & "h")
-        PinConnText.AppendLine("    MOV AddressCount3,	#" & Format(tempByteArray(9), "X3") & "h")
-        PinConnText.AppendLine("    MOV AddressCount2,	#" & Format(tempByteArray(10), "X3") & "h")
-        PinConnText.AppendLine("    MOV AddressCount1,	#" & Format(tempByteArray(11), "X3") & "h")
-        PinConnText.AppendLine("    MOV AddressCount0,	#" & Format(tempByteArray(12), "X3") & "h")
-        For Buff = 0 To 3
-            PinConnText.AppendLine("    MOV BxMethodBitPar" & Buff.ToString & ",	#" & Format(tempByteArray(13 + Buff), "X3") & "h")
+        PinConnText.AppendLine("    ;MOV CommandByte,	#" & Format(ParameterArray(0), "X3") & "h")
+        PinConnText.AppendLine("    MOV MethodByte,	#" & Format(ParameterArray(1), "X3") & "h")
+        PinConnText.AppendLine("    MOV BitsPerAddress,	#" & Format(ParameterArray(2), "X3") & "h")
+        PinConnText.AppendLine("    MOV BytesPerPageH,	#" & Format(ParameterArray(3), "X3") & "h")
+        PinConnText.AppendLine("    MOV BytesPerPageL,	#" & Format(ParameterArray(4), "X3") & "h")
+        PinConnText.AppendLine("    MOV ChipAddress3,	#" & Format(ParameterArray(5), "X3") & "h")
+        PinConnText.AppendLine("    MOV ChipAddress2,	#" & Format(ParameterArray(6), "X3") & "h")
+        PinConnText.AppendLine("    MOV ChipAddress1,	#" & Format(ParameterArray(7), "X3") & "h")
+        PinConnText.AppendLine("    MOV ChipAddress0,	#" & Format(ParameterArray(8), "X3") & "h")
+        PinConnText.AppendLine("    MOV AddressCount3,	#" & Format(ParameterArray(9), "X3") & "h")
+        PinConnText.AppendLine("    MOV AddressCount2,	#" & Format(ParameterArray(10), "X3") & "h")
+        PinConnText.AppendLine("    MOV AddressCount1,	#" & Format(ParameterArray(11), "X3") & "h")
+        PinConnText.AppendLine("    MOV AddressCount0,	#" & Format(ParameterArray(12), "X3") & "h")
+        For Index = 0 To 3
+            PinConnText.AppendLine("    MOV BxMethodBitPar" & Index.ToString & ",	#" & Format(ParameterArray(13 + Index), "X3") & "h")
         Next
-        For Buff = 0 To 13
-            PinConnText.AppendLine("    MOV BxMethodBytePar" & Buff.ToString & ",	#" & Format(tempByteArray(17 + Buff), "X3") & "h")
+        For Index = 0 To 13
+            PinConnText.AppendLine("    MOV BxMethodBytePar" & Index.ToString & ",	#" & Format(ParameterArray(17 + Index), "X3") & "h")
         Next
         PinConnText.AppendLine()
         PinConnText.AppendLine("    INC MaxRetryH")
