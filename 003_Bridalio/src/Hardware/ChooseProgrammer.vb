@@ -228,7 +228,7 @@ Public Class ChooseProgrammer
         Me.RefreshButton.Enabled = Not Lock
     End Sub
 
-    Private Sub btnRefresh_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshButton.ButtonClicked
+    Private Sub RefreshButton_ButtonClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshButton.ButtonClicked
         With BxUsbDeviceManager.Singleton
             .UpdateProgrammerCollection()
             ' Reports only an empty result. A found device reaches the display through the
@@ -240,11 +240,11 @@ Public Class ChooseProgrammer
         End With
     End Sub
 
-    Private Sub btnRefresh_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshButton.MouseEnter
+    Private Sub RefreshButton_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshButton.MouseEnter
         BxGdiCombobox1.AddObjektState(Forms.BxState.Hot)
     End Sub
 
-    Private Sub btnRefresh_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshButton.MouseLeave
+    Private Sub RefreshButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshButton.MouseLeave
         BxGdiCombobox1.RemoveObjectState(Forms.BxState.Hot)
     End Sub
 
