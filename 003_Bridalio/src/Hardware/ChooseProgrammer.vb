@@ -130,8 +130,6 @@ Public Class ChooseProgrammer
     End Sub
 
     Public Sub FillComboBoxWithActiveProgrammers()
-        Dim BxUsbDeviceManager As BxUsbDeviceManager = BxUsbDeviceManager.Singleton
-
         BxGdiCombobox1.ComboboxItems.Clear()
         If BxUsbDeviceManager.Singleton.Count > 0 Then
             Dim Text As String
