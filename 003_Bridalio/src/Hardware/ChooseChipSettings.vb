@@ -292,11 +292,11 @@ Public Class ChooseChipSettings
     ''' btnAdjustOptions sits on top of btnChooseSettings, so hovering it keeps the big button
     ''' highlighted.
     ''' </summary>
-    Private Sub btnAutoIdentify_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAdjustOptions.MouseEnter
+    Private Sub btnAdjustOptions_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAdjustOptions.MouseEnter
         btnChooseSettings.AddObjektState(BxState.Hot)
     End Sub
 
-    Private Sub btnAutoIdentify_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAdjustOptions.MouseLeave
+    Private Sub btnAdjustOptions_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAdjustOptions.MouseLeave
         btnChooseSettings.RemoveObjectState(BxState.Hot)
     End Sub
 
