@@ -206,7 +206,7 @@ Public Class ChooseChipSettings
     ''' btnAdjustOptions starts at x 228 in the 388 px wide control (388 - 228 = 160).
     ''' </summary>
     Private Sub RefreshDisplay()
-        Dim s() As String
+        Dim NonStandardOptions() As String
 
         ' Programmer-specific selection takes priority over any option summary, and the summary
         ' text is blanked.
@@ -224,23 +224,23 @@ Public Class ChooseChipSettings
                 isCodeSnippetsAvailable = mProgrammer.UsesCodeSnippets
             End If
 
-            s = BxChipSettingsUtilities.GetNonStandardOptionsStringArray(ChipOptionsSet, isCodeSnippetsAvailable)
+            NonStandardOptions = BxChipSettingsUtilities.GetNonStandardOptionsStringArray(ChipOptionsSet, isCodeSnippetsAvailable)
 
             ' The list counts as empty when it is Nothing or its first entry equals the localized
             ' no-special-options text, so both must come from the same language.
-            If s Is Nothing OrElse s(0) = StringProvider.Strings.Chip.Options.NoSpecialOptionsUsed Then
+            If NonStandardOptions Is Nothing OrElse NonStandardOptions(0) = StringProvider.Strings.Chip.Options.NoSpecialOptionsUsed Then
                 ' show standard text if no special or not set
                 btnChooseSettings.Text = (StringProvider.Strings.Chip.Options.NoSpecialOptionsUsed)
                 btnChooseSettings.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
                 btnChooseSettings.ForeColor = System.Drawing.SystemColors.ControlDarkDark
             Else
                 ' show non-standard options
-                If s.GetUpperBound(0) >= 0 Then btnChooseSettings.Text = s(0) & Environment.NewLine
+                If NonStandardOptions.GetUpperBound(0) >= 0 Then btnChooseSettings.Text = NonStandardOptions(0) & Environment.NewLine
                 ' Only the first two entries are shown, on two lines; a third or later entry
                 ' collapses into ", ...". For example, options A, B and C show as "A", a line
                 ' break, then "B, ...".
-                If s.GetUpperBound(0) >= 1 Then btnChooseSettings.Text &= s(1)
-                If s.GetUpperBound(0) >= 2 Then btnChooseSettings.Text &= ", ..."
+                If NonStandardOptions.GetUpperBound(0) >= 1 Then btnChooseSettings.Text &= NonStandardOptions(1)
+                If NonStandardOptions.GetUpperBound(0) >= 2 Then btnChooseSettings.Text &= ", ..."
                 btnChooseSettings.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
                 btnChooseSettings.ForeColor = System.Drawing.Color.Firebrick
             End If
