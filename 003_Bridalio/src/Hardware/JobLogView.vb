@@ -198,15 +198,15 @@ Public Class JobLogView
         If PLIT Is Nothing Then Exit Sub
         With PLIT
             If Programmer.ChipWorkData.ChipWorkDataSettings IsNot Nothing Then
-                Dim SA As String() = BxChipSettingsUtilities.GetNonStandardOptionsStringArray(Programmer.ChipWorkData, Programmer.UsesCodeSnippets)
+                Dim NonStandardOptions As String() = BxChipSettingsUtilities.GetNonStandardOptionsStringArray(Programmer.ChipWorkData, Programmer.UsesCodeSnippets)
                 ' A Nothing array or an empty first entry means no nonstandard options. Empty
                 ' entries inside the array are skipped.
-                If SA IsNot Nothing AndAlso SA(0) <> "" Then
+                If NonStandardOptions IsNot Nothing AndAlso NonStandardOptions(0) <> "" Then
                     Dim Text As String = Strings.Chip.Options.ProgrammingOptions
                     Dim tn As New FastRow(Text, "wrench")
                     .MainRow.SubRows.Add(tn)
 
-                    For Each s As String In SA
+                    For Each s As String In NonStandardOptions
                         If s <> "" Then
                             Text = s
                             Dim sub_tn As New FastRow(Text, "wrench")
