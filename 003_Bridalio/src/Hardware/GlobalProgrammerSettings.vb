@@ -232,19 +232,19 @@ Namespace Hardware
             ' so the features stay off.
             Dim fiIntern As New FileInfo(sFileName)
             If fiIntern.Exists Then
-                Dim log As String
+                Dim textLine As String
                 mAllowTestAndDebugFeatures = True
                 Using sr As New StreamReader(fiIntern.FullName)
                     Do Until sr.EndOfStream
-                        log = sr.ReadLine.Trim
+                        textLine = sr.ReadLine.Trim
                         Dim pos As Integer
                         ' Lines are "key: value", split at the first colon, so a value may itself
                         ' contain colons. Lines without a colon and unknown keys are ignored.
-                        pos = log.IndexOf(":")
+                        pos = textLine.IndexOf(":")
                         If pos > -1 Then
                             ' Keys are matched lower-case, so "Version" and "VERSION" both work.
-                            Dim key As String = log.Substring(0, pos).Trim.ToLower
-                            Dim value As String = log.Substring(pos + 1).Trim
+                            Dim key As String = textLine.Substring(0, pos).Trim.ToLower
+                            Dim value As String = textLine.Substring(pos + 1).Trim
                             Select Case key
                                 Case "version"
                                     mFakeAssemblyVersion = value
