@@ -194,20 +194,20 @@ Public Class ChooseProcessSteps
 
     Private Sub StartProcessButton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles StartProcessButton.Paint
         If Me.CopiesVisible Then
-            Dim f As New Font("Tahoma", 8, FontStyle.Regular)
-            Dim s As String = Localizer.StringProvider.Strings.Chip.Common.NumberOfCopies
+            Dim labelFont As New Font("Tahoma", 8, FontStyle.Regular)
+            Dim labelText As String = Localizer.StringProvider.Strings.Chip.Common.NumberOfCopies
             If Me.UseCopySetsLabelInsteadOfCopy Then
-                s = Localizer.StringProvider.Strings.Chip.Common.CopySets
+                labelText = Localizer.StringProvider.Strings.Chip.Common.CopySets
             End If
             ' The width is measured with this control's font, but the text is drawn in Tahoma 8.
-            Dim w As Integer = [Shared].BxDrawing.BxFontUtilities.MeasureStringWidth(s, Me)
-            w = w + 8
+            Dim labelWidth As Integer = [Shared].BxDrawing.BxFontUtilities.MeasureStringWidth(labelText, Me)
+            labelWidth = labelWidth + 8
             ' The label sits right-aligned over the spin box, 20 px above it. For example,
-            ' N_Copies at x 315 and width 60 gives Right 375; with a text width of 70, w is 78 and
-            ' the rectangle is (299, 5, 78, 24).
-            Dim r As New Rectangle(Me.N_Copies.Right - w + 2, Me.N_Copies.Location.Y - 20, w, 24)
-            System.Windows.Forms.TextRenderer.DrawText(e.Graphics, s, f, r, Color.Black, Color.Transparent, TextFormatFlags.Right Or TextFormatFlags.SingleLine Or TextFormatFlags.VerticalCenter)
-            f.Dispose()
+            ' N_Copies at x 315 and width 60 gives Right 375; with a text width of 70, labelWidth is
+            ' 78 and the rectangle is (299, 5, 78, 24).
+            Dim labelBounds As New Rectangle(Me.N_Copies.Right - labelWidth + 2, Me.N_Copies.Location.Y - 20, labelWidth, 24)
+            System.Windows.Forms.TextRenderer.DrawText(e.Graphics, labelText, labelFont, labelBounds, Color.Black, Color.Transparent, TextFormatFlags.Right Or TextFormatFlags.SingleLine Or TextFormatFlags.VerticalCenter)
+            labelFont.Dispose()
         End If
     End Sub
 
