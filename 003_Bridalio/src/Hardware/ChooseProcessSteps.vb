@@ -98,7 +98,7 @@ Public Class ChooseProcessSteps
     End Sub
 
 
-    Private Sub btnStartProcessSteps_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartProcessButton.ButtonClicked
+    Private Sub StartProcessButton_ButtonClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartProcessButton.ButtonClicked
         ' The statistics dialog appears only when starting (Normal mode) with the production
         ' counter on, and it is shown before StartProcess is raised.
         If Windows.Forms.BxProgExpressStatistics.Instance.ProductionCounter AndAlso Mode = ChooseProcessStepsMode.Normal Then
