@@ -133,7 +133,7 @@ Public Class ChipBrowser
         Me.Hide()
     End Sub
 
-    Private Sub Treeview_DoubleClick(ByVal sender As Object) Handles ChipTreeView.DblClick
+    Private Sub ChipTreeView_DblClick(ByVal sender As Object) Handles ChipTreeView.DblClick
         ChipSelected()
     End Sub
 
