@@ -65,7 +65,7 @@ Public Class ChooseSerials
         Me.ShowSerialSettings()
     End Sub
 
-    Private Sub btnAutoIdentify_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AdjustButton.ButtonClicked
+    Private Sub AdjustButton_ButtonClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles AdjustButton.ButtonClicked
         ' Both buttons open the same dialog.
         Me.ShowSerialSettings()
     End Sub
@@ -142,11 +142,11 @@ Public Class ChooseSerials
         End If
     End Sub
 
-    Private Sub btnAutoIdentify_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles AdjustButton.MouseEnter
+    Private Sub AdjustButton_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles AdjustButton.MouseEnter
         ChooseSerialSettingsButton.AddObjektState(Forms.BxState.Hot)
     End Sub
 
-    Private Sub btnAutoIdentify_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles AdjustButton.MouseLeave
+    Private Sub AdjustButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles AdjustButton.MouseLeave
         ChooseSerialSettingsButton.RemoveObjectState(Forms.BxState.Hot)
     End Sub
 
