@@ -42,7 +42,7 @@ Public Class BxBugReportDialog
         End Set
     End Property
 
-    Private Sub BxButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DetailsButton.Click
+    Private Sub DetailsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DetailsButton.Click
         Using dialog As New BxExceptionDetails
             dialog.ChoosenException = myException
             dialog.ShowDialog()
@@ -92,7 +92,7 @@ Public Class BxBugReportDialog
         End Set
     End Property
 
-    Private Sub ListBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles AttachmentsListBox.KeyDown
+    Private Sub AttachmentsListBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles AttachmentsListBox.KeyDown
         If e.KeyCode = Keys.Delete Then
             AttachmentsListBox.Items.Remove(AttachmentsListBox.SelectedItem)
             SubjectTextbox_TextChanged(Me, EventArgs.Empty)
@@ -110,7 +110,7 @@ Public Class BxBugReportDialog
         End Get
     End Property
 
-    Private Sub ListBox1_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles AttachmentsListBox.DoubleClick
+    Private Sub AttachmentsListBox_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles AttachmentsListBox.DoubleClick
         If AttachmentsListBox.SelectedItem IsNot Nothing Then
             Try
                 ' This opens the file in its associated program, and any error is shown instead of
