@@ -923,7 +923,7 @@ Namespace Windows.Forms
                 End Set
             End Property
 
-            Private Sub VScrollBar1_(ByVal sender As Object, ByVal e As System.EventArgs) Handles VScrollBar1.MouseEnter
+            Private Sub VScrollBar1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles VScrollBar1.MouseEnter
                 ' Entering the scroll bar clears the row highlight so no row stays hot.
                 SelectedDropDownIndex = -1
 
