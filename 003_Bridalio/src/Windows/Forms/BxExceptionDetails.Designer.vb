@@ -33,7 +33,7 @@ Partial Class BxExceptionDetails
         Me.TabPage4 = New System.Windows.Forms.TabPage()
         Me.SourceTextBox = New System.Windows.Forms.TextBox()
         Me.InnerExceptionBtn = New Bridalio.Windows.Forms.BxButton()
-        Me.BxButton1 = New Bridalio.Windows.Forms.BxButton()
+        Me.CloseButton = New Bridalio.Windows.Forms.BxButton()
         Me.TabControl1.SuspendLayout()
         Me.TabPage1.SuspendLayout()
         Me.TabPage2.SuspendLayout()
@@ -155,17 +155,17 @@ Partial Class BxExceptionDetails
         Me.InnerExceptionBtn.TextWithColon = False
         Me.InnerExceptionBtn.UseVisualStyleBackColor = True
         '
-        'BxButton1
+        'CloseButton
         '
-        Me.BxButton1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BxButton1.Location = New System.Drawing.Point(356, 345)
-        Me.BxButton1.Name = "BxButton1"
-        Me.BxButton1.Size = New System.Drawing.Size(133, 23)
-        Me.BxButton1.TabIndex = 0
-        Me.BxButton1.Text = "Schließen"
-        Me.BxButton1.TextStringID = 81
-        Me.BxButton1.TextWithColon = False
-        Me.BxButton1.UseVisualStyleBackColor = True
+        Me.CloseButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CloseButton.Location = New System.Drawing.Point(356, 345)
+        Me.CloseButton.Name = "CloseButton"
+        Me.CloseButton.Size = New System.Drawing.Size(133, 23)
+        Me.CloseButton.TabIndex = 0
+        Me.CloseButton.Text = "Schließen"
+        Me.CloseButton.TextStringID = 81
+        Me.CloseButton.TextWithColon = False
+        Me.CloseButton.UseVisualStyleBackColor = True
         '
         'ExceptionDetails
         '
@@ -174,7 +174,7 @@ Partial Class BxExceptionDetails
         Me.ClientSize = New System.Drawing.Size(501, 392)
         Me.Controls.Add(Me.InnerExceptionBtn)
         Me.Controls.Add(Me.TabControl1)
-        Me.Controls.Add(Me.BxButton1)
+        Me.Controls.Add(Me.CloseButton)
         Me.Name = "ExceptionDetails"
         Me.Text = "ExceptionDetails"
         Me.TabControl1.ResumeLayout(False)
@@ -189,7 +189,7 @@ Partial Class BxExceptionDetails
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents BxButton1 As Bridalio.Windows.Forms.BxButton
+    Friend WithEvents CloseButton As Bridalio.Windows.Forms.BxButton
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
     Friend WithEvents MessageTextbox As System.Windows.Forms.TextBox

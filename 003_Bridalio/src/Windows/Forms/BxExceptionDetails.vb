@@ -25,7 +25,7 @@ Public Class BxExceptionDetails
         End Set
     End Property
 
-    Private Sub BxButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BxButton1.Click
+    Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         Me.Close()
     End Sub
 
