@@ -23,46 +23,46 @@ Partial Class BxEditableLabel
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.Label1 = New System.Windows.Forms.Label
-        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.DisplayLabel = New System.Windows.Forms.Label
+        Me.EditTextBox = New System.Windows.Forms.TextBox
         Me.SuspendLayout()
         '
-        'Label1
+        'DisplayLabel
         '
-        Me.Label1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.DisplayLabel.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label1.AutoEllipsis = True
-        Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(0, 3)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(39, 13)
-        Me.Label1.TabIndex = 0
-        Me.Label1.Text = "Label1"
+        Me.DisplayLabel.AutoEllipsis = True
+        Me.DisplayLabel.AutoSize = True
+        Me.DisplayLabel.Location = New System.Drawing.Point(0, 3)
+        Me.DisplayLabel.Name = "DisplayLabel"
+        Me.DisplayLabel.Size = New System.Drawing.Size(39, 13)
+        Me.DisplayLabel.TabIndex = 0
+        Me.DisplayLabel.Text = "Label1"
         '
-        'TextBox1
+        'EditTextBox
         '
-        Me.TextBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.EditTextBox.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox1.Location = New System.Drawing.Point(0, 0)
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(401, 20)
-        Me.TextBox1.TabIndex = 1
-        Me.TextBox1.Visible = False
+        Me.EditTextBox.Location = New System.Drawing.Point(0, 0)
+        Me.EditTextBox.Name = "EditTextBox"
+        Me.EditTextBox.Size = New System.Drawing.Size(401, 20)
+        Me.EditTextBox.TabIndex = 1
+        Me.EditTextBox.Visible = False
         '
         'BxEditableLabel
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.Controls.Add(Me.TextBox1)
-        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.EditTextBox)
+        Me.Controls.Add(Me.DisplayLabel)
         Me.Name = "BxEditableLabel"
         Me.Size = New System.Drawing.Size(401, 25)
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents DisplayLabel As System.Windows.Forms.Label
+    Friend WithEvents EditTextBox As System.Windows.Forms.TextBox
 
 End Class
 End Namespace

@@ -16,10 +16,10 @@ Namespace Windows.Forms
             End Get
         End Property
 
-        Private Sub Label1_SizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label1.SizeChanged
+        Private Sub DisplayLabel_SizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayLabel.SizeChanged
             ' The label's top offset is repeated as a bottom margin. For example, Y 3 and height
             ' 13 give a height of 19.
-            Me.Height = Label1.Height + 2 * Label1.Location.Y
+            Me.Height = DisplayLabel.Height + 2 * DisplayLabel.Location.Y
         End Sub
 
         ''' <summary>
@@ -27,14 +27,14 @@ Namespace Windows.Forms
         ''' </summary>
         Public Shadows Property Text() As String
             Get
-                Return Label1.Text
+                Return DisplayLabel.Text
             End Get
             Set(ByVal value As String)
-                Label1.Text = value
+                DisplayLabel.Text = value
             End Set
         End Property
 
-        Private Sub Label1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label1.DoubleClick
+        Private Sub DisplayLabel_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayLabel.DoubleClick
             BeginEdit()
         End Sub
 
@@ -44,10 +44,10 @@ Namespace Windows.Forms
         ''' </summary>
         Public Sub BeginEdit()
             If Not myEditFlag Then
-                Label1.Visible = False
-                TextBox1.Text = Label1.Text
-                TextBox1.Visible = True
-                TextBox1.Focus()
+                DisplayLabel.Visible = False
+                EditTextBox.Text = DisplayLabel.Text
+                EditTextBox.Visible = True
+                EditTextBox.Focus()
                 myEditFlag = True
             End If
         End Sub
@@ -57,9 +57,9 @@ Namespace Windows.Forms
         ''' </summary>
         Public Sub AcceptChanges()
             If myEditFlag Then
-                Label1.Text = TextBox1.Text
-                TextBox1.Visible = False
-                Label1.Visible = True
+                DisplayLabel.Text = EditTextBox.Text
+                EditTextBox.Visible = False
+                DisplayLabel.Visible = True
                 myEditFlag = False
                 RaiseEvent LabelTextChanged(Me, EventArgs.Empty)
             End If
@@ -68,22 +68,22 @@ Namespace Windows.Forms
         Public Sub CancelEdit()
             If myEditFlag Then
                 myEditFlag = False
-                TextBox1.Visible = False
-                Label1.Visible = True
+                EditTextBox.Visible = False
+                DisplayLabel.Visible = True
             End If
         End Sub
 
         ''' <summary>
         ''' Moving focus away from the box commits the edit.
         ''' </summary>
-        Private Sub TextBox1_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.Leave
+        Private Sub EditTextBox_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditTextBox.Leave
             AcceptChanges()
         End Sub
 
         ''' <summary>
         ''' Enter commits the edit and Escape discards it.
         ''' </summary>
-        Private Sub TextBox1_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyUp
+        Private Sub EditTextBox_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles EditTextBox.KeyUp
             If e.KeyCode = Keys.Enter Then
                 AcceptChanges()
             ElseIf e.KeyCode = Keys.Escape Then
@@ -91,7 +91,7 @@ Namespace Windows.Forms
             End If
         End Sub
 
-        Private Sub Label1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label1.Click
+        Private Sub DisplayLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayLabel.Click
             RaiseEvent LabelClicked(Me, e)
         End Sub
 
@@ -100,7 +100,7 @@ Namespace Windows.Forms
 
             InitializeComponent()
             ' This gives 13 + 2 * 3 = 19, matching the SizeChanged formula.
-            Me.Height = Label1.Height + 2 * Label1.Location.Y
+            Me.Height = DisplayLabel.Height + 2 * DisplayLabel.Location.Y
         End Sub
 
     End Class
