@@ -30,10 +30,10 @@ Partial Class BxBugReportDialog
         Me.AttachmentsListBox = New System.Windows.Forms.ListBox()
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.BxLabel4 = New Bridalio.Windows.Forms.BxLabel()
-        Me.BxLinkLabel1 = New Bridalio.Windows.Forms.BxLinkLabel()
+        Me.AddAttachmentsLinkLabel = New Bridalio.Windows.Forms.BxLinkLabel()
         Me.BxLabel3 = New Bridalio.Windows.Forms.BxLabel()
         Me.BxLabel7 = New Bridalio.Windows.Forms.BxLabel()
-        Me.BxCheckBox1 = New Bridalio.Windows.Forms.BxCheckBox()
+        Me.StoreEmailAddressCheckBox = New Bridalio.Windows.Forms.BxCheckBox()
         Me.BxLabel5 = New Bridalio.Windows.Forms.BxLabel()
         Me.BxLabel6 = New Bridalio.Windows.Forms.BxLabel()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
@@ -100,11 +100,11 @@ Partial Class BxBugReportDialog
         '
         Me.Panel1.Controls.Add(Me.BxLabel4)
         Me.Panel1.Controls.Add(Me.AttachmentsListBox)
-        Me.Panel1.Controls.Add(Me.BxLinkLabel1)
+        Me.Panel1.Controls.Add(Me.AddAttachmentsLinkLabel)
         Me.Panel1.Controls.Add(Me.BxLabel3)
         Me.Panel1.Controls.Add(Me.BxLabel7)
         Me.Panel1.Controls.Add(Me.ReplyAddressTextbox)
-        Me.Panel1.Controls.Add(Me.BxCheckBox1)
+        Me.Panel1.Controls.Add(Me.StoreEmailAddressCheckBox)
         Me.Panel1.Controls.Add(Me.BodyTextBox)
         Me.Panel1.Controls.Add(Me.BxLabel5)
         Me.Panel1.Controls.Add(Me.SubjectTextbox)
@@ -130,20 +130,20 @@ Partial Class BxBugReportDialog
         Me.BxLabel4.Text = "Informationen"
         Me.BxLabel4.TextStringID = 256
         '
-        'BxLinkLabel1
+        'AddAttachmentsLinkLabel
         '
-        Me.BxLinkLabel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BxLinkLabel1.AutoHideUnderline = False
-        Me.BxLinkLabel1.LinkColor = System.Drawing.Color.RoyalBlue
-        Me.BxLinkLabel1.Location = New System.Drawing.Point(386, 244)
-        Me.BxLinkLabel1.Name = "BxLinkLabel1"
-        Me.BxLinkLabel1.Size = New System.Drawing.Size(98, 13)
-        Me.BxLinkLabel1.TabIndex = 17
-        Me.BxLinkLabel1.TabStop = True
-        Me.BxLinkLabel1.Text = "Hinzufügen"
-        Me.BxLinkLabel1.TextAlign = System.Drawing.ContentAlignment.TopRight
-        Me.BxLinkLabel1.TextStringID = 1036
-        Me.BxLinkLabel1.TextWithColon = False
+        Me.AddAttachmentsLinkLabel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.AddAttachmentsLinkLabel.AutoHideUnderline = False
+        Me.AddAttachmentsLinkLabel.LinkColor = System.Drawing.Color.RoyalBlue
+        Me.AddAttachmentsLinkLabel.Location = New System.Drawing.Point(386, 244)
+        Me.AddAttachmentsLinkLabel.Name = "AddAttachmentsLinkLabel"
+        Me.AddAttachmentsLinkLabel.Size = New System.Drawing.Size(98, 13)
+        Me.AddAttachmentsLinkLabel.TabIndex = 17
+        Me.AddAttachmentsLinkLabel.TabStop = True
+        Me.AddAttachmentsLinkLabel.Text = "Hinzufügen"
+        Me.AddAttachmentsLinkLabel.TextAlign = System.Drawing.ContentAlignment.TopRight
+        Me.AddAttachmentsLinkLabel.TextStringID = 1036
+        Me.AddAttachmentsLinkLabel.TextWithColon = False
         '
         'BxLabel3
         '
@@ -172,16 +172,16 @@ Partial Class BxBugReportDialog
         Me.BxLabel7.Text = "Anhang (Screenshots, ...)"
         Me.BxLabel7.TextStringID = 1854
         '
-        'BxCheckBox1
+        'StoreEmailAddressCheckBox
         '
-        Me.BxCheckBox1.AutoSize = True
-        Me.BxCheckBox1.Location = New System.Drawing.Point(17, 76)
-        Me.BxCheckBox1.Name = "BxCheckBox1"
-        Me.BxCheckBox1.Size = New System.Drawing.Size(212, 17)
-        Me.BxCheckBox1.TabIndex = 9
-        Me.BxCheckBox1.Text = "Speichere die Adresse fürs nächste mal"
-        Me.BxCheckBox1.TextStringID = 1851
-        Me.BxCheckBox1.UseVisualStyleBackColor = True
+        Me.StoreEmailAddressCheckBox.AutoSize = True
+        Me.StoreEmailAddressCheckBox.Location = New System.Drawing.Point(17, 76)
+        Me.StoreEmailAddressCheckBox.Name = "StoreEmailAddressCheckBox"
+        Me.StoreEmailAddressCheckBox.Size = New System.Drawing.Size(212, 17)
+        Me.StoreEmailAddressCheckBox.TabIndex = 9
+        Me.StoreEmailAddressCheckBox.Text = "Speichere die Adresse fürs nächste mal"
+        Me.StoreEmailAddressCheckBox.TextStringID = 1851
+        Me.StoreEmailAddressCheckBox.UseVisualStyleBackColor = True
         '
         'BxLabel5
         '
@@ -356,14 +356,14 @@ Partial Class BxBugReportDialog
     Friend WithEvents BxLabel4 As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents ReplyAddressTextbox As System.Windows.Forms.TextBox
     Friend WithEvents BxLabel3 As Bridalio.Windows.Forms.BxLabel
-    Friend WithEvents BxCheckBox1 As Bridalio.Windows.Forms.BxCheckBox
+    Friend WithEvents StoreEmailAddressCheckBox As Bridalio.Windows.Forms.BxCheckBox
     Friend WithEvents BodyTextBox As System.Windows.Forms.TextBox
     Friend WithEvents BxLabel5 As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents BxLabel6 As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents SubjectTextbox As System.Windows.Forms.TextBox
     Friend WithEvents AttachmentsListBox As System.Windows.Forms.ListBox
     Friend WithEvents BxLabel7 As Bridalio.Windows.Forms.BxLabel
-    Friend WithEvents BxLinkLabel1 As Bridalio.Windows.Forms.BxLinkLabel
+    Friend WithEvents AddAttachmentsLinkLabel As Bridalio.Windows.Forms.BxLinkLabel
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
     Friend WithEvents DetailsPanel As System.Windows.Forms.Panel

@@ -49,7 +49,7 @@ Public Class BxBugReportDialog
         End Using
     End Sub
 
-    Private Sub BxLinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles BxLinkLabel1.LinkClicked
+    Private Sub AddAttachmentsLinkLabel_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles AddAttachmentsLinkLabel.LinkClicked
         Using dialog As New OpenFileDialog
             dialog.Multiselect = True
             If dialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
@@ -85,10 +85,10 @@ Public Class BxBugReportDialog
 
     Public Property StoreEmailAddress() As Boolean
         Get
-            Return BxCheckBox1.Checked
+            Return StoreEmailAddressCheckBox.Checked
         End Get
         Set(ByVal value As Boolean)
-            BxCheckBox1.Checked = value
+            StoreEmailAddressCheckBox.Checked = value
         End Set
     End Property
 
