@@ -130,9 +130,9 @@ Public Class BxBugReportDialog
 
         Me.BxReport1.Attachments.Clear()
         ' Files deleted after being listed are skipped silently rather than failing the post.
-        For Each a As String In Me.AttachmentsListBox.Items()
-            If File.Exists(a) Then
-                Me.BxReport1.Attachments.Add(a)
+        For Each attachment As String In Me.AttachmentsListBox.Items()
+            If File.Exists(attachment) Then
+                Me.BxReport1.Attachments.Add(attachment)
             End If
         Next
 
