@@ -36,12 +36,12 @@ Partial Class BxAboutDialog
     Me.SystemInformation = New System.Windows.Forms.Label
     Me.CopyrightLbl = New System.Windows.Forms.Label
     Me.Label3 = New System.Windows.Forms.Label
-    Me.Panel2 = New System.Windows.Forms.Panel
+    Me.ImagePanel = New System.Windows.Forms.Panel
     Me.HomepageLinkLabel = New System.Windows.Forms.LinkLabel
     Me.SpecialFolder = New System.Windows.Forms.Label
-    Me.SysInfoInfo2 = New System.Windows.Forms.Label
-    Me.SysInfoLabel1 = New System.Windows.Forms.Label
-    Me.SysInfoLabel3 = New System.Windows.Forms.Label
+    Me.SystemPlatformLabel = New System.Windows.Forms.Label
+    Me.SystemNameLabel = New System.Windows.Forms.Label
+    Me.PhysicalMemoryLabel = New System.Windows.Forms.Label
     Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
     Me.SystemVersionLabel = New System.Windows.Forms.Label
     Me.VirtualMemoryLabel = New System.Windows.Forms.Label
@@ -163,14 +163,14 @@ Partial Class BxAboutDialog
     Me.Label3.Text = "by Dipl.-Ing. (FH) A. Sample"
     Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
     '
-    'Panel2
+    'ImagePanel
     '
-    Me.Panel2.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Center
-    Me.Panel2.Dock = System.Windows.Forms.DockStyle.Fill
-    Me.Panel2.Location = New System.Drawing.Point(0, 24)
-    Me.Panel2.Name = "Panel2"
-    Me.Panel2.Size = New System.Drawing.Size(374, 134)
-    Me.Panel2.TabIndex = 2
+    Me.ImagePanel.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Center
+    Me.ImagePanel.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.ImagePanel.Location = New System.Drawing.Point(0, 24)
+    Me.ImagePanel.Name = "ImagePanel"
+    Me.ImagePanel.Size = New System.Drawing.Size(374, 134)
+    Me.ImagePanel.TabIndex = 2
     '
     'HomepageLinkLabel
     '
@@ -196,35 +196,35 @@ Partial Class BxAboutDialog
     Me.SpecialFolder.TabIndex = 15
     Me.SpecialFolder.Text = "Special Folder"
     '
-    'SysInfoInfo2
+    'SystemPlatformLabel
     '
-    Me.SysInfoInfo2.Dock = System.Windows.Forms.DockStyle.Bottom
-    Me.SysInfoInfo2.Location = New System.Drawing.Point(0, 310)
-    Me.SysInfoInfo2.Name = "SysInfoInfo2"
-    Me.SysInfoInfo2.Padding = New System.Windows.Forms.Padding(20, 0, 0, 0)
-    Me.SysInfoInfo2.Size = New System.Drawing.Size(374, 20)
-    Me.SysInfoInfo2.TabIndex = 16
-    Me.SysInfoInfo2.Text = "OSPlatform:"
+    Me.SystemPlatformLabel.Dock = System.Windows.Forms.DockStyle.Bottom
+    Me.SystemPlatformLabel.Location = New System.Drawing.Point(0, 310)
+    Me.SystemPlatformLabel.Name = "SystemPlatformLabel"
+    Me.SystemPlatformLabel.Padding = New System.Windows.Forms.Padding(20, 0, 0, 0)
+    Me.SystemPlatformLabel.Size = New System.Drawing.Size(374, 20)
+    Me.SystemPlatformLabel.TabIndex = 16
+    Me.SystemPlatformLabel.Text = "OSPlatform:"
     '
-    'SysInfoLabel1
+    'SystemNameLabel
     '
-    Me.SysInfoLabel1.Dock = System.Windows.Forms.DockStyle.Bottom
-    Me.SysInfoLabel1.Location = New System.Drawing.Point(0, 270)
-    Me.SysInfoLabel1.Name = "SysInfoLabel1"
-    Me.SysInfoLabel1.Padding = New System.Windows.Forms.Padding(20, 0, 0, 0)
-    Me.SysInfoLabel1.Size = New System.Drawing.Size(374, 20)
-    Me.SysInfoLabel1.TabIndex = 17
-    Me.SysInfoLabel1.Text = "OS:"
+    Me.SystemNameLabel.Dock = System.Windows.Forms.DockStyle.Bottom
+    Me.SystemNameLabel.Location = New System.Drawing.Point(0, 270)
+    Me.SystemNameLabel.Name = "SystemNameLabel"
+    Me.SystemNameLabel.Padding = New System.Windows.Forms.Padding(20, 0, 0, 0)
+    Me.SystemNameLabel.Size = New System.Drawing.Size(374, 20)
+    Me.SystemNameLabel.TabIndex = 17
+    Me.SystemNameLabel.Text = "OS:"
     '
-    'SysInfoLabel3
+    'PhysicalMemoryLabel
     '
-    Me.SysInfoLabel3.Dock = System.Windows.Forms.DockStyle.Bottom
-    Me.SysInfoLabel3.Location = New System.Drawing.Point(0, 330)
-    Me.SysInfoLabel3.Name = "SysInfoLabel3"
-    Me.SysInfoLabel3.Padding = New System.Windows.Forms.Padding(20, 0, 0, 0)
-    Me.SysInfoLabel3.Size = New System.Drawing.Size(374, 20)
-    Me.SysInfoLabel3.TabIndex = 18
-    Me.SysInfoLabel3.Text = "PhysicalMemory:"
+    Me.PhysicalMemoryLabel.Dock = System.Windows.Forms.DockStyle.Bottom
+    Me.PhysicalMemoryLabel.Location = New System.Drawing.Point(0, 330)
+    Me.PhysicalMemoryLabel.Name = "PhysicalMemoryLabel"
+    Me.PhysicalMemoryLabel.Padding = New System.Windows.Forms.Padding(20, 0, 0, 0)
+    Me.PhysicalMemoryLabel.Size = New System.Drawing.Size(374, 20)
+    Me.PhysicalMemoryLabel.TabIndex = 18
+    Me.PhysicalMemoryLabel.Text = "PhysicalMemory:"
     '
     'Timer1
     '
@@ -270,16 +270,16 @@ Partial Class BxAboutDialog
     Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
     Me.BackColor = System.Drawing.Color.White
     Me.ClientSize = New System.Drawing.Size(374, 505)
-    Me.Controls.Add(Me.Panel2)
+    Me.Controls.Add(Me.ImagePanel)
     Me.Controls.Add(Me.VersionLabel)
     Me.Controls.Add(Me.CopyrightLbl)
     Me.Controls.Add(Me.HomepageLinkLabel)
     Me.Controls.Add(Me.Label3)
     Me.Controls.Add(Me.SystemInformation)
-    Me.Controls.Add(Me.SysInfoLabel1)
+    Me.Controls.Add(Me.SystemNameLabel)
     Me.Controls.Add(Me.SystemVersionLabel)
-    Me.Controls.Add(Me.SysInfoInfo2)
-    Me.Controls.Add(Me.SysInfoLabel3)
+    Me.Controls.Add(Me.SystemPlatformLabel)
+    Me.Controls.Add(Me.PhysicalMemoryLabel)
     Me.Controls.Add(Me.VirtualMemoryLabel)
     Me.Controls.Add(Me.SpecialFolder)
     Me.Controls.Add(Me.ApplicationFolderLink)
@@ -304,7 +304,7 @@ Partial Class BxAboutDialog
   Friend WithEvents Panel1 As System.Windows.Forms.Panel
   Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
   Friend WithEvents VersionLabel As System.Windows.Forms.Label
-  Friend WithEvents Panel2 As System.Windows.Forms.Panel
+  Friend WithEvents ImagePanel As System.Windows.Forms.Panel
   Friend WithEvents CommonAppDataLinkLabel As System.Windows.Forms.LinkLabel
   Friend WithEvents MyAppDataFolderLinkLabel As System.Windows.Forms.LinkLabel
   Friend WithEvents MySettingsFolderLinkLabel As System.Windows.Forms.LinkLabel
@@ -314,9 +314,9 @@ Partial Class BxAboutDialog
   Friend WithEvents Label3 As System.Windows.Forms.Label
   Friend WithEvents HomepageLinkLabel As System.Windows.Forms.LinkLabel
   Friend WithEvents SpecialFolder As System.Windows.Forms.Label
-  Friend WithEvents SysInfoInfo2 As System.Windows.Forms.Label
-  Friend WithEvents SysInfoLabel1 As System.Windows.Forms.Label
-  Friend WithEvents SysInfoLabel3 As System.Windows.Forms.Label
+  Friend WithEvents SystemPlatformLabel As System.Windows.Forms.Label
+  Friend WithEvents SystemNameLabel As System.Windows.Forms.Label
+  Friend WithEvents PhysicalMemoryLabel As System.Windows.Forms.Label
   Friend WithEvents Timer1 As System.Windows.Forms.Timer
   Friend WithEvents SystemVersionLabel As System.Windows.Forms.Label
   Friend WithEvents VirtualMemoryLabel As System.Windows.Forms.Label

@@ -5,23 +5,23 @@ Imports Bridalio.Localizer
 Namespace Windows.Forms
 Public Class BxAboutDialog
   ''' <summary>
-  ''' Stored as Panel2's centered background, so clicking the image closes the dialog.
+  ''' Stored as ImagePanel's centered background, so clicking the image closes the dialog.
   ''' </summary>
   Public Property Image() As Image
     Get
-      Return Panel2.BackgroundImage
+      Return ImagePanel.BackgroundImage
     End Get
     Set(ByVal value As Image)
-      Panel2.BackgroundImage = value
+      ImagePanel.BackgroundImage = value
     End Set
   End Property
 
   Private Sub AboutDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     ' Construct the title of the dialog box using the property values.
     Me.Text = String.Format(StringProvider.Strings.Dialogs.AboutDialog.AboutX, My.Application.Info.ProductName)
-    SysInfoLabel1.Text = "OS: " + My.Computer.Info.OSFullName
+    SystemNameLabel.Text = "OS: " + My.Computer.Info.OSFullName
     SystemVersionLabel.Text = "OSVersion: " + My.Computer.Info.OSVersion
-    SysInfoInfo2.Text = "OSPlatform: " + My.Computer.Info.OSPlatform
+    SystemPlatformLabel.Text = "OSPlatform: " + My.Computer.Info.OSPlatform
     CopyrightLbl.Text = My.Application.Info.Copyright
     VersionLabel.Text = My.Application.Info.ProductName & " " & My.Application.Info.Version.ToString(3)
 
@@ -54,7 +54,7 @@ Public Class BxAboutDialog
     End If
   End Sub
 
-  Private Sub Panel2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Panel2.Click
+  Private Sub ImagePanel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImagePanel.Click
     Me.Close()
   End Sub
 End Class
