@@ -33,11 +33,9 @@ Public Class BxAboutDialog
     HomepageLinkLabel.Tag = "http://www.bridalio.com"
   End Sub
   Private Function GetMySettingsPath() As String
-    Dim config As Configuration
     ' PerUserRoamingAndLocal gives the local user.config path; only the path is used, so the file
     ' need not exist yet.
-    config = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.PerUserRoamingAndLocal)
-    Return config.FilePath
+    Return ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.PerUserRoamingAndLocal).FilePath
   End Function
 
   Private Sub Link_Clicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles CommonAppDataLinkLabel.LinkClicked, MyAppDataFolderLinkLabel.LinkClicked, MySettingsFolderLinkLabel.LinkClicked, UserConfigFolderLinkLabel.LinkClicked, HomepageLinkLabel.LinkClicked, ApplicationFolderLink.LinkClicked
