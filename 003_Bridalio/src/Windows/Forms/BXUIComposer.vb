@@ -47,7 +47,7 @@ Public Class BXUIComposer
     Public Overloads Sub Invalidate1(ByVal aClip As Region)
         MyBase.Invalidate(aClip)
     End Sub
-    Private Sub Invalidate2(ByVal aClip As Region) Implements IBxUIHost.Invalidate
+    Private Sub InvalidateRegion(ByVal aClip As Region) Implements IBxUIHost.Invalidate
         Me.Invalidate1(aClip)
     End Sub
 
@@ -99,22 +99,22 @@ Public Class BXUIComposer
 
     Protected Overrides Sub OnMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs)
         MyBase.OnMouseMove(e)
-        RaiseEvent MouseMove1(Me, CreateUIElementMouseEventArgs(e))
+        RaiseEvent UIMouseMove(Me, CreateUIElementMouseEventArgs(e))
     End Sub
 
     Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
         MyBase.OnMouseDown(e)
-        RaiseEvent MouseDown1(Me, CreateUIElementMouseEventArgs(e))
+        RaiseEvent UIMouseDown(Me, CreateUIElementMouseEventArgs(e))
     End Sub
 
     Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
         MyBase.OnMouseUp(e)
-        RaiseEvent MouseUp1(Me, CreateUIElementMouseEventArgs(e))
+        RaiseEvent UIMouseUp(Me, CreateUIElementMouseEventArgs(e))
     End Sub
 
     Protected Overrides Sub OnMouseClick(ByVal e As System.Windows.Forms.MouseEventArgs)
         MyBase.OnMouseClick(e)
-        RaiseEvent MouseClick1(Me, CreateUIElementMouseEventArgs(e))
+        RaiseEvent UIMouseClick(Me, CreateUIElementMouseEventArgs(e))
     End Sub
 
     Public Sub New()
@@ -166,10 +166,10 @@ Public Class BXUIComposer
     ''' These events are private and reach elements only through IBxUIHost, already translated to UI
     ''' coordinates.
     ''' </summary>
-    Private Event MouseClick1 As System.Windows.Forms.MouseEventHandler Implements IBxUIHost.MouseClick
-    Private Event MouseDown1 As System.Windows.Forms.MouseEventHandler Implements IBxUIHost.MouseDown
-    Private Event MouseMove1 As System.Windows.Forms.MouseEventHandler Implements IBxUIHost.MouseMove
-    Private Event MouseUp1 As System.Windows.Forms.MouseEventHandler Implements IBxUIHost.MouseUp
+    Private Event UIMouseClick As System.Windows.Forms.MouseEventHandler Implements IBxUIHost.MouseClick
+    Private Event UIMouseDown As System.Windows.Forms.MouseEventHandler Implements IBxUIHost.MouseDown
+    Private Event UIMouseMove As System.Windows.Forms.MouseEventHandler Implements IBxUIHost.MouseMove
+    Private Event UIMouseUp As System.Windows.Forms.MouseEventHandler Implements IBxUIHost.MouseUp
 
 #End Region
 
