@@ -11,7 +11,7 @@ Public MustInherit Class BXUIElement
         Public Event BackColorChanged As EventHandler
         Public Event ForeColorChanged As EventHandler
 
-        Private myOrin As Point
+        Private myOrigin As Point
         Private myColor As Color = Color.Black
         Private myBackcolor As Color = Color.Transparent
         ''' <summary>
@@ -20,13 +20,13 @@ Public MustInherit Class BXUIElement
         ''' </summary>
         Public Property Origin() As Point Implements IBxUIELement.Origin
             Get
-                Return myOrin
+                Return myOrigin
             End Get
             Set(ByVal value As Point)
-                If value <> myOrin Then
-                    Dim dx = value.X - myOrin.X
-                    Dim dy = value.Y - myOrin.Y
-                    myOrin = value
+                If value <> myOrigin Then
+                    Dim dx = value.X - myOrigin.X
+                    Dim dy = value.Y - myOrigin.Y
+                    myOrigin = value
                     OnOriginChanged(dx, dy)
                 End If
             End Set
@@ -100,7 +100,7 @@ Public MustInherit Class BXUIElement
         ''' </summary>
         Public Sub New(ByVal origin As Point)
 
-            myOrin = origin
+            myOrigin = origin
         End Sub
 
         Protected Overridable Sub OnBackcolorChanged()
