@@ -46,10 +46,10 @@ Namespace Windows.Forms
         Public MustOverride ReadOnly Property PinCount() As Integer Implements IBxChip.PinCount
 
 
-        Private myPinWidh As Integer
+        Private myPinWidth As Integer
         Public ReadOnly Property PinWidth() As Integer Implements IBxChip.PinWidth
             Get
-                Return myPinWidh
+                Return myPinWidth
             End Get
         End Property
 
@@ -76,7 +76,7 @@ Namespace Windows.Forms
 
         Public Sub New(ByVal aHost As IBxUIHost, ByVal aOrigin As Point, ByVal aPinWidth As Integer)
             MyBase.New(aHost, aOrigin)
-            Me.myPinWidh = aPinWidth
+            Me.myPinWidth = aPinWidth
         End Sub
 
         Private mySize As Size
