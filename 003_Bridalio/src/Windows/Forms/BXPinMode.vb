@@ -32,15 +32,15 @@ Public Class BxPinMode
 
             ' ORDER BY Name makes GetAllNames alphabetical. A duplicate ID or name makes Add throw
             ' and leaves the lookups partly filled.
-            Using r As IDataReader = Bridalio.Database.SqLiteDb.GetInstance(Bridalio.Database.DataBaseEnum.ChipDb, False).GetDataReader("SELECT PinModeID, Name, Color FROM PinMode ORDER BY Name")
-                While r.Read
-                    Dim id As Integer = r(0)
-                    Dim name As String = r(1)
+            Using reader As IDataReader = Bridalio.Database.SqLiteDb.GetInstance(Bridalio.Database.DataBaseEnum.ChipDb, False).GetDataReader("SELECT PinModeID, Name, Color FROM PinMode ORDER BY Name")
+                While reader.Read
+                    Dim id As Integer = reader(0)
+                    Dim name As String = reader(1)
                     myPinModeLookup.Add(id, name)
                     myPinNameLookup.Add(name, id)
                     ' The stored value has no alpha, so alpha is forced to 255. For example,
                     ' &H00FF00 becomes opaque green.
-                    myPinColorLookup.Add(name, Color.FromArgb(CInt(r("Color")) Or &HFF000000))
+                    myPinColorLookup.Add(name, Color.FromArgb(CInt(reader("Color")) Or &HFF000000))
 
                     myNames.Add(name)
                 End While
