@@ -35,12 +35,12 @@ Public Class BxUICircle
     ''' </summary>
     Private Sub UpdateOuterBox()
         ' A square centred on Origin: Origin (50,40) with radius 10 gives (40,30,20,20).
-        Dim r As New Rectangle
-        r.X = Me.Origin.X - myRadius
-        r.Y = Me.Origin.Y - myRadius
-        r.Width = 2 * myRadius
-        r.Height = 2 * myRadius
-        myOutlineRect = r
+        Dim outline As New Rectangle
+        outline.X = Me.Origin.X - myRadius
+        outline.Y = Me.Origin.Y - myRadius
+        outline.Width = 2 * myRadius
+        outline.Height = 2 * myRadius
+        myOutlineRect = outline
     End Sub
 
 
@@ -87,12 +87,12 @@ Public Class BxUICircle
     ''' </summary>
     Protected Overrides Sub OnOriginChanged(ByVal dx As Integer, ByVal dy As Integer)
         MyBase.OnOriginChanged(dx, dy)
-        Dim r As New Rectangle
-        r.X = Me.Origin.X - myRadius
-        r.Y = Me.Origin.Y - myRadius
-        r.Width = 2 * myRadius
-        r.Height = 2 * myRadius
-        myOutlineRect = r
+        Dim outline As New Rectangle
+        outline.X = Me.Origin.X - myRadius
+        outline.Y = Me.Origin.Y - myRadius
+        outline.Width = 2 * myRadius
+        outline.Height = 2 * myRadius
+        myOutlineRect = outline
     End Sub
 End Class
 End Namespace
