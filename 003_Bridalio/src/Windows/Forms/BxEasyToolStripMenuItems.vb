@@ -59,41 +59,41 @@ Namespace Windows.Forms
 		''' seeds BxRandom.
 		''' </summary>
 		Private Function CreateWellSeededRandomGenerator() As Bridalio.BxShared.BxMath.BxRandom
-			Dim r1 As System.Random = New System.Random
+			Dim seedSource As System.Random = New System.Random
 			'mixup
 			For i = 0 To 44
-				r1.Next()
+				seedSource.Next()
 			Next
-			Return New Bridalio.BxShared.BxMath.BxRandom(r1.Next())
+			Return New Bridalio.BxShared.BxMath.BxRandom(seedSource.Next())
 		End Function
 
 		Private Sub FillWithRandomBytes()
-			Dim r2 As Bridalio.BxShared.BxMath.BxRandom = CreateWellSeededRandomGenerator()
+			Dim generator As Bridalio.BxShared.BxMath.BxRandom = CreateWellSeededRandomGenerator()
 			Dim oldbytes As Byte() = Hexeditor.SelectionManager.SelectedBytes
 			Dim newbytes(oldbytes.Length - 1) As Byte
 
 			For i = 0 To newbytes.Length - 1
-				newbytes(i) = CByte(r2.Next(0, 256))
+				newbytes(i) = CByte(generator.Next(0, 256))
 			Next
 
 
-			Dim mod1 As [Shared].IUndoableBxAction = Hexeditor.CreateModification(oldbytes, newbytes, Hexeditor.SelectionManager.SelectedSpanOffsetBased.First, "Created RandomValues", BxHexeditorDocumentModificationType.Custom, Hexeditor.Caret.Position, Hexeditor.Caret.Position)
-			Hexeditor.Document.AddAndExecute(mod1)
+			Dim modification As [Shared].IUndoableBxAction = Hexeditor.CreateModification(oldbytes, newbytes, Hexeditor.SelectionManager.SelectedSpanOffsetBased.First, "Created RandomValues", BxHexeditorDocumentModificationType.Custom, Hexeditor.Caret.Position, Hexeditor.Caret.Position)
+			Hexeditor.Document.AddAndExecute(modification)
 		End Sub
 
 		Private Sub FillWithRandomBytesHeavyLoad()
-			Dim r2 As Bridalio.BxShared.BxMath.BxRandom = CreateWellSeededRandomGenerator()
+			Dim generator As Bridalio.BxShared.BxMath.BxRandom = CreateWellSeededRandomGenerator()
 
 			If MsgBox(StringProvider.Strings.HexEditor.Messages.UnableToUndoOperation, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Application.Info.ProductName) = MsgBoxResult.No Then Exit Sub
 
 			Dim msg = StringProvider.Strings.HexEditor.Messages.GeneratingRandomValues
 			Hexeditor.ShowProgressMessage(msg + " 0%")
 
-			Dim p As Long
+			Dim startOffset As Long
 			Try
 
 
-				p = Hexeditor.SelectionManager.SelectedSpanOffsetBased.First
+				startOffset = Hexeditor.SelectionManager.SelectedSpanOffsetBased.First
 				Dim count As Long = Hexeditor.SelectionManager.SelectedSpanOffsetBased.AbsLength
 
 				' Random data is staged in a temporary file in 64 KiB chunks, then written into
@@ -108,7 +108,7 @@ Namespace Windows.Forms
 					Dim c As Long = 0
 					bxsw.Start()
 					While num > 0
-						r2.NextBytesUnsafe(buffer)
+						generator.NextBytesUnsafe(buffer)
 						If num > buffer.Length Then
 							tfs.Write(buffer, 0, buffer.Length)
 							num -= buffer.Length
@@ -132,7 +132,7 @@ Namespace Windows.Forms
 				End Using
 
 				' The temporary file is kept: above 20 MB the document reads the written range from it.
-				Hexeditor.Document.Write(p, tfn)
+				Hexeditor.Document.Write(startOffset, tfn)
 
 			Finally
 				Hexeditor.RemoveProgressMessage()
