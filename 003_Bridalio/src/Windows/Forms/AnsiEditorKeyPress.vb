@@ -49,8 +49,8 @@ Namespace Windows.Forms
             Else
                 ReDim insData(hed.BytesPerWord - 1)
             End If
-            Dim x As Byte() = Me.myTexteditor.UsedEncoding.GetBytes(ch)
-            Buffer.BlockCopy(x, 0, insData, insData.Length - x.Length, x.Length)
+            Dim charBytes As Byte() = Me.myTexteditor.UsedEncoding.GetBytes(ch)
+            Buffer.BlockCopy(charBytes, 0, insData, insData.Length - charBytes.Length, charBytes.Length)
             ' The reversal needs all three conditions: a little-endian machine, a word order that
             ' is not little-endian, and more than one byte.
             If BitConverter.IsLittleEndian AndAlso hed.ByteOrder <> BxByteOrder.LittleEndian AndAlso insData.Length > 1 Then Array.Reverse(insData)
@@ -73,13 +73,13 @@ Namespace Windows.Forms
             If hed.Caret.Offset = Document.ByteCount AndAlso aoffset = aleftOffset Then
                 Dim data() As Byte = Document.CreateEmptyWord
                 If Me.myTexteditor.Fixed8BitEncoding Then
-                    Dim hfg As Byte() = Me.myTexteditor.UsedEncoding.GetBytes(ch)
-                    data(0) = hfg(0)
+                    Dim charBytes As Byte() = Me.myTexteditor.UsedEncoding.GetBytes(ch)
+                    data(0) = charBytes(0)
                 Else
-                    Dim hfg As Byte() = Me.myTexteditor.UsedEncoding.GetBytes(ch)
+                    Dim charBytes As Byte() = Me.myTexteditor.UsedEncoding.GetBytes(ch)
                     ' Here the encoded bytes are left-aligned in the word, unlike in
                     ' GetInsertData.
-                    Buffer.BlockCopy(hfg, 0, data, 0, hfg.Length)
+                    Buffer.BlockCopy(charBytes, 0, data, 0, charBytes.Length)
                 End If
 
                 If Not myTexteditor.Fixed8BitEncoding AndAlso BitConverter.IsLittleEndian AndAlso hed.ByteOrder = BxByteOrder.BigEndian Then
@@ -162,8 +162,8 @@ Namespace Windows.Forms
                 ' The insert path left-aligns the bytes and reverses them for little-endian word
                 ' order, whatever the machine's byte order.
                 Dim data() As Byte = Document.CreateEmptyWord
-                Dim hfg As Byte() = Me.myTexteditor.UsedEncoding.GetBytes(ch)
-                Buffer.BlockCopy(hfg, 0, data, 0, hfg.Length)
+                Dim charBytes As Byte() = Me.myTexteditor.UsedEncoding.GetBytes(ch)
+                Buffer.BlockCopy(charBytes, 0, data, 0, charBytes.Length)
                 If hed.ByteOrder = BxByteOrder.LittleEndian Then
                     Array.Reverse(data)
                 End If
