@@ -193,9 +193,7 @@ Namespace Windows.Forms
 
         Public Sub New(ByVal owner As UITextEditor)
             MyBase.New(owner)
-            Dim newcom As UIEditViewCommand
-            newcom = New AnsiEditorCtrlBDown(owner)
-            m_LookupTable.Add(Keys.B Or Keys.Control, newcom)
+            m_LookupTable.Add(Keys.B Or Keys.Control, New AnsiEditorCtrlBDown(owner))
 
         End Sub
 
