@@ -58,8 +58,7 @@ Namespace Windows.Forms
                 ' Text that is not a known mode name makes GetColor throw. That is swallowed, and
                 ' the previous ForeColor stays.
                 Try
-                    Dim c As Color = BxPinMode.GetInstance.GetColor(Me.Text)
-                    ForeColor = c
+                    ForeColor = BxPinMode.GetInstance.GetColor(Me.Text)
                 Catch ex As Exception
 
                 End Try
