@@ -38,17 +38,17 @@ Namespace Windows.Forms
         End Sub
 
         Protected Overrides Function CalculateComboboxBounds() As System.Drawing.Rectangle
-            Dim b As Rectangle = MyBase.CalculateComboboxBounds()
+            Dim comboboxBounds As Rectangle = MyBase.CalculateComboboxBounds()
             ' At 270 degrees the dropdown moves up: by height + 5 for TopLeft alignment, otherwise
             ' by width - 2.
             If RotationAngle = 270 Then
                 If Alignment = System.Drawing.ContentAlignment.TopLeft Then
-                    b.Y -= (Me.Bounds.Height + 5)
+                    comboboxBounds.Y -= (Me.Bounds.Height + 5)
                 Else
-                    b.Y -= Me.Bounds.Width - 2
+                    comboboxBounds.Y -= Me.Bounds.Width - 2
                 End If
             End If
-            Return b
+            Return comboboxBounds
         End Function
 
         Protected Overrides Sub OnTextChanged()
