@@ -119,22 +119,22 @@ Public Class BxColorCombobox
         TextRect.Width -= ColorRect.Width
         ColorRect.Inflate(-2, -2)
 
-        Dim ColorFillBrush As Color = Item.Color, TextBrush As Color
+        Dim FillColor As Color = Item.Color, TextColor As Color
 
         ' Bestimme ob die Farbe dunkel oder hell ist, um die Farbe des Textes zu bestimmen
         If CBool(e.State And System.Windows.Forms.DrawItemState.Disabled) Then
-            TextBrush = System.Drawing.SystemColors.GrayText
-            ColorFillBrush = System.Drawing.SystemColors.GrayText
+            TextColor = System.Drawing.SystemColors.GrayText
+            FillColor = System.Drawing.SystemColors.GrayText
         ElseIf CBool(e.State And System.Windows.Forms.DrawItemState.Selected) Then
             e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)
-            TextBrush = SystemColors.HighlightText
+            TextColor = SystemColors.HighlightText
         Else
             e.Graphics.FillRectangle(System.Drawing.SystemBrushes.Window, e.Bounds)
-            TextBrush = System.Drawing.SystemColors.WindowText
+            TextColor = System.Drawing.SystemColors.WindowText
         End If
 
         ' Zeichne das Farbe-Rechteck
-        Using FillBrush As New SolidBrush(ColorFillBrush)
+        Using FillBrush As New SolidBrush(FillColor)
             e.Graphics.FillRectangle(FillBrush, ColorRect)
         End Using
 
@@ -144,8 +144,8 @@ Public Class BxColorCombobox
         End Using
 
         ' Zeichne die Farbe
-        Using TextBrushObj As New SolidBrush(TextBrush), TextFont As New Font(Me.Font, FontStyle.Bold)
-            e.Graphics.DrawString(Item.Text, Me.Font, TextBrushObj, TextRect)
+        Using TextBrush As New SolidBrush(TextColor), TextFont As New Font(Me.Font, FontStyle.Bold)
+            e.Graphics.DrawString(Item.Text, Me.Font, TextBrush, TextRect)
         End Using
     End Sub
 
