@@ -130,7 +130,7 @@ Namespace Windows.Forms
             If isResizing Then
                 ' The bands reach 1250 pixels past each side of the body and sit at its bottom
                 ' edge (_st_Y).
-                Dim _width As Integer = pinpos.Y - 1250
+                Dim _minSplitPos As Integer = pinpos.Y - 1250
                 Dim _maxSplitPos As Integer = pinpos.Y + Size.Width + 1250
                 Dim _st_Y As Integer = pinpos.X + Size.Height
                 Dim dst_y As Integer = Math.Max(Me.mySplitLine_yPos - _st_Y, -20)
@@ -138,37 +138,37 @@ Namespace Windows.Forms
                 ' For example, 10 above gives 10 / 20 * 120 + 20 = 80.
                 Dim alpha As Integer = (Math.Abs(Math.Min(dst_y, 0)) / 20) * 120 + 20
 
-                Dim r As New Rectangle(_width, _st_Y - 20, _maxSplitPos - _width, 20)
-                Using b As New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.FromArgb(alpha, Color.Red), Color.Transparent, 90)
-                    pe.Graphics.FillRectangle(b, r)
+                Dim band As New Rectangle(_minSplitPos, _st_Y - 20, _maxSplitPos - _minSplitPos, 20)
+                Using b As New System.Drawing.Drawing2D.LinearGradientBrush(band, Color.FromArgb(alpha, Color.Red), Color.Transparent, 90)
+                    pe.Graphics.FillRectangle(b, band)
                 End Using
                 ' The red line marks the shrink threshold and is shown once the drag is more than
                 ' 2 pixels above the bottom.
                 If dst_y < -2 Then
                     Using p As New Pen(Color.FromArgb(150, Color.Red))
                         p.Width = 1
-                        pe.Graphics.DrawLine(p, _width, _st_Y - 20, _maxSplitPos, _st_Y - 20)
+                        pe.Graphics.DrawLine(p, _minSplitPos, _st_Y - 20, _maxSplitPos, _st_Y - 20)
                     End Using
                 End If
                 ' Mirror of the red band: green strengthens as the line moves below the bottom
                 ' edge.
                 dst_y = Math.Max(_st_Y - Me.mySplitLine_yPos, -20)
                 alpha = (Math.Abs(Math.Min(dst_y, 0)) / 20) * 120 + 20
-                r.Offset(0, 20)
-                Using b As New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.FromArgb(alpha, Color.Green), Color.Transparent, -90)
-                    pe.Graphics.FillRectangle(b, r)
+                band.Offset(0, 20)
+                Using b As New System.Drawing.Drawing2D.LinearGradientBrush(band, Color.FromArgb(alpha, Color.Green), Color.Transparent, -90)
+                    pe.Graphics.FillRectangle(b, band)
                 End Using
                 If dst_y < -2 Then
                     Using p As New Pen(Color.FromArgb(150, Color.Green))
                         p.Width = 1
-                        pe.Graphics.DrawLine(p, _width, _st_Y + 20, _maxSplitPos, _st_Y + 20)
+                        pe.Graphics.DrawLine(p, _minSplitPos, _st_Y + 20, _maxSplitPos, _st_Y + 20)
                     End Using
                 End If
 
 
                 Using p As New Pen(Color.FromArgb(200, 30, 170, 255))
                     p.Width = 2
-                    pe.Graphics.DrawLine(p, _width - 250, Me.mySplitLine_yPos, _maxSplitPos + 250, Me.mySplitLine_yPos)
+                    pe.Graphics.DrawLine(p, _minSplitPos - 250, Me.mySplitLine_yPos, _maxSplitPos + 250, Me.mySplitLine_yPos)
                 End Using
             End If
 
