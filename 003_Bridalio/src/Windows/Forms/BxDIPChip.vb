@@ -195,8 +195,8 @@ Namespace Windows.Forms
             Else
                 ' The grab strip is 6 pixels high, centred on the bottom edge, and as wide as the
                 ' body.
-                Dim _SpriltRect As New Rectangle(New Point(pinpos.Y, pinpos.X + Me.Size.Height - 3), New Size(Me.Size.Width, 6))
-                If _SpriltRect.Contains(e.Location) Then
+                Dim _SplitRect As New Rectangle(New Point(pinpos.Y, pinpos.X + Me.Size.Height - 3), New Size(Me.Size.Width, 6))
+                If _SplitRect.Contains(e.Location) Then
                     If Me.inResizeDipArea = False Then
                         Me.inResizeDipArea = True
                         Me.Host.SetCursor(System.Windows.Forms.Cursors.HSplit)
