@@ -12,34 +12,34 @@ Namespace Windows.Forms
         Public Shared Sub ShowErrorMessage(ByVal ex As Exception, ByVal StartText As String)
             ' The dialog shows only the start text and message. The clipboard also gets the stack
             ' traces. ex must not be Nothing.
-            Dim mMsgBoxText As StringBuilder = New StringBuilder
-            Dim mClipBoardText As StringBuilder = New StringBuilder
+            Dim msgBoxText As StringBuilder = New StringBuilder
+            Dim clipboardText As StringBuilder = New StringBuilder
             If Not String.IsNullOrEmpty(StartText) Then
-                mMsgBoxText.AppendLine(StartText)
-                mMsgBoxText.AppendLine()
+                msgBoxText.AppendLine(StartText)
+                msgBoxText.AppendLine()
             End If
-            mMsgBoxText.AppendLine(ex.Message)
-            mMsgBoxText.AppendLine()
-            mClipBoardText.AppendLine(ex.StackTrace)
+            msgBoxText.AppendLine(ex.Message)
+            msgBoxText.AppendLine()
+            clipboardText.AppendLine(ex.StackTrace)
             ' At most two levels of inner exceptions are copied, and deeper ones are left out.
             If ex.InnerException IsNot Nothing Then
-                mClipBoardText.AppendLine(ex.InnerException.Message)
-                mClipBoardText.AppendLine()
-                mClipBoardText.AppendLine(ex.InnerException.StackTrace)
+                clipboardText.AppendLine(ex.InnerException.Message)
+                clipboardText.AppendLine()
+                clipboardText.AppendLine(ex.InnerException.StackTrace)
                 If ex.InnerException.InnerException IsNot Nothing Then
-                    mClipBoardText.AppendLine(ex.InnerException.InnerException.Message)
-                    mClipBoardText.AppendLine()
-                    mClipBoardText.AppendLine(ex.InnerException.InnerException.StackTrace)
+                    clipboardText.AppendLine(ex.InnerException.InnerException.Message)
+                    clipboardText.AppendLine()
+                    clipboardText.AppendLine(ex.InnerException.InnerException.StackTrace)
                 End If
             End If
 
 
             ' Clipboard calls need an STA thread. Any existing clipboard content is replaced.
             System.Windows.Forms.Clipboard.Clear()
-            System.Windows.Forms.Clipboard.SetText(mMsgBoxText.ToString & mClipBoardText.ToString)
+            System.Windows.Forms.Clipboard.SetText(msgBoxText.ToString & clipboardText.ToString)
             ' The localized details text is appended after the blank line that follows the
             ' message.
-            BxMsgBox.ShowDialog(mMsgBoxText.ToString & Localizer.StringProvider.Strings.Common.ErrorSendDetailsToBridalio)
+            BxMsgBox.ShowDialog(msgBoxText.ToString & Localizer.StringProvider.Strings.Common.ErrorSendDetailsToBridalio)
 
         End Sub
 
