@@ -244,8 +244,7 @@ Partial Public Class BxVSLikeTabControl
         MyBase.OnMouseMove(e)
 
         ' A miss returns index -1, which clears the hover state.
-        Dim Button As BxPropertiesTabPageHitTestInfo = HitTest(e.Location)
-        HotTabPageIndex = Button.Index
+        HotTabPageIndex = HitTest(e.Location).Index
     End Sub
 
     Protected Overrides Sub OnMouseLeave(ByVal e As System.EventArgs)
