@@ -372,9 +372,7 @@ Public Class BxVSLikeTabControlDesigner
 
     Public Overrides Sub Initialize(ByVal component As System.ComponentModel.IComponent)
         MyBase.Initialize(component)
-        Dim c As BxVSLikeTabControl
-        c = TryCast(Control, BxVSLikeTabControl)
-        ctrl = c
+        ctrl = TryCast(Control, BxVSLikeTabControl)
         ' The handler is attached to the designed control instance so that presses inside the tab
         ' rows are reported to the designer.
         AddHandler ctrl.MouseDown, AddressOf OnMouseDown
