@@ -76,9 +76,9 @@ Partial Public Class BxVSLikeTabControl
 
                 ' The panel is cleared first so that only the selected page's control is hosted. A
                 ' page with no control leaves the panel empty.
-                Panel1.Controls.Clear()
+                ContentPanel.Controls.Clear()
                 If myActiveTabIndex >= 0 AndAlso myPages(value).Ctrl IsNot Nothing Then
-                    Panel1.Controls.Add(myPages(value).Ctrl)
+                    ContentPanel.Controls.Add(myPages(value).Ctrl)
                 End If
 
                 ' This is raised after the panel swap, so handlers already see the new page's
@@ -127,7 +127,7 @@ Partial Public Class BxVSLikeTabControl
             End Using
             Using bp As New Pen(BorderColor)
                 e.Graphics.DrawPath(bp, GradiantetePanel)
-                ' This is the content frame with a 5 px margin, starting at x = 129. Panel1 sits
+                ' This is the content frame with a 5 px margin, starting at x = 129. ContentPanel sits
                 ' at (130, 6), just inside it.
                 e.Graphics.DrawRectangle(bp, New Rectangle(129, 5, Width - 5 - 129, Height - 5 - 5))
             End Using
