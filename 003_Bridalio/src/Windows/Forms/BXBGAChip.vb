@@ -63,16 +63,16 @@ Public Class BxBGAChip
         rect.X -= rect.Width
 
 
-        Dim buffer As Rectangle
+        Dim cellBounds As Rectangle
         For xi As Integer = 1 To horzN
             ' Column headers sit one cell height above Origin and are lettered from Chr(64 + xi),
             ' so column 1 is "A".
-            buffer.X = Origin.X + (xi - 1) * CellWidth
-            buffer.Y = Origin.Y - CellHeight
-            buffer.Width = CellWidth
-            buffer.Height = CellHeight
+            cellBounds.X = Origin.X + (xi - 1) * CellWidth
+            cellBounds.Y = Origin.Y - CellHeight
+            cellBounds.Width = CellWidth
+            cellBounds.Height = CellHeight
 
-            Dim header As New BxBGAHeader(Host, Chr(64 + xi), buffer)
+            Dim header As New BxBGAHeader(Host, Chr(64 + xi), cellBounds)
             header.Alignment = ContentAlignment.BottomCenter
             header.ForeColor = PinColor(xi Mod 2)
 
@@ -83,13 +83,13 @@ Public Class BxBGAChip
                 ' Row headers are built only during the first column pass, so each row gets
                 ' exactly one header.
                 If xi = 1 Then
-                    buffer.X = Origin.X - CellHeight
-                    buffer.Y = Origin.Y + (yi - 1) * CellHeight
-                    buffer.Width = CellHeight
-                    buffer.Height = 31
+                    cellBounds.X = Origin.X - CellHeight
+                    cellBounds.Y = Origin.Y + (yi - 1) * CellHeight
+                    cellBounds.Width = CellHeight
+                    cellBounds.Height = 31
 
                     ' Row labels count down: the top row (yi = 1) is labelled vertN.
-                    header = New BxBGAHeader(Host, CStr(vertN - (yi - 1)), buffer)
+                    header = New BxBGAHeader(Host, CStr(vertN - (yi - 1)), cellBounds)
                     header.Alignment = ContentAlignment.MiddleRight
                     header.ForeColor = PinColor((yi + 1) Mod 2)
 
@@ -97,10 +97,10 @@ Public Class BxBGAChip
                     myRowHeader.Add(header)
                 End If
 
-                buffer.X = Origin.X + (xi - 1) * CellWidth
-                buffer.Y = Origin.Y + (yi - 1) * CellHeight
-                buffer.Width = CellWidth
-                buffer.Height = CellHeight
+                cellBounds.X = Origin.X + (xi - 1) * CellWidth
+                cellBounds.Y = Origin.Y + (yi - 1) * CellHeight
+                cellBounds.Width = CellWidth
+                cellBounds.Height = CellHeight
 
                 Dim xOdd As Boolean = xi Mod 2 = 0
                 Dim yOdd As Boolean = yi Mod 2 = 0
@@ -109,7 +109,7 @@ Public Class BxBGAChip
                 ' vertN = 4, (1,1) is 4, (1,4) is 1 and (2,4) is 5.
                 Dim index As Integer = Me.CalcPinNumber(xi, yi) - 1
                 Dim pin As BxBgaPin = myPins(index)
-                pin.Origin = buffer.Location
+                pin.Origin = cellBounds.Location
                 If yOdd Then
                     pin.Backcolor = Color.FromArgb(255, 233, 180)
                 ElseIf xOdd Then
