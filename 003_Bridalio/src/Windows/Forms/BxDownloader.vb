@@ -63,8 +63,7 @@ Namespace Windows.Forms
             AddHandler oWebClient.DownloadStringCompleted, AddressOf DownloadStringCompleted
             WebClientCollection.Add(oWebClient)
 
-            Dim oUri As New Uri(Url)
-            oWebClient.DownloadStringAsync(oUri)
+            oWebClient.DownloadStringAsync(New Uri(Url))
         Catch ex As Exception
             BxMsgBox.ShowDialog(ex.Message)
         End Try
@@ -78,10 +77,9 @@ Namespace Windows.Forms
             AddHandler oWebClient.DownloadFileCompleted, AddressOf DownloadFileCompleted
             WebClientCollection.Add(oWebClient)
 
-            Dim oUri As New Uri(Url)
             ' UserToken comes back as e.UserState in DownloadFileCompletedEvent. That is the only
             ' way to tell parallel file downloads apart.
-            oWebClient.DownloadFileAsync(oUri, FileName, UserToken)
+            oWebClient.DownloadFileAsync(New Uri(Url), FileName, UserToken)
         Catch ex As Exception
 
         End Try
