@@ -784,15 +784,15 @@ Namespace Windows.Forms
                 End If
                 Dim DropDownListCount As Integer = myComboBox.GetVisibleItemCount
 
-                Dim r As Rectangle
-                r.X = 0
-                r.Width = Width
-                r.Height = myComboBox.ItemHeight
-                r.Y = 0
+                Dim rowBounds As Rectangle
+                rowBounds.X = 0
+                rowBounds.Width = Width
+                rowBounds.Height = myComboBox.ItemHeight
+                rowBounds.Y = 0
                 Dim p As Point = PointToClient(MousePosition)
                 ' Rows are narrowed by the scroll bar so text does not run under it.
                 If VScrollBar1.Visible Then
-                    r.Width = Width - VScrollBar1.Width
+                    rowBounds.Width = Width - VScrollBar1.Width
                 End If
 
                 TopItem = Math.Max(0, TopItem)
@@ -802,8 +802,8 @@ Namespace Windows.Forms
                 ' rows.
                 For i As Integer = TopItem To TopItem + DropDownListCount - 1
 
-                    myComboBox.DrawItem(myComboBox.Items(i), r, e, (i = SelectedDropDownIndex), i = myComboBox.SelectedIndex)
-                    r.Y += myComboBox.ItemHeight
+                    myComboBox.DrawItem(myComboBox.Items(i), rowBounds, e, (i = SelectedDropDownIndex), i = myComboBox.SelectedIndex)
+                    rowBounds.Y += myComboBox.ItemHeight
                 Next
                 Using borderpen As New Pen(Color.FromArgb(230, 230, 230))
                     e.Graphics.DrawLine(borderpen, 0, 0, 0, Height)
@@ -813,15 +813,15 @@ Namespace Windows.Forms
             Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
                 MyBase.OnMouseMove(e)
                 Dim DropDownListCount As Integer = myComboBox.GetVisibleItemCount
-                Dim r As Rectangle
-                r.Width = Width
-                r.Height = myComboBox.ItemHeight
+                Dim rowBounds As Rectangle
+                rowBounds.Width = Width
+                rowBounds.Height = myComboBox.ItemHeight
                 ' Row i spans Y from i × ItemHeight, and the hit row is offset by TopItem into the
                 ' item index.
                 For i As Integer = 0 To DropDownListCount - 1
 
 
-                    If r.Contains(e.Location) Then
+                    If rowBounds.Contains(e.Location) Then
 
                         SelectedDropDownIndex = i + TopItem
 
@@ -830,7 +830,7 @@ Namespace Windows.Forms
 
                     End If
 
-                    r.Y += r.Height
+                    rowBounds.Y += rowBounds.Height
 
 
                 Next i
