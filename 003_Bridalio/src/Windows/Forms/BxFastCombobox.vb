@@ -625,13 +625,13 @@ Namespace Windows.Forms
             textbounds.Y += 1
 
             Dim itemrenderer As VistaRenderer = VistaRenderer.GetRenderer
-            Dim Vrc As New Rectangle(bounds.X + 2, bounds.Y + 1, bounds.Width - 2, bounds.Height - 1)
+            Dim backgroundBounds As New Rectangle(bounds.X + 2, bounds.Y + 1, bounds.Width - 2, bounds.Height - 1)
             ' Hot takes precedence over selected when both apply.
             If hot Then
-                itemrenderer.PaintListItemBackground(e, Vrc, _
+                itemrenderer.PaintListItemBackground(e, backgroundBounds, _
                        Color.FromArgb(50, &HE5, &HC3, &H65), Color.FromArgb(&HE5, &HC3, &H65), Color.White, Color.FromArgb(255, 236, 181))
             ElseIf selected Then
-                itemrenderer.PaintListItemBackground(e, Vrc, _
+                itemrenderer.PaintListItemBackground(e, backgroundBounds, _
                      Color.FromArgb(50, &H84, &HAC, &HDD), Color.FromArgb(&H84, &HC0, &HDD), Color.White, Color.FromArgb(208, 229, 255))
             End If
 
