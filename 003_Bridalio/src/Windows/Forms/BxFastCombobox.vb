@@ -854,7 +854,7 @@ Namespace Windows.Forms
                 If myComboBox.Parent IsNot Nothing Then
                     Dim visibleItemCount As Integer = myComboBox.GetVisibleItemCount()
 
-                    Dim cp As Control = myComboBox.Parent
+                    Dim comboParent As Control = myComboBox.Parent
                     ' Beim Popup lediglich die Maximum-Width der aktuellen Einträge setzen
                     Dim myMaximumWidth As Single
                     Using myGFX As Graphics = Me.CreateGraphics
@@ -871,9 +871,9 @@ Namespace Windows.Forms
 
                         Next
                     End Using
-                    Dim np As Point = cp.PointToScreen(myComboBox.Location)
-                    np.Y += myComboBox.Height
-                    np.X -= myComboBox.ExtraWith
+                    Dim popupLocation As Point = comboParent.PointToScreen(myComboBox.Location)
+                    popupLocation.Y += myComboBox.Height
+                    popupLocation.X -= myComboBox.ExtraWith
                     ' Capped at 500, never narrower than the combobox, plus ExtraWith. Because X
                     ' is shifted left by ExtraWith, the extra width grows to the left. Example:
                     ' combobox 150, widest 207, ExtraWith 0 gives 207.
@@ -882,7 +882,7 @@ Namespace Windows.Forms
                     ' Example: ItemHeight 20 and 3 items (fewer than VisibleItemCount) give a 60
                     ' px high list.
                     Me.Height = myComboBox.ItemHeight * visibleItemCount
-                    Me.Location = np
+                    Me.Location = popupLocation
                     Me.MinimumSize = New Size(Width, Height)
                     Me.Invalidate()
                 End If
