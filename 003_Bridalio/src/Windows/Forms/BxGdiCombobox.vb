@@ -103,8 +103,8 @@ Public Class BxGdiCombobox
             DropDownPanel.Height = 0
             myComboboxPanel.Height = 0
         ElseIf (Me.ComboboxItems.Count < 10) Then
-            Dim ih As Integer = 20
-            dropDownHeight = Me.ComboboxItems.Count * ih
+            Dim itemHeight As Integer = 20
+            dropDownHeight = Me.ComboboxItems.Count * itemHeight
             DropDownPanel.Height = dropDownHeight
             myComboboxPanel.Height = dropDownHeight
         Else
