@@ -264,18 +264,18 @@ Public Class BxGdiCombobox
             Dim startIndex As Integer = Math.Abs(Me.AutoScrollPosition.Y) \ 20
             Dim endIndex As Integer = (Math.Abs(Me.AutoScrollPosition.Y) + Me.Height) \ 20
 
-            Dim r As New Rectangle
-            r.X = 0
+            Dim rowBounds As New Rectangle
+            rowBounds.X = 0
             ' The first row is shifted by the scroll offset so a partly scrolled row lines up.
-            ' With scroll -45 and startIndex 2, r.Y is -5.
-            r.Y = startIndex * 20 + AutoScrollPosition.Y
-            r.Height = 20
-            r.Width = Me.ClientRectangle.Width
+            ' With scroll -45 and startIndex 2, rowBounds.Y is -5.
+            rowBounds.Y = startIndex * 20 + AutoScrollPosition.Y
+            rowBounds.Height = 20
+            rowBounds.Width = Me.ClientRectangle.Width
             Dim State As BxState = BxState.Normal
             If (Me.AutoScrollMinSize.Height > Me.ClientSize.Height) Then
                 ' When the content is taller than the client area, 17 px are left free for the
                 ' vertical scroll bar.
-                r.Width -= 17
+                rowBounds.Width -= 17
             End If
             For index As Integer = startIndex To Math.Min(Count - 1, endIndex)
                 State = BxState.Normal
@@ -290,14 +290,14 @@ Public Class BxGdiCombobox
                     End If
                 End If
 
-                r.Width = Me.ClientRectangle.Width
+                rowBounds.Width = Me.ClientRectangle.Width
                 If (Me.AutoScrollMinSize.Height > Me.ClientSize.Height) Then
-                    r.Width -= 17
+                    rowBounds.Width -= 17
                 End If
                 ' ComboButton must be set before painting. Each item is shown through ToString, so
                 ' an item that is Nothing throws here.
-                Me.ComboButton.vr.PaintComboboxItem(e, Me(index).ToString, r, State, myComboButton.ComboBoxItemTextOffset)
-                r.Y += 20
+                Me.ComboButton.vr.PaintComboboxItem(e, Me(index).ToString, rowBounds, State, myComboButton.ComboBoxItemTextOffset)
+                rowBounds.Y += 20
             Next
         End Sub
 
