@@ -158,10 +158,10 @@ Namespace Windows.Forms
                         Next
 
                         If (found = False) Then
-                            Dim aObservedItem2 As New BxObservedItem
-                            aObservedItem2.EditorOrDocument = aObservedItem
-                            aObservedItem2.FileLastWriteTime = aFileInfo.LastWriteTime
-                            mObservedItems.Add(aObservedItem2)
+                            Dim aNewObservedItem As New BxObservedItem
+                            aNewObservedItem.EditorOrDocument = aObservedItem
+                            aNewObservedItem.FileLastWriteTime = aFileInfo.LastWriteTime
+                            mObservedItems.Add(aNewObservedItem)
                         End If
                     End If
                 Finally
