@@ -14,17 +14,17 @@ Namespace Windows.Forms
 
     Public Overrides Sub Execute()
       Dim selectionManager = hed.SelectionManager
-      Dim se As Long = selectionManager.SelectionLength
-      Dim ss As Long = selectionManager.SelectionStart
+      Dim selectionLength As Long = selectionManager.SelectionLength
+      Dim selectionStart As Long = selectionManager.SelectionStart
       Dim wordsPerLine As Long = hed.WordsPerLine
 
       ' No selection: select one line of words forward from the caret.
-      If se = 0 Then
+      If selectionLength = 0 Then
         selectionManager.Select(hed.Caret.Address, wordsPerLine)
-      ElseIf se < 0 AndAlso se + wordsPerLine >= 0 Then
-        ' A backward selection that the extension crosses restarts one earlier. Example: se -3
+      ElseIf selectionLength < 0 AndAlso selectionLength + wordsPerLine >= 0 Then
+        ' A backward selection that the extension crosses restarts one earlier. Example: length -3
         ' with 16 words per line gives length 14.
-        selectionManager.Select(ss - 1, se + wordsPerLine + 1)
+        selectionManager.Select(selectionStart - 1, selectionLength + wordsPerLine + 1)
       Else
         selectionManager.SelectionLength += wordsPerLine
       End If

@@ -17,14 +17,14 @@ Namespace Windows.Forms
             Dim caretAddress As Long = car.Address
             ' Counts the words from the caret through the line's last address, inclusive; caret 5
             ' and last 15 give 11.
-            Dim l As Long = car.LastLineAddress - caretAddress + 1
+            Dim wordsToLineEnd As Long = car.LastLineAddress - caretAddress + 1
             Dim smgr As BxHexeditor.BxHexeditorSelectionManager = hed.SelectionManager
             If smgr.SelectionLength = 0 Then
-                smgr.Select(caretAddress, l)
-            ElseIf smgr.SelectionLength < 0 AndAlso smgr.SelectionLength + l >= 0 Then
-                smgr.Select(smgr.SelectionStart - 1, smgr.SelectionLength + l + 1)
+                smgr.Select(caretAddress, wordsToLineEnd)
+            ElseIf smgr.SelectionLength < 0 AndAlso smgr.SelectionLength + wordsToLineEnd >= 0 Then
+                smgr.Select(smgr.SelectionStart - 1, smgr.SelectionLength + wordsToLineEnd + 1)
             Else
-                smgr.SelectionLength += l
+                smgr.SelectionLength += wordsToLineEnd
             End If
         End Sub
 

@@ -14,23 +14,23 @@ Namespace Windows.Forms
         End Sub
 
         Public Overrides Sub Execute()
-            Dim ls As Long = hed.Caret.LineAddress
-            Dim p As Long = hed.Caret.Address
+            Dim lineAddress As Long = hed.Caret.LineAddress
+            Dim caretAddress As Long = hed.Caret.Address
             ' Distance from the line start to the caret, in addresses.
-            Dim l As Long = p - ls
+            Dim wordsFromLineStart As Long = caretAddress - lineAddress
             Dim smgr As BxHexeditor.BxHexeditorSelectionManager = hed.SelectionManager
             Dim newStart As Long
             If smgr.SelectionLength = 0 Then
                 ' With no selection, the caret word is included too: the selection starts just
-                ' after it, capped at WordCount, and extends backward l + 1 words.
-                l += 1
-                newStart = Math.Min(p + 1, Document.WordCount)
-                smgr.Select(newStart, -l)
-            ElseIf smgr.SelectionLength > 0 AndAlso smgr.SelectionLength - l <= 0 Then
+                ' after it, capped at WordCount, and extends backward wordsFromLineStart + 1 words.
+                wordsFromLineStart += 1
+                newStart = Math.Min(caretAddress + 1, Document.WordCount)
+                smgr.Select(newStart, -wordsFromLineStart)
+            ElseIf smgr.SelectionLength > 0 AndAlso smgr.SelectionLength - wordsFromLineStart <= 0 Then
                 newStart = Math.Min(smgr.SelectionStart + 1, Document.WordCount)
-                smgr.Select(newStart, smgr.SelectionLength - l - 1)
+                smgr.Select(newStart, smgr.SelectionLength - wordsFromLineStart - 1)
             Else
-                smgr.SelectionLength -= l
+                smgr.SelectionLength -= wordsFromLineStart
             End If
         End Sub
 

@@ -19,13 +19,13 @@ Namespace Windows.Forms
         ''' </summary>
         Public Overrides Sub Execute()
             Dim wpl As Long = hed.WordsPerLine
-            Dim s As Long = hed.SelectionManager.SelectionLength
-            If s = 0 Then
+            Dim selectionLength As Long = hed.SelectionManager.SelectionLength
+            If selectionLength = 0 Then
                 Dim newStart As Long = Math.Min(hed.Caret.Address + 1, Document.WordCount)
                 hed.SelectionManager.Select(newStart, -wpl - 1)
-            ElseIf s > 0 AndAlso wpl >= s Then
+            ElseIf selectionLength > 0 AndAlso wpl >= selectionLength Then
                 Dim newStart As Long = hed.SelectionManager.SelectionStart + 1
-                Dim newLen As Long = s - wpl - 1
+                Dim newLen As Long = selectionLength - wpl - 1
                 hed.SelectionManager.Select(newStart, newLen)
             Else
                 hed.SelectionManager.SelectionLength -= wpl
