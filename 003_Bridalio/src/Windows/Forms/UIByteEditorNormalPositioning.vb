@@ -35,18 +35,18 @@ Namespace Windows.Forms
         End Function
 
         Public Overrides Function ColumnLineToClientMouseCoords(ByVal colLine As BxPosition) As System.Drawing.Point
-            Dim Wordwidth = Hexeditor.CharSize.Width
-            Dim wordsPerLine As Integer = Hexeditor.BytesPerWord * 2
-            Dim ac As Long = colLine.Column
+            Dim charWidth = Hexeditor.CharSize.Width
+            Dim digitsPerWord As Integer = Hexeditor.BytesPerWord * 2
+            Dim column As Long = colLine.Column
             ' Column \ (BytesPerWord*2) counts the whole words before the column, each adding one
             ' spacer cell to X.
-            Dim aw As Long = colLine.Column \ wordsPerLine
+            Dim wordsBefore As Long = colLine.Column \ digitsPerWord
 
             Dim location As Point
             ' X
             Try
                 ' On overflow, X becomes Integer.MaxValue. Any other failure gives 0.
-                location.X = ByteEditor.InnerBounds.Left + CInt(ac + aw) * Wordwidth
+                location.X = ByteEditor.InnerBounds.Left + CInt(column + wordsBefore) * charWidth
             Catch ex As OverflowException
                 location.X = Integer.MaxValue
             Catch ex As Exception
@@ -54,12 +54,12 @@ Namespace Windows.Forms
             End Try
 
             ' Y
-            Dim l As Long = colLine.Line - Hexeditor.TopLine
+            Dim lineFromTop As Long = colLine.Line - Hexeditor.TopLine
             Dim charHeight = Hexeditor.CharSize.Height
             Try
                 ' Lines above TopLine give a negative Y. Overflow is clamped the same way as for
                 ' X.
-                location.Y = CType(ByteEditor.InnerBounds.Top + (l * charHeight), Integer)
+                location.Y = CType(ByteEditor.InnerBounds.Top + (lineFromTop * charHeight), Integer)
             Catch ex As OverflowException
                 location.Y = Integer.MaxValue
             Catch ex As Exception
@@ -99,10 +99,10 @@ Namespace Windows.Forms
             If offset = Hexeditor.Document.ByteCount AndAlso Hexeditor.ByteOrder = BxByteOrder.LittleEndian Then
                 Dim bpw As Integer = Hexeditor.BytesPerWord
                 Dim offs As Long
-                Dim ls As Long = line * Hexeditor.BytesPerLine
-                offs = (offset - ls) \ bpw
-                Dim offs1 As Long = bpw - 1 - (offset Mod bpw)
-                offset += offs1
+                Dim lineStart As Long = line * Hexeditor.BytesPerLine
+                offs = (offset - lineStart) \ bpw
+                Dim mirrorShift As Long = bpw - 1 - (offset Mod bpw)
+                offset += mirrorShift
             End If
 
             Dim column As Long
