@@ -64,7 +64,7 @@ Public Class ExportLocalizations
     Private Sub DoStart()
         Dim builder As New System.Text.StringBuilder
 
-        Dim str As New System.Text.StringBuilder
+        Dim clipboardText As New System.Text.StringBuilder
 
         ' CInt(Nothing) is 0, so with no selection the queries ask for ID 0 and normally return no
         ' rows.
@@ -72,13 +72,13 @@ Public Class ExportLocalizations
         Dim LanguageID As Integer = CInt(cboLanguage.SelectedValue)
 
         Dim sql As String
-        Dim tmp As String
+        Dim exportLine As String
         Dim EnglischID As Integer
         ' LIKE without wildcards is case-insensitive for ASCII in SQLite, so this matches
         ' "English" too. Only texts that have an English localization are listed.
-        Dim str1 As String = " SELECT LanguageID FROM Languages WHERE Name LIKE 'english'"
+        Dim englishIdSql As String = " SELECT LanguageID FROM Languages WHERE Name LIKE 'english'"
 
-        EnglischID = mDb.GetDataInteger(str1, False)
+        EnglischID = mDb.GetDataInteger(englishIdSql, False)
 
         If rbnExportMissingLocalizations.Checked Then
             ' A text counts as translated only with a non-empty String for the target language, so
@@ -107,7 +107,7 @@ Public Class ExportLocalizations
         ' Besides reporting, this line keeps the clipboard text non-empty, because
         ' Clipboard.SetText rejects an empty string.
         If tbl.Rows.Count = 0 Then
-            str.AppendLine("No localizations string found!")
+            clipboardText.AppendLine("No localizations string found!")
         End If
 
         lblResult.Text = tbl.Rows.Count & " localization strings found."
@@ -119,17 +119,17 @@ Public Class ExportLocalizations
                 ' Line breaks are removed so each text stays on one tab-separated line. Here the
                 ' localization field stays empty (two tabs), e.g. "Open" Tab Tab comment Tab 42
                 ' Tab name.
-                tmp = dr.Item("String").ToString.Replace(Environment.NewLine, "") & vbTab & vbTab & dr.Item("Comment").ToString & vbTab & dr.Item("StringID").ToString & vbTab & dr.Item("Name").ToString
+                exportLine = dr.Item("String").ToString.Replace(Environment.NewLine, "") & vbTab & vbTab & dr.Item("Comment").ToString & vbTab & dr.Item("StringID").ToString & vbTab & dr.Item("Name").ToString
                 grdExport.Rows.Add(CreateRow(dr.Item("String").ToString, "", dr.Item("Comment").ToString, CInt(dr.Item("StringID")), dr.Item("Name").ToString))
             Else
-                tmp = dr.Item("String").ToString.Replace(Environment.NewLine, "") & vbTab & dr.Item("String1").ToString.Replace(Environment.NewLine, "") & vbTab & dr.Item("Comment").ToString & vbTab & dr.Item("StringID").ToString & vbTab & dr.Item("Name").ToString
+                exportLine = dr.Item("String").ToString.Replace(Environment.NewLine, "") & vbTab & dr.Item("String1").ToString.Replace(Environment.NewLine, "") & vbTab & dr.Item("Comment").ToString & vbTab & dr.Item("StringID").ToString & vbTab & dr.Item("Name").ToString
                 grdExport.Rows.Add(CreateRow(dr.Item("String").ToString, dr.Item("String1").ToString, dr.Item("Comment").ToString, CInt(dr.Item("StringID")), dr.Item("Name").ToString))
             End If
-            str.AppendLine(tmp)
+            clipboardText.AppendLine(exportLine)
         Next dr
 
         grdExport.EndUpdate()
-        Clipboard.SetText(str.ToString)
+        Clipboard.SetText(clipboardText.ToString)
        
     End Sub
 
@@ -139,7 +139,7 @@ Public Class ExportLocalizations
     Private Function CreateRow(ByVal EnglischLocalization As String, ByVal Localization As String, ByVal Comment As String, ByVal StringID As Integer, ByVal ReferenceName As String) As FastRow
         Dim row As New FastRow
         Dim cel As FastTextCell
-        Dim cel2 As FastIntegerCell
+        Dim idCel As FastIntegerCell
 
         cel = New FastTextCell
         cel.Text = EnglischLocalization
@@ -153,11 +153,11 @@ Public Class ExportLocalizations
         cel.Text = Comment
         row.Cells.Add(cel)
 
-        cel2 = New FastIntegerCell
-        cel2.Value = StringID
-        cel2.WordLength = Cells.FastIntegerCell.WordDataLength.FourByte
-        cel2.Base = [Shared].BxTypes.BxNumberBase.Decimal
-        row.Cells.Add(cel2)
+        idCel = New FastIntegerCell
+        idCel.Value = StringID
+        idCel.WordLength = Cells.FastIntegerCell.WordDataLength.FourByte
+        idCel.Base = [Shared].BxTypes.BxNumberBase.Decimal
+        row.Cells.Add(idCel)
 
         cel = New FastTextCell
         cel.Text = ReferenceName
