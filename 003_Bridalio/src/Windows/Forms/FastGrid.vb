@@ -984,13 +984,13 @@ Namespace Windows.Forms
 
         Protected Overridable Function GetDropData(ByVal aDataContainer As IDataObject) As BxGridDropData
             Dim lResult As BxGridDropData = Nothing
-            Dim lType1 As Type = GetType(SelectedRowCollection)
+            Dim lRowsType As Type = GetType(SelectedRowCollection)
             ' Only data stored under the full type name of SelectedRowCollection is accepted.
             ' DoDragDrop of a plain object uses that name as its format, so data from other
             ' sources yields Nothing.
-            If aDataContainer.GetDataPresent(lType1.FullName) Then
-                Dim XY As SelectedRowCollection = DirectCast(aDataContainer.GetData(lType1.FullName), SelectedRowCollection)
-                lResult = New BxGridDropData(XY)
+            If aDataContainer.GetDataPresent(lRowsType.FullName) Then
+                Dim lDraggedRows As SelectedRowCollection = DirectCast(aDataContainer.GetData(lRowsType.FullName), SelectedRowCollection)
+                lResult = New BxGridDropData(lDraggedRows)
             End If
             Return lResult
         End Function
