@@ -258,16 +258,16 @@ Public Property ShowNewButton() As Boolean
 
         Dim TabDoc As SOLNOZO.SandDock.TabbedDocument = NewSandDockDocument()
 
-        Dim e3 As New RequestDbDataEditorControlEventArgs(TabDoc)
+        Dim RequestArgs As New RequestDbDataEditorControlEventArgs(TabDoc)
 
-        RaiseEvent RequestControlForTabbedDocument(Me, e3)
+        RaiseEvent RequestControlForTabbedDocument(Me, RequestArgs)
 
         ' The host supplies the editor through RequestControlForTabbedDocument. If it cancels or
         ' supplies none, the unused document is disposed.
-        If e3.Cancel = False AndAlso e3.DbDataEditor IsNot Nothing Then
+        If RequestArgs.Cancel = False AndAlso RequestArgs.DbDataEditor IsNot Nothing Then
 
             TabDoc.Open(SOLNOZO.SandDock.WindowOpenMethod.OnScreenActivate)
-            e3.DbDataEditor.ShowNewDataControl(Me.GetSelectedFolderID)
+            RequestArgs.DbDataEditor.ShowNewDataControl(Me.GetSelectedFolderID)
 
             ' The editor's Node tells SaveToDB where to place the new record's node: the selected
             ' folder, the parent of a selected record (Nothing for a top-level record, which then
@@ -275,13 +275,13 @@ Public Property ShowNewButton() As Boolean
             If Me.BxTreeView.SelectedNode IsNot Nothing Then
                 If Me.BxTreeView.SelectedNode.IsFolder Then
                     'Wenn Ordner in den Ordner
-                    e3.DbDataEditor.Node = Me.BxTreeView.SelectedNode
+                    RequestArgs.DbDataEditor.Node = Me.BxTreeView.SelectedNode
                 Else
                     'wenn Objekt in den Parent
-                    e3.DbDataEditor.Node = Me.BxTreeView.SelectedNode.Parent
+                    RequestArgs.DbDataEditor.Node = Me.BxTreeView.SelectedNode.Parent
                 End If
             Else
-                e3.DbDataEditor.Node = Nothing
+                RequestArgs.DbDataEditor.Node = Nothing
             End If
 
         Else
@@ -991,16 +991,16 @@ Public Property ShowNewButton() As Boolean
                 '        to the FullText search. The FullText search returns the DataID/Ranking. If different
                 '        ranks for different parts of the data record match the search predicate, this can
                 '        result in duplicate entries before grouping is done (see FullText search operator).
-                Dim tmpID As Integer = CInt(dr(ActivGridSet.DataIdCol))
+                Dim currentID As Integer = CInt(dr(ActivGridSet.DataIdCol))
                 ' Only consecutive rows with the same ID are skipped, so this relies on the
                 ' duplicates from the full-text join arriving next to each other; the same ID
                 ' further down the result still gets a second node.
-                If tmpID <> previousID Then
-                    Dim n As BxDragDropTreeNode = AddDataNode(FolderNode, FolderID, tmpID, dr(ActivGridSet.DataNameCol).ToString)
+                If currentID <> previousID Then
+                    Dim n As BxDragDropTreeNode = AddDataNode(FolderNode, FolderID, currentID, dr(ActivGridSet.DataNameCol).ToString)
                     NumElements += 1
-                    previousID = tmpID
+                    previousID = currentID
                     If Not FocusTreeNode Is Nothing Then
-                        If tmpID = FocusTreeNode.DataID Then
+                        If currentID = FocusTreeNode.DataID Then
                             FocusTreeNode = n
                         End If
                     End If
@@ -1147,28 +1147,28 @@ Public Property ShowNewButton() As Boolean
 
         Dim Doc As SOLNOZO.SandDock.TabbedDocument = NewSandDockDocument()
 
-        Dim e3 As New RequestDbDataEditorControlEventArgs(Doc)
+        Dim RequestArgs As New RequestDbDataEditorControlEventArgs(Doc)
 
-        RaiseEvent RequestControlForTabbedDocument(Me, e3)
+        RaiseEvent RequestControlForTabbedDocument(Me, RequestArgs)
 
-        If e3.Cancel = False AndAlso e3.DbDataEditor IsNot Nothing Then
+        If RequestArgs.Cancel = False AndAlso RequestArgs.DbDataEditor IsNot Nothing Then
 
             Doc.Open(SOLNOZO.SandDock.WindowOpenMethod.OnScreenActivate)
 
             Dim DataId As Integer = Me.BxTreeView.SelectedNode.DataID
 
-            e3.DbDataEditor.ShowDataIdInControl(DataId)
+            RequestArgs.DbDataEditor.ShowDataIdInControl(DataId)
 
             ' The editor forgets the DataID so saving creates a new record. Node is set to the
             ' parent folder so SaveToDB adds the copy's node beside the original.
             If OpenAndCopy Then
-                e3.DbDataEditor.CopyDataByForgettingDataID()
-                e3.DbDataEditor.Node = Me.BxTreeView.SelectedNode.Parent
+                RequestArgs.DbDataEditor.CopyDataByForgettingDataID()
+                RequestArgs.DbDataEditor.Node = Me.BxTreeView.SelectedNode.Parent
             Else
-                e3.DbDataEditor.Node = Me.BxTreeView.SelectedNode
+                RequestArgs.DbDataEditor.Node = Me.BxTreeView.SelectedNode
             End If
 
-            Doc.Controls.Add(e3.DbDataEditor)
+            Doc.Controls.Add(RequestArgs.DbDataEditor)
 
         Else
             Doc.Dispose()
