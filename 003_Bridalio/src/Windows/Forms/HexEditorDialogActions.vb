@@ -163,15 +163,15 @@ Namespace Windows.Forms
 				MsgBox(StringProvider.Strings.HexEditor.Memorycapforasingleoperationisabortingthisoperation, MsgBoxStyle.Information)
 				Exit Sub
 			End If
-			Dim da As New DataObject()
+			Dim clipboardData As New DataObject()
 
 			Dim BytesToCopy = Hexeditor.SelectionManager.SelectedBytes
 			' "RawData" is a custom format name, so any paste code must ask for exactly this name.
-			da.SetData("RawData", BytesToCopy)
+			clipboardData.SetData("RawData", BytesToCopy)
 
-			Dim s As String = [Shared].BxPrettyPrinter.ToDump(BytesToCopy, Hexeditor.SelectionManager.FirstAddress)
-			da.SetData(DataFormats.StringFormat, True, s)
-			Clipboard.SetDataObject(da)
+			Dim dump As String = [Shared].BxPrettyPrinter.ToDump(BytesToCopy, Hexeditor.SelectionManager.FirstAddress)
+			clipboardData.SetData(DataFormats.StringFormat, True, dump)
+			Clipboard.SetDataObject(clipboardData)
 		End Sub
 		Public Overrides Function Clone() As [Shared].IBxAction
 			Return New BxHexeditorCopyFormatedToClipboard(Hexeditor)
@@ -199,7 +199,7 @@ Namespace Windows.Forms
 
 			Dim selectionMgr = Hexeditor.SelectionManager
 			Dim doc = Hexeditor.Document
-			Dim i = Hexeditor.InternalDocument
+			Dim internalDoc = Hexeditor.InternalDocument
 
 			Using dlg As New CopySelectionDialog
 				dlg.LblRange.Text = selectionMgr.GetRangeString
@@ -221,10 +221,10 @@ Namespace Windows.Forms
 							' before the start copies every byte forwards.
 							Dim inside = If(targetPosition > start, Math.Min(count, doc.ByteCount - targetPosition), 0)
 							For x = inside To count - 1
-								i(targetPosition + x) = i(start + x)
+								internalDoc(targetPosition + x) = internalDoc(start + x)
 							Next
 							For x = inside - 1 To 0 Step -1
-								i(targetPosition + x) = i(start + x)
+								internalDoc(targetPosition + x) = internalDoc(start + x)
 							Next
 							Dim newadr As Long = Hexeditor.OffsetToAddress(targetPosition)
 							selectionMgr.Select(newadr, Math.Abs(selectionMgr.SelectionLength))
@@ -239,8 +239,8 @@ Namespace Windows.Forms
 						' is written.
 						If doc.Read(targetPosition, oldBytes, oldBytes.Length) <> oldBytes.Length Then Throw New NotSupportedException
 						Dim newBytes As Byte() = selectionMgr.SelectedBytes
-						Dim mod0 = Hexeditor.CreateModification(oldBytes, newBytes, targetPosition, "Copy Selection to ...", BxHexeditorDocumentModificationType.Custom, Hexeditor.Caret.Position, Hexeditor.FocusedEditor.OffsetToColumnLine(targetPosition + selectionMgr.SelectedSpanOffsetBased.AbsLength))
-						doc.AddAndExecute(mod0)
+						Dim modification = Hexeditor.CreateModification(oldBytes, newBytes, targetPosition, "Copy Selection to ...", BxHexeditorDocumentModificationType.Custom, Hexeditor.Caret.Position, Hexeditor.FocusedEditor.OffsetToColumnLine(targetPosition + selectionMgr.SelectedSpanOffsetBased.AbsLength))
+						doc.AddAndExecute(modification)
 						Dim newadr2 As Long = Hexeditor.OffsetToAddress(targetPosition)
 						' The selection moves to the copied range at the target address.
 						selectionMgr.Select(newadr2, Math.Abs(selectionMgr.SelectionLength))
@@ -250,7 +250,7 @@ Namespace Windows.Forms
 							Dim srcFirst = selectionMgr.SelectedSpanOffsetBased.First
 							For x = 0 To selectionMgr.SelectedSpanOffsetBased.AbsLength - 1
 								Dim src = srcFirst + x
-								i.Insert(targetPosition + x, i(If(src >= targetPosition, src + x, src)))
+								internalDoc.Insert(targetPosition + x, internalDoc(If(src >= targetPosition, src + x, src)))
 							Next
 							Dim newadr2 As Long = Hexeditor.OffsetToAddress(targetPosition)
 							selectionMgr.Select(newadr2, Math.Abs(selectionMgr.SelectionLength))
@@ -260,8 +260,8 @@ Namespace Windows.Forms
 
 						Dim newBytes As Byte() = selectionMgr.SelectedBytes
 						' Insertion is recorded as a modification whose old bytes are empty.
-						Dim mod0 = Hexeditor.CreateModification(New Byte() {}, newBytes, targetPosition, "Copy Selection to ...", BxHexeditorDocumentModificationType.Custom, Hexeditor.Caret.Position, Hexeditor.FocusedEditor.OffsetToColumnLine(targetPosition + selectionMgr.SelectedSpanOffsetBased.AbsLength))
-						doc.AddAndExecute(mod0)
+						Dim modification = Hexeditor.CreateModification(New Byte() {}, newBytes, targetPosition, "Copy Selection to ...", BxHexeditorDocumentModificationType.Custom, Hexeditor.Caret.Position, Hexeditor.FocusedEditor.OffsetToColumnLine(targetPosition + selectionMgr.SelectedSpanOffsetBased.AbsLength))
+						doc.AddAndExecute(modification)
 						Dim newadr As Long = Hexeditor.OffsetToAddress(targetPosition)
 						selectionMgr.Select(newadr, Math.Abs(selectionMgr.SelectionLength))
 					End If
