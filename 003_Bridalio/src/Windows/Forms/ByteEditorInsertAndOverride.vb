@@ -281,8 +281,8 @@ Namespace Windows.Forms
                         caretRight.Execute()
                         Dim newPos2 As BxTypes.BxPosition = oldPosition
                         newPos2.Column += 1
-                        Dim mod2 As [Shared].IUndoableBxAction = hed.CreateModification(New Byte() {}, newByte2, targetAddress, "Typeing", BxHexeditorDocumentModificationType.Typeing, oldPosition, newPos2)
-                        Me.Document.AddAndExecute(mod2)
+                        Dim modification As [Shared].IUndoableBxAction = hed.CreateModification(New Byte() {}, newByte2, targetAddress, "Typeing", BxHexeditorDocumentModificationType.Typeing, oldPosition, newPos2)
+                        Me.Document.AddAndExecute(modification)
                         If hed.ByteOrder = [Shared].BxTypes.BxByteOrder.LittleEndian Then
                             hed.SelectionManager.SelectionStartOffsetBased = (oldCaretOffset2 + (hed.BytesPerWord - 1))
                         End If
@@ -305,7 +305,7 @@ Namespace Windows.Forms
                     newByte = newByte And &HF
                     newByte = newByte Or (data << 4)
                 End If
-                Dim oldSelLength As Long = hed.Caret.Address
+                Dim oldCaretAddress As Long = hed.Caret.Address
                 Dim oldPos As BxTypes.BxPosition = Me.car.Position
                 Dim targetOffset As Long = car.Offset
                 ' The caret advances one column and wraps at ColumnsPerLine - 1. It moves before
@@ -317,11 +317,11 @@ Namespace Windows.Forms
                 End If
                 Dim newPos As BxTypes.BxPosition = car.Position
                 Dim newByte2 As Byte() = New Byte() {CByte(newByte)}
-                Dim newSelLength As Long = hed.PositionToAddress(newPos)
+                Dim newCaretAddress As Long = hed.PositionToAddress(newPos)
                 ' The selection is collapsed only when the caret address actually changed.
-                If oldSelLength <> newSelLength Then
+                If oldCaretAddress <> newCaretAddress Then
                     sm.AutoUpdateCaretPosition = False
-                    sm.Select(newSelLength, 0)
+                    sm.Select(newCaretAddress, 0)
                     sm.AutoUpdateCaretPosition = True
                 End If
                 Dim emptyArray As Byte() = New Byte() {}
