@@ -125,8 +125,8 @@ Namespace Windows.Forms
 					Buffer.BlockCopy(numberAsByteArray, 0, newBytes, i, Math.Min(numberAsByteArray.Length, newBytes.Length - i))
 				Next
 
-				Dim mod0 = Hexeditor.CreateModification(oldBytes, newBytes, Span.First, "Fill selection by value", BxHexeditorDocumentModificationType.Replace, Hexeditor.Caret.Position, Hexeditor.Caret.Position)
-				doc.AddAndExecute(mod0)
+				Dim modification = Hexeditor.CreateModification(oldBytes, newBytes, Span.First, "Fill selection by value", BxHexeditorDocumentModificationType.Replace, Hexeditor.Caret.Position, Hexeditor.Caret.Position)
+				doc.AddAndExecute(modification)
 
 			End If
 
