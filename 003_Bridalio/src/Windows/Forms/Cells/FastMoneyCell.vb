@@ -9,8 +9,7 @@ Public Class FastMoneyCell
 	End Sub 'New
 
 	Public Overrides Function CompareTo(obj As Object) As Integer
-		Dim result As Integer
-		Return result
+		Return 0
 	End Function
 
 	Private myValue As Double
