@@ -56,7 +56,7 @@ Public Class UIBitEditor
 			' written back whole, then the caret moves one column right.
 			Case Keys.D1, Keys.NumPad1
 				Dim bytesPerWord = Hexeditor.BytesPerWord
-				Dim v As Integer = 1
+				Dim bitValue As Integer = 1
 				Dim offset As Int64 = Hexeditor.Caret.WordOffset
 				Dim data(Hexeditor.BytesPerWord - 1) As Byte
 				Hexeditor.Document.Read(offset, data, 0, data.Length)
@@ -73,7 +73,7 @@ Public Class UIBitEditor
 					Array.Reverse(data)
 				End If
 				Dim mask As Integer
-				If v = 0 Then
+				If bitValue = 0 Then
 					mask = 1
 					mask <<= bitPosInByte
 					' Clearing mask has every bit set except the target bit.
@@ -93,7 +93,7 @@ Public Class UIBitEditor
 				Hexeditor.Invalidate(New Bridalio.Shared.BxTypes.BxLongSpan(offset, data.Length))
 			Case Keys.D0, Keys.NumPad0
 				Dim bytesPerWord = Hexeditor.BytesPerWord
-				Dim v As Integer = 0
+				Dim bitValue As Integer = 0
 				Dim offset As Int64 = Hexeditor.Caret.WordOffset
 				Dim data(Hexeditor.BytesPerWord - 1) As Byte
 				Hexeditor.Document.Read(offset, data, 0, data.Length)
@@ -105,7 +105,7 @@ Public Class UIBitEditor
 					Array.Reverse(data)
 				End If
 				Dim mask As Integer
-				If v = 0 Then
+				If bitValue = 0 Then
 					mask = 1
 					mask <<= bitPosInByte
 					mask = Not mask And &HFF
