@@ -36,7 +36,7 @@ Namespace Windows.Forms
 
             If (line.LineOffset < hed.Document.ByteCount) Then
                 Dim words(line.ParentView.Hexeditor.WordsPerLine - 1) As ULong
-                Dim nw As Integer = hed.Document.ReadWords(Math.Max(line.LineAddress, 0), words, 0, words.Length - lineIndent, c.ShowOriginalData)
+                Dim wordsRead As Integer = hed.Document.ReadWords(Math.Max(line.LineAddress, 0), words, 0, words.Length - lineIndent, c.ShowOriginalData)
                 Dim format As String
                 If line.ParentView.Hexeditor.ShowLeadingZeros Then
                     ' Pads with zeros to the full width. For example, BytesPerWord 2 gives "D5",
@@ -46,16 +46,16 @@ Namespace Windows.Forms
                     format = "D"
                 End If
 
-                ' Only the nw words actually read are rendered, so a short last line ends early.
-                For i As Integer = 0 To nw - 1
+                ' Only the words actually read are rendered, so a short last line ends early.
+                For i As Integer = 0 To wordsRead - 1
                     ' RSet right-aligns to CharsPerWord cells, so without leading zeros 42 renders
                     ' as "   42 " and the columns still line up.
                     Dim dataString As String = RSet(words(i).ToString(format), charsPerWord) & " "
-                    Dim s As BxColorSetting = hed.GetColorSettings(c, linoff)
-                    Dim myForecolor As Color = s.Forecolor
-                    Dim myBackcolor As Color = s.Backcolor
-                    For Each str As Char In dataString
-                        line.SetChar(localPos, str, myForecolor, myBackcolor)
+                    Dim colorSetting As BxColorSetting = hed.GetColorSettings(c, linoff)
+                    Dim myForecolor As Color = colorSetting.Forecolor
+                    Dim myBackcolor As Color = colorSetting.Backcolor
+                    For Each ch As Char In dataString
+                        line.SetChar(localPos, ch, myForecolor, myBackcolor)
                         localPos += 1
                     Next
                     linoff += bytesPerWord
@@ -81,15 +81,15 @@ Namespace Windows.Forms
             Dim chSize As System.Drawing.Size = hed.CharSize
             Dim charHeight As Long = chSize.Height
             Dim charWidth As Long = chSize.Width
-            Dim tl As Long = hed.TopLine
+            Dim topLine As Long = hed.TopLine
             Dim offY As Single = location.Y - de.InnerBounds.Top
             Dim offX As Single = CType(location.X, Decimal) - CType(de.InnerBounds.Left, Decimal)
-            Dim line As Long = CInt(tl + System.Math.Floor(offY / charHeight))
+            Dim line As Long = CInt(topLine + System.Math.Floor(offY / charHeight))
             Dim lineOffset As Long = CInt(System.Math.Floor(offX / charWidth))
             ' Each word takes CharsPerWord + 1 screen cells, so this counts the separators left of
             ' the point. With 3 chars per word, cell 9 gives 2, and 9 - 2 = 7 is word 2, digit 1.
-            Dim column As Long = lineOffset \ (de.CharsPerWord + 1)
-            lineOffset -= column
+            Dim separators As Long = lineOffset \ (de.CharsPerWord + 1)
+            lineOffset -= separators
             ' Clamps the column into 0 to WordsPerLine * CharsPerWord - 1, so clicks in the
             ' margins land on the first or last digit.
             lineOffset = Math.Max(Math.Min(lineOffset, hed.WordsPerLine * de.CharsPerWord - 1), 0)
@@ -105,8 +105,8 @@ Namespace Windows.Forms
             Dim charWidth As Long = charSize.Width
             ' Reverses the mouse mapping by adding one separator per full word, so column 7 with 3
             ' chars per word lands on cell 9.
-            Dim ofsInLine As Long = colLine.Column \ de.CharsPerWord
-            Dim xOfs As Long = colLine.Column + ofsInLine
+            Dim separators As Long = colLine.Column \ de.CharsPerWord
+            Dim xOfs As Long = colLine.Column + separators
             Dim yCoord As Long = (lineNumber * charHeight) + de.InnerBounds.Y
             ' Pixel values beyond Integer range are clamped instead of overflowing.
             Dim y As Integer = CType(Math.Max(Integer.MinValue, Math.Min(yCoord, Integer.MaxValue)), Integer)
