@@ -13,16 +13,16 @@ Namespace Windows.Forms
         ''' </summary>
         Protected Function InsertIndent(ByVal line As UILine, ByVal offset As Long, ByVal charsPerWord As Integer) As Integer
             If offset < 0 Then
-                Dim v As BxHexeditorUIColumn = line.ParentView
-                Dim hed As BxHexeditor = v.Hexeditor
+                Dim view As BxHexeditorUIColumn = line.ParentView
+                Dim hed As BxHexeditor = view.Hexeditor
                 Dim nWords As Integer = CInt(Math.Abs(offset)) \ hed.BytesPerWord
-                Dim s As BxColorSetting = hed.GetColorSettings(v, offset)
-                Dim fcol As Color = s.Forecolor
-                Dim bcol As Color = s.Backcolor
+                Dim colorSetting As BxColorSetting = hed.GetColorSettings(view, offset)
+                Dim fcol As Color = colorSetting.Forecolor
+                Dim bcol As Color = colorSetting.Backcolor
 
-                Dim ind As String = New String(" "c, (charsPerWord + 1) * nWords)
-                line.SetString(0, ind, fcol, bcol)
-                Return ind.Length
+                Dim indent As String = New String(" "c, (charsPerWord + 1) * nWords)
+                line.SetString(0, indent, fcol, bcol)
+                Return indent.Length
             Else
                 Return 0
             End If
