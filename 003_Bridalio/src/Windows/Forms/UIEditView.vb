@@ -60,17 +60,17 @@ Namespace Windows.Forms
             Get
                 ' Views come in a left/right pair. This returns the partner, or Nothing if this
                 ' view is in neither slot.
-                Dim v As UIEditView = Nothing
+                Dim partner As UIEditView = Nothing
                 If Me.Hexeditor IsNot Nothing Then
                     If Me.Hexeditor.LeftEditor Is Me Then
-                        v = Me.Hexeditor.RightEditor
+                        partner = Me.Hexeditor.RightEditor
                     ElseIf Me.Hexeditor.RightEditor Is Me Then
-                        v = Me.Hexeditor.LeftEditor
+                        partner = Me.Hexeditor.LeftEditor
                     Else
-                        v = Nothing
+                        partner = Nothing
                     End If
                 End If
-                Return v
+                Return partner
             End Get
         End Property
 
@@ -113,8 +113,8 @@ Namespace Windows.Forms
                 Dim ofs As Long = Me.PositionToOffset(hed.Caret.Position)
                 ' Rounds the caret's offset down to its word start; offset 7 with 4 bytes per word
                 ' gives 4.
-                Dim d As Long = ofs Mod hed.BytesPerWord
-                ofs -= d
+                Dim offsetInWord As Long = ofs Mod hed.BytesPerWord
+                ofs -= offsetInWord
                 Return ofs
             End Get
         End Property
