@@ -122,13 +122,13 @@ Namespace Windows.Forms
             Dim lineData As Byte() = Me.Data
             Dim dataStr As String = BufferToString(lineData)
             Dim offset As Long = Me.Hexeditor.OffsetToLeftOffsetOfWord(Me.LineOffset)
-            Dim ci As Integer
-            ' A line starting at or past ByteCount gets no chars. ci stays 0 and the line is
+            Dim charIndex As Integer
+            ' A line starting at or past ByteCount gets no chars. charIndex stays 0 and the line is
             ' cleared.
             If dataStr IsNot Nothing AndAlso Me.LineOffset < Me.ParentView.Hexeditor.Document.ByteCount Then
-                InsertString(dataStr, 0, dataStr.Length, ci, offset)
+                InsertString(dataStr, 0, dataStr.Length, charIndex, offset)
             End If
-            RemoveTailingChars(ci)
+            RemoveTailingChars(charIndex)
         End Sub
 
         Private Sub OnPaintBarsChanged(ByVal sender As Object, ByVal e As EventArgs)
