@@ -34,11 +34,11 @@ Namespace Windows.Forms
             location.X = CInt((myTextView.InnerBounds.Left + (Hexeditor.CharSize.Width * colLine.Column)))
 
             ' Y
-            Dim m As Long = Math.Min(colLine.Line - Hexeditor.TopLine, CLng(Math.Ceiling(Hexeditor.VisibleLineCount)))
+            Dim row As Long = Math.Min(colLine.Line - Hexeditor.TopLine, CLng(Math.Ceiling(Hexeditor.VisibleLineCount)))
             ' The row is capped at the visible line count (rounded up), so lines far below the
             ' view map just past its bottom.
-            Dim topLine As Double = m * Hexeditor.CharSize.Height
-            Dim y As Double = topLine + myTextView.InnerBounds.Top
+            Dim rowTop As Double = row * Hexeditor.CharSize.Height
+            Dim y As Double = rowTop + myTextView.InnerBounds.Top
             ' Clamping to the Integer range keeps CInt from throwing OverflowException.
             If y < Integer.MinValue Then
                 y = Integer.MinValue
