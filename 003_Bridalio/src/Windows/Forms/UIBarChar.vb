@@ -22,31 +22,31 @@ Namespace Windows.Forms
 
         Public Overrides Sub Paint(ByVal e As PaintEventArgs)
             If m_PaintBar Then
-                Dim c As Integer
+                Dim charValue As Integer
                 ' For one-byte words the char maps back to its byte through code page 1252. Wider
                 ' words use the UTF-16 code unit.
                 If Me.Line.ParentView.Hexeditor.BytesPerWord > 1 Then
-                    c = AscW(Me.Ch)
+                    charValue = AscW(Me.Ch)
                 Else
                     Dim [cByte]() As Byte = System.Text.Encoding.GetEncoding(1252).GetBytes(CStr(Me.Ch))
-                    c = [cByte](0)
+                    charValue = [cByte](0)
                 End If
-                Dim val As ULong = Line.ParentView.Hexeditor.MinimumBarValue
+                Dim min As ULong = Line.ParentView.Hexeditor.MinimumBarValue
                 Dim max As ULong = Line.ParentView.Hexeditor.MaximumBarValue
                 ' Below the minimum, or when min equals max, nothing is painted, not even the
                 ' background.
-                If c >= val AndAlso max - val <> 0 Then
+                If charValue >= min AndAlso max - min <> 0 Then
                     ' Bar height is (value - min) / (max - min), capped at 1. For example, min 0,
                     ' max 255 and value 128 in a 16-pixel cell give 8 pixels.
-                    Dim div As Double = Math.Min(CDec(1), (CDec(c) - CDec(val)) / (max - val))
+                    Dim div As Double = Math.Min(CDec(1), (CDec(charValue) - CDec(min)) / (max - min))
                     Dim h As Single = CInt(div * Me.Bounds.Height)
-                    Dim r As Rectangle = Rectangle.Truncate(Bounds)
-                    r.Offset(0, CInt(r.Height - h))
-                    r.Height = CInt(h)
+                    Dim bar As Rectangle = Rectangle.Truncate(Bounds)
+                    bar.Offset(0, CInt(bar.Height - h))
+                    bar.Height = CInt(h)
                     Using b As New SolidBrush(Me.Backcolor)
                         e.Graphics.FillRectangle(b, Me.Bounds)
                         b.Color = Me.ForeColor
-                        e.Graphics.FillRectangle(b, r)
+                        e.Graphics.FillRectangle(b, bar)
                     End Using
                 End If
             Else
