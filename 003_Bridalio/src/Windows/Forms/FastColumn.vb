@@ -269,25 +269,25 @@ Namespace Windows.Forms
 
             context.Graphics.TranslateTransform(translation.X, translation.Y)
 
-            Dim s As SortOrder = SortOrder.None
+            Dim glyphOrder As SortOrder = SortOrder.None
 
             ' The sort glyph is shown only on the grid's sorted column.
             If Grid IsNot Nothing AndAlso Grid.SortedColumnIndex = Grid.Columns.IndexOf(Me) Then
                 If Grid.SortingOrder = SortOrder.Ascending Then
-                    s = SortOrder.Ascending
+                    glyphOrder = SortOrder.Ascending
                 Else
-                    s = SortOrder.Descending
+                    glyphOrder = SortOrder.Descending
                 End If
             End If
 
 
             ' Achtung! Hier die Tatsächliche Breite zur vollen Renderfläche erwenden.
-            Dim r As Rectangle = Bounds
+            Dim headerBounds As Rectangle = Bounds
 
             ' Die untere Kante befindet sich außerhalb der Render-Area und muss +1 angepasst werden. 
-            r.Height = r.Height + 1
+            headerBounds.Height = headerBounds.Height + 1
 
-            context.Renderer.DrawColumnHeader(context.Graphics, Me, r, State, s)
+            context.Renderer.DrawColumnHeader(context.Graphics, Me, headerBounds, State, glyphOrder)
 
             context.Graphics.EndContainer(gContainer)
 
