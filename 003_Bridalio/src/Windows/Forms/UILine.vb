@@ -185,11 +185,11 @@ Namespace Windows.Forms
         ''' 13.5 and Index 3, Y moves down by Ceiling(40.5) = 41, so rows start on whole pixels.
         ''' </summary>
         Public Overridable Sub LayoutBounds()
-            Dim v As RectangleF = m_ParentView.InnerBounds
+            Dim lineBounds As RectangleF = m_ParentView.InnerBounds
             Dim cs = m_ParentView.Hexeditor.CharSize
-            v.Height = cs.Height
-            v.Y += CSng(Math.Ceiling(Me.Index * v.Height))
-            SetBounds(v)
+            lineBounds.Height = cs.Height
+            lineBounds.Y += CSng(Math.Ceiling(Me.Index * lineBounds.Height))
+            SetBounds(lineBounds)
             For Each ch In Me.Chars
                 ch.LayoutBounds()
             Next

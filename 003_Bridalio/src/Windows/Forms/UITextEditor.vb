@@ -210,11 +210,11 @@ Namespace Windows.Forms
                 fmt.Alignment = StringAlignment.Near
                 fmt.LineAlignment = StringAlignment.Center
                 fmt.Trimming = StringTrimming.EllipsisCharacter
-                Dim r As Rectangle = Me.Header.Bounds
+                Dim captionBounds As Rectangle = Me.Header.Bounds
                 ' The caption is inset one char width on each side, matching the frame columns.
-                r.X += Hexeditor.CharWidth
-                r.Width -= 2 * Hexeditor.CharWidth
-                e.Graphics.DrawString(Me.Header.Text, Me.Hexeditor.Font, Brushes.Black, r, fmt)
+                captionBounds.X += Hexeditor.CharWidth
+                captionBounds.Width -= 2 * Hexeditor.CharWidth
+                e.Graphics.DrawString(Me.Header.Text, Me.Hexeditor.Font, Brushes.Black, captionBounds, fmt)
             End Using
         End Sub
     End Class
