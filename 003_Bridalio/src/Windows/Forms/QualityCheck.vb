@@ -178,8 +178,8 @@ Public Class QualityCheck
             Dim dt As DataTable
             dt = mDb.GetDataTable("SELECT * FROM Products")
 
-            For Each r As DataRow In dt.Rows
-                bxo = New BxIdObject(r("Name").ToString, CInt(r("ProductID")))
+            For Each productRow As DataRow In dt.Rows
+                bxo = New BxIdObject(productRow("Name").ToString, CInt(productRow("ProductID")))
                 cboSoftware.Items.Add(bxo)
             Next
 
