@@ -232,7 +232,7 @@ Public Class BxSplashscreen
         Text = String.Format("Startup: {0:f} %", sProgress * 100)
     End Sub
 
-    Private Sub Label2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles panelFooter.Click, _
+    Private Sub Splashscreen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles panelFooter.Click, _
         ProductHeader.Click, TopHeader.Click, lblProductInfo.Click, picProduct.Click
 
         If HideOnClick = True Then

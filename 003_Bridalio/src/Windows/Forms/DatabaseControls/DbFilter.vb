@@ -9,7 +9,7 @@ Public Class DbFilter
     ''' Unchecking comes first so that CheckedChanged refreshes the grid without this filter before
     ''' the panel disposes itself.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BxLinkLabel1.Click
+    Private Sub BxLinkLabel1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BxLinkLabel1.Click
         Me.chkFilterActiv.Checked = False
         Me.UpdateGrid(True)
         Me.Dispose()

@@ -559,7 +559,7 @@ Public Property ShowNewButton() As Boolean
 
 #Region "Reload TreeNodes in Button Click"
 
-    Private Sub ToolStripButton1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshButton.Activate
+    Private Sub RefreshButton_Activate(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshButton.Activate
 
         UpdateData()
 

@@ -127,7 +127,7 @@ Public Class Editor
     End Sub
 
 
-    Private Sub ButtonItem1_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseAllButton.Activate
+    Private Sub CloseAllButton_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseAllButton.Activate
         ' GetDockControls returns an array, so closing windows does not change the collection
         ' being iterated.
         Dim openWindows = SandDockManager.GetDockControls(SOLNOZO.SandDock.DockSituation.Document)
