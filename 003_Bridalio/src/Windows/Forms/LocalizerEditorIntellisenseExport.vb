@@ -62,22 +62,22 @@ Public Class LocalizerEditorIntellisenseExport
 
         sb.AppendLine("Public Class " & Name)
 
-        Dim cmd = mdb.GetSelectCommand()
-        cmd.SqlSelect.Add("*")
-        cmd.SqlFrom.Add("Folders")
-        cmd.SqlWhere.Add("ParentFolderID = " & FolderID)
-        tbl = cmd.GetDataTable()
+        Dim foldersCmd = mdb.GetSelectCommand()
+        foldersCmd.SqlSelect.Add("*")
+        foldersCmd.SqlFrom.Add("Folders")
+        foldersCmd.SqlWhere.Add("ParentFolderID = " & FolderID)
+        tbl = foldersCmd.GetDataTable()
 
         For Each dr In tbl.Rows
             StringCodeForFolder(mdb, sb, CInt(dr.Item("FolderID")))
         Next dr
 
-        Dim cmd2 = mdb.GetSelectCommand
-        cmd2.SqlSelect.Add("*")
-        cmd2.SqlFrom.Add("Strings")
-        cmd2.SqlWhere.Add("Strings.FolderID = " & FolderID)
+        Dim stringsCmd = mdb.GetSelectCommand
+        stringsCmd.SqlSelect.Add("*")
+        stringsCmd.SqlFrom.Add("Strings")
+        stringsCmd.SqlWhere.Add("Strings.FolderID = " & FolderID)
 
-        tbl = cmd2.GetDataTable
+        tbl = stringsCmd.GetDataTable
         For Each dr In tbl.Rows
             Dim PropName = dr.Item("Name").ToString()
             PropName = PropName.Replace("-", "")
