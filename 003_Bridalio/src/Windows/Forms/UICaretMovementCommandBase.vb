@@ -37,10 +37,10 @@ Namespace Windows.Forms
 
       ' The selection follows the new address before SetCaret runs. If the offset is unchanged,
       ' the collapsed selection from above stays.
-      Dim newOffset1 = ed.PositionToOffset(newPosition)
+      Dim newPositionOffset = ed.PositionToOffset(newPosition)
       ' ### Update the selection if Caret has Moved
-      If newOffset1 <> hed.Caret.Offset Then
-        Dim newAddress = hed.OffsetToAddress(newOffset1)
+      If newPositionOffset <> hed.Caret.Offset Then
+        Dim newAddress = hed.OffsetToAddress(newPositionOffset)
         sm.Select(newAddress, 0)
       End If
 
