@@ -33,11 +33,11 @@ Public Class AddressDropDown
 	End Sub
 	Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
 		MyBase.OnPaint(e)
-		Dim r As Rectangle = ClientRectangle
+		Dim frame As Rectangle = ClientRectangle
 		' DrawRectangle paints one pixel beyond width and height, so shrinking by one keeps the
 		' gray frame inside the client area.
-		r.Width -= 1 : r.Height -= 1
-		e.Graphics.DrawRectangle(Pens.Gray, r)
+		frame.Width -= 1 : frame.Height -= 1
+		e.Graphics.DrawRectangle(Pens.Gray, frame)
 	End Sub
 End Class
 
@@ -146,15 +146,15 @@ Public Class UIAddress
 		' This is the start address of the last line, and Max keeps an empty document at 0. For
 		' example, 100 lines of 16 bytes gives 1584, or "630" in hex.
 		Dim lastAddress As Int64 = Math.Max(0L, (Hexeditor.Document.LineCount - 1) * Hexeditor.BytesPerLine)
-		Dim s As String
+		Dim lastAddressText As String
 		If Me.NumberBase = Bridalio.Shared.BxTypes.BxNumberBase.Hexadecimal Then
-			s = lastAddress.ToString("X")
+			lastAddressText = lastAddress.ToString("X")
 		Else
-			s = lastAddress.ToString("D")
+			lastAddressText = lastAddress.ToString("D")
 		End If
 		' At least 8 digits, so "630" still reserves 8. The width is then 8 + 2 + 1 = 11
 		' characters.
-		myCharSpace = Math.Max(s.Length, 8)
+		myCharSpace = Math.Max(lastAddressText.Length, 8)
 		result.Width = m_Hexeditor.CharSize.Width * (CharSpace + 2 + Me.extra_space_for_Icon)
 		Return result
 	End Function
@@ -181,20 +181,20 @@ Public Class UIAddress
 		Using brush As New SolidBrush(Color.FromArgb(80, Hexeditor.ForeColor))
 			' The faint H/D marker sits half a character in and is centered on the headline, 2
 			' pixels higher. The caption text follows one "_" width to its right.
-			Dim w As Point = New Point(Bounds.X + Hexeditor.CharSize.Width \ 2, Bounds.Top + Hexeditor.HeadlineHeightInPixel \ 2 - Hexeditor.CharSize.Height \ 2)
-			w.Y -= 2
-			Dim s As String
+			Dim markerLocation As Point = New Point(Bounds.X + Hexeditor.CharSize.Width \ 2, Bounds.Top + Hexeditor.HeadlineHeightInPixel \ 2 - Hexeditor.CharSize.Height \ 2)
+			markerLocation.Y -= 2
+			Dim baseMarker As String
 			If theAddress.NumberBase = Bridalio.Shared.BxTypes.BxNumberBase.Hexadecimal Then
-				s = "H"
+				baseMarker = "H"
 			Else
-				s = "D"
+				baseMarker = "D"
 			End If
 
-			Dim d As SizeF = e.Graphics.MeasureString("_", Hexeditor.Font)
+			Dim underscoreSize As SizeF = e.Graphics.MeasureString("_", Hexeditor.Font)
 
-			e.Graphics.DrawString(s, Hexeditor.Font, brush, w.X, w.Y, StringFormat.GenericTypographic)
+			e.Graphics.DrawString(baseMarker, Hexeditor.Font, brush, markerLocation.X, markerLocation.Y, StringFormat.GenericTypographic)
 			brush.Color = Color.Black
-			e.Graphics.DrawString(Header.Text, Hexeditor.Font, brush, w.X + d.Width, w.Y, StringFormat.GenericTypographic)
+			e.Graphics.DrawString(Header.Text, Hexeditor.Font, brush, markerLocation.X + underscoreSize.Width, markerLocation.Y, StringFormat.GenericTypographic)
 		End Using
 	End Sub
 
