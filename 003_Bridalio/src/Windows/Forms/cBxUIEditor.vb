@@ -96,8 +96,8 @@ Public Class UIByteEditorLine
 						offsetCaretlocation = New Rectangle(lineLocation, New Size(Me.Hexeditor.CharSize.Width * 2, Me.Hexeditor.CharSize.Height))
 						offsetCaretlocation.Height -= 1
 					Else
-						Dim ol = Me.Hexeditor.OffsetToLeftOffsetOfWord(Me.Hexeditor.Caret.Offset)
-						lineLocation = ByteEditor.OffsetToMouseCoords(ol)
+						Dim wordOffset = Me.Hexeditor.OffsetToLeftOffsetOfWord(Me.Hexeditor.Caret.Offset)
+						lineLocation = ByteEditor.OffsetToMouseCoords(wordOffset)
 						offsetCaretlocation = New Rectangle(lineLocation, New Size(Me.Hexeditor.CharSize.Width * Me.ByteEditor.CharsPerWord, Me.Hexeditor.CharSize.Height))
 						offsetCaretlocation.Height -= 1
 					End If
@@ -169,13 +169,13 @@ Public Class UIDecimalEditorLine
 			If hex.Caret.Offset >= LineOffset AndAlso hex.Caret.Offset < LineOffset + hex.BytesPerLine Then
 				Dim posCaretPosition = DecimalEditor.OffsetToColumnLine(hex.Caret.Offset)
 				Dim pt As Point = DecimalEditor.PositionToClient(posCaretPosition)
-				Dim r As New Rectangle( _
+				Dim markerBounds As New Rectangle( _
 					pt.X, _
 					pt.Y, _
 					hex.CharSize.Width * DecimalEditor.CharsPerWord, _
 					caretBounds.Height - 1 _
 				)
-				PaintCaretMarker(e, r)
+				PaintCaretMarker(e, markerBounds)
 			End If
 		End If
 	End Sub
