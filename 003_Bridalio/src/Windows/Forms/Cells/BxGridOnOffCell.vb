@@ -50,7 +50,7 @@ Namespace Windows.Forms.Cells
         Public Overrides Sub Draw(ByVal context As RenderingContext, ByVal clip As System.Drawing.Rectangle, ByVal translation As System.Drawing.Point)
             Dim sTexteSize As SizeF
             ' The container undoes the translation when EndContainer runs.
-            Dim b As Drawing2D.GraphicsContainer = context.Graphics.BeginContainer
+            Dim gContainer As Drawing2D.GraphicsContainer = context.Graphics.BeginContainer
             context.Graphics.TranslateTransform(translation.X, translation.Y)
             sTexteSize = TextRenderer.MeasureText(Text, Grid.Font)
             ' The switch is 80% of the text height tall and twice that wide, but never wider than
@@ -69,7 +69,7 @@ Namespace Windows.Forms.Cells
                 ' Always painted in the Normal state, whatever State holds.
                 myProRenderer.PaintOnOffButton(pea, myTargetRect, BxState.Normal, Enabled)
             End Using
-            context.Graphics.EndContainer(b)
+            context.Graphics.EndContainer(gContainer)
 
         End Sub
 #End Region
