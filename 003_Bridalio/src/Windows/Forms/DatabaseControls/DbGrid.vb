@@ -514,16 +514,16 @@ Public Property ShowNewButton() As Boolean
 
     Private Sub btnSelect_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CheckButton.Activate
 
-        Dim b As String = ""
+        Dim selectedIDs As String = ""
         Clipboard.Clear()
 
         For Each node As BxDragDropTreeNode In Me.BxTreeView.SelectedNodes
 	        ' IDs are joined by spaces, so records 12, 40 and 7 give "12 40 7".
-	        b &= node.DataID.ToString & " "
+	        selectedIDs &= node.DataID.ToString & " "
         Next
 
-        If b <> "" Then 
-            Clipboard.SetText(b.Trim)
+        If selectedIDs <> "" Then 
+            Clipboard.SetText(selectedIDs.Trim)
         End If
 
         ' Raised even when nothing was selected and the clipboard was only cleared.
