@@ -78,15 +78,15 @@ Public Class QualityCheck
         dtStrings = mDb.GetDataTable(sql)
 
         If dtStrings.Rows.Count > 0 Then
-            Dim s As String
+            Dim message As String
             ' This line goes into the report before the question, so the report still lists the
             ' rows after they are deleted. No and Cancel both keep them. The question returns on
             ' every run while orphans remain, including each product change.
-            s = "FEHLER: Für " & dtStrings.Rows.Count & " Einträge in der Localization Tabelle genutzten StringIDs gibt es keinen Eintrag in der String Tabelle!"
-            sb.AppendLine(s)
-            s = s & Environment.NewLine & Environment.NewLine
-            s &= "Sollen diese Einträge nun automatisch aus der Datenbank gelöscht werden?"
-            If MsgBox(s, MsgBoxStyle.YesNoCancel) = MsgBoxResult.Yes Then
+            message = "FEHLER: Für " & dtStrings.Rows.Count & " Einträge in der Localization Tabelle genutzten StringIDs gibt es keinen Eintrag in der String Tabelle!"
+            sb.AppendLine(message)
+            message = message & Environment.NewLine & Environment.NewLine
+            message &= "Sollen diese Einträge nun automatisch aus der Datenbank gelöscht werden?"
+            If MsgBox(message, MsgBoxStyle.YesNoCancel) = MsgBoxResult.Yes Then
                 mDb.ExecuteSqlStatement("DELETE FROM Localization WHERE StringID NOT IN (SELECT StringID FROM Strings)")
             End If
         End If
