@@ -226,9 +226,9 @@ Public Class OpenIncreaseDecreaseDialog
                 Buffer.BlockCopy(wordBuffer, 0, newData, i, Math.Min(wordlen, newData.Length - i))
             Next
             'create the modification class wich holds the redo undo info
-            Dim m As New BxHexeditorModificationClass(document, oldData, newData, span.First, "Increment/Decrement", BxHexeditorDocumentModificationType.Replace, Me.Hexeditor.Caret.Position, Me.Hexeditor.Caret.Position)
+            Dim modification As New BxHexeditorModificationClass(document, oldData, newData, span.First, "Increment/Decrement", BxHexeditorDocumentModificationType.Replace, Me.Hexeditor.Caret.Position, Me.Hexeditor.Caret.Position)
             'add the modification to the document an prepare the undo
-            document.AddAndExecute(m)
+            document.AddAndExecute(modification)
         End If
     End Sub
 

@@ -63,9 +63,9 @@ Public Class OpenSwapBytesDialog
                 Buffer.BlockCopy(oldData, i + wordlength, newData, i, wordlength)
             Next
             'create the modification class wich holds the redo undo info
-            Dim m As New BxHexeditorModificationClass(document, oldData, newData, span.First, "Swap Data", BxHexeditorDocumentModificationType.Replace, Me.Hexeditor.Caret.Position, Me.Hexeditor.Caret.Position)
+            Dim modification As New BxHexeditorModificationClass(document, oldData, newData, span.First, "Swap Data", BxHexeditorDocumentModificationType.Replace, Me.Hexeditor.Caret.Position, Me.Hexeditor.Caret.Position)
             'add the modification to the document an prepare the undo
-            document.AddAndExecute(m)
+            document.AddAndExecute(modification)
         End If
     End Sub
 
