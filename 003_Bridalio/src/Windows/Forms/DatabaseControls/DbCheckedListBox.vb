@@ -28,7 +28,7 @@ Public Class DbCheckedListBox
 
     <CLSCompliant(False)> _
     Public Sub AddItemsBySqlSelect(ByVal db As SqLiteDb, ByVal sql As String)
-        Dim t As DataTable = db.GetDataTable(sql)
+        Dim table As DataTable = db.GetDataTable(sql)
         For Each itm As CheckBox In mItems
             RemoveHandler itm.CheckedChanged, AddressOf Me.OnCheckChanged
         Next
@@ -40,16 +40,16 @@ Public Class DbCheckedListBox
         For Each old As Control In oldControls
             old.Dispose()
         Next
-        For Each row As DataRow In t.Rows
-            Dim c As Boolean
+        For Each row As DataRow In table.Rows
+            Dim isChecked As Boolean
             ' Any non-null Checked value checks the box, including 0 or False; only NULL leaves it
             ' unchecked. The query must return Name, Checked and Tag columns.
             If IsDBNull(row("Checked")) Then
-                c = False
+                isChecked = False
             Else
-                c = True
+                isChecked = True
             End If
-            AddItem(row("Name").ToString, c, row("Tag"))
+            AddItem(row("Name").ToString, isChecked, row("Tag"))
         Next
     End Sub
 
