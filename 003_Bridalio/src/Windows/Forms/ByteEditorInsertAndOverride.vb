@@ -25,8 +25,7 @@ Namespace Windows.Forms
         ''' With CharsPerWord 4 and data &amp;HA the string is "A000", parsed as &amp;HA000.
         ''' </summary>
         Private Function NumberToLeftBoundedBytes() As Byte()
-            Dim i As Integer = data
-            Dim valueStr As String = i.ToString("X") & New String("0"c, ed.CharsPerWord - 1)
+            Dim valueStr As String = data.ToString("X") & New String("0"c, ed.CharsPerWord - 1)
             Dim bytes As Byte()
             Select Case hed.BytesPerWord
                 Case 1
