@@ -7,11 +7,11 @@ Public Class DbQualityCheck
     Private Shared mDb As SqLiteDb = SqLiteDb.GetInstance(Bridalio.Database.DataBaseEnum.ChipDb, False)
     Public Shared Function RunCheck() As String
         Dim sb As New Text.StringBuilder()
-        Dim sbs As New Text.StringBuilder
+        Dim details As New Text.StringBuilder
 
-        Dim fi As New IO.FileInfo(mDb.DatabaseFilePath)
+        Dim originalFile As New IO.FileInfo(mDb.DatabaseFilePath)
         Cursor.Current = Cursors.WaitCursor
-        Dim OriginalDbSize As Long = fi.Length
+        Dim OriginalDbSize As Long = originalFile.Length
 
         'check for unused content in database
         mDb.ExecuteSqlStatement("DELETE FROM ChipVariant WHERE ChipID NOT IN (Select ChipID From Chip)")
@@ -25,10 +25,10 @@ Public Class DbQualityCheck
         sb.AppendLine("Unbenutzte Datenbankinhalte wurden entfernt.")
         'Compress Database
         mDb.ExecuteSqlStatement("VACUUM")
-        ' A new FileInfo is needed because fi read its Length before VACUUM and would still report
-        ' the old size.
-        Dim fix As New IO.FileInfo(mDb.DatabaseFilePath)
-        Dim CompressedDbSize As Long = fix.Length
+        ' A new FileInfo is needed because originalFile read its Length before VACUUM and would
+        ' still report the old size.
+        Dim compressedFile As New IO.FileInfo(mDb.DatabaseFilePath)
+        Dim CompressedDbSize As Long = compressedFile.Length
 
         'check adress line 
         Dim AdressLineCheckErrorsFound As Integer = 0
@@ -63,28 +63,28 @@ Public Class DbQualityCheck
         Dim tQualityTask As DataTable = mDb.GetDataTable("SELECT * FROM DbQualityCheck")
         For Each rw As DataRow In tQualityTask.Rows
             ' Each stored SqlQuery runs as written against the chip database.
-            Dim t As DataTable = mDb.GetDataTable(rw("SqlQuery").ToString)
+            Dim result As DataTable = mDb.GetDataTable(rw("SqlQuery").ToString)
             Dim ResultRowsShownCount As Integer = 0
-            For Each row As DataRow In t.Rows
-                sbs.Append(rw("Name").ToString & ": ")
-                For i As Integer = 0 To t.Columns.Count - 1
-                    sbs.Append(row(i).ToString & " ")
+            For Each row As DataRow In result.Rows
+                details.Append(rw("Name").ToString & ": ")
+                For i As Integer = 0 To result.Columns.Count - 1
+                    details.Append(row(i).ToString & " ")
                 Next
-                sbs.AppendLine("")
+                details.AppendLine("")
 
                 ResultRowsShownCount += 1
                 ' Caps only the listed rows; a limit of 0 or less lists all. The status below
                 ' still uses the full row count.
                 If CInt(rw("StopDisplayAtResultNumber")) > 0 AndAlso ResultRowsShownCount >= CInt(rw("StopDisplayAtResultNumber")) Then
-                    sbs.AppendLine("Max number of results reached...")
+                    details.AppendLine("Max number of results reached...")
                     Exit For
                 End If
             Next
             ' A level applies only when the total row count exceeds its limit; a limit of 0 or
             ' less disables it, and Error takes precedence over Warning.
-            If CInt(rw("IsErrorIfResultNumberReaches")) > 0 AndAlso t.Rows.Count > CInt(rw("IsErrorIfResultNumberReaches")) Then
+            If CInt(rw("IsErrorIfResultNumberReaches")) > 0 AndAlso result.Rows.Count > CInt(rw("IsErrorIfResultNumberReaches")) Then
                 sb.AppendLine(rw("Name").ToString & ": Error!")
-            ElseIf CInt(rw("IsWarningIfResultNumberReaches")) > 0 AndAlso t.Rows.Count > CInt(rw("IsWarningIfResultNumberReaches")) Then
+            ElseIf CInt(rw("IsWarningIfResultNumberReaches")) > 0 AndAlso result.Rows.Count > CInt(rw("IsWarningIfResultNumberReaches")) Then
                 sb.AppendLine(rw("Name").ToString & ": Warning!")
             Else
                 sb.AppendLine(rw("Name").ToString & ": OK!")
@@ -92,7 +92,7 @@ Public Class DbQualityCheck
         Next
         Cursor.Current = Cursors.Default
         ' Detail rows come first, then the summary.
-        Return sbs.ToString & Environment.NewLine & sb.ToString
+        Return details.ToString & Environment.NewLine & sb.ToString
     End Function
 End Class
 End Namespace
