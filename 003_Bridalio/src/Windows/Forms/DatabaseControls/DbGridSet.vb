@@ -43,23 +43,23 @@ Namespace Windows.Forms.DatabaseControls
         End Property
 
         Friend Sub AddFilter(ByVal Grid As DbGrid)
-            Dim cp As New DbFilter(Grid)
+            Dim newFilter As New DbFilter(Grid)
 
             Dim mFilterCol As DbFilterFor
             For Each mFilterCol In FilterColumsAllowed
-                cp.cbFilterColumn.Items.Add(mFilterCol)
+                newFilter.cbFilterColumn.Items.Add(mFilterCol)
             Next
 
             ' Setting index 0 on an empty list would throw, so the column is only preselected when
             ' columns are allowed.
-            If cp.cbFilterColumn.Items.Count > 0 Then cp.cbFilterColumn.SelectedIndex = 0
-            cp.cbFilterType.SelectedIndex = 0
+            If newFilter.cbFilterColumn.Items.Count > 0 Then newFilter.cbFilterColumn.SelectedIndex = 0
+            newFilter.cbFilterType.SelectedIndex = 0
             ' Each new filter is kept for SqlCommandInsertFilter and shown docked at the bottom of
             ' the grid.
-            mFilterSets.Add(cp)
-            Grid.Controls.Add(cp)
-            cp.Dock = DockStyle.Bottom
-            cp.txtFilterText.Focus()
+            mFilterSets.Add(newFilter)
+            Grid.Controls.Add(newFilter)
+            newFilter.Dock = DockStyle.Bottom
+            newFilter.txtFilterText.Focus()
         End Sub
         Private mFilterSets As New List(Of DbFilter)
         Friend Function GetFilters() As List(Of DbFilter)
