@@ -93,9 +93,9 @@ Namespace Windows.Forms
             ' A negative line offset means the line starts before the data. The indent words are
             ' blanked and off skips them. Example: indent 3 with bpw 2 blanks 2 words and adds 4.
             If line.LineOffset < 0 Then
-                Dim ccs = hexeditor.GetColorSettings(line.ParentView, off)
-                fore = ccs.Forecolor
-                back = ccs.Backcolor
+                Dim colorSetting = hexeditor.GetColorSettings(line.ParentView, off)
+                fore = colorSetting.Forecolor
+                back = colorSetting.Backcolor
                 wordIndent = CType(Math.Ceiling(hexeditor.AbsolutLineIndent / hexeditor.BytesPerWord), Integer)
                 For i = 0 To wordIndent - 1
                     line.SetString(charsPerWord * i, New String(" "c, charsPerWord), fore, back)
@@ -111,13 +111,13 @@ Namespace Windows.Forms
                     line.ChopLineAt((j + wordIndent) * charsPerWord)
                     Exit Sub
                 End If
-                Dim tukk As BxSignedULong = CalculateDeltaChange(daten, origdaten, j * bpw, bpw, hexeditor.ByteOrder)
+                Dim delta As BxSignedULong = CalculateDeltaChange(daten, origdaten, j * bpw, bpw, hexeditor.ByteOrder)
                 ' The value is right-aligned to the view's column width.
-                Dim tuk As String = RSet(tukk.ToString(), charsPerWord)
-                Dim ccs = hexeditor.GetColorSettings(line.ParentView, off)
-                fore = ccs.Forecolor
-                back = ccs.Backcolor
-                line.SetString(charsPerWord * (j + wordIndent), tuk, fore, back)
+                Dim deltaText As String = RSet(delta.ToString(), charsPerWord)
+                Dim colorSetting = hexeditor.GetColorSettings(line.ParentView, off)
+                fore = colorSetting.Forecolor
+                back = colorSetting.Backcolor
+                line.SetString(charsPerWord * (j + wordIndent), deltaText, fore, back)
                 off += bpw
             Next
 
