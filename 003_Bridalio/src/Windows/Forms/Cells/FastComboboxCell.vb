@@ -27,15 +27,15 @@ Namespace Windows.Forms.Cells
 			DropdownBounds.Y = theBounds.Y
 			DropdownBounds.Width = 10
 			DropdownBounds.Height = theBounds.Height
-			Dim aquadx As Integer = DropdownBounds.X
+			Dim arrowX As Integer = DropdownBounds.X
 			' Top line of the arrow, one pixel above the middle; e.g. Y 0 and height 20 give a 7
 			' pixel line at 9 and the tip at X+3, 13.
-			Dim aquadxhalbe As Integer = DropdownBounds.Y + DropdownBounds.Height \ 2 - 1
+			Dim arrowY As Integer = DropdownBounds.Y + DropdownBounds.Height \ 2 - 1
 
 			Using aDragPath As New Drawing2D.GraphicsPath
-				aDragPath.AddLine(aquadx, aquadxhalbe, aquadx + 7, aquadxhalbe)
-				aDragPath.AddLine(aquadx + 7, aquadxhalbe, aquadx + 3, aquadxhalbe + 4)
-				aDragPath.AddLine(aquadx + 3, aquadxhalbe + 4, aquadx + 0, aquadxhalbe)
+				aDragPath.AddLine(arrowX, arrowY, arrowX + 7, arrowY)
+				aDragPath.AddLine(arrowX + 7, arrowY, arrowX + 3, arrowY + 4)
+				aDragPath.AddLine(arrowX + 3, arrowY + 4, arrowX + 0, arrowY)
 				context.Graphics.FillPath(Brushes.Black, aDragPath)
 			End Using
 
