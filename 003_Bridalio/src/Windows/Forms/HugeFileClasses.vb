@@ -174,7 +174,7 @@ Public Class BxHexeditorModificationClass
     Private Sub SwapBuffers()
         Dim TempArray() As Byte = Me.m_DeletedData
         Dim TempLength As Long
-        Dim TempKRL As [Shared].BxTypes.BxPosition
+        Dim TempLineColumn As [Shared].BxTypes.BxPosition
 
         Me.m_DeletedData = Me.m_InsertedData
         Me.m_InsertedData = TempArray
@@ -183,9 +183,9 @@ Public Class BxHexeditorModificationClass
         Me.m_DeletionLength = Me.m_InsertedDataLength
         Me.m_InsertedDataLength = TempLength
 
-        TempKRL = Me.m_NewLineColumn
+        TempLineColumn = Me.m_NewLineColumn
         Me.m_NewLineColumn = Me.m_OldLineColumn
-        Me.m_OldLineColumn = TempKRL
+        Me.m_OldLineColumn = TempLineColumn
     End Sub
 
     Friend Sub New(ByVal document As HugeFileDocument, ByVal deletedData() As Byte, ByVal insertedData() As Byte, ByVal startOffset As Long, ByVal name As String, modificationType As BxHexeditorDocumentModificationType, ByVal oldlineColumn As [Shared].BxTypes.BxPosition, ByVal newLineColumn As [Shared].BxTypes.BxPosition)
