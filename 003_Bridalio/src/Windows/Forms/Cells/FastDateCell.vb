@@ -34,9 +34,9 @@ Namespace Windows.Forms.Cells
 		''' Orders by date; any other object compares as equal.
 		''' </summary>
 		Public Overrides Function CompareTo(ByVal obj As Object) As Integer
-			Dim obdc As FastDateCell = TryCast(obj, FastDateCell)
-			If obdc IsNot Nothing Then
-				Return Me.SelectedDate.CompareTo(obdc.SelectedDate)
+			Dim otherCell As FastDateCell = TryCast(obj, FastDateCell)
+			If otherCell IsNot Nothing Then
+				Return Me.SelectedDate.CompareTo(otherCell.SelectedDate)
 			End If
 			Return 0
 		End Function
