@@ -769,9 +769,9 @@ Public Class FastRow
     ''' Testet ob Row unter OtherRow im Baum liegt
     ''' </summary>
     Public Function IsBelowTo(ByVal otherRow As FastRow) As Boolean
-      Dim fRIC As New FastRowIndexComparer
+      Dim comparer As New FastRowIndexComparer
       ' A positive comparison means this row orders after otherRow.
-      Return fRIC.Compare(Me, otherRow) > 0
+      Return comparer.Compare(Me, otherRow) > 0
     End Function
 
     ''' <summary>
