@@ -539,23 +539,23 @@ Public Class JtDrawingHelper
                     ' The grip starts 22 px before the centre and moves 3 px per line. Y = 0 and
                     ' Height = 100 give lines at 31, 34, 37, 40, 43 and 46, each with a highlight
                     ' 1 px below.
-                    Dim spliLine As Integer = bounds.Y + bounds.Height \ 2 - 12
-                    spliLine -= 10
+                    Dim gripLine As Integer = bounds.Y + bounds.Height \ 2 - 12
+                    gripLine -= 10
                     For i As Integer = 0 To 5
-                        spliLine += 3
-                        g.DrawLine(borderPen, bounds.Left, spliLine, bounds.Right - 1, spliLine)
-                        g.DrawLine(highPen, bounds.Left, spliLine + 1, bounds.Right - 1, spliLine + 1)
+                        gripLine += 3
+                        g.DrawLine(borderPen, bounds.Left, gripLine, bounds.Right - 1, gripLine)
+                        g.DrawLine(highPen, bounds.Left, gripLine + 1, bounds.Right - 1, gripLine + 1)
                     Next
                     ' Side borders at Left and Right - 1 keep the outline inside bounds.
                     g.DrawLine(borderPen, bounds.Left, bounds.Top, bounds.Left, bounds.Bottom)
                     g.DrawLine(borderPen, bounds.Right - 1, bounds.Top, bounds.Right - 1, bounds.Bottom)
                 Else
-                    Dim spliLine As Integer = bounds.X + bounds.Width \ 2 - 12
-                    spliLine -= 10
+                    Dim gripLine As Integer = bounds.X + bounds.Width \ 2 - 12
+                    gripLine -= 10
                     For i As Integer = 0 To 5
-                        spliLine += 3
-                        g.DrawLine(borderPen, spliLine, bounds.Top, spliLine, bounds.Bottom)
-                        g.DrawLine(highPen, spliLine + 1, bounds.Top, spliLine + 1, bounds.Bottom)
+                        gripLine += 3
+                        g.DrawLine(borderPen, gripLine, bounds.Top, gripLine, bounds.Bottom)
+                        g.DrawLine(highPen, gripLine + 1, bounds.Top, gripLine + 1, bounds.Bottom)
                     Next
                     g.DrawLine(borderPen, bounds.Left, bounds.Top, bounds.Right, bounds.Top)
                     g.DrawLine(borderPen, bounds.Left, bounds.Bottom - 1, bounds.Right, bounds.Bottom - 1)
