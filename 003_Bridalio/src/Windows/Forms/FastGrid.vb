@@ -1154,9 +1154,9 @@ Namespace Windows.Forms
                 Exit Sub
             End If
             Dim integerCell As FastIntegerCell = TryCast(e, FastIntegerCell)
-            ' An integer cell gets a text editor only when its Base is not 0 and its WordLength is
+            ' An integer cell gets a text editor only when its Base is not Binary and its WordLength is
             ' not Bit. Every other writable text cell qualifies.
-            If integerCell Is Nothing OrElse (CInt(integerCell.Base) <> 0 AndAlso integerCell.WordLength <> FastIntegerCell.WordDataLength.Bit) Then
+            If integerCell Is Nothing OrElse (integerCell.Base <> [Shared].BxTypes.BxNumberBase.Binary AndAlso integerCell.WordLength <> FastIntegerCell.WordDataLength.Bit) Then
                 Dim args As New Bridalio.Windows.Forms.Cells.CellTextEventArgs(e, e.Text)
                 RaiseEvent BeforeCellTextEdit(Me, args)
                 If args.Cancel Then
