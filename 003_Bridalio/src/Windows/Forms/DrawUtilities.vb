@@ -116,7 +116,7 @@ Namespace Windows.Forms
             ' space, for example Focused plus Hot gives "Focused Hot ". Flags not listed add
             ' nothing.
             Dim result As String = ""
-            If (aState = 0) Then
+            If (aState = BxState.None) Then
                 result = "Normal"
             Else
                 If (aState And BxState.Disabled) = BxState.Disabled Then result += "Disabled "

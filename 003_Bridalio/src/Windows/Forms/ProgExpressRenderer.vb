@@ -182,7 +182,7 @@ Namespace Windows.Forms
         VistaRenderer.PaintCoolGreenButtonBackground(e.Graphics, bounds)
       ElseIf (aState And BxState.Hot) = BxState.Hot Then
         VistaRenderer.PaintCoolButtonBackground(e.Graphics, bounds)
-      ElseIf aState = 0 OrElse (aState And BxState.Focused) = BxState.Focused Then
+      ElseIf aState = BxState.None OrElse (aState And BxState.Focused) = BxState.Focused Then
         VistaRenderer.PaintCoolBlueButtonBackground(e.Graphics, bounds)
       Else
         ' Reached only when aState is nonzero and has none of the four flags tested above.
