@@ -60,7 +60,7 @@ Public Class IncreaseDecreaseDialog
     ''' <summary>
     ''' Min-Max festlegen
     ''' </summary>
-    Private Sub Radio2Byte_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioPercent.CheckedChanged, RadioValue.CheckedChanged
+    Private Sub RadioPercentOrValue_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioPercent.CheckedChanged, RadioValue.CheckedChanged
         Dim radioButton As System.Windows.Forms.RadioButton = TryCast(sender, System.Windows.Forms.RadioButton)
 
         ' Rounding matters only for percentages. Enabling follows which button raised the event,
