@@ -98,7 +98,7 @@ Public Class DbQualityCheckEditor
         End If
     End Function
 
-    Private Sub T_Name_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtName.TextChanged
+    Private Sub txtName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtName.TextChanged
         ' Modified is set first so the new tab title already carries the star.
         Me.Modified = True
 

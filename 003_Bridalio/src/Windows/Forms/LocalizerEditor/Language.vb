@@ -96,7 +96,7 @@ Public Class Language
         Return True
     End Function
 
-    Private Sub T_Name_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtName.TextChanged
+    Private Sub txtName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtName.TextChanged
         Modified = True
         ' The tab title follows the name as it is typed.
         SetDocumentName(txtName.Text)

@@ -139,7 +139,7 @@ Public Class Product
         ListView1.EndUpdate()
     End Sub
 
-    Private Sub T_Name_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtName.TextChanged
+    Private Sub txtName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtName.TextChanged
         Modified = True
         SetDocumentName(txtName.Text)
     End Sub
