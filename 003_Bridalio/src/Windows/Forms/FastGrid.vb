@@ -40,7 +40,7 @@ Namespace Windows.Forms
         End Sub
 
 
-        Private Sub mRows_CellInRowChanged(ByVal row As FastRow, ByVal cell As Cells.AbstractCell) Handles myRows.CellInRowChanged
+        Private Sub myRows_CellInRowChanged(ByVal row As FastRow, ByVal cell As Cells.AbstractCell) Handles myRows.CellInRowChanged
             RaiseEvent RowCellChanged(row, cell)
         End Sub
 

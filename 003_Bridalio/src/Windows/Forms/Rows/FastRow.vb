@@ -720,7 +720,7 @@ Public Class FastRow
       End Set
     End Property
 
-    Private Sub mCellCollection_CellChanged(ByVal sender As Object, ByVal cell As Cells.AbstractCell) Handles myCells.CellChanged
+    Private Sub myCells_CellChanged(ByVal sender As Object, ByVal cell As Cells.AbstractCell) Handles myCells.CellChanged
       ' Cell changes are passed on with the row as sender.
       RaiseEvent RowCellChanged(Me, cell)
     End Sub
