@@ -783,12 +783,12 @@ Public Property ShowNewButton() As Boolean
 #Region "Private Methods TreeView Functions"
 
     Private Function FindNodeLike(ByVal Nodes As TreeNodeCollection, ByVal Node As BxDragDropTreeNode) As BxDragDropTreeNode
-        For Each n As TreeNode In Nodes
-            Dim bn As BxDragDropTreeNode = TryCast(n, BxDragDropTreeNode)
-            If bn IsNot Nothing AndAlso bn.IsFolder = Node.IsFolder AndAlso If(bn.IsFolder, bn.FolderID = Node.FolderID, bn.DataID = Node.DataID) Then
-                Return bn
+        For Each Child As TreeNode In Nodes
+            Dim BxChild As BxDragDropTreeNode = TryCast(Child, BxDragDropTreeNode)
+            If BxChild IsNot Nothing AndAlso BxChild.IsFolder = Node.IsFolder AndAlso If(BxChild.IsFolder, BxChild.FolderID = Node.FolderID, BxChild.DataID = Node.DataID) Then
+                Return BxChild
             End If
-            Dim found As BxDragDropTreeNode = FindNodeLike(n.Nodes, Node)
+            Dim found As BxDragDropTreeNode = FindNodeLike(Child.Nodes, Node)
             If found IsNot Nothing Then Return found
         Next
         Return Nothing
@@ -996,12 +996,12 @@ Public Property ShowNewButton() As Boolean
                 ' duplicates from the full-text join arriving next to each other; the same ID
                 ' further down the result still gets a second node.
                 If currentID <> previousID Then
-                    Dim n As BxDragDropTreeNode = AddDataNode(FolderNode, FolderID, currentID, dr(ActivGridSet.DataNameCol).ToString)
+                    Dim DataNode As BxDragDropTreeNode = AddDataNode(FolderNode, FolderID, currentID, dr(ActivGridSet.DataNameCol).ToString)
                     NumElements += 1
                     previousID = currentID
                     If Not FocusTreeNode Is Nothing Then
                         If currentID = FocusTreeNode.DataID Then
-                            FocusTreeNode = n
+                            FocusTreeNode = DataNode
                         End If
                     End If
                 End If
