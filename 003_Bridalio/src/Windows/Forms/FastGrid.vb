@@ -1331,29 +1331,29 @@ Namespace Windows.Forms
 
             Private Function GetShiftClickRows(ByVal theEndRow As Rows.FastRow) As List(Of Rows.FastRow)
                 Dim lResult As New List(Of Rows.FastRow)
-                Dim lTmpRow As Rows.FastRow = Nothing
+                Dim lCurrentRow As Rows.FastRow = Nothing
 
                 ' The shift anchor is the most recently added selected row, or the first grid row
                 ' when nothing is selected.
                 If Count > 0 Then
-                    lTmpRow = Me(Count - 1)
+                    lCurrentRow = Me(Count - 1)
                 ElseIf myGrid.Rows.Count > 0 Then
-                    lTmpRow = myGrid.Rows(0)
+                    lCurrentRow = myGrid.Rows(0)
                 End If
 
-                Dim lGoDown As Boolean = theEndRow.IsBelowTo(lTmpRow)
+                Dim lGoDown As Boolean = theEndRow.IsBelowTo(lCurrentRow)
                 Dim lEndFound As Boolean
                 ' Walks the visible rows towards the clicked row. If the chain ends first, the
                 ' rows passed so far are returned.
-                While (Not lEndFound) AndAlso (Not lTmpRow Is Nothing)
-                    lResult.Add(lTmpRow)
-                    If lTmpRow Is theEndRow Then
+                While (Not lEndFound) AndAlso (Not lCurrentRow Is Nothing)
+                    lResult.Add(lCurrentRow)
+                    If lCurrentRow Is theEndRow Then
                         lEndFound = True
                         Exit While
                     ElseIf lGoDown Then
-                        lTmpRow = lTmpRow.NextVisibleRow
+                        lCurrentRow = lCurrentRow.NextVisibleRow
                     Else
-                        lTmpRow = lTmpRow.PreviousVisibleRow
+                        lCurrentRow = lCurrentRow.PreviousVisibleRow
                     End If
                 End While
                 Return lResult
