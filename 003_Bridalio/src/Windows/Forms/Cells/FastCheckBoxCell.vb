@@ -58,11 +58,11 @@ Namespace Windows.Forms.Cells
 				CInt(clip.Y + (clip.Height / 2) - (check.Height / 2)),
 				check.Width, check.Height)
 
-			Dim NeBounds As Rectangle = clip
+			Dim ContentBounds As Rectangle = clip
 			' The base content is drawn into the clip narrowed by the glyph width.
-			NeBounds.Width -= CheckBoxBounds.Width
+			ContentBounds.Width -= CheckBoxBounds.Width
 
-			MyBase.Draw (context, NeBounds, Point.Empty)
+			MyBase.Draw (context, ContentBounds, Point.Empty)
 			' Without visual style support only the background and base content appear.
 			If VisualStyleRenderer.IsSupported Then
 				Renderer.DrawBackground(context.Graphics, CheckBoxBounds)

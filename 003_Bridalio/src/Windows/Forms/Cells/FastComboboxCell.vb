@@ -39,12 +39,12 @@ Namespace Windows.Forms.Cells
 				context.Graphics.FillPath(Brushes.Black, aDragPath)
 			End Using
 
-			Dim theNeBounds As Rectangle = theBounds		 'adapt clipping, textcellcontent shall not draw over the dropdown arrow
-			theNeBounds.X += 1
-			theNeBounds.Y += 2
-			theNeBounds.Width -= DropdownBounds.Width
+			Dim theContentBounds As Rectangle = theBounds		 'adapt clipping, textcellcontent shall not draw over the dropdown arrow
+			theContentBounds.X += 1
+			theContentBounds.Y += 2
+			theContentBounds.Width -= DropdownBounds.Width
 
-			MyBase.Draw(context, theNeBounds, translation)
+			MyBase.Draw(context, theContentBounds, translation)
 
 		End Sub
 
