@@ -90,10 +90,10 @@ Namespace Windows.Forms.Cells
 		End Sub
 
 		Public Overloads Sub Add(ByVal aText As String, ByVal IsReadonly As Boolean)
-			Dim gtext As New FastTextCell
-			gtext.Readonly = IsReadonly
-			gtext.Text = aText
-			MyBase.Add(gtext)
+			Dim textCell As New FastTextCell
+			textCell.Readonly = IsReadonly
+			textCell.Text = aText
+			MyBase.Add(textCell)
 		End Sub
 
 		Public Overloads Sub Add(ByVal ParamArray aList() As String)
