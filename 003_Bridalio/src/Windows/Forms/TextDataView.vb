@@ -145,18 +145,18 @@ Public Class BxTextDataView
     Public Sub SetLineBig(ByVal aLineNumber As Integer)
         ' aLineNumber must be a valid line index, because Lines(aLineNumber) throws outside that
         ' range.
-        Dim _StartIndex As Integer = RichTextBox1.GetFirstCharIndexFromLine(aLineNumber)
-        Dim _Lenght As Integer = RichTextBox1.Lines(aLineNumber).Length
-        RichTextBox1.Select(_StartIndex, _Lenght)
+        Dim startIndex As Integer = RichTextBox1.GetFirstCharIndexFromLine(aLineNumber)
+        Dim lineLength As Integer = RichTextBox1.Lines(aLineNumber).Length
+        RichTextBox1.Select(startIndex, lineLength)
         RichTextBox1.SelectionFont = New Font("Calibri", 18, RichTextBox1.SelectionFont.Style, GraphicsUnit.Point)
         ' Collapsing the selection afterwards leaves the enlarged line unhighlighted.
         RichTextBox1.Select(0, 0)
     End Sub
     Public Sub RefreshTextView()
-        Dim _newText As String = GetDataText()
+        Dim newText As String = GetDataText()
         ' When the text is unchanged, the font, formatting, height and PresentationTextChanged are
         ' all left alone.
-        If RichTextBox1.Text <> _newText Then
+        If RichTextBox1.Text <> newText Then
 
             'Label zurücksetzen. Sonst bleibt wg. richItem etwas hängen. Refresh geht aber nicht, weil die Font nicht geupdated wird.
             RichTextBox1.Font = New Font("Calibri", 9.75!, FontStyle.Regular, GraphicsUnit.Point)
@@ -164,7 +164,7 @@ Public Class BxTextDataView
             ' Order matters: clear, set the new text, then format, so FormatDataText works on the
             ' current lines.
             RichTextBox1.Clear()
-            RichTextBox1.Text = _newText
+            RichTextBox1.Text = newText
             FormatDataText()
             myContentHeight = CInt(1.2 * RichTextBox1.Font.Height + RichTextBox1.GetLineFromCharIndex(RichTextBox1.Text.Length + 1) * RichTextBox1.Font.Height + 1 + RichTextBox1.Margin.Vertical)
             myContentHeight += 10
