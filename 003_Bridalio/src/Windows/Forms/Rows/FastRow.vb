@@ -97,10 +97,10 @@ Public Class FastRow
     Public Function IsDescendantTo(ByVal ancestorCandidate As FastRow) As Boolean
       ' The walk starts at the parent, so a row is never its own descendant, and a top-level row
       ' is a descendant of nothing.
-      Dim fRow As FastRow = Me
-      While fRow.ParentRow IsNot Nothing
-        fRow = fRow.ParentRow
-        If fRow Is ancestorCandidate Then
+      Dim ancestor As FastRow = Me
+      While ancestor.ParentRow IsNot Nothing
+        ancestor = ancestor.ParentRow
+        If ancestor Is ancestorCandidate Then
           Return True
         End If
       End While
