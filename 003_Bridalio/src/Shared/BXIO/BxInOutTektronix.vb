@@ -176,7 +176,7 @@ Namespace [Shared].BXIO
 
             Dim path As String = System.IO.Path.GetFullPath(filename)
             Dim recordoffset As Integer = 0
-            Dim b As Boolean = False
+            Dim recordStarted As Boolean = False
 
 
             Dim recordbuf(32) As Byte
@@ -197,19 +197,19 @@ Namespace [Shared].BXIO
             ' FileMode.Create truncates an existing file.
             Dim BinaryWriteFileStream As New System.IO.FileStream(filename, IO.FileMode.Create, IO.FileAccess.Write)
             Dim ffSourceData As New System.IO.BufferedStream(BinaryWriteFileStream)
-            Dim SReader As New System.IO.StreamWriter(ffSourceData)
+            Dim SWriter As New System.IO.StreamWriter(ffSourceData)
 
             ' Bytes are grouped into records of up to 32. The last record holds whatever remains.
             ' A count of 0 writes only the end record.
             For i As Integer = 0 To DatabufferByteCount - 1
-                If b Then
+                If recordStarted Then
                     recordbuf(LineLength) = databuffer(i)
                     LineLength += 1
                 Else
                     recordbuf(0) = databuffer(i)
                     LineLength = 1
                     recordoffset = i
-                    b = True
+                    recordStarted = True
                 End If
                 If LineLength >= 32 Or i = DatabufferByteCount - 1 Then
                     Dim hdr As String = "/"
@@ -241,23 +241,23 @@ Namespace [Shared].BXIO
 
 
                     Dim s As String = hdr & hcs.ToString("X2") & dat & dcs.ToString("X2")
-                    SReader.WriteLine(s)
+                    SWriter.WriteLine(s)
                     recordcounter += 1
 
-                    b = False
+                    recordStarted = False
                 End If
             Next i
 
             ' The count "00" in characters 5-6 makes the loader treat this as the end record.
-            SReader.WriteLine("/00000000")
+            SWriter.WriteLine("/00000000")
 
             '!! daten in Filestream schreiben
-            SReader.Flush()
+            SWriter.Flush()
             ' Flushing goes from the writer down, so text buffered in the writer reaches the file.
             ffSourceData.Flush()
             BinaryWriteFileStream.Flush()
             ' End of file
-            SReader.Close()
+            SWriter.Close()
             ffSourceData.Close()
             BinaryWriteFileStream.Close()
         End Sub

@@ -170,7 +170,7 @@ Namespace [Shared].BXIO
 
             Dim path As String = System.IO.Path.GetFullPath(filename)
             Dim recordoffset As Integer = 0
-            Dim b As Boolean = False
+            Dim recordStarted As Boolean = False
 
             Dim recordbuf(32) As Byte
             Dim recordcounter As Integer = 0
@@ -184,17 +184,17 @@ Namespace [Shared].BXIO
             Dim sb As New StringBuilder
             Dim BinaryWriteFileStream As New System.IO.FileStream(filename, IO.FileMode.Create, IO.FileAccess.Write)
             Dim ffSourceData As New System.IO.BufferedStream(BinaryWriteFileStream)
-            Dim SReader As New System.IO.StreamWriter(ffSourceData)
+            Dim SWriter As New System.IO.StreamWriter(ffSourceData)
 
             For i As Integer = 0 To DatabufferByteCount - 1
-                If b Then
+                If recordStarted Then
                     recordbuf(LineLength) = databuffer(i)
                     LineLength += 1
                 Else
                     recordbuf(0) = databuffer(i)
                     LineLength = 1
                     recordoffset = i
-                    b = True
+                    recordStarted = True
                 End If
                 If LineLength >= 32 Or i = DatabufferByteCount - 1 Then
                     ' For a full record of 32 bytes this is 32*2+9 = 73, written as 49.
@@ -228,22 +228,22 @@ Namespace [Shared].BXIO
                     ' The checksum goes between the type digit and the address-length digit, at
                     ' characters 4-5 where the loader reads it.
                     hdr = hdr & chkc.ToString("X2") & s
-                    SReader.WriteLine(hdr)
+                    SWriter.WriteLine(hdr)
                     recordcounter += 1
-                    b = False
+                    recordStarted = False
                 End If
             Next i
 
             ' Type digit 8 at character 3 marks the end record, which the loader accepts without
             ' writing data.
-            SReader.WriteLine("%09819800000000")
+            SWriter.WriteLine("%09819800000000")
 
             '!! daten in Filestream schreiben
-            SReader.Flush()
+            SWriter.Flush()
             ffSourceData.Flush()
             BinaryWriteFileStream.Flush()
             ' End of file
-            SReader.Close()
+            SWriter.Close()
             ffSourceData.Close()
             BinaryWriteFileStream.Close()
         End Sub
