@@ -17,11 +17,10 @@ Partial Public Class StringProvider
 							' property and its text. Changing it makes the property show a
 							' different entry, and nothing in this class checks that the ID fits
 							' the name.
-							Dim b As String = StringProvider.GetStringByID(1868, False)
 							' Nothing is stored between calls. Each read runs the lookup again, so
 							' the caller gets whatever GetStringByID returns at that moment, for
 							' example after the language has been switched.
-							Return b
+							Return StringProvider.GetStringByID(1868, False)
 						End Get
 					End Property
 					Public Shared ReadOnly Property ProgrammerJobDoingStringVerifyChipOptions() As String
