@@ -87,9 +87,9 @@ Namespace Database.Export
             Next
             sb.Append("COMMIT;")
 
-            Dim fs As New IO.StreamWriter(aFileName)
-            fs.Write(sb.ToString)
-            fs.Close()
+            Dim writer As New IO.StreamWriter(aFileName)
+            writer.Write(sb.ToString)
+            writer.Close()
             MsgBox("Export beendet! Daten gespeichert unter: " & Environment.NewLine & aFileName)
         End Sub
 
