@@ -388,12 +388,12 @@ Namespace Database
 							Dim columnname As String = glDatareader.GetName(i - 1)
 							' append the number as long as the columnname already exists.
 							Dim orgColumnname = columnname
-							Dim ii = 1
+							Dim suffixNumber = 1
 							' Duplicate column names get a counter suffix. For example, three "id"
 							' columns become "id", "id1" and "id2".
 							While result.Columns.Contains(columnname)
-								columnname = orgColumnname & CStr(ii)
-								ii += 1
+								columnname = orgColumnname & CStr(suffixNumber)
+								suffixNumber += 1
 							End While
 							result.Columns.Add(columnname)
 						Next
