@@ -345,10 +345,10 @@ Partial Public Class StringProvider
             msg &= vbNewLine
             msg &= "Anwendungsname: " & My.Application.Info.ProductName & vbNewLine
             msg &= "DB Path=" & mDb.DatabaseFilePath
-            Dim mc As MsgBoxResult = MsgBox(msg, MsgBoxStyle.Critical Or MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Bridalio Localizer")
+            Dim answer As MsgBoxResult = MsgBox(msg, MsgBoxStyle.Critical Or MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Bridalio Localizer")
             ' Yes silences these messages for the rest of the process. No keeps them coming, once
             ' per lookup, even for the same ID.
-            If mc = MsgBoxResult.Yes Then mSkipApplicationStringErrorMessages = True
+            If answer = MsgBoxResult.Yes Then mSkipApplicationStringErrorMessages = True
           End If
 
       End Select
