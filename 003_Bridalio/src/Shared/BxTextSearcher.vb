@@ -59,23 +59,23 @@ Public Class BxTextSearcher
   Dim result As BxFindReplaceResult = BxFindReplaceResult.Successless
   ' The regex is built before the empty-text check, so an invalid pattern or Nothing options
   ' throws even when there is no text.
-  Dim r As New Regex(CreateRegExSearchPattern(options), CreateRegExOptions(options))
+  Dim rEx As New Regex(CreateRegExSearchPattern(options), CreateRegExOptions(options))
   If String.IsNullOrEmpty(Me.Text) Then Return result
 
   ' Clamps the start so it never exceeds the text. For example, length 10 with offset 25 starts at
   ' 10, the end, so a hit that ends the text is not found again.
   offset = Math.Min(Me.Text.Length, offset)
-  Dim M As Match = r.Match(Me.Text, CInt(offset))
+  Dim M As Match = rEx.Match(Me.Text, CInt(offset))
 
   Dim crossedBounds As Boolean
   If Not M.Success Then
    ' With no hit from offset, the search restarts from the far end in search direction: the last
    ' character when searching up, otherwise 0. crossedBounds marks a hit found on this second
    ' pass.
-   Dim o As Integer = CInt(IIf(options.SearchUp, Me.Text.Length - 1, 0))
-   If o <> offset Then
-    o = Math.Min(Me.Text.Length - 1, o)
-    M = r.Match(Me.Text, o)
+   Dim restartOffset As Integer = CInt(IIf(options.SearchUp, Me.Text.Length - 1, 0))
+   If restartOffset <> offset Then
+    restartOffset = Math.Min(Me.Text.Length - 1, restartOffset)
+    M = rEx.Match(Me.Text, restartOffset)
     crossedBounds = M.Success
    End If
   End If
