@@ -117,14 +117,14 @@ Public Class Multimedia
         ''' AskVideoOnline.
         ''' </summary>
         Public Sub AskForVideoPresentation(ByVal Software As BxSoftwareProduct, ByVal Language As CultureInfo, ByVal AskVideo As String, ByVal AskVideoOnline As String)
-            Dim r As MsgBoxResult
+            Dim answer As MsgBoxResult
             If GetVideoPath(Software, Language).VideoFileExists Then
-                r = MsgBoxResult.Yes
+                answer = MsgBoxResult.Yes
             Else
-                r = MsgBox(AskVideoOnline, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Application.Info.ProductName)
+                answer = MsgBox(AskVideoOnline, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Application.Info.ProductName)
             End If
 
-            If r = MsgBoxResult.Yes Then
+            If answer = MsgBoxResult.Yes Then
                 ShowVideo(Software, Language)
             End If
         End Sub
