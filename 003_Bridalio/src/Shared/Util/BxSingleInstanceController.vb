@@ -191,8 +191,8 @@ Public Class BxSingleInstanceController
 
                 ' The file is written under a .temp name and then renamed, so the watcher sees an
                 ' .args file only when it is complete.
-                Using temp As FileStream = New FileStream(tempFilename, FileMode.Append, FileAccess.Write, FileShare.Read)
-                    temp.Write(bArgs, 0, bArgs.Length)
+                Using tempFileStream As FileStream = New FileStream(tempFilename, FileMode.Append, FileAccess.Write, FileShare.Read)
+                    tempFileStream.Write(bArgs, 0, bArgs.Length)
                 End Using
                 IO.File.Move(tempFilename, IO.Path.ChangeExtension(tempFilename, ".args"))
             End If
