@@ -87,8 +87,7 @@ Namespace [Shared].Drawing
                 If mDelayRuns Then
                     DelayTimeEnd()
                 Else
-                    Dim n As Date = Now
-                    Dim ts As TimeSpan = n.Subtract(mStartFadeTime)
+                    Dim ts As TimeSpan = Now.Subtract(mStartFadeTime)
                     ' Opacity follows elapsed wall-clock time, not the tick count, so late ticks
                     ' do not lengthen the fade. Example: from 0 to 1 over 500 ms, 250 ms elapsed
                     ' gives 0.5.
