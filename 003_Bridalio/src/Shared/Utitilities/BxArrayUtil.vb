@@ -19,23 +19,23 @@ Namespace [Shared].Utitilities
         ''' NullReferenceException.
         ''' </summary>
         Public Shared Function Join(anArray As IList, Optional delimiter As String = ", ") As String
-            Dim tmp As New StringBuilder
+            Dim sb As New StringBuilder
             If anArray.Count > 0 Then 'prevents a SystemArgumentOutOfRangeException, if anArray.count = 0. This can happen, if the Brainboard is not connected to any device and the user taps read.
-                tmp.Append(anArray(0).ToString())
+                sb.Append(anArray(0).ToString())
             End If
             For i As Integer = 1 To anArray.Count - 1
-                tmp.Append(delimiter)
-                tmp.Append(anArray(i).ToString())
+                sb.Append(delimiter)
+                sb.Append(anArray(i).ToString())
             Next
 
-            Join = tmp.ToString()
+            Join = sb.ToString()
         End Function
 
         ''' <param name="maxValues">Specify -1, if you want the whole array</param>
         Public Shared Function ConvertToHexString(anArray As Byte(), Optional maxValues As Integer = -1, Optional delimiter As String = ", ") As String
             ' Hex$ writes no leading zeros, and the first value is followed by a space. Example:
             ' {&H0A, &HFF, &H03} gives "A , FF, 3"; with maxValues 2 it gives "A , FF...".
-            Dim tmp As New StringBuilder
+            Dim sb As New StringBuilder
             Dim ellipsesNeeded As String = ""
             Dim upperBound As Integer
 
@@ -47,15 +47,15 @@ Namespace [Shared].Utitilities
             End If
 
             If upperBound > 0 Then
-                tmp.Append(Hex$(anArray(0)) & " ")
+                sb.Append(Hex$(anArray(0)) & " ")
             End If
             For i As Integer = 1 To upperBound - 1
-                tmp.Append(delimiter)
-                tmp.Append(Hex$(anArray(i)))
+                sb.Append(delimiter)
+                sb.Append(Hex$(anArray(i)))
             Next
-            tmp.Append(ellipsesNeeded)
+            sb.Append(ellipsesNeeded)
 
-            ConvertToHexString = tmp.ToString()
+            ConvertToHexString = sb.ToString()
         End Function
 #End Region
 
@@ -176,22 +176,22 @@ Namespace [Shared].Utitilities
         Public Shared Function ConvertIntegerToByteArray(ByVal Value As Integer, ByVal BytesPerWord As Integer) As Byte()
             ' The output is always big-endian, and higher bits are dropped. Example: &H1234 gives
             ' {12, 34} for 2 bytes and {34} for 1. Only 1, 2 and 4 are accepted.
-            Dim temp(BytesPerWord - 1) As Byte
+            Dim bytes(BytesPerWord - 1) As Byte
             Select Case BytesPerWord
                 Case 1
-                    temp(0) = CByte(Value And 255)
+                    bytes(0) = CByte(Value And 255)
                 Case 2
-                    temp(0) = CByte(Value >> 8 And 255)
-                    temp(1) = CByte(Value And 255)
+                    bytes(0) = CByte(Value >> 8 And 255)
+                    bytes(1) = CByte(Value And 255)
                 Case 4
-                    temp(0) = CByte(Value >> 24 And 255)
-                    temp(1) = CByte(Value >> 16 And 255)
-                    temp(2) = CByte(Value >> 8 And 255)
-                    temp(3) = CByte(Value And 255)
+                    bytes(0) = CByte(Value >> 24 And 255)
+                    bytes(1) = CByte(Value >> 16 And 255)
+                    bytes(2) = CByte(Value >> 8 And 255)
+                    bytes(3) = CByte(Value And 255)
                 Case Else
                     Throw New ArgumentException("Unsupported ArrayLength detected!")
             End Select
-            Return temp
+            Return bytes
         End Function
 
         ''' <summary>Reverses the value for each byte in an array</summary>
