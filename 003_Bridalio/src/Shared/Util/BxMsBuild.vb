@@ -15,7 +15,7 @@ Public Class BxMsBuild
     'Required by the Component Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents BxCliProcess1 As BxCliProcess
+    Friend WithEvents MsBuildProcess As BxCliProcess
 
     Private mySlnPath As String
     Private myConfiguration As String
@@ -93,12 +93,12 @@ Public Class BxMsBuild
     'It can be modified using the Component Designer.
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Me.BxCliProcess1 = New Bridalio.Shared.BxCliProcess(Me.components)
+        Me.MsBuildProcess = New Bridalio.Shared.BxCliProcess(Me.components)
         '
-        'BxCliProcess1
+        'MsBuildProcess
         '
-        Me.BxCliProcess1.Arguments = Nothing
-        Me.BxCliProcess1.Filename = Nothing
+        Me.MsBuildProcess.Arguments = Nothing
+        Me.MsBuildProcess.Filename = Nothing
 
     End Sub
 
@@ -127,24 +127,24 @@ Public Class BxMsBuild
         Else
             myFN = MsBuildPath
         End If
-        BxCliProcess1.Filename = myFN
+        MsBuildProcess.Filename = myFN
         ' Busy stays True until the Exits handler runs.
         myBusy = True
         ' Quotes are stripped so the values cannot break the quoting. For example, C:\a b.sln with
         ' Release gives "C:\a b.sln" /p:Configuration="Release".
         Dim myCommand As String = String.Format("""{0}"" /p:Configuration=""{1}""", Replace(SolutionPath, """", ""), Replace(Configuration, """", ""))
-        BxCliProcess1.Arguments = myCommand
-        BxCliProcess1.RunAsync()
+        MsBuildProcess.Arguments = myCommand
+        MsBuildProcess.RunAsync()
     End Sub
 
-    Private Sub BxCliProcess1_Exits(sender As Object, e As EventArgs) Handles BxCliProcess1.Exits
+    Private Sub MsBuildProcess_Exits(sender As Object, e As EventArgs) Handles MsBuildProcess.Exits
         myBusy = False
         ' ExitCode is stored before Finished is raised, so handlers can read it.
-        myExitCode = BxCliProcess1.ExitCode
+        myExitCode = MsBuildProcess.ExitCode
         RaiseEvent Finished(Me, EventArgs.Empty)
     End Sub
 
-    Private Sub BxCliProcess1_StdOutputReceived(ByVal sender As Object, ByVal e As BxStringReceivedEventArgs) Handles BxCliProcess1.StdOutputReceived
+    Private Sub MsBuildProcess_StdOutputReceived(ByVal sender As Object, ByVal e As BxStringReceivedEventArgs) Handles MsBuildProcess.StdOutputReceived
         RaiseEvent StdOutputReceived(Me, e)
     End Sub
 End Class
