@@ -71,12 +71,12 @@ Public Class BxMsBuild
     ''' </summary>
     Public Shared Function FindMsBuildPaths() As String()
 
-        Dim L As New List(Of String)
-        Findmsbuildexe(L, IO.Path.Combine(Environment.GetEnvironmentVariable("windir"), "Microsoft.NET"))
+        Dim paths As New List(Of String)
+        Findmsbuildexe(paths, IO.Path.Combine(Environment.GetEnvironmentVariable("windir"), "Microsoft.NET"))
         ' Reversed so the last path found comes first; BuildAsync takes index 0.
-        L.Reverse()
+        paths.Reverse()
 
-        Return L.ToArray
+        Return paths.ToArray
     End Function
 
     Private myMsbuildPath As String
