@@ -132,8 +132,7 @@ Public Class BxMsBuild
         myBusy = True
         ' Quotes are stripped so the values cannot break the quoting. For example, C:\a b.sln with
         ' Release gives "C:\a b.sln" /p:Configuration="Release".
-        Dim myCommand As String = String.Format("""{0}"" /p:Configuration=""{1}""", Replace(SolutionPath, """", ""), Replace(Configuration, """", ""))
-        MsBuildProcess.Arguments = myCommand
+        MsBuildProcess.Arguments = String.Format("""{0}"" /p:Configuration=""{1}""", Replace(SolutionPath, """", ""), Replace(Configuration, """", ""))
         MsBuildProcess.RunAsync()
     End Sub
 
