@@ -59,10 +59,10 @@ Public Class BxMsBuild
             aList.Add(f.FullName)
         Next f
 
-        Dim dii As IO.DirectoryInfo
-        For Each dii In di.GetDirectories
-            Findmsbuildexe(aList, dii.FullName)
-        Next dii
+        Dim subDir As IO.DirectoryInfo
+        For Each subDir In di.GetDirectories
+            Findmsbuildexe(aList, subDir.FullName)
+        Next subDir
 
     End Sub
 
