@@ -132,19 +132,19 @@ Namespace [Shared].BxTypes
             ' Covers the other span's first or last lying inside this one, or either span
             ' enclosing the other. End points are inclusive, so spans that share one point
             ' intersect.
-            Dim b1 As Boolean = calc.LessEqual(Me.First, value.First) AndAlso _
+            Dim containsFirst As Boolean = calc.LessEqual(Me.First, value.First) AndAlso _
                                 calc.GreaterEqual(Me.Last, value.First)
 
-            Dim b2 As Boolean = calc.LessEqual(Me.First, value.Last) AndAlso _
+            Dim containsLast As Boolean = calc.LessEqual(Me.First, value.Last) AndAlso _
                                 calc.GreaterEqual(Me.Last, value.Last)
 
-            Dim b3 As Boolean = calc.GreaterEqual(value.First, Me.First) AndAlso _
+            Dim containsValue As Boolean = calc.GreaterEqual(value.First, Me.First) AndAlso _
                                 calc.LessEqual(value.Last, Me.Last)
 
-            Dim b4 As Boolean = calc.GreaterEqual(Me.First, value.First) AndAlso _
+            Dim insideValue As Boolean = calc.GreaterEqual(Me.First, value.First) AndAlso _
                                 calc.LessEqual(Me.Last, value.Last)
 
-            Return b1 OrElse b2 OrElse b3 OrElse b4
+            Return containsFirst OrElse containsLast OrElse containsValue OrElse insideValue
 
         End Function
 
