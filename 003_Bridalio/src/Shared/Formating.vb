@@ -137,9 +137,9 @@ Public Class Formating
 
         Dim block As Integer = 0
 
-        Dim i2 As Integer = 0
-        Do While i2 <= Text.Length - 2
-            buffer(block) = CByte(ConvertToDecimal(Text.Substring(i2, 2), Sucess))
+        Dim textIndex As Integer = 0
+        Do While textIndex <= Text.Length - 2
+            buffer(block) = CByte(ConvertToDecimal(Text.Substring(textIndex, 2), Sucess))
             ' If any pair fails to parse, the whole result is Nothing. ConvertToDecimal has
             ' already shown a message box by then.
             If Sucess = False Then
@@ -147,7 +147,7 @@ Public Class Formating
             End If
 
             block += 1
-            i2 += 2
+            textIndex += 2
         Loop
 
         Return buffer
