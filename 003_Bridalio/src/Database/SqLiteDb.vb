@@ -520,7 +520,7 @@ Namespace Database
 
 
 		Public Function GetDataDouble(ByVal aSqlQuery As String, ByVal replaceNothingByMinus1 As Boolean) As Double
-			Dim kontostand As Double
+			Dim result As Double
 			Using lGetCommand As New SqLiteCommand(aSqlQuery, _mConnection)
 				Using lDataReader As SQLite.SQLiteDataReader = lGetCommand.ExecuteReader()
 					' With no row, 0 is returned in both modes. The flag applies only to a NULL in
@@ -536,11 +536,11 @@ Namespace Database
 						End If
 
 						' Otherwise take the value!
-						kontostand = CDbl(lDataReader(0))
+						result = CDbl(lDataReader(0))
 					End If
 				End Using
 			End Using
-			Return kontostand
+			Return result
 		End Function
 
 		'''
