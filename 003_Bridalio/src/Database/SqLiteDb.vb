@@ -156,17 +156,17 @@ Namespace Database
 				Dim destnation As String = Application.LocalUserAppDataPath & "\" & DatabaseFilenames(aDataBase)
 				' A pending ".update" file takes precedence over the bundled file. It is consumed
 				' here, so it is applied only once.
-				Dim updatenation As String = Application.LocalUserAppDataPath & "\" & DatabaseFilenames(aDataBase) & ".update"
+				Dim updateFile As String = Application.LocalUserAppDataPath & "\" & DatabaseFilenames(aDataBase) & ".update"
 				Dim source As String = Application.StartupPath & "\" & DatabaseFilenames(aDataBase)
 				If File.Exists(source) Then
 
 					' Check, ob das Update da ist, und ob es insatlliert werden sollte
 					Dim replacedDb As Boolean = False
-					If File.Exists(updatenation) Then
+					If File.Exists(updateFile) Then
 						' The copy comes before the delete. If the copy throws, the update file
 						' stays and is tried again on the next first request.
-						File.Copy(updatenation, destnation, True)
-						File.Delete(updatenation)
+						File.Copy(updateFile, destnation, True)
+						File.Delete(updateFile)
 						replacedDb = True
 					Else
 						' The bundled file overwrites the per-user copy only when that copy is
