@@ -180,8 +180,7 @@ Partial Public Class StringProvider
     ' Automatic resolves through the two-letter ISO code of the current culture, so de-AT and
     ' de-CH look up the same language.
     If aLanguage = LanguageEnum.Automatic Then
-      Dim car As CultureInfo = CultureInfo.CurrentCulture
-      newLanguage = LocalizeTools.Iso639ToLanguage(car.TwoLetterISOLanguageName)
+      newLanguage = LocalizeTools.Iso639ToLanguage(CultureInfo.CurrentCulture.TwoLetterISOLanguageName)
       languageToCheck = newLanguage.ToString
     Else
       languageToCheck = aLanguage.ToString
