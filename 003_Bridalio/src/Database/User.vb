@@ -51,8 +51,8 @@ Namespace Database
     	End Sub
 
     	Public Function GetUserName() As String
-    	    Dim str1 As String = WindowsIdentity.GetCurrent.Name
-    	    Return str1.Substring(str1.LastIndexOf("\", StringComparison.Ordinal) + 1)
+    	    Dim identityName As String = WindowsIdentity.GetCurrent.Name
+    	    Return identityName.Substring(identityName.LastIndexOf("\", StringComparison.Ordinal) + 1)
     	End Function
 	End Class
 End Namespace
