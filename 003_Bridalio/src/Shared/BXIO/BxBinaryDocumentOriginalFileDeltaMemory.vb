@@ -36,15 +36,15 @@ Friend Class BxBinaryDocumentOriginalFileDeltaMemory
     ''' is linked right after it. Example: 10 bytes split at 4 leaves 4 here and 6 in the new delta.
     ''' </summary>
     Private Sub SplitDeltaAt(ByVal offset As Long)
-        Dim newParty As BxBinaryDocumentOriginalFileDeltaMemory
+        Dim newDelta As BxBinaryDocumentOriginalFileDeltaMemory
 
         Dim newDeltaOffset As Integer = CInt(offset)
         Dim newMemoryData As Byte() = New Byte(Me.containedData.Length - newDeltaOffset - 1) {}
 
         System.Buffer.BlockCopy(containedData, newDeltaOffset, newMemoryData, 0, newMemoryData.Length)
-        newParty = New BxBinaryDocumentOriginalFileDeltaMemory(newMemoryData)
+        newDelta = New BxBinaryDocumentOriginalFileDeltaMemory(newMemoryData)
 
-        newParty.InsertAfter(Me)
+        newDelta.InsertAfter(Me)
 
         ' The truncation must come after the BlockCopy above, because ReDim Preserve drops the
         ' tail bytes that were copied out.
