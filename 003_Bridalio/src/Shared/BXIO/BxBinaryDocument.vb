@@ -1336,11 +1336,11 @@ Public Class BxBinaryDocument
                 saveStream.Close()
             End Using
 
-            Dim newFile1 As String = Path.GetFullPath(aParam.filename)
+            Dim savedFilePath As String = Path.GetFullPath(aParam.filename)
             ' The reload below runs on the worker thread and replaces this document's chain and
             ' position.
-            aParam.doc.FileInformation = New FileInfo(newFile1)
-            If (String.Equals(aParam.doc.FileInformation.FullName, newFile1, StringComparison.InvariantCultureIgnoreCase)) Then
+            aParam.doc.FileInformation = New FileInfo(savedFilePath)
+            If (String.Equals(aParam.doc.FileInformation.FullName, savedFilePath, StringComparison.InvariantCultureIgnoreCase)) Then
                 aParam.doc.CancelChanges()
             End If
             e.Result = True
