@@ -58,7 +58,7 @@ Namespace [Shared].BXIO
                 Next
             End If
 
-            Dim char2x6() As Char = BxFileIO.GetTextFileTrimmChars()
+            Dim trimChars() As Char = BxFileIO.GetTextFileTrimmChars()
 
             Dim maxaddress As Integer
             Dim linecounter As Integer = 0
@@ -69,7 +69,7 @@ Namespace [Shared].BXIO
                 StrLine = SReader.ReadLine()
 
                 If StrLine IsNot Nothing Then
-                    StrLine = StrLine.Trim(char2x6)
+                    StrLine = StrLine.Trim(trimChars)
                 End If
 
                 ' Blank lines, after trimming, are skipped without error.

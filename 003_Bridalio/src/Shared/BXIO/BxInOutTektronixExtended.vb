@@ -53,7 +53,7 @@ Namespace [Shared].BXIO
 
             Dim hasAddress As Boolean = False
 
-            Dim char2x6() As Char = BxFileIO.GetTextFileTrimmChars()
+            Dim trimChars() As Char = BxFileIO.GetTextFileTrimmChars()
 
             Dim MaxAddress As Integer = 0
             Dim LineCounter As Integer = 0
@@ -62,7 +62,7 @@ Namespace [Shared].BXIO
                 LineCounter += 1
                 StrLine = SReader.ReadLine()
                 If StrLine IsNot Nothing Then
-                    StrLine = StrLine.Trim(char2x6)
+                    StrLine = StrLine.Trim(trimChars)
                 End If
 
 
