@@ -228,14 +228,14 @@ Public Class BxInOutIntelHex
 
         Try
 
-            Dim token As Char() = BxFileIO.GetTextFileTrimmChars()
+            Dim trimChars As Char() = BxFileIO.GetTextFileTrimmChars()
 
             'Das File wird zeilenweise abgearbeitet und in den Targetbuffer gelegt bis die Endzeile gefunden wird
             Do
                 Dim requestLine As String = hexFileStreamReader.ReadLine()
 
                 If requestLine IsNot Nothing Then
-                    requestLine = requestLine.Trim(token)
+                    requestLine = requestLine.Trim(trimChars)
                 End If
                 'Meldung für EndOfFile
                 If IsNothing(requestLine) Then
