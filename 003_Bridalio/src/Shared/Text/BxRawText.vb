@@ -97,8 +97,7 @@ Namespace [Shared].Text
             If filePath Is Nothing Then Throw New ArgumentNullException("filePath")
 
             ' ReadAllText detects the encoding from a byte order mark and otherwise assumes UTF-8.
-            Dim content As String = File.ReadAllText(filePath)
-            InitializeRawData(filePath, content, autoInsertNewline)
+            InitializeRawData(filePath, File.ReadAllText(filePath), autoInsertNewline)
         End Sub
 
 
