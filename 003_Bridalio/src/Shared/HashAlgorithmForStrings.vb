@@ -13,16 +13,14 @@ Public Class HashAlgorithmForStrings
         Dim bytes As Byte() = ConvertStringToByteArray(Value)
 
         Dim HashAlg As HashAlgorithm = CType(CryptoConfig.CreateFromName("MD5"), HashAlgorithm)
-        Dim bytesHash() As Byte = HashAlg.ComputeHash(bytes)
 
-        Return BitConverter.ToString(bytesHash)
+        Return BitConverter.ToString(HashAlg.ComputeHash(bytes))
     End Function
 
     Public Shared Function ConvertStringToByteArray(ByVal s As String) As Byte()
         ' UTF-16 little-endian with no byte order mark, so the hash differs from one over UTF-8
         ' text.
-        Dim UE As UnicodeEncoding = New UnicodeEncoding
-        Return UE.GetBytes(s)
+        Return (New UnicodeEncoding).GetBytes(s)
     End Function
 
 End Class
