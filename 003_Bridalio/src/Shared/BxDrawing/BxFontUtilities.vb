@@ -58,9 +58,8 @@ Public Class BxFontUtilities
         ' Each call creates a Graphics object, and Using disposes it.
         Using g As Graphics = control.CreateGraphics()
 
-            Dim textSize As SizeF = g.MeasureString(text, control.Font)
 
-            Return textSize.Width
+            Return g.MeasureString(text, control.Font).Width
 
         End Using
 
