@@ -56,8 +56,7 @@ Public MustInherit Class CommandBase
         If Database Is Nothing Then
             Throw New TypeInitializationException(Me.GetType().FullName, New NotSupportedException("Command Class can't execute commands without initialized Database Instance"))
         End If
-        Dim sqlStatement As String = GetSqlStatement()
-        Database.ExecuteSqlStatement(sqlStatement)
+        Database.ExecuteSqlStatement(GetSqlStatement())
     End Sub
 
 #End Region
