@@ -410,8 +410,7 @@ Public Class LocalizeTools
             ' Iso639ToLanguage never returns Automatic, so this recursion goes exactly one level
             ' deep. A system language with no case there resolves to English and gets the English
             ' flag.
-            Dim currentLanguage As LanguageEnum = Iso639ToLanguage(Globalization.CultureInfo.CurrentCulture.TwoLetterISOLanguageName)
-            Return GetLanguageImage(currentLanguage, imageSize)
+            Return GetLanguageImage(Iso639ToLanguage(Globalization.CultureInfo.CurrentCulture.TwoLetterISOLanguageName), imageSize)
         End If
 
         Select Case imageSize
