@@ -164,9 +164,7 @@ Partial Public Class StringProvider
     End If
     ' A negative ID leaves the control's Text unchanged.
     If lnStringID > -1 Then
-      Dim stringOut As String = GetStringByID(lnStringID, lbIsBxControlInterface)
-
-      aControl.Text = stringOut
+      aControl.Text = GetStringByID(lnStringID, lbIsBxControlInterface)
     End If
   End Sub
 
