@@ -29,8 +29,7 @@ Namespace [Shared].BxTypes
                 ' Multiplying by 8L keeps this in Long. 1073741824 * 8 = 8589934592 would overflow
                 ' Integer.
                 Dim display As String = Bridalio.Shared.BxByteNumberString.GetNumberString(s * 8L, BxByteNumberString.ByteNumberStringFormat.BytesWithBitsInParenthesis, False)
-                Dim ido As Bridalio.Shared.BxIdObject = New Bridalio.Shared.BxIdObject(display, 0)
-                combobox.Items.Add(ido)
+                combobox.Items.Add(New Bridalio.Shared.BxIdObject(display, 0))
             Next
         End Sub
 
