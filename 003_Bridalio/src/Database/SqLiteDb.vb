@@ -651,8 +651,7 @@ Namespace Database
 		Public Shared Sub AddRow(ByVal table As System.Data.DataTable)
 			' A null table is ignored.
 			If table Is Nothing Then Return
-			Dim row As DataRow = table.NewRow
-			table.Rows.Add(row)
+			table.Rows.Add(table.NewRow)
 		End Sub
 
 		''' <summary>
