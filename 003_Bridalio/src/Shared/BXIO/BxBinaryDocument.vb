@@ -441,8 +441,7 @@ Public Class BxBinaryDocument
         Dim aFileLen As Long
         Select Case aFormat
             Case HexFileFormat.Binary
-                Dim afs As New FileInfo(aFile)
-                aFileLen = afs.Length
+                aFileLen = New FileInfo(aFile).Length
             Case HexFileFormat.Intel
                 ' Intel HEX sources are applied segment by segment. Each data segment is written
                 ' at the current position plus its address in the HEX file, and constant gaps
