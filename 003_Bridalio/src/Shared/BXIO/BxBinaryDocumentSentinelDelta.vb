@@ -59,8 +59,8 @@ Friend Class BxBinaryDocumentSentinelDelta
 
         ' The previous delta's spare capacity is filled first and the rest becomes a new buffer
         ' before the sentinel. Example: capacity 3 and length 10 give 3 appended and 7 new.
-        Dim cl As Integer = Me.PreviousDelta.Append(buffer, bufferOffset, length)
-        If (cl < length) Then InsertNewBuffer(BxPositionReferencePoint.Before, buffer, bufferOffset + cl, length - cl)
+        Dim appendedCount As Integer = Me.PreviousDelta.Append(buffer, bufferOffset, length)
+        If (appendedCount < length) Then InsertNewBuffer(BxPositionReferencePoint.Before, buffer, bufferOffset + appendedCount, length - appendedCount)
 
         Return (length)
     End Function
@@ -80,9 +80,9 @@ Friend Class BxBinaryDocumentSentinelDelta
         Else
 
             Dim data As Byte() = BxBinaryDocumentMemoryEditDelta.ConstantDataBlockToArray(value, count)
-            Dim cl As Integer = Me.PreviousDelta.Append(data, 0, data.Length)
+            Dim appendedCount As Integer = Me.PreviousDelta.Append(data, 0, data.Length)
 
-            If (cl < count) Then BxBinaryDocumentEditDelta.CreateNew(value, count - cl).InsertBefore(Me)
+            If (appendedCount < count) Then BxBinaryDocumentEditDelta.CreateNew(value, count - appendedCount).InsertBefore(Me)
 
         End If
 
@@ -94,20 +94,20 @@ Friend Class BxBinaryDocumentSentinelDelta
             Throw New ArgumentNullException("aBinaryFilePath")
         End If
 
-        Dim kd As BxBinaryDocument = BxFileIO.LoadFile(aFile, HexFileFormat.Auto)
+        Dim loadedDocument As BxBinaryDocument = BxFileIO.LoadFile(aFile, HexFileFormat.Auto)
 
         If (offsetInDelta <> 0) Then
             Throw New ArgumentOutOfRangeException("offsetInDelta")
         End If
 
-        Dim d As BxBinaryDocumentWrappedDocumentDelta = New BxBinaryDocumentWrappedDocumentDelta(kd, 0, kd.Length, True)
-        If (d.Length < 0) Then
+        Dim wrappedDelta As BxBinaryDocumentWrappedDocumentDelta = New BxBinaryDocumentWrappedDocumentDelta(loadedDocument, 0, loadedDocument.Length, True)
+        If (wrappedDelta.Length < 0) Then
             Throw New ArgumentOutOfRangeException("count")
         End If
 
-        d.InsertBefore(Me)
+        wrappedDelta.InsertBefore(Me)
 
-        Return (d.Length)
+        Return (wrappedDelta.Length)
     End Function
 
     Public Overrides Function Read(ByVal deltaOffset As Long, ByVal buffer() As Byte, ByVal bufferOffset As Integer, ByVal length As Integer) As Integer
