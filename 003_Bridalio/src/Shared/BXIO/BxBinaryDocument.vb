@@ -1434,7 +1434,7 @@ Public Class BxBinaryDocument
         Dim lastTime As DateTime = Now
         Dim isCancelled As Boolean = False
 
-        Using sr = New StreamWriter(aFilenameTmp)
+        Using sw = New StreamWriter(aFilenameTmp)
             Do Until (_odelta Is aSentinelDelta)
                 ' Nach automatischem Seek aufgefüllte leere Bereiche nicht rausfahren!
                 Dim _actDelete = TryCast(_odelta, BxBinaryDocumentConstEditDelta)
@@ -1458,7 +1458,7 @@ Public Class BxBinaryDocument
                             ' reaches &H10000.
                             Buff(0) = tag(3)
                             Buff(1) = tag(2)
-                            sr.WriteLine(BxInOutIntelHex.CreateIntelHexRecord(Buff, 0, 2, 4, 0))
+                            sw.WriteLine(BxInOutIntelHex.CreateIntelHexRecord(Buff, 0, 2, 4, 0))
                             start_addr = myAddr And &HFFFF0000
                         End If
 
@@ -1469,7 +1469,7 @@ Public Class BxBinaryDocument
 
                         ' Data record (type 0) with at most 32 bytes of Buff and the low 16 bits
                         ' of the address.
-                        sr.WriteLine(BxInOutIntelHex.CreateIntelHexRecord(Buff, 0, CInt(aActRead), 0, CInt(myAddr And &HFFFF)))
+                        sw.WriteLine(BxInOutIntelHex.CreateIntelHexRecord(Buff, 0, CInt(aActRead), 0, CInt(myAddr And &HFFFF)))
 
                         myAddr += aActRead
 
@@ -1521,7 +1521,7 @@ Public Class BxBinaryDocument
             ' .tmp file has none.
             If Not isCancelled Then
                 ' Terminate File
-                sr.WriteLine(BxInOutIntelHex.CreateIntelHexRecord(Buff, 0, 0, 1, 0))
+                sw.WriteLine(BxInOutIntelHex.CreateIntelHexRecord(Buff, 0, 0, 1, 0))
             End If
         End Using
 
