@@ -1475,8 +1475,7 @@ Public Class BxBinaryDocument
 
                         ' Statusbar / Dialogbox
                         If _length > 0 Then
-                            Dim aProgress = Now
-                            Dim aSpan = aProgress.Subtract(lastTime)
+                            Dim aSpan = Now.Subtract(lastTime)
                             If (aSpan.TotalMilliseconds > 100) Then
                                 Dim myProgress As Int32 = CInt(myAddr / _length * 100)
 
