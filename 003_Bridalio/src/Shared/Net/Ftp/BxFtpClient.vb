@@ -208,10 +208,7 @@ Namespace [Shared].Net.Ftp
             ' Kept so the completion handler can tell whether anything reached the server.
             UploadedBytesTotal = e.BytesSent
 
-            Dim RightNow = Now
-            Dim elapstime = RightNow.Subtract(UploadStartTime)
-            Dim elapsedMilliseconds = elapstime.TotalMilliseconds
-            Dim elapsedSeconds = elapsedMilliseconds / 1000
+            Dim elapsedSeconds = Now.Subtract(UploadStartTime).TotalMilliseconds / 1000
             Dim sentKBytesPerSeconds As Double
             ' The first callback can arrive with no measurable elapsed time, and this guard keeps
             ' it from dividing by zero.
