@@ -209,17 +209,17 @@ Namespace [Shared].Net.Ftp
             UploadedBytesTotal = e.BytesSent
 
             Dim elapsedSeconds = Now.Subtract(UploadStartTime).TotalMilliseconds / 1000
-            Dim sentKBytesPerSeconds As Double
+            Dim sentBytesPerSecond As Double
             ' The first callback can arrive with no measurable elapsed time, and this guard keeps
             ' it from dividing by zero.
             If elapsedSeconds <> 0 Then
-                ' Despite the variable name, the value is bytes per second. For example, 5,242,880
+                ' The value is bytes per second. For example, 5,242,880
                 ' bytes after 10 s gives 524,288.
-                sentKBytesPerSeconds = e.BytesSent / elapsedSeconds
+                sentBytesPerSecond = e.BytesSent / elapsedSeconds
             Else
-                sentKBytesPerSeconds = 0
+                sentBytesPerSecond = 0
             End If
-            Dim myProgressEvent As New BxFtpUploadProgessChangedEventArgs(e.TotalBytesToSend, e.BytesSent, sentKBytesPerSeconds)
+            Dim myProgressEvent As New BxFtpUploadProgessChangedEventArgs(e.TotalBytesToSend, e.BytesSent, sentBytesPerSecond)
             RaiseEvent UploadProgressChanged(Me, myProgressEvent)
         End Sub
 
