@@ -157,12 +157,12 @@ Friend Class BxBinaryDocumentMemoryEditDelta
                     BxBinaryDocumentEditDelta.CreateNew(value, count).InsertBefore(Me) 'the new buffer have to be inserted bevor me
                 Else
                     Dim pre() As Byte = BxBinaryDocumentMemoryEditDelta.ConstantDataBlockToArray(value, count) 'the prebuffer needs all the values
-                    ' Despite its name, rest is the number of bytes the previous delta took; count
-                    ' - rest is what still needs a new delta.
-                    Dim rest As Integer = Me.PreviousDelta.Append(pre, 0, pre.Length) 'some values fit into my previous delta
-                    If rest < count Then
+                    ' appendedCount is the number of bytes the previous delta took; count
+                    ' - appendedCount is what still needs a new delta.
+                    Dim appendedCount As Integer = Me.PreviousDelta.Append(pre, 0, pre.Length) 'some values fit into my previous delta
+                    If appendedCount < count Then
                         'the rest of the new values have to be inserted as alone buffer
-                        BxBinaryDocumentEditDelta.CreateNew(value, count - rest).InsertBefore(Me)
+                        BxBinaryDocumentEditDelta.CreateNew(value, count - appendedCount).InsertBefore(Me)
                     End If
                 End If
             Else
@@ -200,10 +200,10 @@ Friend Class BxBinaryDocumentMemoryEditDelta
             If deltaOffset = 0L Then
                 ' For count 100, if the previous delta takes 30, a new delta gets the 70 bytes
                 ' starting at offset + 30.
-                Dim rest As Integer = Me.PreviousDelta.Append(array, offset, count)
-                If rest < count Then
+                Dim appendedCount As Integer = Me.PreviousDelta.Append(array, offset, count)
+                If appendedCount < count Then
                     'the rest of the new values have to be inserted as alone buffer
-                    BxBinaryDocumentEditDelta.CreateNew(array, offset + rest, count - rest).InsertBefore(Me)
+                    BxBinaryDocumentEditDelta.CreateNew(array, offset + appendedCount, count - appendedCount).InsertBefore(Me)
                 End If
             Else
                 CutMeIntoTwoPartsAt(deltaOffset)
