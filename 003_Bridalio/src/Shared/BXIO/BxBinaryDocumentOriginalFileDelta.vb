@@ -124,9 +124,9 @@ Friend Class BxBinaryDocumentOriginalFileDelta
         ' At the start, the previous delta takes what it can; the rest becomes a new buffer before
         ' this one.
         If deltaOffset = 0 Then
-            Dim ret As Integer = Me.PreviousDelta.Append(array, offset, count)
-            If ret < count Then
-                Me.InsertNewBuffer(BxPositionReferencePoint.Before, array, offset + ret, count - ret)
+            Dim appendedCount As Integer = Me.PreviousDelta.Append(array, offset, count)
+            If appendedCount < count Then
+                Me.InsertNewBuffer(BxPositionReferencePoint.Before, array, offset + appendedCount, count - appendedCount)
             End If
         ElseIf Me.Length = deltaOffset Then
             Me.InsertNewBuffer(BxPositionReferencePoint.After, array, offset, count)
@@ -151,10 +151,10 @@ Friend Class BxBinaryDocumentOriginalFileDelta
                 BxBinaryDocumentEditDelta.CreateNew(value, count).InsertBefore(Me) 'the new buffer have to be inserted bevor me
             Else
                 Dim pre() As Byte = BxBinaryDocumentMemoryEditDelta.ConstantDataBlockToArray(value, count) 'the prebuffer needs all the values
-                Dim rest As Integer = Me.PreviousDelta.Append(pre, 0, pre.Length) 'some values fit into my previous delta
-                If rest < count Then
+                Dim appendedCount As Integer = Me.PreviousDelta.Append(pre, 0, pre.Length) 'some values fit into my previous delta
+                If appendedCount < count Then
                     'the rest of the new values have to be inserted as alone buffer
-                    BxBinaryDocumentEditDelta.CreateNew(value, count - rest).InsertBefore(Me)
+                    BxBinaryDocumentEditDelta.CreateNew(value, count - appendedCount).InsertBefore(Me)
                 End If
             End If
         ElseIf offsetInDelta = Length Then
