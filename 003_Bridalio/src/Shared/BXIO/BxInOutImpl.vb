@@ -1081,23 +1081,23 @@ Namespace [Shared].BXIO
                 File.Delete(aPath)
             End If
 
-            Using sr As New StreamWriter(aPath)
-                sr.NewLine = vbCrLf
-                sr.WriteLine(Chr(&H2)) 'STX
-                sr.WriteLine("Jedec Standard Data Transfer Format Between Data Preparation System")
-                sr.WriteLine("and Programmable Logic Device - JESD3-C (Revision of JESD3-B)")
-                sr.WriteLine()
+            Using sw As New StreamWriter(aPath)
+                sw.NewLine = vbCrLf
+                sw.WriteLine(Chr(&H2)) 'STX
+                sw.WriteLine("Jedec Standard Data Transfer Format Between Data Preparation System")
+                sw.WriteLine("and Programmable Logic Device - JESD3-C (Revision of JESD3-B)")
+                sw.WriteLine()
                 ' The date is formatted under en-US and the previous culture is restored by name
                 ' right after, so the header does not depend on the user's locale.
                 Dim backupCulture = System.Threading.Thread.CurrentThread.CurrentCulture.Name
                 System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
-                sr.WriteLine(String.Format("   created on:  {0:g}", Now))
+                sw.WriteLine(String.Format("   created on:  {0:g}", Now))
                 System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo(backupCulture)
-                sr.WriteLine("used software:  Bridalio Prog-Express (www.bridalio.example)")
-                sr.WriteLine()
-                sr.WriteLine("*")
-                sr.WriteLine(String.Format("QF{0}*", totalFuseCount))
-                sr.WriteLine("F0*")
+                sw.WriteLine("used software:  Bridalio Prog-Express (www.bridalio.example)")
+                sw.WriteLine()
+                sw.WriteLine("*")
+                sw.WriteLine(String.Format("QF{0}*", totalFuseCount))
+                sw.WriteLine("F0*")
 
                 Dim chk As Integer = 0
                 For i As Integer = 0 To aLength - 1
@@ -1114,29 +1114,29 @@ Namespace [Shared].BXIO
                         If bitstring.Length < 8 Then
                             bitstring = New String("0"c, (8 - bitstring.Length)) & bitstring
                         End If
-                        sr.WriteLine(String.Format("L{0} {1}*", i * 8, bitstring))
+                        sw.WriteLine(String.Format("L{0} {1}*", i * 8, bitstring))
                     End If
                 Next
-                sr.WriteLine(String.Format("C{0:X4}*", chk))
-                sr.Write(Chr(&H3))
+                sw.WriteLine(String.Format("C{0:X4}*", chk))
+                sw.Write(Chr(&H3))
             End Using
 
             ' StreamWriter(path) writes UTF-8 without a byte order mark, so the file starts with
             ' STX and now ends with ETX. Summing every byte therefore covers STX through ETX, the
             ' span IsJedecFile checks. The four hex digits go at the end, where reading left the
             ' stream. Example: STX, "A", ETX gives 2 + 65 + 3 = 70, written as "0046".
-            Dim act As Long = 0
-            Using sr As New FileStream(aPath, FileMode.Open, FileAccess.ReadWrite)
+            Dim transmissionChecksum As Long = 0
+            Using fs As New FileStream(aPath, FileMode.Open, FileAccess.ReadWrite)
                 Dim ch As Integer
                 Do
-                    ch = sr.ReadByte
-                    If ch <> -1 Then act += ch
+                    ch = fs.ReadByte
+                    If ch <> -1 Then transmissionChecksum += ch
                 Loop Until ch = -1
-                act = act And &HFFFFL
+                transmissionChecksum = transmissionChecksum And &HFFFFL
 
-                Dim bytes As Byte() = System.Text.Encoding.ASCII.GetBytes(String.Format("{0:X4}", act))
-                sr.Write(bytes, 0, bytes.Length)
-                sr.Close()
+                Dim bytes As Byte() = System.Text.Encoding.ASCII.GetBytes(String.Format("{0:X4}", transmissionChecksum))
+                fs.Write(bytes, 0, bytes.Length)
+                fs.Close()
             End Using
         End Sub
         ''' <summary>
