@@ -254,12 +254,12 @@ Friend Class BxBinaryDocumentOriginalFileDelta
         Dim bytesCopied As Integer
         ' Opens the file for each read. FileShare.ReadWrite lets other handles keep it open for
         ' writing.
-        Using sr As New FileStream(m_filePath, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
-            sr.Seek(OffsetInFile + deltaOffset, SeekOrigin.Begin)
+        Using fs As New FileStream(m_filePath, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
+            fs.Seek(OffsetInFile + deltaOffset, SeekOrigin.Begin)
             ' The read is capped to this span. For Length 50, deltaOffset 40 and byteCount 20, 10
             ' bytes come from the file and 10 from the next delta.
-            bytesCopied = sr.Read(buffer, bufferOffset, CInt(Math.Min(CLng(byteCount), m_span.Length - deltaOffset)))
-            sr.Close()
+            bytesCopied = fs.Read(buffer, bufferOffset, CInt(Math.Min(CLng(byteCount), m_span.Length - deltaOffset)))
+            fs.Close()
         End Using
         If (bytesCopied > byteCount) Then
             Throw New IndexOutOfRangeException("dev says: read Method read more bytes than requested.")
