@@ -133,11 +133,11 @@ Friend Class BxBinaryDocumentOriginalFileDelta
         Else
             ' In the middle this becomes head, new edit delta, tail. The edit delta is linked
             ' first so that the tail can be linked after it.
-            Dim myBox As New BxBinaryDocumentOriginalFileDelta(m_filePath, m_span.Start + deltaOffset, Me.Length - deltaOffset)
-            Dim newBox As BxBinaryDocumentEditDelta = BxBinaryDocumentEditDelta.CreateNew(array, offset, count)
+            Dim mySecondPart As New BxBinaryDocumentOriginalFileDelta(m_filePath, m_span.Start + deltaOffset, Me.Length - deltaOffset)
+            Dim newBuffer As BxBinaryDocumentEditDelta = BxBinaryDocumentEditDelta.CreateNew(array, offset, count)
             m_span = New BxLongSpan(m_span.Start, deltaOffset)
-            newBox.InsertAfter(Me)
-            myBox.InsertAfter(newBox)
+            newBuffer.InsertAfter(Me)
+            mySecondPart.InsertAfter(newBuffer)
         End If
         Return count
     End Function
