@@ -290,12 +290,12 @@ Namespace [Shared].BXIO
 
       ' The Windows fc tool compares the files in binary mode. Only exit code 0 means identical.
       ' Any other code gives False, whether the files differ or fc failed.
-      Dim args As New ProcessStartInfo With {.FileName = "fc", .Arguments = "/B /A "}
-      args.Arguments &= """" & fileA & """ "
-      args.Arguments &= """" & fileB & """"
-      args.UseShellExecute = False
-      args.CreateNoWindow = True
-      Dim proc As Process = Process.Start(args)
+      Dim startInfo As New ProcessStartInfo With {.FileName = "fc", .Arguments = "/B /A "}
+      startInfo.Arguments &= """" & fileA & """ "
+      startInfo.Arguments &= """" & fileB & """"
+      startInfo.UseShellExecute = False
+      startInfo.CreateNoWindow = True
+      Dim proc As Process = Process.Start(startInfo)
       proc.WaitForExit()
       Return proc.ExitCode = 0
 
