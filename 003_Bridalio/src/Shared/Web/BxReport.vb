@@ -169,8 +169,8 @@ Public Class BxReport
         nvc.Add("Bug_GUID", Guid.NewGuid().ToString("N"))
         nvc.Add("Reporter_GUID", ReporterGUID)
 
-        Dim mOS As BxOperatingSystemInfo = BxOSInfo.GetWindowsInfo()
-        nvc.Add("Bug_IP", mOS.LocalIP4Address)
+        Dim osInfo As BxOperatingSystemInfo = BxOSInfo.GetWindowsInfo()
+        nvc.Add("Bug_IP", osInfo.LocalIP4Address)
         nvc.Add("Bug_DateTime", Now.ToShortDateString + " " + Now.ToShortTimeString)
 
         ' Added only when an exception was set; empty values such as OS_Name are dropped later by
@@ -182,16 +182,16 @@ Public Class BxReport
         nvc.Add("Bug_Summary", Summary)
         nvc.Add("Bug_ReplyAddress", ReplyAddress)
         nvc.Add("Bug_UserDescription", Description)
-        nvc.Add("OS_Serial", mOS.SerialNumber)
-        nvc.Add("OS_Title", mOS.OSProductName)
+        nvc.Add("OS_Serial", osInfo.SerialNumber)
+        nvc.Add("OS_Title", osInfo.OSProductName)
         nvc.Add("OS_Name", "")
         nvc.Add("OS_User", My.User.Name)
-        nvc.Add("OS_Version", mOS.Version)
-        nvc.Add("OS_Installation_Date", "" & mOS.InstallDate.ToShortDateString & " " & mOS.InstallDate.ToShortTimeString)
-        nvc.Add("CPU", mOS.CPU)
-        nvc.Add("CPU_Arch", mOS.Architecture)
-        nvc.Add("Memory_overall", mOS.TotalInstalledMemory.ToString)
-        nvc.Add("Memory_usable", mOS.TotalUsableMemory.ToString)
+        nvc.Add("OS_Version", osInfo.Version)
+        nvc.Add("OS_Installation_Date", "" & osInfo.InstallDate.ToShortDateString & " " & osInfo.InstallDate.ToShortTimeString)
+        nvc.Add("CPU", osInfo.CPU)
+        nvc.Add("CPU_Arch", osInfo.Architecture)
+        nvc.Add("Memory_overall", osInfo.TotalInstalledMemory.ToString)
+        nvc.Add("Memory_usable", osInfo.TotalUsableMemory.ToString)
 
         nvc.Add("Language", Globalization.CultureInfo.CurrentCulture.EnglishName)
 
