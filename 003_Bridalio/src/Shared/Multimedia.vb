@@ -42,57 +42,57 @@ Public Class Multimedia
         ''' Name "ped", SizeMByte 5 and file ped.html in the "de" folder.
         ''' </summary>
         Public Function GetVideoPath(ByVal Software As BxSoftwareProduct, ByVal Language As CultureInfo) As VideoInfo
-            Dim mResult As VideoInfo
-            mResult = New VideoInfo()
-            mResult.Software = Software
-            mResult.Language = Language
+            Dim result As VideoInfo
+            result = New VideoInfo()
+            result.Software = Software
+            result.Language = Language
 
             ' Other products keep Name empty, so it ends up just "d" or "e", and SizeMByte stays
             ' 0.
             Select Case Software
                 Case BxSoftwareProduct.ProgExpress
-                    mResult.Name = "pe"
-                    mResult.SizeMByte = 5
+                    result.Name = "pe"
+                    result.SizeMByte = 5
 
                 Case BxSoftwareProduct.ProgStudio
-                    mResult.Name = "ps"
-                    mResult.SizeMByte = 15
+                    result.Name = "ps"
+                    result.SizeMByte = 15
             End Select
 
-            Dim mVideoPath As String = String.Format("/usr/share/{0}/videos", My.Application.Info.ProductName).ToLower
+            Dim videoPath As String = String.Format("/usr/share/{0}/videos", My.Application.Info.ProductName).ToLower
 
             ' Any culture name containing "de" counts as German; all others fall back to English.
             If Language.ToString().Contains("de") Then
-                mResult.Name += "d"
-                mVideoPath = Path.Combine(mVideoPath, "de")
+                result.Name += "d"
+                videoPath = Path.Combine(videoPath, "de")
             Else
-                mResult.Name += "e"
-                mVideoPath = Path.Combine(mVideoPath, "en")
+                result.Name += "e"
+                videoPath = Path.Combine(videoPath, "en")
             End If
 
-            mResult.Path = mVideoPath
+            result.Path = videoPath
 
-            mResult.VideoFilePath = Path.Combine(mResult.Path, mResult.Name & ".html")
+            result.VideoFilePath = Path.Combine(result.Path, result.Name & ".html")
 
             ' Every product other than ProgExpress gets the ProgStudio forwarder.
             If Software = BxSoftwareProduct.ProgExpress Then
                 If Language.ToString().Contains("de") Then
-                    mResult.VideoOnlineForwarder = "http://media.example/flash/ped/ped.html"
+                    result.VideoOnlineForwarder = "http://media.example/flash/ped/ped.html"
                 Else
-                    mResult.VideoOnlineForwarder = "http://media.example/flash/pee/pee.html"
+                    result.VideoOnlineForwarder = "http://media.example/flash/pee/pee.html"
                 End If
             Else
                 If Language.ToString().Contains("de") Then
-                    mResult.VideoOnlineForwarder = "http://media.example/flash/psd/psd.html"
+                    result.VideoOnlineForwarder = "http://media.example/flash/psd/psd.html"
                 Else
-                    mResult.VideoOnlineForwarder = "http://media.example/flash/pse/pse.html"
+                    result.VideoOnlineForwarder = "http://media.example/flash/pse/pse.html"
                 End If
             End If
 
-            Dim fi As New FileInfo(mResult.VideoFilePath)
-            mResult.VideoFileExists = fi.Exists
+            Dim fi As New FileInfo(result.VideoFilePath)
+            result.VideoFileExists = fi.Exists
 
-            Return mResult
+            Return result
         End Function
 
         Private Sub ShowPresentationInOSBrowser(ByVal aUrl As String)
@@ -104,11 +104,11 @@ Public Class Multimedia
         ''' Prefers the local file; otherwise opens the online forwarder.
         ''' </summary>
         Public Sub ShowVideo(ByVal Software As BxSoftwareProduct, ByVal Language As CultureInfo)
-            Dim mVideoInfo As VideoInfo = GetVideoPath(Software, Language)
-            If IO.File.Exists(mVideoInfo.VideoFilePath) Then
-                ShowPresentationInOSBrowser(mVideoInfo.VideoFilePath)
+            Dim info As VideoInfo = GetVideoPath(Software, Language)
+            If IO.File.Exists(info.VideoFilePath) Then
+                ShowPresentationInOSBrowser(info.VideoFilePath)
             Else
-                ShowPresentationInOSBrowser(mVideoInfo.VideoOnlineForwarder)
+                ShowPresentationInOSBrowser(info.VideoOnlineForwarder)
             End If
         End Sub
 
