@@ -113,9 +113,9 @@ Partial Public Class MainForm
         Me.LabelItem2 = New SOLNOZO.SandBar.LabelItem
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.TopToolbar = New Bridalio.Windows.Forms.BxWindowsFormsToolbar
-        Me.BxToolStripButton3 = New Bridalio.Windows.Forms.BxToolStripButton
+        Me.ProgExpressHelpButton = New Bridalio.Windows.Forms.BxToolStripButton
         Me.AboutProgExpressButton = New Bridalio.Windows.Forms.BxToolStripButton
-        Me.BxToolStripButton2 = New Bridalio.Windows.Forms.BxToolStripButton
+        Me.ProgrammerTestButton = New Bridalio.Windows.Forms.BxToolStripButton
         Me.FirmwareUpdateButton = New Bridalio.Windows.Forms.BxToolStripButton
         Me.btnOperatorLock = New Bridalio.Windows.Forms.BxToolStripButton
         Me.BxToolStripLabel2 = New Bridalio.Windows.Forms.BxToolStripLabel
@@ -186,24 +186,24 @@ Partial Public Class MainForm
         '
         Me.TopToolbar.AutoSize = False
         Me.TopToolbar.ImageScalingSize = New System.Drawing.Size(24, 24)
-        Me.TopToolbar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BxToolStripButton3, Me.AboutProgExpressButton, Me.BxToolStripButton2, Me.FirmwareUpdateButton, Me.btnOperatorLock, Me.BxToolStripLabel2, Me.ToolStripSeparator1, Me.btnSaveProject, Me.btnOpenProject, Me.BxToolStripLabel1})
+        Me.TopToolbar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ProgExpressHelpButton, Me.AboutProgExpressButton, Me.ProgrammerTestButton, Me.FirmwareUpdateButton, Me.btnOperatorLock, Me.BxToolStripLabel2, Me.ToolStripSeparator1, Me.btnSaveProject, Me.btnOpenProject, Me.BxToolStripLabel1})
         Me.TopToolbar.Location = New System.Drawing.Point(0, 0)
         Me.TopToolbar.Name = "TopToolbar"
         Me.TopToolbar.Size = New System.Drawing.Size(1008, 32)
         Me.TopToolbar.TabIndex = 0
         Me.TopToolbar.Text = "BxWindowsFormsToolbar1"
         '
-        'BxToolStripButton3
+        'ProgExpressHelpButton
         '
-        Me.BxToolStripButton3.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.BxToolStripButton3.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.BxToolStripButton3.Image = Global.Bridalio.My.Resources.Resources.help2_24x24_32
-        Me.BxToolStripButton3.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.BxToolStripButton3.Name = "BxToolStripButton3"
-        Me.BxToolStripButton3.Size = New System.Drawing.Size(28, 29)
-        Me.BxToolStripButton3.Tag = "FirmwareUpdateTool"
-        Me.BxToolStripButton3.Text = "Prog-Express Hilfe anzeigen"
-        Me.BxToolStripButton3.TextStringID = 197
+        Me.ProgExpressHelpButton.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ProgExpressHelpButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ProgExpressHelpButton.Image = Global.Bridalio.My.Resources.Resources.help2_24x24_32
+        Me.ProgExpressHelpButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ProgExpressHelpButton.Name = "ProgExpressHelpButton"
+        Me.ProgExpressHelpButton.Size = New System.Drawing.Size(28, 29)
+        Me.ProgExpressHelpButton.Tag = "FirmwareUpdateTool"
+        Me.ProgExpressHelpButton.Text = "Prog-Express Hilfe anzeigen"
+        Me.ProgExpressHelpButton.TextStringID = 197
         '
         'AboutProgExpressButton
         '
@@ -217,17 +217,17 @@ Partial Public Class MainForm
         Me.AboutProgExpressButton.Text = "Info über Prog-Express anzeigen"
         Me.AboutProgExpressButton.TextStringID = 198
         '
-        'BxToolStripButton2
+        'ProgrammerTestButton
         '
-        Me.BxToolStripButton2.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.BxToolStripButton2.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.BxToolStripButton2.Image = Global.Bridalio.My.Resources.Resources.calibrater_analog_24x24
-        Me.BxToolStripButton2.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.BxToolStripButton2.Name = "BxToolStripButton2"
-        Me.BxToolStripButton2.Size = New System.Drawing.Size(28, 29)
-        Me.BxToolStripButton2.Tag = "FirmwareUpdateTool"
-        Me.BxToolStripButton2.Text = "Das Test und Kalibrierungstool anzeigen"
-        Me.BxToolStripButton2.TextStringID = 1497
+        Me.ProgrammerTestButton.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ProgrammerTestButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ProgrammerTestButton.Image = Global.Bridalio.My.Resources.Resources.calibrater_analog_24x24
+        Me.ProgrammerTestButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ProgrammerTestButton.Name = "ProgrammerTestButton"
+        Me.ProgrammerTestButton.Size = New System.Drawing.Size(28, 29)
+        Me.ProgrammerTestButton.Tag = "FirmwareUpdateTool"
+        Me.ProgrammerTestButton.Text = "Das Test und Kalibrierungstool anzeigen"
+        Me.ProgrammerTestButton.TextStringID = 1497
         '
         'FirmwareUpdateButton
         '

@@ -645,7 +645,7 @@ Partial Public Class MainForm
         BXProgrammer.RunFirmwareUpdateDialog()
     End Sub
 
-    Private Sub BxToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BxToolStripButton2.Click
+    Private Sub ProgrammerTestButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProgrammerTestButton.Click
         ' Blocked while the operator lock is active.
         If OperatorLock Then BxMsgBox.ShowDialog(StringProvider.Strings.Security.OperatorMode.ErrorOperatorModeIsOn) : Exit Sub
         Dim dialogX As New BxProgrammerTestGUI
@@ -667,7 +667,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub BxToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BxToolStripButton3.Click
+    Private Sub ProgExpressHelpButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProgExpressHelpButton.Click
         '' Open the documentation from the menubar/help
         Me.OpenDocumentation()
     End Sub

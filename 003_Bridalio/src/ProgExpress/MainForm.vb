@@ -30,9 +30,9 @@ Partial Public Class MainForm
    Friend WithEvents BxToolStripLabel2 As Bridalio.Windows.Forms.BxToolStripLabel
    Friend WithEvents btnOperatorLock As Bridalio.Windows.Forms.BxToolStripButton
    Friend WithEvents FirmwareUpdateButton As Bridalio.Windows.Forms.BxToolStripButton
-   Friend WithEvents BxToolStripButton2 As Bridalio.Windows.Forms.BxToolStripButton
+   Friend WithEvents ProgrammerTestButton As Bridalio.Windows.Forms.BxToolStripButton
    Friend WithEvents AboutProgExpressButton As Bridalio.Windows.Forms.BxToolStripButton
-   Friend WithEvents BxToolStripButton3 As Bridalio.Windows.Forms.BxToolStripButton
+   Friend WithEvents ProgExpressHelpButton As Bridalio.Windows.Forms.BxToolStripButton
    Friend WithEvents LeftToolbar As Bridalio.Windows.Forms.BxWindowsFormsToolbar
    Friend WithEvents StartButton As Bridalio.Windows.Forms.BxToolStripButton
    Friend WithEvents ProgramModeButton As Bridalio.Windows.Forms.BxToolStripButton

@@ -190,7 +190,7 @@ Namespace ProgExpressTests
                     Assert.NotEqual(0, splash)
                     Process.GetProcessById(splash).Kill()
 
-                    Click(toolbar, Function(f) f.BxToolStripButton3)
+                    Click(toolbar, Function(f) f.ProgExpressHelpButton)
                     Assert.True(WaitFor(Path.Combine(home, "opened.txt")))
                     Assert.Equal(Path.Combine(Root(), "lib", "prog-express", "Manuals", "Prog-Express Manual English.pdf"), File.ReadAllText(Path.Combine(home, "opened.txt")).TrimEnd())
 

@@ -22,7 +22,7 @@ Namespace ProgExpressTests
 
         <Fact>
         Public Sub TestAndCalibrateButtonOpensTheTestTool()
-            fx.Run(Sub(f) f.BxToolStripButton2.PerformClick())
+            fx.Run(Sub(f) f.ProgrammerTestButton.PerformClick())
             Assert.StartsWith("BxProgrammerTestGUI:", fx.Dialogs.Last())
         End Sub
 
