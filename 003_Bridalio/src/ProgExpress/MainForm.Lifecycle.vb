@@ -648,9 +648,9 @@ Partial Public Class MainForm
     Private Sub ProgrammerTestButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProgrammerTestButton.Click
         ' Blocked while the operator lock is active.
         If OperatorLock Then BxMsgBox.ShowDialog(StringProvider.Strings.Security.OperatorMode.ErrorOperatorModeIsOn) : Exit Sub
-        Dim dialogX As New BxProgrammerTestGUI
-        dialogX.ShowDialog()
-        dialogX.Dispose()
+        Dim programmerTestDialog As New BxProgrammerTestGUI
+        programmerTestDialog.ShowDialog()
+        programmerTestDialog.Dispose()
     End Sub
 
     Private Sub AboutProgExpressButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutProgExpressButton.Click
