@@ -672,7 +672,7 @@ Partial Public Class MainForm
         Me.OpenDocumentation()
     End Sub
 
-    Private Sub BxWindowsFormsToolbar1_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub TopToolbar_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
 
     End Sub
 
