@@ -30,8 +30,8 @@ Partial Class SettingsGUI
         Me.grpSound = New Bridalio.Windows.Forms.BxGroupBox
         Me.BxGdiButton6 = New Bridalio.Windows.Forms.BxGdiButton
         Me.BxGdiButton5 = New Bridalio.Windows.Forms.BxGdiButton
-        Me.BxGdiButton4 = New Bridalio.Windows.Forms.BxGdiButton
-        Me.BxGdiButton3 = New Bridalio.Windows.Forms.BxGdiButton
+        Me.btnSoundFailedBrowse = New Bridalio.Windows.Forms.BxGdiButton
+        Me.btnSoundFinishedBrowse = New Bridalio.Windows.Forms.BxGdiButton
         Me.cboSoundProcessFailedPath = New System.Windows.Forms.ComboBox
         Me.cboSoundProcessFinishedPath = New System.Windows.Forms.ComboBox
         Me.chkPlaySoundProcessFailed = New Bridalio.Windows.Forms.BxCheckBox
@@ -42,14 +42,14 @@ Partial Class SettingsGUI
         Me.grpAutoInternetUpdates = New Bridalio.Windows.Forms.BxGroupBox
         Me.cboAutomaticSoftwareUpdates = New Bridalio.Windows.Forms.BxCheckBox
         Me.grpWorkDirectory = New Bridalio.Windows.Forms.BxGroupBox
-        Me.BxGdiButton2 = New Bridalio.Windows.Forms.BxGdiButton
+        Me.btnBrowseWorkDirectory = New Bridalio.Windows.Forms.BxGdiButton
         Me.txtWorkDirectoryPath = New System.Windows.Forms.TextBox
         Me.chkWorkDirectoryUsed = New Bridalio.Windows.Forms.BxCheckBox
         Me.grpProgExpressExit = New Bridalio.Windows.Forms.BxGroupBox
         Me.chkAutoSaveProject = New Bridalio.Windows.Forms.BxCheckBox
         Me.grpStartOptions = New Bridalio.Windows.Forms.BxGroupBox
         Me.ChkCustomWindowDecoration = New Bridalio.Windows.Forms.BxCheckBox
-        Me.BxGdiButton1 = New Bridalio.Windows.Forms.BxGdiButton
+        Me.btnAutoLoadProjectPathBrowse = New Bridalio.Windows.Forms.BxGdiButton
         Me.rbnAutoLoadLastProject = New Bridalio.Windows.Forms.BxRadioButton
         Me.txtAutoLoadProjectPath = New System.Windows.Forms.TextBox
         Me.rbnAutoLoadProject = New Bridalio.Windows.Forms.BxRadioButton
@@ -175,8 +175,8 @@ Partial Class SettingsGUI
         Me.grpSound.BorderStyle = Bridalio.Windows.Forms.BxGroupBox.BorderStyleEnum.LineOnly
         Me.grpSound.Controls.Add(Me.BxGdiButton6)
         Me.grpSound.Controls.Add(Me.BxGdiButton5)
-        Me.grpSound.Controls.Add(Me.BxGdiButton4)
-        Me.grpSound.Controls.Add(Me.BxGdiButton3)
+        Me.grpSound.Controls.Add(Me.btnSoundFailedBrowse)
+        Me.grpSound.Controls.Add(Me.btnSoundFinishedBrowse)
         Me.grpSound.Controls.Add(Me.cboSoundProcessFailedPath)
         Me.grpSound.Controls.Add(Me.cboSoundProcessFinishedPath)
         Me.grpSound.Controls.Add(Me.chkPlaySoundProcessFailed)
@@ -229,43 +229,43 @@ Partial Class SettingsGUI
         Me.BxGdiButton5.Title = Nothing
         Me.BxGdiButton5.TitleColor = System.Drawing.SystemColors.WindowText
         '
-        'BxGdiButton4
+        'btnSoundFailedBrowse
         '
-        Me.BxGdiButton4.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BxGdiButton4.BackColor = System.Drawing.Color.Transparent
-        Me.BxGdiButton4.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.BxGdiButton4.FakeEnabled = False
-        Me.BxGdiButton4.Image = Nothing
-        Me.BxGdiButton4.Location = New System.Drawing.Point(316, 93)
-        Me.BxGdiButton4.Name = "BxGdiButton4"
-        Me.BxGdiButton4.RaiseClickedOnButtonClicked = False
-        Me.BxGdiButton4.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
-        Me.BxGdiButton4.Size = New System.Drawing.Size(107, 20)
-        Me.BxGdiButton4.TabIndex = 52
-        Me.BxGdiButton4.TextAreaPadding = New System.Windows.Forms.Padding(0)
-        Me.BxGdiButton4.TextStringID = 63
-        Me.BxGdiButton4.TextWithColon = False
-        Me.BxGdiButton4.Title = Nothing
-        Me.BxGdiButton4.TitleColor = System.Drawing.SystemColors.WindowText
+        Me.btnSoundFailedBrowse.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSoundFailedBrowse.BackColor = System.Drawing.Color.Transparent
+        Me.btnSoundFailedBrowse.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.btnSoundFailedBrowse.FakeEnabled = False
+        Me.btnSoundFailedBrowse.Image = Nothing
+        Me.btnSoundFailedBrowse.Location = New System.Drawing.Point(316, 93)
+        Me.btnSoundFailedBrowse.Name = "btnSoundFailedBrowse"
+        Me.btnSoundFailedBrowse.RaiseClickedOnButtonClicked = False
+        Me.btnSoundFailedBrowse.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
+        Me.btnSoundFailedBrowse.Size = New System.Drawing.Size(107, 20)
+        Me.btnSoundFailedBrowse.TabIndex = 52
+        Me.btnSoundFailedBrowse.TextAreaPadding = New System.Windows.Forms.Padding(0)
+        Me.btnSoundFailedBrowse.TextStringID = 63
+        Me.btnSoundFailedBrowse.TextWithColon = False
+        Me.btnSoundFailedBrowse.Title = Nothing
+        Me.btnSoundFailedBrowse.TitleColor = System.Drawing.SystemColors.WindowText
         '
-        'BxGdiButton3
+        'btnSoundFinishedBrowse
         '
-        Me.BxGdiButton3.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BxGdiButton3.BackColor = System.Drawing.Color.Transparent
-        Me.BxGdiButton3.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.BxGdiButton3.FakeEnabled = False
-        Me.BxGdiButton3.Image = Nothing
-        Me.BxGdiButton3.Location = New System.Drawing.Point(316, 46)
-        Me.BxGdiButton3.Name = "BxGdiButton3"
-        Me.BxGdiButton3.RaiseClickedOnButtonClicked = False
-        Me.BxGdiButton3.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
-        Me.BxGdiButton3.Size = New System.Drawing.Size(107, 20)
-        Me.BxGdiButton3.TabIndex = 52
-        Me.BxGdiButton3.TextAreaPadding = New System.Windows.Forms.Padding(0)
-        Me.BxGdiButton3.TextStringID = 63
-        Me.BxGdiButton3.TextWithColon = False
-        Me.BxGdiButton3.Title = Nothing
-        Me.BxGdiButton3.TitleColor = System.Drawing.SystemColors.WindowText
+        Me.btnSoundFinishedBrowse.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSoundFinishedBrowse.BackColor = System.Drawing.Color.Transparent
+        Me.btnSoundFinishedBrowse.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.btnSoundFinishedBrowse.FakeEnabled = False
+        Me.btnSoundFinishedBrowse.Image = Nothing
+        Me.btnSoundFinishedBrowse.Location = New System.Drawing.Point(316, 46)
+        Me.btnSoundFinishedBrowse.Name = "btnSoundFinishedBrowse"
+        Me.btnSoundFinishedBrowse.RaiseClickedOnButtonClicked = False
+        Me.btnSoundFinishedBrowse.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
+        Me.btnSoundFinishedBrowse.Size = New System.Drawing.Size(107, 20)
+        Me.btnSoundFinishedBrowse.TabIndex = 52
+        Me.btnSoundFinishedBrowse.TextAreaPadding = New System.Windows.Forms.Padding(0)
+        Me.btnSoundFinishedBrowse.TextStringID = 63
+        Me.btnSoundFinishedBrowse.TextWithColon = False
+        Me.btnSoundFinishedBrowse.Title = Nothing
+        Me.btnSoundFinishedBrowse.TitleColor = System.Drawing.SystemColors.WindowText
         '
         'cboSoundProcessFailedPath
         '
@@ -401,7 +401,7 @@ Partial Class SettingsGUI
         Me.grpWorkDirectory.BorderLineColor1 = System.Drawing.Color.Gray
         Me.grpWorkDirectory.BorderLineColor2 = System.Drawing.Color.White
         Me.grpWorkDirectory.BorderStyle = Bridalio.Windows.Forms.BxGroupBox.BorderStyleEnum.LineOnly
-        Me.grpWorkDirectory.Controls.Add(Me.BxGdiButton2)
+        Me.grpWorkDirectory.Controls.Add(Me.btnBrowseWorkDirectory)
         Me.grpWorkDirectory.Controls.Add(Me.txtWorkDirectoryPath)
         Me.grpWorkDirectory.Controls.Add(Me.chkWorkDirectoryUsed)
         Me.grpWorkDirectory.Dock = System.Windows.Forms.DockStyle.Top
@@ -414,24 +414,24 @@ Partial Class SettingsGUI
         Me.grpWorkDirectory.TextStringID = 1298
         Me.grpWorkDirectory.TextWithColon = False
         '
-        'BxGdiButton2
+        'btnBrowseWorkDirectory
         '
-        Me.BxGdiButton2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BxGdiButton2.BackColor = System.Drawing.Color.Transparent
-        Me.BxGdiButton2.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.BxGdiButton2.FakeEnabled = False
-        Me.BxGdiButton2.Image = Nothing
-        Me.BxGdiButton2.Location = New System.Drawing.Point(426, 44)
-        Me.BxGdiButton2.Name = "BxGdiButton2"
-        Me.BxGdiButton2.RaiseClickedOnButtonClicked = False
-        Me.BxGdiButton2.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
-        Me.BxGdiButton2.Size = New System.Drawing.Size(107, 20)
-        Me.BxGdiButton2.TabIndex = 51
-        Me.BxGdiButton2.TextAreaPadding = New System.Windows.Forms.Padding(0)
-        Me.BxGdiButton2.TextStringID = 63
-        Me.BxGdiButton2.TextWithColon = False
-        Me.BxGdiButton2.Title = Nothing
-        Me.BxGdiButton2.TitleColor = System.Drawing.SystemColors.WindowText
+        Me.btnBrowseWorkDirectory.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnBrowseWorkDirectory.BackColor = System.Drawing.Color.Transparent
+        Me.btnBrowseWorkDirectory.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.btnBrowseWorkDirectory.FakeEnabled = False
+        Me.btnBrowseWorkDirectory.Image = Nothing
+        Me.btnBrowseWorkDirectory.Location = New System.Drawing.Point(426, 44)
+        Me.btnBrowseWorkDirectory.Name = "btnBrowseWorkDirectory"
+        Me.btnBrowseWorkDirectory.RaiseClickedOnButtonClicked = False
+        Me.btnBrowseWorkDirectory.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
+        Me.btnBrowseWorkDirectory.Size = New System.Drawing.Size(107, 20)
+        Me.btnBrowseWorkDirectory.TabIndex = 51
+        Me.btnBrowseWorkDirectory.TextAreaPadding = New System.Windows.Forms.Padding(0)
+        Me.btnBrowseWorkDirectory.TextStringID = 63
+        Me.btnBrowseWorkDirectory.TextWithColon = False
+        Me.btnBrowseWorkDirectory.Title = Nothing
+        Me.btnBrowseWorkDirectory.TitleColor = System.Drawing.SystemColors.WindowText
         '
         'txtWorkDirectoryPath
         '
@@ -494,7 +494,7 @@ Partial Class SettingsGUI
         Me.grpStartOptions.BorderLineColor2 = System.Drawing.Color.White
         Me.grpStartOptions.BorderStyle = Bridalio.Windows.Forms.BxGroupBox.BorderStyleEnum.LineOnly
         Me.grpStartOptions.Controls.Add(Me.ChkCustomWindowDecoration)
-        Me.grpStartOptions.Controls.Add(Me.BxGdiButton1)
+        Me.grpStartOptions.Controls.Add(Me.btnAutoLoadProjectPathBrowse)
         Me.grpStartOptions.Controls.Add(Me.rbnAutoLoadLastProject)
         Me.grpStartOptions.Controls.Add(Me.txtAutoLoadProjectPath)
         Me.grpStartOptions.Controls.Add(Me.rbnAutoLoadProject)
@@ -520,24 +520,24 @@ Partial Class SettingsGUI
         Me.ChkCustomWindowDecoration.TextStringID = 1841
         Me.ChkCustomWindowDecoration.UseVisualStyleBackColor = True
         '
-        'BxGdiButton1
+        'btnAutoLoadProjectPathBrowse
         '
-        Me.BxGdiButton1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BxGdiButton1.BackColor = System.Drawing.Color.Transparent
-        Me.BxGdiButton1.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.BxGdiButton1.FakeEnabled = False
-        Me.BxGdiButton1.Image = Nothing
-        Me.BxGdiButton1.Location = New System.Drawing.Point(429, 91)
-        Me.BxGdiButton1.Name = "BxGdiButton1"
-        Me.BxGdiButton1.RaiseClickedOnButtonClicked = False
-        Me.BxGdiButton1.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
-        Me.BxGdiButton1.Size = New System.Drawing.Size(107, 20)
-        Me.BxGdiButton1.TabIndex = 5
-        Me.BxGdiButton1.TextAreaPadding = New System.Windows.Forms.Padding(0)
-        Me.BxGdiButton1.TextStringID = 63
-        Me.BxGdiButton1.TextWithColon = False
-        Me.BxGdiButton1.Title = Nothing
-        Me.BxGdiButton1.TitleColor = System.Drawing.SystemColors.WindowText
+        Me.btnAutoLoadProjectPathBrowse.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnAutoLoadProjectPathBrowse.BackColor = System.Drawing.Color.Transparent
+        Me.btnAutoLoadProjectPathBrowse.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.btnAutoLoadProjectPathBrowse.FakeEnabled = False
+        Me.btnAutoLoadProjectPathBrowse.Image = Nothing
+        Me.btnAutoLoadProjectPathBrowse.Location = New System.Drawing.Point(429, 91)
+        Me.btnAutoLoadProjectPathBrowse.Name = "btnAutoLoadProjectPathBrowse"
+        Me.btnAutoLoadProjectPathBrowse.RaiseClickedOnButtonClicked = False
+        Me.btnAutoLoadProjectPathBrowse.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
+        Me.btnAutoLoadProjectPathBrowse.Size = New System.Drawing.Size(107, 20)
+        Me.btnAutoLoadProjectPathBrowse.TabIndex = 5
+        Me.btnAutoLoadProjectPathBrowse.TextAreaPadding = New System.Windows.Forms.Padding(0)
+        Me.btnAutoLoadProjectPathBrowse.TextStringID = 63
+        Me.btnAutoLoadProjectPathBrowse.TextWithColon = False
+        Me.btnAutoLoadProjectPathBrowse.Title = Nothing
+        Me.btnAutoLoadProjectPathBrowse.TitleColor = System.Drawing.SystemColors.WindowText
         '
         'rbnAutoLoadLastProject
         '
@@ -1391,12 +1391,12 @@ Partial Class SettingsGUI
     Friend WithEvents FileAssociationsPage As System.Windows.Forms.TabPage
     Friend WithEvents ModulesPage As System.Windows.Forms.TabPage
     Friend WithEvents LanguagePage As System.Windows.Forms.TabPage
-    Friend WithEvents BxGdiButton1 As Bridalio.Windows.Forms.BxGdiButton
-    Friend WithEvents BxGdiButton2 As Bridalio.Windows.Forms.BxGdiButton
+    Friend WithEvents btnAutoLoadProjectPathBrowse As Bridalio.Windows.Forms.BxGdiButton
+    Friend WithEvents btnBrowseWorkDirectory As Bridalio.Windows.Forms.BxGdiButton
     Friend WithEvents BxGdiButton6 As Bridalio.Windows.Forms.BxGdiButton
     Friend WithEvents BxGdiButton5 As Bridalio.Windows.Forms.BxGdiButton
-    Friend WithEvents BxGdiButton4 As Bridalio.Windows.Forms.BxGdiButton
-    Friend WithEvents BxGdiButton3 As Bridalio.Windows.Forms.BxGdiButton
+    Friend WithEvents btnSoundFailedBrowse As Bridalio.Windows.Forms.BxGdiButton
+    Friend WithEvents btnSoundFinishedBrowse As Bridalio.Windows.Forms.BxGdiButton
     Friend WithEvents ActivateButton As Bridalio.Windows.Forms.BxGdiButton
     Friend WithEvents RefreshLicenseListButton As Bridalio.Windows.Forms.BxGdiButton
     Friend WithEvents RemoveLicenseButton As Bridalio.Windows.Forms.BxGdiButton

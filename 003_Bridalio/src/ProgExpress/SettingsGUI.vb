@@ -257,7 +257,7 @@ Public Class SettingsGUI
     End Sub
 
 
-    Private Sub btnAutoLoadProjectPathBrowse_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BxGdiButton1.ButtonClicked
+    Private Sub btnAutoLoadProjectPathBrowse_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAutoLoadProjectPathBrowse.ButtonClicked
 
 
         OpenFileDialog.DefaultExt = "pep"
@@ -268,7 +268,7 @@ Public Class SettingsGUI
         End If
     End Sub
 
-    Private Sub btnSoundFinishedBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BxGdiButton3.ButtonClicked
+    Private Sub btnSoundFinishedBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSoundFinishedBrowse.ButtonClicked
         OpenFileDialog.DefaultExt = "wav"
         OpenFileDialog.Filter = Bridalio.Localizer.StringProvider.Strings.Multimedia.Audio.WavFiles & " *.wav|" & "*.wav"
 
@@ -277,7 +277,7 @@ Public Class SettingsGUI
         End If
     End Sub
 
-    Private Sub btnSoundFailedBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BxGdiButton4.ButtonClicked
+    Private Sub btnSoundFailedBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSoundFailedBrowse.ButtonClicked
         OpenFileDialog.DefaultExt = "wav"
         OpenFileDialog.Filter = Bridalio.Localizer.StringProvider.Strings.Multimedia.Audio.WavFiles & " *.wav|" & "*.wav"
 
@@ -554,7 +554,7 @@ Public Class SettingsGUI
     ''' <summary>
     ''' Picking a folder also ticks the checkbox. Both changes fire handlers that call UseSettings.
     ''' </summary>
-    Private Sub btnBrowseWorkDirectory_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BxGdiButton2.ButtonClicked
+    Private Sub btnBrowseWorkDirectory_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBrowseWorkDirectory.ButtonClicked
         If FolderBrowserDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             txtWorkDirectoryPath.Text = FolderBrowserDialog.SelectedPath
             chkWorkDirectoryUsed.Checked = True
