@@ -23,59 +23,59 @@ Partial Class FontEditor
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.Label2 = New System.Windows.Forms.Label()
-        Me.Button1 = New System.Windows.Forms.Button()
-        Me.Label1 = New System.Windows.Forms.Label()
+        Me.SampleLabel = New System.Windows.Forms.Label()
+        Me.ChangeButton = New System.Windows.Forms.Button()
+        Me.FontNameLabel = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         '
-        'Label2
+        'SampleLabel
         '
-        Me.Label2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.SampleLabel.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label2.BackColor = System.Drawing.SystemColors.Window
-        Me.Label2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.Label2.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Label2.Location = New System.Drawing.Point(0, 0)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(348, 62)
-        Me.Label2.TabIndex = 1
-        Me.Label2.Text = "Beispiel"
-        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.SampleLabel.BackColor = System.Drawing.SystemColors.Window
+        Me.SampleLabel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.SampleLabel.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.SampleLabel.Location = New System.Drawing.Point(0, 0)
+        Me.SampleLabel.Name = "SampleLabel"
+        Me.SampleLabel.Size = New System.Drawing.Size(348, 62)
+        Me.SampleLabel.TabIndex = 1
+        Me.SampleLabel.Text = "Beispiel"
+        Me.SampleLabel.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'Button1
+        'ChangeButton
         '
-        Me.Button1.Location = New System.Drawing.Point(0, 78)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(225, 35)
-        Me.Button1.TabIndex = 3
-        Me.Button1.Text = "Ändern"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.ChangeButton.Location = New System.Drawing.Point(0, 78)
+        Me.ChangeButton.Name = "ChangeButton"
+        Me.ChangeButton.Size = New System.Drawing.Size(225, 35)
+        Me.ChangeButton.TabIndex = 3
+        Me.ChangeButton.Text = "Ändern"
+        Me.ChangeButton.UseVisualStyleBackColor = True
         '
-        'Label1
+        'FontNameLabel
         '
-        Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(0, 62)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(39, 13)
-        Me.Label1.TabIndex = 4
-        Me.Label1.Text = "Label1"
+        Me.FontNameLabel.AutoSize = True
+        Me.FontNameLabel.Location = New System.Drawing.Point(0, 62)
+        Me.FontNameLabel.Name = "FontNameLabel"
+        Me.FontNameLabel.Size = New System.Drawing.Size(39, 13)
+        Me.FontNameLabel.TabIndex = 4
+        Me.FontNameLabel.Text = "Label1"
         '
         'FontEditor
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.Button1)
-        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.FontNameLabel)
+        Me.Controls.Add(Me.ChangeButton)
+        Me.Controls.Add(Me.SampleLabel)
         Me.Name = "FontEditor"
         Me.Size = New System.Drawing.Size(348, 150)
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents SampleLabel As System.Windows.Forms.Label
+    Friend WithEvents ChangeButton As System.Windows.Forms.Button
+    Friend WithEvents FontNameLabel As System.Windows.Forms.Label
 
 End Class
 End Namespace

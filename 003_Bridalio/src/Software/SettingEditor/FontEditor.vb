@@ -12,12 +12,12 @@ Public Class FontEditor
   ''' <summary>
   ''' Cancelling the dialog leaves the font untouched, so no change is reported.
   ''' </summary>
-  Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+  Private Sub ChangeButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangeButton.Click
 
     Using n As New FontDialog
-      n.Font = Label2.Font
+      n.Font = SampleLabel.Font
       If n.ShowDialog() = DialogResult.OK Then
-        Label2.Font = n.Font
+        SampleLabel.Font = n.Font
       End If
     End Using
   End Sub
@@ -25,25 +25,25 @@ Public Class FontEditor
   Public Event ChangedProperty(ByVal sender As System.Object, ByVal e As System.EventArgs) Implements ITypeEditor.ChangedProperty
   Public Overridable Function Clone() As ITypeEditor Implements ITypeEditor.Clone
     Dim neu As New FontEditor
-    neu.Label2.Font = Label2.Font
+    neu.SampleLabel.Font = SampleLabel.Font
     Return neu
   End Function
 
   Public Overridable Function GetEditData() As String Implements ITypeEditor.GetEditData
-    Return FontConverter.ToDBString(Label2.Font)
+    Return FontConverter.ToDBString(SampleLabel.Font)
   End Function
 
   ''' <summary>
-  ''' If the extract fails, Label2 keeps its current font. Label1 is refreshed either way, so it
+  ''' If the extract fails, SampleLabel keeps its current font. FontNameLabel is refreshed either way, so it
   ''' always names the font in use.
   ''' </summary>
   Public Overridable Sub LoadEditData(ByVal data As String) Implements ITypeEditor.LoadEditData
     Try
-      Label2.Font = FontConverter.Extract(data)
+      SampleLabel.Font = FontConverter.Extract(data)
     Catch ex As Exception
       'nothing to initialize 
     End Try
-    Label1.Text = Label2.Font.ToString
+    FontNameLabel.Text = SampleLabel.Font.ToString
   End Sub
 
   Public Property Modified() As Boolean Implements ITypeEditor.Modified
@@ -60,11 +60,11 @@ Public Class FontEditor
   ''' </summary>
   ''' <param name="sender"></param>
   ''' <param name="e"></param>
-  Private Sub Label2_FontChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label2.FontChanged
+  Private Sub SampleLabel_FontChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SampleLabel.FontChanged
     ' This also runs when LoadEditData or Clone changes the font, so a load can leave Modified
     ' True.
     IsModified = True
-    Label1.Text = Label2.Font.ToString
+    FontNameLabel.Text = SampleLabel.Font.ToString
     OnChangedProperty(EventArgs.Empty)
   End Sub
 
