@@ -23,19 +23,19 @@ Partial Class DateEditor
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker()
+        Me.DatePicker = New System.Windows.Forms.DateTimePicker()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         '
-        'DateTimePicker1
+        'DatePicker
         '
-        Me.DateTimePicker1.CustomFormat = "'Datum:' yyyy/MM/dd - 'Zeit:' HH:mm:ss"
-        Me.DateTimePicker1.Dock = System.Windows.Forms.DockStyle.Top
-        Me.DateTimePicker1.Format = System.Windows.Forms.DateTimePickerFormat.Custom
-        Me.DateTimePicker1.Location = New System.Drawing.Point(0, 0)
-        Me.DateTimePicker1.Name = "DateTimePicker1"
-        Me.DateTimePicker1.Size = New System.Drawing.Size(337, 20)
-        Me.DateTimePicker1.TabIndex = 3
+        Me.DatePicker.CustomFormat = "'Datum:' yyyy/MM/dd - 'Zeit:' HH:mm:ss"
+        Me.DatePicker.Dock = System.Windows.Forms.DockStyle.Top
+        Me.DatePicker.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DatePicker.Location = New System.Drawing.Point(0, 0)
+        Me.DatePicker.Name = "DatePicker"
+        Me.DatePicker.Size = New System.Drawing.Size(337, 20)
+        Me.DatePicker.TabIndex = 3
         '
         'Label1
         '
@@ -54,13 +54,13 @@ Partial Class DateEditor
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.DateTimePicker1)
+        Me.Controls.Add(Me.DatePicker)
         Me.Name = "DateEditor"
         Me.Size = New System.Drawing.Size(337, 241)
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DatePicker As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label1 As System.Windows.Forms.Label
 End Class
 End Namespace

@@ -9,13 +9,13 @@ Public Class DateEditor
 
   Public Function Clone() As ITypeEditor Implements ITypeEditor.Clone
     Dim n As New DateEditor
-    n.DateTimePicker1.Value = DateTimePicker1.Value
+    n.DatePicker.Value = DatePicker.Value
     Return n
   End Function
 
 
   Public Function GetEditData() As String Implements ITypeEditor.GetEditData
-    Return DateConverter.ToDBString(DateTimePicker1.Value)
+    Return DateConverter.ToDBString(DatePicker.Value)
   End Function
 
   ''' <summary>
@@ -24,7 +24,7 @@ Public Class DateEditor
   ''' </summary>
   Public Sub LoadEditData(ByVal data As String) Implements ITypeEditor.LoadEditData
     Try
-      DateTimePicker1.Value = DateConverter.Extract(data)
+      DatePicker.Value = DateConverter.Extract(data)
     Catch ex As Exception
       'nix initialisieren
     End Try
@@ -44,8 +44,8 @@ Public Class DateEditor
   ''' <summary>
   ''' This also runs for changes made by LoadEditData and Clone, not only for edits by the user.
   ''' </summary>
-  Private Sub DateTimePicker1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
-  Handles DateTimePicker1.ValueChanged
+  Private Sub DatePicker_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+  Handles DatePicker.ValueChanged
     _modified = True
     RaiseEvent ChangedProperty(Me, e)
   End Sub
