@@ -24,7 +24,7 @@ Partial Class IntegerEditor
   <System.Diagnostics.DebuggerStepThrough()> _
   Private Sub InitializeComponent()
     Me.Label1 = New System.Windows.Forms.Label()
-    Me.BxHexDecBox1 = New Bridalio.Windows.Forms.BxHexDecBox()
+    Me.ValueBox = New Bridalio.Windows.Forms.BxHexDecBox()
     Me.SuspendLayout()
     '
     'Label1
@@ -36,25 +36,25 @@ Partial Class IntegerEditor
     Me.Label1.TabIndex = 2
     Me.Label1.Text = "Wert:"
     '
-    'BxHexDecBox1
+    'ValueBox
     '
-    Me.BxHexDecBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+    Me.ValueBox.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-    Me.BxHexDecBox1.BackColor = System.Drawing.SystemColors.Window
-    Me.BxHexDecBox1.DisplayMode = Bridalio.Shared.BxTypes.BxNumberBase.[Decimal]
-    Me.BxHexDecBox1.Location = New System.Drawing.Point(0, 19)
-    Me.BxHexDecBox1.Name = "BxHexDecBox1"
-    Me.BxHexDecBox1.NumberRange = Bridalio.Windows.Forms.BxHexDecBox.NumberRangeEnum.IntegerNumber
-    Me.BxHexDecBox1.PreferedHexPreOrPostfix = Bridalio.Windows.Forms.BxHexDecBox.HexPreAndPostfixesEnum.Prefix_AndH
-    Me.BxHexDecBox1.Size = New System.Drawing.Size(134, 20)
-    Me.BxHexDecBox1.TabIndex = 3
-    Me.BxHexDecBox1.Text = "0"
+    Me.ValueBox.BackColor = System.Drawing.SystemColors.Window
+    Me.ValueBox.DisplayMode = Bridalio.Shared.BxTypes.BxNumberBase.[Decimal]
+    Me.ValueBox.Location = New System.Drawing.Point(0, 19)
+    Me.ValueBox.Name = "ValueBox"
+    Me.ValueBox.NumberRange = Bridalio.Windows.Forms.BxHexDecBox.NumberRangeEnum.IntegerNumber
+    Me.ValueBox.PreferedHexPreOrPostfix = Bridalio.Windows.Forms.BxHexDecBox.HexPreAndPostfixesEnum.Prefix_AndH
+    Me.ValueBox.Size = New System.Drawing.Size(134, 20)
+    Me.ValueBox.TabIndex = 3
+    Me.ValueBox.Text = "0"
     '
     'IntegerEditor
     '
     Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
     Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-    Me.Controls.Add(Me.BxHexDecBox1)
+    Me.Controls.Add(Me.ValueBox)
     Me.Controls.Add(Me.Label1)
     Me.Name = "IntegerEditor"
     Me.Size = New System.Drawing.Size(137, 68)
@@ -63,7 +63,7 @@ Partial Class IntegerEditor
 
   End Sub
   Friend WithEvents Label1 As System.Windows.Forms.Label
-  Friend WithEvents BxHexDecBox1 As Bridalio.Windows.Forms.BxHexDecBox
+  Friend WithEvents ValueBox As Bridalio.Windows.Forms.BxHexDecBox
 
 End Class
 End Namespace

@@ -11,37 +11,37 @@ Public Class IntegerEditor
   Public Function Clone() As ITypeEditor Implements ITypeEditor.Clone
     Dim n As New IntegerEditor
     ' Only the value is copied.
-    n.BxHexDecBox1.IntValue = BxHexDecBox1.IntValue
+    n.ValueBox.IntValue = ValueBox.IntValue
     Return n
   End Function
 
   ' Create a formatted string from the current value to save it to the Db 
   Public Function GetEditData() As String Implements ITypeEditor.GetEditData
-    Return TypeConverter.IntegerConverter.ToDBString(BxHexDecBox1.IntValue)
+    Return TypeConverter.IntegerConverter.ToDBString(ValueBox.IntValue)
   End Function
 
   Public Sub LoadEditData(ByVal data As String) Implements ITypeEditor.LoadEditData
     ' There is no Try here as in the other editors, so an exception from Extract reaches the
     ' caller.
-    BxHexDecBox1.IntValue = TypeConverter.IntegerConverter.Extract(data)
+    ValueBox.IntValue = TypeConverter.IntegerConverter.Extract(data)
   End Sub
 
   ''' <summary>
-  ''' The modified state lives in BxHexDecBox1. Reading or resetting it goes straight to that box.
+  ''' The modified state lives in ValueBox. Reading or resetting it goes straight to that box.
   ''' </summary>
   Public Property Modified() As Boolean Implements ITypeEditor.Modified
     Get
-      Return BxHexDecBox1.Modified
+      Return ValueBox.Modified
     End Get
     Set(ByVal value As Boolean)
-      BxHexDecBox1.Modified = value
+      ValueBox.Modified = value
     End Set
   End Property
 
-  Private Sub BxHexDecBox1_ModifiedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
-  Handles BxHexDecBox1.ModifiedChanged
+  Private Sub ValueBox_ModifiedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+  Handles ValueBox.ModifiedChanged
     ' Only a change to True is reported. Resetting Modified to False raises no ChangedProperty.
-    If BxHexDecBox1.Modified Then
+    If ValueBox.Modified Then
       ' The BxHexDecBox is no UserControl
       ' So we trigger the ChangedProperty event with this UserControl as sender
       ' and pass the e as argument
