@@ -14,10 +14,10 @@ Public Class FontEditor
   ''' </summary>
   Private Sub ChangeButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangeButton.Click
 
-    Using n As New FontDialog
-      n.Font = SampleLabel.Font
-      If n.ShowDialog() = DialogResult.OK Then
-        SampleLabel.Font = n.Font
+    Using fontDialog As New FontDialog
+      fontDialog.Font = SampleLabel.Font
+      If fontDialog.ShowDialog() = DialogResult.OK Then
+        SampleLabel.Font = fontDialog.Font
       End If
     End Using
   End Sub
