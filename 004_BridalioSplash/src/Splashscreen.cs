@@ -16,7 +16,7 @@ namespace Bridalio.Splash
     {
         private const string ImageResourceName = "Bridalio.Splash.Resources.background.png";
         private readonly Image _backgroundImage;
-        private readonly PureOptionSet _options;
+        private readonly Mono.Options.OptionSet _options;
         private int _progress;
         private int _oldProgress;
         /// <summary>
@@ -51,7 +51,7 @@ namespace Bridalio.Splash
                 DesktopBounds = new Rectangle(Bounds.X, Bounds.Y, Bounds.Width + hw, Bounds.Height + hh);
             }
 
-            _options = new PureOptionSet
+            _options = new Mono.Options.OptionSet
                 {
                     {"p|progress=", "set progress of splashscreen", arg =>
                                                                         {
