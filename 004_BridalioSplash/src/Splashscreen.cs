@@ -30,7 +30,7 @@ namespace Bridalio.Splash
         private string _footerText = string.Empty;
         private string _oldFooterText = string.Empty;
         private IContainer components;
-        private Timer timer1;
+        private Timer refreshTimer;
 
         public Splashscreen()
         {
@@ -188,14 +188,14 @@ namespace Bridalio.Splash
         /// Runs on the UI thread every 50 ms and is the only place that repaints after option
         /// changes.
         /// </summary>
-        private void timer1_Tick(object sender, EventArgs e)
+        private void refreshTimer_Tick(object sender, EventArgs e)
         {
             var somethingChanged = false;
             // check if remoteclose is signed
             if (_remoteClose)
             {
                 // stop timer
-                timer1.Enabled = false;
+                refreshTimer.Enabled = false;
                 // close form
                 Close();
                 // Returns so a closing form is not invalidated.
@@ -247,14 +247,14 @@ namespace Bridalio.Splash
         private void InitializeComponent()
         {
             components = new Container();
-            timer1 = new Timer(components);
+            refreshTimer = new Timer(components);
             SuspendLayout();
             // 
-            // timer1
+            // refreshTimer
             // 
-            timer1.Enabled = true;
-            timer1.Interval = 50;
-            timer1.Tick += timer1_Tick;
+            refreshTimer.Enabled = true;
+            refreshTimer.Interval = 50;
+            refreshTimer.Tick += refreshTimer_Tick;
             // 
             // Splashscreen
             // 
