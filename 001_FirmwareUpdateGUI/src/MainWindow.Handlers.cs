@@ -318,13 +318,13 @@ public partial class MainWindow : Gtk.Window
         // running.
         GLib.Timeout.Add(100, () =>
         {
-            progressbar1.Pulse();
-            progressbar1.Text = "Flashing Firmware - please wait";
+            progressbarFlash.Pulse();
+            progressbarFlash.Text = "Flashing Firmware - please wait";
 
             if (flashingComplete)
             {
-                progressbar1.Fraction = 0;
-                progressbar1.Text = " ";
+                progressbarFlash.Fraction = 0;
+                progressbarFlash.Text = " ";
 
                 this.BtnFlash.Sensitive = true;
                 this.checkTerms.Sensitive = true;

@@ -25,7 +25,7 @@ public partial class MainWindow
 
 	private global::Gtk.Label label3;
 
-	private global::Gtk.ProgressBar progressbar1;
+	private global::Gtk.ProgressBar progressbarFlash;
 
 	private global::Gtk.Button BtnFlash;
 
@@ -163,12 +163,12 @@ public partial class MainWindow
 		w11.Expand = false;
 		w11.Fill = false;
 		// Container child vbox1.Gtk.Box+BoxChild
-		this.progressbar1 = new global::Gtk.ProgressBar ();
-		this.progressbar1.Name = "progressbar1";
+		this.progressbarFlash = new global::Gtk.ProgressBar ();
+		this.progressbarFlash.Name = "progressbarFlash";
 		// The progress animation restores this same single space when flashing ends.
-		this.progressbar1.Text = global::Mono.Unix.Catalog.GetString (" ");
-		this.vbox1.Add (this.progressbar1);
-		global::Gtk.Box.BoxChild w12 = ((global::Gtk.Box.BoxChild)(this.vbox1[this.progressbar1]));
+		this.progressbarFlash.Text = global::Mono.Unix.Catalog.GetString (" ");
+		this.vbox1.Add (this.progressbarFlash);
+		global::Gtk.Box.BoxChild w12 = ((global::Gtk.Box.BoxChild)(this.vbox1[this.progressbarFlash]));
 		w12.Position = 8;
 		w12.Expand = false;
 		w12.Fill = false;
