@@ -9,17 +9,17 @@ Public Class BxUsbJobsTests
 
     ''' <summary>Runs bxusb's Main in this process and returns its exit code, with what it wrote to stdout and stderr.</summary>
     Private Shared Function Run(ByRef out As String, ByRef err As String, ParamArray args As String()) As Integer
-        Dim o As New StringWriter(), e As New StringWriter()
+        Dim capturedOut As New StringWriter(), capturedErr As New StringWriter()
         Dim oldOut As TextWriter = Console.Out, oldErr As TextWriter = Console.Error
-        Console.SetOut(o)
-        Console.SetError(e)
+        Console.SetOut(capturedOut)
+        Console.SetError(capturedErr)
         Try
             Return Program.Main(args)
         Finally
             Console.SetOut(oldOut)
             Console.SetError(oldErr)
-            out = o.ToString()
-            err = e.ToString()
+            out = capturedOut.ToString()
+            err = capturedErr.ToString()
         End Try
     End Function
 
