@@ -111,7 +111,7 @@ Partial Public Class MainForm
         Me.OpenFileDialog = New System.Windows.Forms.OpenFileDialog
         Me.SaveFileDialog = New System.Windows.Forms.SaveFileDialog
         Me.LabelItem2 = New SOLNOZO.SandBar.LabelItem
-        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.DeviceChangeTimer = New System.Windows.Forms.Timer(Me.components)
         Me.TopToolbar = New Bridalio.Windows.Forms.BxWindowsFormsToolbar
         Me.ProgExpressHelpButton = New Bridalio.Windows.Forms.BxToolStripButton
         Me.AboutProgExpressButton = New Bridalio.Windows.Forms.BxToolStripButton
@@ -501,7 +501,7 @@ Partial Public Class MainForm
     Friend WithEvents OpenFileDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents SaveFileDialog As System.Windows.Forms.SaveFileDialog
     Friend WithEvents LabelItem2 As SOLNOZO.SandBar.LabelItem
-    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents DeviceChangeTimer As System.Windows.Forms.Timer
     Friend WithEvents TopToolbar As Bridalio.Windows.Forms.BxWindowsFormsToolbar
     Friend WithEvents BxToolStripLabel1 As Bridalio.Windows.Forms.BxToolStripLabel
 End Class

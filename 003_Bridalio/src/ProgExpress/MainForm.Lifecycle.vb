@@ -586,17 +586,17 @@ Partial Public Class MainForm
 #Region " Timers and events "
 
     ''' <summary>
-    ''' A changed device node starts Timer1, which refreshes the programmer list once.
+    ''' A changed device node starts DeviceChangeTimer, which refreshes the programmer list once.
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As Message)
-        If m.Msg = WM_DEVICECHANGE AndAlso m.WParam.ToInt64() = DBT_DEVNODES_CHANGED Then Timer1.Start()
+        If m.Msg = WM_DEVICECHANGE AndAlso m.WParam.ToInt64() = DBT_DEVNODES_CHANGED Then DeviceChangeTimer.Start()
         MyBase.WndProc(m)
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+    Private Sub DeviceChangeTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeviceChangeTimer.Tick
         ' Stopped first so this acts as a one-shot refresh and does not fire again while the
         ' devices are being enumerated.
-        Timer1.Stop()
+        DeviceChangeTimer.Stop()
 
         BxUsbDeviceManager.Singleton.UpdateProgrammerCollection()
         ' Pushed after the refresh so that newly found programmers also receive the production
