@@ -139,14 +139,14 @@ Partial Public Class MainForm
         Me.SettingsModeButton = New Bridalio.Windows.Forms.BxToolStripButton
         Me.Label = New System.Windows.Forms.ToolStripLabel
         Me.BackgroundPanelLoader = New System.ComponentModel.BackgroundWorker
-        Me.SplitContainer1 = New Bridalio.Windows.Forms.BxSplitContainer2
+        Me.MainSplitContainer = New Bridalio.Windows.Forms.BxSplitContainer2
         Me.myPanelTabControl = New Bridalio.Windows.Forms.BxWinFormsTabcontrol
         Me.LoadFile.SuspendLayout()
         Me.TopToolbar.SuspendLayout()
         Me.LeftToolbar.SuspendLayout()
-        Me.SplitContainer1.Panel1.SuspendLayout()
-        Me.SplitContainer1.Panel2.SuspendLayout()
-        Me.SplitContainer1.SuspendLayout()
+        Me.MainSplitContainer.Panel1.SuspendLayout()
+        Me.MainSplitContainer.Panel2.SuspendLayout()
+        Me.MainSplitContainer.SuspendLayout()
         Me.SuspendLayout()
         '
         'LoadFile
@@ -436,27 +436,27 @@ Partial Public Class MainForm
         Me.Label.Text = "Socket IMG"
         Me.Label.TextImageRelation = System.Windows.Forms.TextImageRelation.Overlay
         '
-        'SplitContainer1
+        'MainSplitContainer
         '
-        Me.SplitContainer1.Cursor = System.Windows.Forms.Cursors.Default
-        Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SplitContainer1.FixedPanel = System.Windows.Forms.FixedPanel.Panel2
-        Me.SplitContainer1.Location = New System.Drawing.Point(92, 32)
-        Me.SplitContainer1.Name = "SplitContainer1"
+        Me.MainSplitContainer.Cursor = System.Windows.Forms.Cursors.Default
+        Me.MainSplitContainer.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.MainSplitContainer.FixedPanel = System.Windows.Forms.FixedPanel.Panel2
+        Me.MainSplitContainer.Location = New System.Drawing.Point(92, 32)
+        Me.MainSplitContainer.Name = "MainSplitContainer"
         '
-        'SplitContainer1.Panel1
+        'MainSplitContainer.Panel1
         '
-        Me.SplitContainer1.Panel1.Controls.Add(Me.hctlMainDisplay)
+        Me.MainSplitContainer.Panel1.Controls.Add(Me.hctlMainDisplay)
         '
-        'SplitContainer1.Panel2
+        'MainSplitContainer.Panel2
         '
-        Me.SplitContainer1.Panel2.Controls.Add(Me.myPanelTabControl)
-        Me.SplitContainer1.RealtimeResize = True
-        Me.SplitContainer1.Size = New System.Drawing.Size(916, 650)
-        Me.SplitContainer1.SplitterDistance = 540
-        Me.SplitContainer1.SplitterWidth = 2
-        Me.SplitContainer1.TabIndex = 0
-        Me.SplitContainer1.TabStop = False
+        Me.MainSplitContainer.Panel2.Controls.Add(Me.myPanelTabControl)
+        Me.MainSplitContainer.RealtimeResize = True
+        Me.MainSplitContainer.Size = New System.Drawing.Size(916, 650)
+        Me.MainSplitContainer.SplitterDistance = 540
+        Me.MainSplitContainer.SplitterWidth = 2
+        Me.MainSplitContainer.TabIndex = 0
+        Me.MainSplitContainer.TabStop = False
         '
         'myPanelTabControl
         '
@@ -473,7 +473,7 @@ Partial Public Class MainForm
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.ClientSize = New System.Drawing.Size(1008, 682)
-        Me.Controls.Add(Me.SplitContainer1)
+        Me.Controls.Add(Me.MainSplitContainer)
         Me.Controls.Add(Me.LeftToolbar)
         Me.Controls.Add(Me.TopToolbar)
         Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -488,9 +488,9 @@ Partial Public Class MainForm
         Me.TopToolbar.PerformLayout()
         Me.LeftToolbar.ResumeLayout(False)
         Me.LeftToolbar.PerformLayout()
-        Me.SplitContainer1.Panel1.ResumeLayout(False)
-        Me.SplitContainer1.Panel2.ResumeLayout(False)
-        Me.SplitContainer1.ResumeLayout(False)
+        Me.MainSplitContainer.Panel1.ResumeLayout(False)
+        Me.MainSplitContainer.Panel2.ResumeLayout(False)
+        Me.MainSplitContainer.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub

@@ -158,8 +158,8 @@ Partial Public Class MainForm
             spl.UpdateProgress(13)
 
 
-            SplitContainer1.SplitterWidth = 6
-            SplitContainer1.SplitterDistance = 660
+            MainSplitContainer.SplitterWidth = 6
+            MainSplitContainer.SplitterDistance = 660
 
             BxLog.Write("Initialize panels", False)
             Me.InitializePanels()
@@ -738,7 +738,7 @@ Partial Public Class MainForm
         DockableWindowLog = New BxControlWindow(myPanelTabControl, BxLogControl1)
         DockableWindowProgrammer = New BxControlWindow(myPanelTabControl, BxProductionControlList1)
 
-        SplitContainer1.Panel2Collapsed = False
+        MainSplitContainer.Panel2Collapsed = False
 
         DockableWindowLog.StringID = 126
         DockableWindowProgrammer.StringID = 329

@@ -103,7 +103,7 @@ Partial Public Class MainForm
             mProgExpressMode = Mode
             ' The lower panel is hidden on the start screen and the settings page and shown for
             ' every other mode.
-            SplitContainer1.Panel2Collapsed = (mProgExpressMode = ProgExpressModeEnum.StartScreen OrElse mProgExpressMode = ProgExpressModeEnum.SoftwareOptions)
+            MainSplitContainer.Panel2Collapsed = (mProgExpressMode = ProgExpressModeEnum.StartScreen OrElse mProgExpressMode = ProgExpressModeEnum.SoftwareOptions)
 
             Select Case Mode
                 Case ProgExpressModeEnum.StartScreen
@@ -117,7 +117,7 @@ Partial Public Class MainForm
                     ' Parent is set by Controls.Add above, so sizing must follow the add.
                     UC_StartScreen.Size = UC_StartScreen.Parent.ClientSize
                     StartButton.Checked = True
-                    SplitContainer1.Panel2Collapsed = True
+                    MainSplitContainer.Panel2Collapsed = True
 
                 Case ProgExpressModeEnum.ProgramChip
                     LoadProgramChipMode(False)

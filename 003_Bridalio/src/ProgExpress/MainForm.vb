@@ -50,7 +50,7 @@ Partial Public Class MainForm
    Friend WithEvents Label As System.Windows.Forms.ToolStripLabel
    Friend WithEvents btnOpenProject As System.Windows.Forms.ToolStripSplitButton
    Friend WithEvents BackgroundPanelLoader As System.ComponentModel.BackgroundWorker
-   Friend WithEvents SplitContainer1 As Bridalio.Windows.Forms.BxSplitContainer2
+   Friend WithEvents MainSplitContainer As Bridalio.Windows.Forms.BxSplitContainer2
    Friend WithEvents myPanelTabControl As Bridalio.Windows.Forms.BxWinFormsTabcontrol
 
    Private StartupDiretory As String
