@@ -6,7 +6,7 @@ Partial Public Class MainForm
     Inherits Bridalio.Windows.Forms.BxCustomForm
 
     Friend Sub SetScreenshotSettings(ByVal ScreenshotType As MainForm.BxScreenshotType)
-        BxLogControl1.Log.ClearLog()
+        mLogControl.Log.ClearLog()
         Select Case ScreenshotType
             Case MainForm.BxScreenshotType.BigProgMode
                 Me.Width = 1020
@@ -83,13 +83,13 @@ Partial Public Class MainForm
                     myDockmanager.Dispose()
                     myDockmanager = Nothing
                 End If
-                If Not (BxLogControl1 Is Nothing) Then
-                    BxLogControl1.Dispose()
-                    BxLogControl1 = Nothing
+                If Not (mLogControl Is Nothing) Then
+                    mLogControl.Dispose()
+                    mLogControl = Nothing
                 End If
-                If Not (BxProductionControlList1 Is Nothing) Then
-                    BxProductionControlList1.Dispose()
-                    BxProductionControlList1 = Nothing
+                If Not (mProductionControlList Is Nothing) Then
+                    mProductionControlList.Dispose()
+                    mProductionControlList = Nothing
                 End If
             End If
         Finally

@@ -295,7 +295,7 @@ Partial Public Class MainForm
 
         spl.UpdateProgress(88)
         ' Needs the production mode panel created above.
-        BxProductionControlList1.ProductionProcessControl = UC_ProductionMode
+        mProductionControlList.ProductionProcessControl = UC_ProductionMode
         ' The special chip position warning is switched off while the project loads and restored
         ' afterwards.
         Dim chipPosWarningOff As Boolean = GlobalProgrammerSettings.MsgWarningChipPositionSpecial
@@ -731,12 +731,12 @@ Partial Public Class MainForm
 
 
     Private Sub InitializePanels()
-        BxLogControl1 = New BxLogControl
-        BxProductionControlList1 = BxProductionControlList.Singleton
-        BxUsbDeviceManager.Singleton.ProductionControlList = BxProductionControlList1
+        mLogControl = New BxLogControl
+        mProductionControlList = BxProductionControlList.Singleton
+        BxUsbDeviceManager.Singleton.ProductionControlList = mProductionControlList
 
-        DockableWindowLog = New BxControlWindow(myPanelTabControl, BxLogControl1)
-        DockableWindowProgrammer = New BxControlWindow(myPanelTabControl, BxProductionControlList1)
+        DockableWindowLog = New BxControlWindow(myPanelTabControl, mLogControl)
+        DockableWindowProgrammer = New BxControlWindow(myPanelTabControl, mProductionControlList)
 
         MainSplitContainer.Panel2Collapsed = False
 
@@ -789,7 +789,7 @@ Partial Public Class MainForm
         End If
 
         ' The list's Lock = True enables its toggles, so operator mode passes Not Lock.
-        BxProductionControlList1.Lock = Not Lock
+        mProductionControlList.Lock = Not Lock
 
         If Lock Then
             btnOperatorLock.Image = My.Resources.lock_32x32_32

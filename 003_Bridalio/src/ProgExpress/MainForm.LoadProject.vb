@@ -608,15 +608,15 @@ Partial Public Class MainForm
                                     Case "use programmer specified chip"
                                         BxUsbDeviceManager.Singleton.ProductionControlSpecifyChipEnabled = CBool(aValue)
                                         UC_ProductionMode.ChooseDestinationChipControl.ProgrammerSpecificLock(CBool(aValue))
-                                        BxProductionControlList1.UseSeparateChips = CBool(aValue)
+                                        mProductionControlList.UseSeparateChips = CBool(aValue)
                                     Case "use programmer specified file"
                                         BxUsbDeviceManager.Singleton.ProductionControlSpecifyFileEnabled = CBool(aValue)
                                         UC_ProductionMode.ChooseLoadFileControl.ProgrammerSpecificLock(CBool(aValue))
-                                        BxProductionControlList1.UseSeparateFiles = CBool(aValue)
+                                        mProductionControlList.UseSeparateFiles = CBool(aValue)
                                     Case "use programmer specified chip options"
                                         BxUsbDeviceManager.Singleton.ProductionControlSpecifyOptionsEnabled = CBool(aValue)
                                         UC_ProductionMode.ChooseSettingsControl.ProgrammerSpecificLock(CBool(aValue))
-                                        BxProductionControlList1.UseSeparateOptions = CBool(aValue)
+                                        mProductionControlList.UseSeparateOptions = CBool(aValue)
                                     ' Each "hex-editor file" line adds to the list, so several
                                     ' files accumulate in file order.
                                     Case "hex-editor file" : HexEditorSettings.FileName.Add(aValue)

@@ -234,7 +234,7 @@ Partial Public Class MainForm
         BxUsbDeviceManager.Singleton.ProductionControlSpecifyChipEnabled = aValue
         BxUsbDeviceManager.Singleton.ProductionControlSpecifyFileEnabled = aValue
         BxUsbDeviceManager.Singleton.ProductionControlSpecifyOptionsEnabled = aValue
-        BxProductionControlList1.SetupChecksRemotely(aValue)
+        mProductionControlList.SetupChecksRemotely(aValue)
     End Sub
 
 #End Region

@@ -88,8 +88,8 @@ Partial Public Class MainForm
    Dim mChipBrowser As ChipBrowser
 
    Dim myDockmanager As SOLNOZO.SandDock.SandDockManager
-   Dim BxLogControl1 As BxLogControl
-   Dim BxProductionControlList1 As BxProductionControlList
+   Dim mLogControl As BxLogControl
+   Dim mProductionControlList As BxProductionControlList
    Private DockableWindowLog As BxControlWindow
    Private DockableWindowProgrammer As BxControlWindow
    Private OperatorLock As Boolean
@@ -117,7 +117,7 @@ Partial Public Class MainForm
    End Sub
 
    ''' <summary>
-   ''' BxLogControl1 must exist before this runs because its Log is wired in. The control is built
+   ''' mLogControl must exist before this runs because its Log is wired in. The control is built
    ''' only once, and SkipLoadSettings matters only on that first call.
    ''' </summary>
    Private Sub LoadProgramChipMode(ByVal SkipLoadSettings As Boolean)
@@ -126,7 +126,7 @@ Partial Public Class MainForm
          UC_ProgramChip.AppeareanceMode = ProcessControlMode.ChipProgramming
          UC_ProgramChip.BackColor = Color.Transparent
          UC_ProgramChip.Dock = DockStyle.Fill
-         UC_ProgramChip.JobLogView = Me.BxLogControl1.Log
+         UC_ProgramChip.JobLogView = Me.mLogControl.Log
          UC_ProgramChip.Visible = False
 
          ' The handler is added inside the Nothing check, so each control reports ProcessFinished
@@ -146,7 +146,7 @@ Partial Public Class MainForm
          UC_CopyChip.AppeareanceMode = ProcessControlMode.ChipCopy
          UC_CopyChip.BackColor = Color.Transparent
          UC_CopyChip.Dock = DockStyle.Fill
-         UC_CopyChip.JobLogView = Me.BxLogControl1.Log
+         UC_CopyChip.JobLogView = Me.mLogControl.Log
          UC_CopyChip.Visible = False
 
          AddHandler UC_CopyChip.ProcessFinished, New ProcessControl.ProcessFinishedEventHandler(AddressOf RemoteControl.ProcessFinished)
@@ -162,7 +162,7 @@ Partial Public Class MainForm
          UC_ReadChip.AppeareanceMode = ProcessControlMode.ChipRead
          UC_ReadChip.BackColor = Color.Transparent
          UC_ReadChip.Dock = DockStyle.Fill
-         UC_ReadChip.JobLogView = Me.BxLogControl1.Log
+         UC_ReadChip.JobLogView = Me.mLogControl.Log
          UC_ReadChip.Visible = False
 
          AddHandler UC_ReadChip.ProcessFinished, New ProcessControl.ProcessFinishedEventHandler(AddressOf RemoteControl.ProcessFinished)
@@ -180,7 +180,7 @@ Partial Public Class MainForm
          UC_ProductionMode.AppeareanceMode = ProcessControlMode.ProductionMode
          UC_ProductionMode.BackColor = Color.Transparent
          UC_ProductionMode.Dock = DockStyle.Fill
-         UC_ProductionMode.JobLogView = BxLogControl1.Log
+         UC_ProductionMode.JobLogView = mLogControl.Log
          UC_ProductionMode.Visible = False
          AddHandler UC_ProductionMode.ProcessFinished, New ProcessControl.ProcessFinishedEventHandler(AddressOf RemoteControl.ProcessFinished)
 
@@ -199,7 +199,7 @@ Partial Public Class MainForm
       If UC_HexEditor Is Nothing Then
          UC_HexEditor = New BxHexDataControl(Me.BxSoftwareProduct)
          UC_HexEditor.Dock = DockStyle.Fill
-         UC_HexEditor.JobLogView = Me.BxLogControl1.Log
+         UC_HexEditor.JobLogView = Me.mLogControl.Log
          UC_HexEditor.Visible = False
          AddHandler UC_HexEditor.ProcessFinished, New BxHexDataControl.ProcessFinishedEventHandler(AddressOf RemoteControl.ProcessFinished)
          If SkipLoadSettings = False Then
@@ -424,11 +424,11 @@ Partial Public Class MainForm
    End Sub
 
    Friend Sub RemoteClearLog()
-      Me.BxLogControl1.Log.ClearLog()
+      Me.mLogControl.Log.ClearLog()
    End Sub
 
    Friend Sub RemoteSaveLog(FileName As String)
-      Me.BxLogControl1.Log.SaveLogTreeView(FileName)
+      Me.mLogControl.Log.SaveLogTreeView(FileName)
    End Sub
 
    ''' <summary>
@@ -532,7 +532,7 @@ Partial Public Class MainForm
 
       ' The log is cleared before the mode change, so any entries written while switching to
       ' program mode survive.
-      BxLogControl1.Log.ClearLog()
+      mLogControl.Log.ClearLog()
       ChangeMode(ProgExpressModeEnum.ProgramChip)
 
    End Sub
