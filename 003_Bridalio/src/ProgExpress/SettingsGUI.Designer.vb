@@ -69,7 +69,7 @@ Partial Class SettingsGUI
         Me.rbnByteOrder16BitMSBLSB = New Bridalio.Windows.Forms.BxRadioButton
         Me.rbnByteOrder16BitLSBMSB = New Bridalio.Windows.Forms.BxRadioButton
         Me.Label3 = New Bridalio.Windows.Forms.BxLabel
-        Me.hdbFillUnusedWith2 = New Bridalio.Windows.Forms.BxHexDecBox
+        Me.hdbFillUnusedWith = New Bridalio.Windows.Forms.BxHexDecBox
         Me.Label4 = New Bridalio.Windows.Forms.BxLabel
         Me.L_FillUnusedBytesWith = New Bridalio.Windows.Forms.BxLabel
         Me.SecurityTabPage = New Bridalio.Windows.Forms.BxTabPageWinForms
@@ -732,7 +732,7 @@ Partial Class SettingsGUI
         Me.grpDataHandling.Controls.Add(Me.rbnByteOrder16BitMSBLSB)
         Me.grpDataHandling.Controls.Add(Me.rbnByteOrder16BitLSBMSB)
         Me.grpDataHandling.Controls.Add(Me.Label3)
-        Me.grpDataHandling.Controls.Add(Me.hdbFillUnusedWith2)
+        Me.grpDataHandling.Controls.Add(Me.hdbFillUnusedWith)
         Me.grpDataHandling.Controls.Add(Me.Label4)
         Me.grpDataHandling.Controls.Add(Me.L_FillUnusedBytesWith)
         Me.grpDataHandling.Dock = System.Windows.Forms.DockStyle.Top
@@ -813,20 +813,20 @@ Partial Class SettingsGUI
         Me.Label3.Text = "Byte Reihenfolge bei 16 Bit Chips:"
         Me.Label3.TextStringID = 66
         '
-        'hdbFillUnusedWith2
+        'hdbFillUnusedWith
         '
-        Me.hdbFillUnusedWith2.BackColor = System.Drawing.SystemColors.Window
-        Me.hdbFillUnusedWith2.ByteValue = CType(255, Byte)
-        Me.hdbFillUnusedWith2.DisplayMode = Bridalio.Shared.BxTypes.BxNumberBase.Hexadecimal
-        Me.hdbFillUnusedWith2.IntValue = 255
-        Me.hdbFillUnusedWith2.Location = New System.Drawing.Point(27, 37)
-        Me.hdbFillUnusedWith2.LongValue = CType(255, Long)
-        Me.hdbFillUnusedWith2.Name = "hdbFillUnusedWith2"
-        Me.hdbFillUnusedWith2.NumberRange = Bridalio.Windows.Forms.BxHexDecBox.NumberRangeEnum.UnsignedByteNumber
-        Me.hdbFillUnusedWith2.PreferedHexPreOrPostfix = Bridalio.Windows.Forms.BxHexDecBox.HexPreAndPostfixesEnum.None
-        Me.hdbFillUnusedWith2.Size = New System.Drawing.Size(37, 20)
-        Me.hdbFillUnusedWith2.TabIndex = 23
-        Me.hdbFillUnusedWith2.Text = "FF"
+        Me.hdbFillUnusedWith.BackColor = System.Drawing.SystemColors.Window
+        Me.hdbFillUnusedWith.ByteValue = CType(255, Byte)
+        Me.hdbFillUnusedWith.DisplayMode = Bridalio.Shared.BxTypes.BxNumberBase.Hexadecimal
+        Me.hdbFillUnusedWith.IntValue = 255
+        Me.hdbFillUnusedWith.Location = New System.Drawing.Point(27, 37)
+        Me.hdbFillUnusedWith.LongValue = CType(255, Long)
+        Me.hdbFillUnusedWith.Name = "hdbFillUnusedWith"
+        Me.hdbFillUnusedWith.NumberRange = Bridalio.Windows.Forms.BxHexDecBox.NumberRangeEnum.UnsignedByteNumber
+        Me.hdbFillUnusedWith.PreferedHexPreOrPostfix = Bridalio.Windows.Forms.BxHexDecBox.HexPreAndPostfixesEnum.None
+        Me.hdbFillUnusedWith.Size = New System.Drawing.Size(37, 20)
+        Me.hdbFillUnusedWith.TabIndex = 23
+        Me.hdbFillUnusedWith.Text = "FF"
         '
         'Label4
         '
@@ -1361,7 +1361,7 @@ Partial Class SettingsGUI
     Friend WithEvents grpDataHandling As Bridalio.Windows.Forms.BxGroupBox
     Friend WithEvents Label4 As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents L_FillUnusedBytesWith As Bridalio.Windows.Forms.BxLabel
-    Friend WithEvents hdbFillUnusedWith2 As Bridalio.Windows.Forms.BxHexDecBox
+    Friend WithEvents hdbFillUnusedWith As Bridalio.Windows.Forms.BxHexDecBox
     Friend WithEvents rbnByteOrder16BitMSBLSB As Bridalio.Windows.Forms.BxRadioButton
     Friend WithEvents rbnByteOrder16BitLSBMSB As Bridalio.Windows.Forms.BxRadioButton
     Friend WithEvents Label3 As Bridalio.Windows.Forms.BxLabel

@@ -388,7 +388,7 @@ Public Class SettingsGUI
         UpdateingSoftwarePassword = False
 
 
-        hdbFillUnusedWith2.ByteValue = Bridalio.Hardware.GlobalProgrammerSettings.FillUnusedBytesWith
+        hdbFillUnusedWith.ByteValue = Bridalio.Hardware.GlobalProgrammerSettings.FillUnusedBytesWith
         ' Any other byte order leaves the radio buttons unchanged, and UseSettings then writes
         ' back whichever one is checked.
         Select Case Bridalio.Hardware.GlobalProgrammerSettings.ByteOrderAt16BitChips
@@ -483,7 +483,7 @@ Public Class SettingsGUI
         End If
 
         ' The box is limited to one unsigned byte, 0 to 255, with FF as the designer default.
-        Bridalio.Hardware.GlobalProgrammerSettings.FillUnusedBytesWith = hdbFillUnusedWith2.ByteValue
+        Bridalio.Hardware.GlobalProgrammerSettings.FillUnusedBytesWith = hdbFillUnusedWith.ByteValue
         If rbnByteOrder16BitLSBMSB.Checked Then
             Bridalio.Hardware.GlobalProgrammerSettings.ByteOrderAt16BitChips = Bridalio.Shared.BxTypes.BxByteOrder.LittleEndian
         ElseIf rbnByteOrder16BitMSBLSB.Checked Then
