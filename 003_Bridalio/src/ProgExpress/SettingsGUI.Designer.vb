@@ -25,7 +25,7 @@ Partial Class SettingsGUI
         Me.ImageList = New System.Windows.Forms.ImageList(Me.components)
         Me.OpenFileDialog = New System.Windows.Forms.OpenFileDialog
         Me.FolderBrowserDialog = New System.Windows.Forms.FolderBrowserDialog
-        Me.TabControl1 = New Bridalio.Windows.Forms.BxWinFormsTabcontrol
+        Me.OptionsTabControl = New Bridalio.Windows.Forms.BxWinFormsTabcontrol
         Me.GeneralPage = New System.Windows.Forms.TabPage
         Me.grpSound = New Bridalio.Windows.Forms.BxGroupBox
         Me.BxGdiButton6 = New Bridalio.Windows.Forms.BxGdiButton
@@ -108,7 +108,7 @@ Partial Class SettingsGUI
         Me.LicUserColumn = New System.Windows.Forms.ColumnHeader
         Me.LicCompanyColumn = New System.Windows.Forms.ColumnHeader
         Me.LicActivationState = New System.Windows.Forms.ColumnHeader
-        Me.TabControl1.SuspendLayout()
+        Me.OptionsTabControl.SuspendLayout()
         Me.GeneralPage.SuspendLayout()
         Me.grpSound.SuspendLayout()
         Me.grpMessages.SuspendLayout()
@@ -136,20 +136,20 @@ Partial Class SettingsGUI
         Me.ImageList.ImageSize = New System.Drawing.Size(24, 24)
         Me.ImageList.TransparentColor = System.Drawing.Color.Transparent
         '
-        'TabControl1
+        'OptionsTabControl
         '
-        Me.TabControl1.Controls.Add(Me.GeneralPage)
-        Me.TabControl1.Controls.Add(Me.ProjectsPage)
-        Me.TabControl1.Controls.Add(Me.SecurityTabPage)
-        Me.TabControl1.Controls.Add(Me.FileAssociationsPage)
-        Me.TabControl1.Controls.Add(Me.LanguagePage)
-        Me.TabControl1.Controls.Add(Me.ModulesPage)
-        Me.TabControl1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.TabControl1.Location = New System.Drawing.Point(5, 5)
-        Me.TabControl1.Name = "TabControl1"
-        Me.TabControl1.SelectedIndex = 0
-        Me.TabControl1.Size = New System.Drawing.Size(560, 587)
-        Me.TabControl1.TabIndex = 4
+        Me.OptionsTabControl.Controls.Add(Me.GeneralPage)
+        Me.OptionsTabControl.Controls.Add(Me.ProjectsPage)
+        Me.OptionsTabControl.Controls.Add(Me.SecurityTabPage)
+        Me.OptionsTabControl.Controls.Add(Me.FileAssociationsPage)
+        Me.OptionsTabControl.Controls.Add(Me.LanguagePage)
+        Me.OptionsTabControl.Controls.Add(Me.ModulesPage)
+        Me.OptionsTabControl.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.OptionsTabControl.Location = New System.Drawing.Point(5, 5)
+        Me.OptionsTabControl.Name = "OptionsTabControl"
+        Me.OptionsTabControl.SelectedIndex = 0
+        Me.OptionsTabControl.Size = New System.Drawing.Size(560, 587)
+        Me.OptionsTabControl.TabIndex = 4
         '
         'GeneralPage
         '
@@ -1306,12 +1306,12 @@ Partial Class SettingsGUI
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Transparent
-        Me.Controls.Add(Me.TabControl1)
+        Me.Controls.Add(Me.OptionsTabControl)
         Me.DoubleBuffered = True
         Me.Name = "SettingsGUI"
         Me.Padding = New System.Windows.Forms.Padding(5)
         Me.Size = New System.Drawing.Size(570, 597)
-        Me.TabControl1.ResumeLayout(False)
+        Me.OptionsTabControl.ResumeLayout(False)
         Me.GeneralPage.ResumeLayout(False)
         Me.grpSound.ResumeLayout(False)
         Me.grpMessages.ResumeLayout(False)
@@ -1385,7 +1385,7 @@ Partial Class SettingsGUI
     Friend WithEvents LicActivationState As System.Windows.Forms.ColumnHeader
     Friend WithEvents chkMsgWarningChipPositionSpecial As Bridalio.Windows.Forms.BxCheckBox
     Friend WithEvents chkCalculateChipChecksums As Bridalio.Windows.Forms.BxCheckBox
-    Friend WithEvents TabControl1 As Bridalio.Windows.Forms.BxWinFormsTabcontrol
+    Friend WithEvents OptionsTabControl As Bridalio.Windows.Forms.BxWinFormsTabcontrol
     Friend WithEvents GeneralPage As System.Windows.Forms.TabPage
     Friend WithEvents ProjectsPage As System.Windows.Forms.TabPage
     Friend WithEvents FileAssociationsPage As System.Windows.Forms.TabPage

@@ -27,8 +27,8 @@ Public Class SettingsGUI
         UpdateLicenceList()
         ' The pages are removed only from the tab strip. Their controls still exist, are filled
         ' and are relabelled by LanguageChanged.
-        TabControl1.TabPages.Remove(FileAssociationsPage)
-        TabControl1.TabPages.Remove(ModulesPage)
+        OptionsTabControl.TabPages.Remove(FileAssociationsPage)
+        OptionsTabControl.TabPages.Remove(ModulesPage)
         grpAutoInternetUpdates.Enabled = False
         ChkCustomWindowDecoration.Enabled = False
         ChkCustomWindowDecoration.Visible = False
