@@ -314,14 +314,14 @@ Namespace Software.RuntimeAccess
         ''' trailing comma and space are cut off.
         ''' </summary>
         Private Function getValueList() As String
-            Dim ve = New System.Text.StringBuilder
+            Dim valueList = New System.Text.StringBuilder
             For Each row In DefaultSettings
-                ve.Append(row.ID & ", ")
+                valueList.Append(row.ID & ", ")
             Next
-            If ve.Length > 0 Then
-                ve.Length -= 2
+            If valueList.Length > 0 Then
+                valueList.Length -= 2
             End If
-            Return ve.ToString()
+            Return valueList.ToString()
         End Function
 
         ''' <summary>
