@@ -376,12 +376,12 @@ Partial Public Class MainForm
     Private Sub UpdateWindowTitle()
         Dim win_Text As String
         Dim pathinfo As String = ""
-        Dim oI As Version = My.Application.Info.Version
+        Dim appVersion As Version = My.Application.Info.Version
         Dim productName As String = "Prog-Express"
-        Dim versionText As String = "V" & oI.ToString(3)
+        Dim versionText As String = "V" & appVersion.ToString(3)
 
-        If oI.MinorRevision <> 0 Then
-            versionText &= "." & oI.MinorRevision
+        If appVersion.MinorRevision <> 0 Then
+            versionText &= "." & appVersion.MinorRevision
         End If
 
         ' The standard settings file is never named in the title. Example: "Bridalio Prog-Express
