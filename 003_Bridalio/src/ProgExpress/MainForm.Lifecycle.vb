@@ -374,7 +374,6 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub UpdateWindowTitle()
-        Dim win_Text As String
         Dim pathinfo As String = ""
         Dim appVersion As Version = My.Application.Info.Version
         Dim productName As String = "Prog-Express"
@@ -393,9 +392,7 @@ Partial Public Class MainForm
             pathinfo = ""
         End If
 
-        win_Text = "Bridalio " & productName & " " & versionText & " " & pathinfo
-
-        Me.Text = win_Text
+        Me.Text = "Bridalio " & productName & " " & versionText & " " & pathinfo
     End Sub
 
     Private Sub UpdateLastProjects()
