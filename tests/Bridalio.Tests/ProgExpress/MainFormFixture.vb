@@ -50,14 +50,14 @@ Namespace ProgExpressTests
                 Sub()
                     Try
                         Form = New MainForm
-                        Dim t As New System.Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
-                        AddHandler t.Tick, AddressOf AnswerDialogs
+                        Dim answerTimer As New System.Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
+                        AddHandler answerTimer.Tick, AddressOf AnswerDialogs
                         AddHandler Form.Load, Sub() Form.BeginInvoke(Sub()
                                                                          StartMode = Form.ProgExpressMode
                                                                          ready.Set()
                                                                      End Sub)
                         Application.Run(Form)
-                        t.Dispose()
+                        answerTimer.Dispose()
                         Form.Dispose()
                         _later.ForEach(Sub(l) l.Dispose())
                         ' Later tests switch the language: the disposed windows stop listening, as at the end of the program.
