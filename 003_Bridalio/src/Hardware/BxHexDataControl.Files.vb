@@ -426,7 +426,7 @@ Namespace Hardware
 
         Private Sub UpdateEditorInfoToolBar()
             If ActiveHexEditor Is Nothing Then
-                ChecksumMenu.Text = Strings.Numbers.Checksum.gd
+                ChecksumMenu.Text = Strings.Numbers.Checksum.Title
             End If
         End Sub
 

@@ -372,7 +372,7 @@ Partial Public Class BxHexDataControl
             ' Documents longer than Integer.MaxValue (2,147,483,647) get no checksum.
             If ActiveHexEditor.Document.ByteCount > Integer.MaxValue Then
                 SetChecksumButton(ChecksumOffButton)
-                ChecksumMenu.Text = Strings.Numbers.Checksum.gd
+                ChecksumMenu.Text = Strings.Numbers.Checksum.Title
             Else
                 ChecksumCalcInWork = True
                 Dim CurrentSelection As Boolean = True
@@ -392,7 +392,7 @@ Partial Public Class BxHexDataControl
                 ElseIf CurrentSelection = ChecksumEPT1CRC16Button.Checked Then
                     CurrentAlgorithm = [Shared].Security.ChecksumProvider.HashAlgorithm.EPT1CRC16
                 ElseIf CurrentSelection = ChecksumOffButton.Checked Then
-                    ChecksumMenu.Text = Strings.Numbers.Checksum.gd
+                    ChecksumMenu.Text = Strings.Numbers.Checksum.Title
                     ChecksumCalcInWork = False
                     Return
                 End If
@@ -403,13 +403,13 @@ Partial Public Class BxHexDataControl
                 [Shared].Security.ChecksumProvider.CalculateChecksumInBackground(CurrentAlgorithm, ActiveHexEditor.Document.BinaryDocument, Me)
             End If
         Else
-            ChecksumMenu.Text = Strings.Numbers.Checksum.gd
+            ChecksumMenu.Text = Strings.Numbers.Checksum.Title
             ChecksumCalcInWork = False
         End If
     End Sub
 
     Private Sub ChecksumInWork() Handles mChecksumInWorkTimer.Tick
-        ChecksumMenu.Text = Strings.WithColon(Strings.Numbers.Checksum.gd) & " " & Strings.Common.Calculating
+        ChecksumMenu.Text = Strings.WithColon(Strings.Numbers.Checksum.Title) & " " & Strings.Common.Calculating
         mChecksumInWorkTimer.Stop()
     End Sub
 
@@ -426,7 +426,7 @@ Partial Public Class BxHexDataControl
             ' read from BackgroundChecksumResult.
             Case sender Is Nothing
                 mChecksumInWorkTimer.Stop()
-                ChecksumMenu.Text = Strings.WithColon(Strings.Numbers.Checksum.gd) & [Shared].Security.ChecksumProvider.BackgroundChecksumResult
+                ChecksumMenu.Text = Strings.WithColon(Strings.Numbers.Checksum.Title) & [Shared].Security.ChecksumProvider.BackgroundChecksumResult
                 ChecksumCalcInWork = False
                 If ChecksumCalcRequest Then
                     ChecksumCalcRequest = False

@@ -282,7 +282,7 @@ Partial Public Class BxHexDataControl
             Wordlen64BitButton.Checked = WordLen64BitButton2.Checked
         Else
             ToggleEndinessButton.Image = My.Resources.little_endian_16x16_32
-            ToggleEndinessButton.Text = StringProvider.Strings.Numbers.Endian.ge
+            ToggleEndinessButton.Text = StringProvider.Strings.Numbers.Endian.ByteOrder
             ' With no active editor both byte-order entry buttons are disabled.
             ToggleEndinessButton.Enabled = False
             ByteOrderButton.Enabled = False

@@ -969,7 +969,7 @@ Partial Public Class StringProvider
                     End Get
                 End Property
 
-                Public Shared ReadOnly Property gd() As String
+                Public Shared ReadOnly Property Title() As String
                     Get
                         Return GetStringByID(1285, False)
                     End Get
@@ -1124,7 +1124,7 @@ Partial Public Class StringProvider
                     End Get
                 End Property
 
-                Public Shared ReadOnly Property ge() As String
+                Public Shared ReadOnly Property ByteOrder() As String
                     Get
                         Return GetStringByID(97, False)
                     End Get

@@ -10,36 +10,12 @@ Partial Public Class StringProvider
       Return StringProvider.WithColon(Text)
     End Function
 
-    Partial Public Class Numbers
-      Partial Public Class Checksum
-        ''' <summary>
-        ''' The checksum menu's title, the string that gd reads.
-        ''' </summary>
-        Public Shared ReadOnly Property Title() As String
-          Get
-            Return gd
-          End Get
-        End Property
-      End Class
-
-      Partial Public Class Endian
-        ''' <summary>
-        ''' The byte order button's text, the string that ge reads.
-        ''' </summary>
-        Public Shared ReadOnly Property ByteOrder() As String
-          Get
-            Return ge
-          End Get
-        End Property
-      End Class
-    End Class
-
     Partial Public Class Chip
       Partial Public Class Adapter
         ''' <summary>
         ''' Precedes the adapter a chip needs ("Adapter: ...").
         ''' </summary>
-        Public Shared ReadOnly Property gc() As String
+        Public Shared ReadOnly Property AdapterLabel() As String
           Get
             Return GetStringByID(1946, False)
           End Get
@@ -50,7 +26,7 @@ Partial Public Class StringProvider
         ''' <summary>
         ''' Title of the serial numbers window.
         ''' </summary>
-        Public Shared ReadOnly Property gb() As String
+        Public Shared ReadOnly Property SerialNumbersWindowHeader() As String
           Get
             Return GetStringByID(1947, False)
           End Get
@@ -76,7 +52,7 @@ Partial Public Class StringProvider
         ''' <summary>
         ''' Header of the licence list's activation state column.
         ''' </summary>
-        Public Shared ReadOnly Property gk() As String
+        Public Shared ReadOnly Property ActivationStateColumnHeader() As String
           Get
             Return GetStringByID(1949, False)
           End Get
