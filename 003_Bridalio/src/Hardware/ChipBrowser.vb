@@ -170,7 +170,7 @@ Public Class ChipBrowser
         Dim strAdapter As String = BxProgrammerUtilities.GetAdapterNameForChip(mShowChipsForProgrammerID, ChipTreeView.GetSelectedChipVariantID())
         ' The compare ignores case; only a real adapter name gets the localized "Adapter:" prefix.
         If strAdapter.ToLower() <> "no adapter required" Then
-            strAdapter = StringProvider.WithColon(StringProvider.Strings.Chip.Adapter.gc) & strAdapter
+            strAdapter = StringProvider.WithColon(StringProvider.Strings.Chip.Adapter.AdapterLabel) & strAdapter
         End If
         lblAdapterInfo.Text = strAdapter
     End Sub

@@ -238,7 +238,7 @@ Public Class SerialNumbers
 
 
     Public Sub LanguageChanged(ByVal sender As Object) Implements Localizer.ILanguageObserver.LanguageChanged
-        Me.Text = Strings.Chip.SerialNumbers.gb
+        Me.Text = Strings.Chip.SerialNumbers.SerialNumbersWindowHeader
         ' The filter lists description and pattern pairs, separated by "|".
         BxFileChooser1.FileFilter = Strings.Chip.SerialNumbers.SerialnumberFiles & " (*.bsn; *.txt)|*.bsn;*.txt| " & Strings.Files.Extensions.AllFiles & " (*.*)|*.*"
         Dim myOldIndex As Integer

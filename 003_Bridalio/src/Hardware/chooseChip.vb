@@ -280,7 +280,7 @@ Public Class ChooseChip
 
                     'Bugfix for 9196: Kein Adapter als Adapter anzeigen.
                     If sAdapterName.ToLower() <> "no adapter required" Then
-                        sAdapter = StringProvider.WithColon(Strings.Chip.Adapter.gc)
+                        sAdapter = StringProvider.WithColon(Strings.Chip.Adapter.AdapterLabel)
                         sAdapter &= sAdapterName & Environment.NewLine
                         BxGdiButton1.Text = sAdapter
                     End If

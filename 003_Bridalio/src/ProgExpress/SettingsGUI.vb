@@ -319,7 +319,7 @@ Public Class SettingsGUI
         LicNameColumn.Text = Bridalio.Localizer.StringProvider.Strings.Dialogs.AboutDialog.LicenseVersion
         LicUserColumn.Text = Bridalio.Localizer.StringProvider.Strings.Dialogs.Activation.Licensee
         LicCompanyColumn.Text = Bridalio.Localizer.StringProvider.Strings.Dialogs.AboutDialog.Company
-        LicActivationState.Text = Bridalio.Localizer.StringProvider.Strings.Dialogs.Activation.gk
+        LicActivationState.Text = Bridalio.Localizer.StringProvider.Strings.Dialogs.Activation.ActivationStateColumnHeader
 
         Me.RightToLeft = Bridalio.Localizer.StringProvider.RightToLeft
 
