@@ -2026,15 +2026,15 @@ Public Class ProcessControl
             If Me.ChooseSerialControl IsNot Nothing Then CurrentSerialNumberSettings = Me.ChooseSerialControl.SerNumSet Else CurrentSerialNumberSettings = Nothing
 
             Me.InUseLock(True)
-            ' IO error dialogs are suppressed in production mode only.
-            Dim SuppressIOErrors As Boolean = (Me.AppeareanceMode = ProcessControlMode.ProductionMode)
+            ' Only a run in production mode counts its passes.
+            Dim ProductionMode As Boolean = (Me.AppeareanceMode = ProcessControlMode.ProductionMode)
 
             If Me.mStartBySingleJobButton And Me.AppeareanceMode = ProcessControlMode.HexEditor Then
                 EnableTestBySingleJobButton = True
             End If
 
             ' The last argument is True only while no copy has passed.
-            BxProgrammer.JobQueue.StartJobQueue(Me, JobLogView, CurrentChipOptionSettings, CurrentSerialNumberSettings, EnableTestBySingleJobButton, SuppressIOErrors, (Me.mPass = 0))
+            BxProgrammer.JobQueue.StartJobQueue(Me, JobLogView, CurrentChipOptionSettings, CurrentSerialNumberSettings, EnableTestBySingleJobButton, ProductionMode, (Me.mPass = 0))
 
             ' mBusy counts started queues. AllQueueJobsFinished and the cancel handlers take it
             ' back.
