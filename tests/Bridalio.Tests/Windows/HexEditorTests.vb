@@ -432,8 +432,8 @@ Namespace Windows
             Dim shown As String = Nothing
             WhenShown(Of CalculateChecksumDialog)(
                 Sub(dlg)
-                    dlg.BxButton1.PerformClick()
-                    shown = dlg.TextBox1.Text
+                    dlg.CalculateButton.PerformClick()
+                    shown = dlg.ChecksumTextBox.Text
                     dlg.Close()
                 End Sub)
             mEditor.OpenCalculateChecksumDialog()

@@ -23,10 +23,10 @@ Partial Class CalculateChecksumDialog
         Me.LblRange = New System.Windows.Forms.Label()
         Me.TableLayoutPanel2 = New System.Windows.Forms.TableLayoutPanel()
         Me.Groupbox1 = New Bridalio.Windows.Forms.BxGroupBox()
-        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
+        Me.AlgorithmComboBox = New System.Windows.Forms.ComboBox()
         Me.GroupBox2 = New Bridalio.Windows.Forms.BxGroupBox()
-        Me.TextBox1 = New System.Windows.Forms.TextBox()
-        Me.BxButton1 = New Bridalio.Windows.Forms.BxButton()
+        Me.ChecksumTextBox = New System.Windows.Forms.TextBox()
+        Me.CalculateButton = New Bridalio.Windows.Forms.BxButton()
         Me.Cancel_Button = New Bridalio.Windows.Forms.BxButton()
         Me.TableLayoutPanel2.SuspendLayout()
         Me.Groupbox1.SuspendLayout()
@@ -67,7 +67,7 @@ Partial Class CalculateChecksumDialog
         Me.Groupbox1.BorderLineColor1 = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
         Me.Groupbox1.BorderLineColor2 = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.Groupbox1.BorderStyle = Bridalio.Windows.Forms.BxGroupBox.BorderStyleEnum.Standard
-        Me.Groupbox1.Controls.Add(Me.ComboBox1)
+        Me.Groupbox1.Controls.Add(Me.AlgorithmComboBox)
         Me.Groupbox1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Groupbox1.Location = New System.Drawing.Point(3, 26)
         Me.Groupbox1.Name = "Groupbox1"
@@ -78,22 +78,22 @@ Partial Class CalculateChecksumDialog
         Me.Groupbox1.TextStringID = 456
         Me.Groupbox1.TextWithColon = False
         '
-        'ComboBox1
+        'AlgorithmComboBox
         '
-        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox1.FormattingEnabled = True
-        Me.ComboBox1.Items.AddRange(New Object() {"SUM-16", "SUM-32", "MD5", "SHA-1", "CRC32", "EPT1CRC16"})
-        Me.ComboBox1.Location = New System.Drawing.Point(10, 17)
-        Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(121, 21)
-        Me.ComboBox1.TabIndex = 3
+        Me.AlgorithmComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.AlgorithmComboBox.FormattingEnabled = True
+        Me.AlgorithmComboBox.Items.AddRange(New Object() {"SUM-16", "SUM-32", "MD5", "SHA-1", "CRC32", "EPT1CRC16"})
+        Me.AlgorithmComboBox.Location = New System.Drawing.Point(10, 17)
+        Me.AlgorithmComboBox.Name = "AlgorithmComboBox"
+        Me.AlgorithmComboBox.Size = New System.Drawing.Size(121, 21)
+        Me.AlgorithmComboBox.TabIndex = 3
         '
         'GroupBox2
         '
         Me.GroupBox2.BorderLineColor1 = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
         Me.GroupBox2.BorderLineColor2 = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.GroupBox2.BorderStyle = Bridalio.Windows.Forms.BxGroupBox.BorderStyleEnum.Standard
-        Me.GroupBox2.Controls.Add(Me.TextBox1)
+        Me.GroupBox2.Controls.Add(Me.ChecksumTextBox)
         Me.GroupBox2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.GroupBox2.Location = New System.Drawing.Point(3, 78)
         Me.GroupBox2.Name = "GroupBox2"
@@ -104,29 +104,29 @@ Partial Class CalculateChecksumDialog
         Me.GroupBox2.TextStringID = 472
         Me.GroupBox2.TextWithColon = False
         '
-        'TextBox1
+        'ChecksumTextBox
         '
-        Me.TextBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.ChecksumTextBox.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox1.Location = New System.Drawing.Point(6, 16)
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.ReadOnly = True
-        Me.TextBox1.Size = New System.Drawing.Size(412, 20)
-        Me.TextBox1.TabIndex = 0
-        Me.TextBox1.Text = "---"
-        Me.TextBox1.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.ChecksumTextBox.Location = New System.Drawing.Point(6, 16)
+        Me.ChecksumTextBox.Name = "ChecksumTextBox"
+        Me.ChecksumTextBox.ReadOnly = True
+        Me.ChecksumTextBox.Size = New System.Drawing.Size(412, 20)
+        Me.ChecksumTextBox.TabIndex = 0
+        Me.ChecksumTextBox.Text = "---"
+        Me.ChecksumTextBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
-        'BxButton1
+        'CalculateButton
         '
-        Me.BxButton1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BxButton1.Location = New System.Drawing.Point(117, 132)
-        Me.BxButton1.Name = "BxButton1"
-        Me.BxButton1.Size = New System.Drawing.Size(194, 38)
-        Me.BxButton1.TabIndex = 4
-        Me.BxButton1.Text = "Checksumme berechnen"
-        Me.BxButton1.TextStringID = 69
-        Me.BxButton1.TextWithColon = False
-        Me.BxButton1.UseVisualStyleBackColor = True
+        Me.CalculateButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CalculateButton.Location = New System.Drawing.Point(117, 132)
+        Me.CalculateButton.Name = "CalculateButton"
+        Me.CalculateButton.Size = New System.Drawing.Size(194, 38)
+        Me.CalculateButton.TabIndex = 4
+        Me.CalculateButton.Text = "Checksumme berechnen"
+        Me.CalculateButton.TextStringID = 69
+        Me.CalculateButton.TextWithColon = False
+        Me.CalculateButton.UseVisualStyleBackColor = True
         '
         'Cancel_Button
         '
@@ -145,7 +145,7 @@ Partial Class CalculateChecksumDialog
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(432, 189)
-        Me.Controls.Add(Me.BxButton1)
+        Me.Controls.Add(Me.CalculateButton)
         Me.Controls.Add(Me.Cancel_Button)
         Me.Controls.Add(Me.TableLayoutPanel2)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
@@ -167,8 +167,8 @@ Partial Class CalculateChecksumDialog
     Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents Groupbox1 As Bridalio.Windows.Forms.BxGroupBox
     Friend WithEvents GroupBox2 As Bridalio.Windows.Forms.BxGroupBox
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
-    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
-    Friend WithEvents BxButton1 As Bridalio.Windows.Forms.BxButton
+    Friend WithEvents ChecksumTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AlgorithmComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents CalculateButton As Bridalio.Windows.Forms.BxButton
 End Class
 End Namespace

@@ -22,7 +22,7 @@ Public Class CalculateChecksumDialog
         StringProvider.AddLanguageObserver(Me)
 
         ' Selecting the first item raises SelectedIndexChanged, which resets the result text.
-        ComboBox1.SelectedIndex = 0
+        AlgorithmComboBox.SelectedIndex = 0
 
     End Sub
 
@@ -40,7 +40,7 @@ Public Class CalculateChecksumDialog
 
     End Sub
 
-    Private Sub BxButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BxButton1.Click
+    Private Sub CalculateButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CalculateButton.Click
 
         ' With no buffer assigned, pressing calculate does nothing and the result keeps its
         ' current text.
@@ -50,9 +50,9 @@ Public Class CalculateChecksumDialog
 
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
-        ' These cases must match the ComboBox1 item strings exactly; any other text leaves Algo as
+        ' These cases must match the AlgorithmComboBox item strings exactly; any other text leaves Algo as
         ' None.
-        Select Case ComboBox1.Text
+        Select Case AlgorithmComboBox.Text
             Case "SUM-16"
                 Algo = ChecksumProvider.HashAlgorithm.Sum
             Case "SUM-32"
@@ -68,16 +68,16 @@ Public Class CalculateChecksumDialog
         End Select
 
 
-        TextBox1.Text = ChecksumProvider.CalculateChecksum(Algo, Bytes)
+        ChecksumTextBox.Text = ChecksumProvider.CalculateChecksum(Algo, Bytes)
         Me.Cursor = System.Windows.Forms.Cursors.Default
 
 
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
+    Private Sub AlgorithmComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlgorithmComboBox.SelectedIndexChanged
         ' The result always belongs to the current algorithm, so a stale value is cleared to the
         ' same "---" placeholder the designer sets.
-        TextBox1.Text = "---"
+        ChecksumTextBox.Text = "---"
     End Sub
 End Class
 End Namespace
