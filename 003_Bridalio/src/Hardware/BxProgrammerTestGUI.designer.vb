@@ -30,8 +30,8 @@ Partial Class BxProgrammerTestGUI
         Me.lblHeaderNotes = New Bridalio.Windows.Forms.BxLabel()
         Me.lblUpdateNotes = New Bridalio.Windows.Forms.BxLabel()
         Me.txtResults = New System.Windows.Forms.TextBox()
-        Me.BxGdiButton1 = New Bridalio.Windows.Forms.BxGdiButton()
-        Me.BxGdiButton2 = New Bridalio.Windows.Forms.BxGdiButton()
+        Me.btnStartTest = New Bridalio.Windows.Forms.BxGdiButton()
+        Me.btnAbort = New Bridalio.Windows.Forms.BxGdiButton()
         Me.BxPanel1 = New Bridalio.Windows.Forms.BxPanel()
         Me.BxPanel2 = New Bridalio.Windows.Forms.BxPanel()
         Me.BxPanel1.SuspendLayout()
@@ -75,40 +75,40 @@ Partial Class BxProgrammerTestGUI
         resources.ApplyResources(Me.txtResults, "txtResults")
         Me.txtResults.Name = "txtResults"
         '
-        'BxGdiButton1
+        'btnStartTest
         '
-        resources.ApplyResources(Me.BxGdiButton1, "BxGdiButton1")
-        Me.BxGdiButton1.BackColor = System.Drawing.Color.Transparent
-        Me.BxGdiButton1.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.BxGdiButton1.FakeEnabled = False
-        Me.BxGdiButton1.Image = Nothing
-        Me.BxGdiButton1.Name = "BxGdiButton1"
-        Me.BxGdiButton1.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
-        Me.BxGdiButton1.TextAreaPadding = New System.Windows.Forms.Padding(0)
-        Me.BxGdiButton1.TextStringID = 831
-        Me.BxGdiButton1.TextWithColon = False
-        Me.BxGdiButton1.Title = Nothing
-        Me.BxGdiButton1.TitleColor = System.Drawing.SystemColors.WindowText
+        resources.ApplyResources(Me.btnStartTest, "btnStartTest")
+        Me.btnStartTest.BackColor = System.Drawing.Color.Transparent
+        Me.btnStartTest.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.btnStartTest.FakeEnabled = False
+        Me.btnStartTest.Image = Nothing
+        Me.btnStartTest.Name = "btnStartTest"
+        Me.btnStartTest.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
+        Me.btnStartTest.TextAreaPadding = New System.Windows.Forms.Padding(0)
+        Me.btnStartTest.TextStringID = 831
+        Me.btnStartTest.TextWithColon = False
+        Me.btnStartTest.Title = Nothing
+        Me.btnStartTest.TitleColor = System.Drawing.SystemColors.WindowText
         '
-        'BxGdiButton2
+        'btnAbort
         '
-        resources.ApplyResources(Me.BxGdiButton2, "BxGdiButton2")
-        Me.BxGdiButton2.BackColor = System.Drawing.Color.Transparent
-        Me.BxGdiButton2.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.BxGdiButton2.FakeEnabled = False
-        Me.BxGdiButton2.Image = Nothing
-        Me.BxGdiButton2.Name = "BxGdiButton2"
-        Me.BxGdiButton2.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
-        Me.BxGdiButton2.TextAreaPadding = New System.Windows.Forms.Padding(0)
-        Me.BxGdiButton2.TextStringID = 81
-        Me.BxGdiButton2.TextWithColon = False
-        Me.BxGdiButton2.Title = Nothing
-        Me.BxGdiButton2.TitleColor = System.Drawing.SystemColors.WindowText
+        resources.ApplyResources(Me.btnAbort, "btnAbort")
+        Me.btnAbort.BackColor = System.Drawing.Color.Transparent
+        Me.btnAbort.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.btnAbort.FakeEnabled = False
+        Me.btnAbort.Image = Nothing
+        Me.btnAbort.Name = "btnAbort"
+        Me.btnAbort.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
+        Me.btnAbort.TextAreaPadding = New System.Windows.Forms.Padding(0)
+        Me.btnAbort.TextStringID = 81
+        Me.btnAbort.TextWithColon = False
+        Me.btnAbort.Title = Nothing
+        Me.btnAbort.TitleColor = System.Drawing.SystemColors.WindowText
         '
         'BxPanel1
         '
-        Me.BxPanel1.Controls.Add(Me.BxGdiButton2)
-        Me.BxPanel1.Controls.Add(Me.BxGdiButton1)
+        Me.BxPanel1.Controls.Add(Me.btnAbort)
+        Me.BxPanel1.Controls.Add(Me.btnStartTest)
         Me.BxPanel1.Controls.Add(Me.PB_Progress)
         resources.ApplyResources(Me.BxPanel1, "BxPanel1")
         Me.BxPanel1.Name = "BxPanel1"
@@ -131,7 +131,7 @@ Partial Class BxProgrammerTestGUI
         '
         resources.ApplyResources(Me, "$this")
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.CancelButton = Me.BxGdiButton2
+        Me.CancelButton = Me.btnAbort
         Me.Controls.Add(Me.BxPanel2)
         Me.Controls.Add(Me.BxPanel1)
         Me.MaximizeBox = False
@@ -148,8 +148,8 @@ Partial Class BxProgrammerTestGUI
     Friend WithEvents lblHeaderNotes As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents lblUpdateNotes As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents txtResults As System.Windows.Forms.TextBox
-    Friend WithEvents BxGdiButton1 As Bridalio.Windows.Forms.BxGdiButton
-    Friend WithEvents BxGdiButton2 As Bridalio.Windows.Forms.BxGdiButton
+    Friend WithEvents btnStartTest As Bridalio.Windows.Forms.BxGdiButton
+    Friend WithEvents btnAbort As Bridalio.Windows.Forms.BxGdiButton
     Friend WithEvents BxPanel1 As Bridalio.Windows.Forms.BxPanel
     Friend WithEvents BxPanel2 As Bridalio.Windows.Forms.BxPanel
 End Class

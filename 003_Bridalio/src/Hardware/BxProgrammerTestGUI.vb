@@ -4,7 +4,7 @@ Imports Bridalio.Windows.Forms
 Namespace Hardware
 Public Class BxProgrammerTestGUI
     Implements ILanguageObserver
-    Private Sub btnStartTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BxGdiButton1.ButtonClicked
+    Private Sub btnStartTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartTest.ButtonClicked
 
         ' Nothing selected means nothing to test; UpdateButton also keeps the start button
         ' disabled then.
@@ -35,10 +35,10 @@ Public Class BxProgrammerTestGUI
             PB_Progress.Visible = True
             PB_Progress.Value = 0
             Me.Cursor = Cursors.WaitCursor
-            BxGdiButton1.Enabled = False
+            btnStartTest.Enabled = False
             ' While this button is disabled the form refuses to close (see Me_FormClosing);
             ' re-enabling it below is what lets the window close again.
-            BxGdiButton2.Enabled = False
+            btnAbort.Enabled = False
             UC_ChooseProgrammer.Enabled = False
             txtResults.Text = ""
 
@@ -68,8 +68,8 @@ Public Class BxProgrammerTestGUI
 
             End If
 
-            BxGdiButton1.Enabled = True
-            BxGdiButton2.Enabled = True
+            btnStartTest.Enabled = True
+            btnAbort.Enabled = True
             UC_ChooseProgrammer.Enabled = True
             Me.Cursor = Cursors.Default
 
@@ -85,8 +85,8 @@ Public Class BxProgrammerTestGUI
             End If
 
             Finally
-                BxGdiButton1.Enabled = True
-                BxGdiButton2.Enabled = True
+                btnStartTest.Enabled = True
+                btnAbort.Enabled = True
                 UC_ChooseProgrammer.Enabled = True
                 Me.Cursor = Cursors.Default
                 PB_Progress.Visible = False
@@ -98,14 +98,14 @@ Public Class BxProgrammerTestGUI
         Me.Text = StringProvider.Strings.Programmer.TestAndCalibration.TestHeader
     End Sub
 
-    Private Sub btnAbort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BxGdiButton2.ButtonClicked
+    Private Sub btnAbort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAbort.ButtonClicked
         Me.Close()
     End Sub
 
     Private Sub Me_FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         ' Closing is refused while a test runs, which is signalled by the abort button being
         ' disabled.
-        e.Cancel = Not BxGdiButton2.Enabled
+        e.Cancel = Not btnAbort.Enabled
     End Sub
 
     Public Sub New()
@@ -124,7 +124,7 @@ Public Class BxProgrammerTestGUI
         UpdateButton()
     End Sub
     Private Sub UpdateButton()
-        BxGdiButton1.Enabled = UC_ChooseProgrammer.SelectedBxProgrammer IsNot Nothing
+        btnStartTest.Enabled = UC_ChooseProgrammer.SelectedBxProgrammer IsNot Nothing
     End Sub
 End Class
 End Namespace

@@ -86,7 +86,7 @@ Namespace Windows
             Dim uncovered As New List(Of Boolean)
             HexEditorTests.WhenShown(Of Global.Bridalio.Hardware.BxProgrammerTestGUI)(
                 Sub(dlg)
-                    For Each button As Control In {dlg.BxGdiButton1, dlg.BxGdiButton2}
+                    For Each button As Control In {dlg.btnStartTest, dlg.btnAbort}
                         Dim centre = button.PointToScreen(New System.Drawing.Point(button.Width \ 2, button.Height \ 2))
                         Dim hit As Control = dlg
                         While hit.GetChildAtPoint(hit.PointToClient(centre)) IsNot Nothing
