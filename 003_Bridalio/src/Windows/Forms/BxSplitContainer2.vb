@@ -6,7 +6,7 @@ Public Class BxSplitContainer2
   ''' <summary>
   ''' Screen X at press (screen Y in horizontal orientation). -1 means no drag is in progress, and OnMouseMove tests for that.
   ''' </summary>
-  Private _startX As Integer = -1
+  Private _startPosition As Integer = -1
   Private _RealtimeResize As Boolean = False
 
   Public Property RealtimeResize() As Boolean
@@ -69,7 +69,7 @@ Public Class BxSplitContainer2
       Me.Capture = True
       Dim rect As Rectangle = GetSplitterRectangle()
       rect.Location = Me.PointToScreen(rect.Location)
-      _startX = MousePositionOnAxis()
+      _startPosition = MousePositionOnAxis()
       If (RealtimeResize) Then
         Me.Invalidate()
       End If
@@ -93,14 +93,14 @@ Public Class BxSplitContainer2
         ' Without RealtimeResize the move is applied once, on release. Example: distance 150,
         ' press at screen X 400, release at 430 gives 180. In horizontal orientation screen Y
         ' is used instead, and never below Panel1MinSize.
-        Dim movedByPixel% = MousePositionOnAxis() - _startX
+        Dim movedByPixel% = MousePositionOnAxis() - _startPosition
 
         Me.SplitterDistance() = Math.Max(Me.Panel1MinSize, SplitterDistance + movedByPixel)
       Else
         Me.Invalidate()
       End If
 
-      _startX = -1
+      _startPosition = -1
 
       If GetSplitterRectangle.Contains(e.Location) Then
         Me.Cursor = Cursors.SizeWE
@@ -118,22 +118,22 @@ Public Class BxSplitContainer2
         Me.Cursor = Cursors.Default
       End If
 
-      If _startX >= 0 Then
+      If _startPosition >= 0 Then
         Dim panel1MinPoint As Point = Me.PointToScreen(New Point(Me.Panel1MinSize, Me.Panel1MinSize))
         ' Right limit in client units is Width - Panel2MinSize - SplitterWidth. Example: 500 - 25
         ' - 4 = 471.
         Dim panel2MaxPoint As Point = Me.PointToScreen(New Point(Me.Width - Me.Panel2MinSize - Me.SplitterWidth, Me.Height - Me.Panel2MinSize - Me.SplitterWidth))
         Dim newRect As Rectangle = GetSplitterRectangle()
         newRect.Location = Me.PointToScreen(newRect.Location)
-        Dim movedByPixel% = MousePositionOnAxis() - _startX
+        Dim movedByPixel% = MousePositionOnAxis() - _startPosition
 
 
-        ' _startX + movedByPixel is the current cursor X (Y when horizontal). It is clamped in screen coordinates
+        ' _startPosition + movedByPixel is the current cursor X (Y when horizontal). It is clamped in screen coordinates
         ' between both limits.
         If (Me.Orientation = System.Windows.Forms.Orientation.Vertical) Then
-          newRect.X = Math.Max(panel1MinPoint.X, Math.Min(panel2MaxPoint.X, _startX + movedByPixel))
+          newRect.X = Math.Max(panel1MinPoint.X, Math.Min(panel2MaxPoint.X, _startPosition + movedByPixel))
         Else
-          newRect.Y = Math.Max(panel1MinPoint.Y, Math.Min(panel2MaxPoint.Y, _startX + movedByPixel))
+          newRect.Y = Math.Max(panel1MinPoint.Y, Math.Min(panel2MaxPoint.Y, _startPosition + movedByPixel))
         End If
 
         Dim npt As Point = newRect.Location
