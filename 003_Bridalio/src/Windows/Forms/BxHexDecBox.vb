@@ -350,28 +350,28 @@ Public Class BxHexDecBox
     Private Function GetValidNumber(MakeHexDecBoxValid As Boolean) As Long
 
         Dim valid As ValidateResultsEnum = IsValid()
-        Dim tmp As Long
+        Dim validNumber As Long
 
         Select Case valid
-            Case ValidateResultsEnum.Invalid : tmp = 0
-            Case ValidateResultsEnum.ToHigh : tmp = mMaxValue
-            Case ValidateResultsEnum.ToLow : tmp = mMinValue
+            Case ValidateResultsEnum.Invalid : validNumber = 0
+            Case ValidateResultsEnum.ToHigh : validNumber = mMaxValue
+            Case ValidateResultsEnum.ToLow : validNumber = mMinValue
 
 
             Case ValidateResultsEnum.Valid
                 Select Case DisplayMode
-                    Case BxNumberBase.Decimal : tmp = CLng(Number.BxValPlus(Text.Trim))
-                    Case BxNumberBase.Hexadecimal : tmp = Formating.ConvertToLongDecimal(Text)
+                    Case BxNumberBase.Decimal : validNumber = CLng(Number.BxValPlus(Text.Trim))
+                    Case BxNumberBase.Hexadecimal : validNumber = Formating.ConvertToLongDecimal(Text)
                 End Select
 
         End Select
 
         If valid <> ValidateResultsEnum.Valid And MakeHexDecBoxValid Then
-            mValue = tmp
+            mValue = validNumber
             UpdateText()
         End If
 
-        Return tmp
+        Return validNumber
     End Function
 
     ''' <summary>
