@@ -480,12 +480,12 @@ Namespace Windows.Forms
                 increateRect.Height = .Height
             End With
             DragWordsPerLineIncreaseRect = increateRect
-            Dim l = sz1.Width - LeftEditor.Bounds.Width
-            Dim r = sz2.Width - RightEditor.Bounds.Width
+            Dim leftIncreasePixelCount = sz1.Width - LeftEditor.Bounds.Width
+            Dim rightIncreasePixelCount = sz2.Width - RightEditor.Bounds.Width
             With RightEditor.Bounds
                 increateRect.X = .Right
                 increateRect.Y = .Y
-                increateRect.Width = l + r
+                increateRect.Width = leftIncreasePixelCount + rightIncreasePixelCount
                 increateRect.Height = .Height
             End With
             DragWordsPerLineIncreaseRect2 = increateRect
