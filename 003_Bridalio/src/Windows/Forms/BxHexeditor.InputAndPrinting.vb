@@ -301,12 +301,12 @@ Namespace Windows.Forms
             End If
             ' Base processing runs first. A key found in the command table then runs its command
             ' and is always reported as handled, whatever the base returned.
-            Dim r = MyBase.ProcessCmdKey(msg, keyData)
+            Dim baseHandled = MyBase.ProcessCmdKey(msg, keyData)
             If m_CommandoKeyDownLookupTable.ContainsKey(keyData) Then
                 m_CommandoKeyDownLookupTable(keyData).Clone.Execute()
                 Return True
             End If
-            Return r
+            Return baseHandled
         End Function
 
         ''' <summary>
