@@ -188,24 +188,24 @@ Namespace Windows.Forms
             t.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Bottom Or AnchorStyles.Right
 
             ' calculate width
-            Dim f1 As SizeF
+            Dim textSize As SizeF
             Dim width, boundsWidth As Int32
             ' Each line is measured without wrapping. The widest one sets boundsWidth, which is
             ' also the wrap width for the height calculation below.
             Dim strs As String() = t.Lines
             For i As Integer = 0 To strs.Length - 1
-                f1 = MeasureString(strs(i), t.Font.Name, t.Font.Size)
-                width = f1.ToSize().Width
+                textSize = MeasureString(strs(i), t.Font.Name, t.Font.Size)
+                width = textSize.ToSize().Width
                 boundsWidth = Math.Max(boundsWidth, width)
             Next
 
             ' determin width necessary via text box width + title text width
             Dim necessaryWidth As Int32 = boundsWidth
             If title IsNot Nothing Then
-                f1 = MeasureString(title.ToString, t.Font.Name, t.Font.Size)
+                textSize = MeasureString(title.ToString, t.Font.Name, t.Font.Size)
                 necessaryWidth = Math.Max( _
                     necessaryWidth, _
-                    f1.ToSize.Width + 50)
+                    textSize.ToSize.Width + 50)
             End If
 
 
@@ -238,8 +238,8 @@ Namespace Windows.Forms
             ' no image gives 12 + 40 + 12 + 28 + 30 = 122.
             Dim calcHeight As Int32 = t.Top
 
-            f1 = MeasureString(t.Text, t.Font.Name, t.Font.Size, formWidth - t.Left - 12)
-            Dim requiredHeight As Single = f1.Height
+            textSize = MeasureString(t.Text, t.Font.Name, t.Font.Size, formWidth - t.Left - 12)
+            Dim requiredHeight As Single = textSize.Height
             If image Is Nothing = False Then
                 requiredHeight = Math.Max(requiredHeight, image.Height)
             End If
@@ -397,30 +397,30 @@ Namespace Windows.Forms
         ''' Font, bitmap and graphics are disposed after each call.
         ''' </summary>
         Private Shared Function MeasureString(ByVal text As String, ByVal fontName As String, ByVal fontSize As Single) As SizeF
-            Dim f1 As SizeF
+            Dim textSize As SizeF
             Using f As System.Drawing.Font = New System.Drawing.Font(fontName, fontSize)
                 Using b As System.Drawing.Bitmap = New Bitmap(1, 1)
                     Using g As Graphics = Graphics.FromImage(b)
-                        f1 = g.MeasureString(text, f)
+                        textSize = g.MeasureString(text, f)
                     End Using
                 End Using
             End Using
-            Return f1
+            Return textSize
         End Function
 
         ''' <summary>
         ''' Same as above, but wraps at layoutWidth, so the height grows with each wrapped line.
         ''' </summary>
         Private Shared Function MeasureString(ByVal text As String, ByVal fontName As String, ByVal fontSize As Single, ByVal layoutWidth As Int32) As SizeF
-            Dim f1 As SizeF
+            Dim textSize As SizeF
             Using f As System.Drawing.Font = New System.Drawing.Font(fontName, fontSize)
                 Using b As System.Drawing.Bitmap = New Bitmap(1, 1)
                     Using g As Graphics = Graphics.FromImage(b)
-                        f1 = g.MeasureString(text, f, layoutWidth)
+                        textSize = g.MeasureString(text, f, layoutWidth)
                     End Using
                 End Using
             End Using
-            Return f1
+            Return textSize
         End Function
 
         ''' <summary>
