@@ -47,13 +47,13 @@ Namespace Windows.Forms
     Protected Overrides Sub OnPaint(e As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(e)
 
-        Dim c1 As Color = Color.FromArgb(100, 236, 225, 201)
-        Dim c2 As Color = Color.FromArgb(100, 252, 249, 243)
+        Dim topColor As Color = Color.FromArgb(100, 236, 225, 201)
+        Dim bottomColor As Color = Color.FromArgb(100, 252, 249, 243)
 
         ' The gradient is always 72 pixels high, whatever the control's height.
         Dim fillRect As New Rectangle(0, 0, Me.Width, 72)
 
-        Using brush As New LinearGradientBrush(fillRect, c1, c2, 90.0F)
+        Using brush As New LinearGradientBrush(fillRect, topColor, bottomColor, 90.0F)
             e.Graphics.FillRectangle(brush, fillRect)
         End Using
 
