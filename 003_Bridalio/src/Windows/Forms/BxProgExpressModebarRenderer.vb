@@ -90,12 +90,12 @@ Namespace Windows.Forms
 			Dim button As ToolStripButton = Nothing
 			Dim idx As Integer = 0
 
-			Dim tmp As ToolStripItem
+			Dim item As ToolStripItem
 			Dim sbtn As ToolStripButton
 			' Stops at the first checked button. Hidden buttons and items that are not buttons do
 			' not advance idx.
-			For Each tmp In e.ToolStrip.Items
-				sbtn = TryCast(TryCast(tmp, BxToolStripButton), ToolStripButton)
+			For Each item In e.ToolStrip.Items
+				sbtn = TryCast(TryCast(item, BxToolStripButton), ToolStripButton)
 
 				If sbtn IsNot Nothing AndAlso sbtn.Visible Then
 					If sbtn.Checked Then
