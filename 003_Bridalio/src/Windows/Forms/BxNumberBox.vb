@@ -907,8 +907,6 @@ Namespace Windows.Forms
             ' Each combination is built from Keys bits. Space|LButton|MButton is the Left key code
             ' and adding RButton gives Right. Space|MButton gives Home and Space|LButton|RButton
             ' gives End. Each is joined with Shift or Control.
-            Dim ShiftLeft As Keys = Keys.Space Or Keys.Shift Or Keys.LButton Or Keys.MButton
-            Dim ShiftRight As Keys = Keys.Space Or Keys.Shift Or Keys.LButton Or Keys.MButton Or Keys.RButton
             Dim CtrlLeft As Keys = Keys.Space Or Keys.Control Or Keys.LButton Or Keys.MButton
             Dim CtrlRight As Keys = Keys.Space Or Keys.Control Or Keys.LButton Or Keys.MButton Or Keys.RButton
             Dim ShiftHome As Keys = Keys.Space Or Keys.Shift Or Keys.MButton
