@@ -173,10 +173,7 @@ Public Class BxPanel
         Else
             ' Returning the current display location keeps the scroll position, so focusing a
             ' child does not scroll the panel to it.
-            Dim p As Point
-            Dim display As Rectangle = Me.DisplayRectangle
-            p = display.Location
-            Return p
+            Return Me.DisplayRectangle.Location
         End If
     End Function
 
