@@ -25,8 +25,8 @@ Partial Class BxImageChooser
     Private Sub InitializeComponent()
         Me.ButtonRight = New System.Windows.Forms.Button()
         Me.ButtonLeft = New System.Windows.Forms.Button()
-        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.PictureBoxImage = New System.Windows.Forms.PictureBox()
+        CType(Me.PictureBoxImage, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'ButtonRight
@@ -51,17 +51,17 @@ Partial Class BxImageChooser
         Me.ButtonLeft.TabIndex = 4
         Me.ButtonLeft.UseVisualStyleBackColor = True
         '
-        'PictureBox1
+        'PictureBoxImage
         '
-        Me.PictureBox1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.PictureBoxImage.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.PictureBox1.Location = New System.Drawing.Point(38, 0)
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(269, 48)
-        Me.PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
-        Me.PictureBox1.TabIndex = 3
-        Me.PictureBox1.TabStop = False
+        Me.PictureBoxImage.Location = New System.Drawing.Point(38, 0)
+        Me.PictureBoxImage.Name = "PictureBoxImage"
+        Me.PictureBoxImage.Size = New System.Drawing.Size(269, 48)
+        Me.PictureBoxImage.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.PictureBoxImage.TabIndex = 3
+        Me.PictureBoxImage.TabStop = False
         '
         'BxImageChooser
         '
@@ -69,16 +69,16 @@ Partial Class BxImageChooser
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.Controls.Add(Me.ButtonRight)
         Me.Controls.Add(Me.ButtonLeft)
-        Me.Controls.Add(Me.PictureBox1)
+        Me.Controls.Add(Me.PictureBoxImage)
         Me.Name = "BxImageChooser"
         Me.Size = New System.Drawing.Size(346, 48)
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PictureBoxImage, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub
     Friend WithEvents ButtonRight As System.Windows.Forms.Button
     Friend WithEvents ButtonLeft As System.Windows.Forms.Button
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxImage As System.Windows.Forms.PictureBox
 
 End Class
 End Namespace

@@ -8,7 +8,7 @@ Public Class BxImageChooser
 
   Public ReadOnly Property PictureSize() As Size
     Get
-      Return PictureBox1.Size
+      Return PictureBoxImage.Size
     End Get
   End Property
 
@@ -76,11 +76,11 @@ Public Class BxImageChooser
 
 
   Private Sub UpdatePictureBox()
-    Dim oldImage As Image = Me.PictureBox1.Image
+    Dim oldImage As Image = Me.PictureBoxImage.Image
     If Me.SelectedIndex = -1 Then
-      Me.PictureBox1.Image = Nothing
+      Me.PictureBoxImage.Image = Nothing
     Else
-      Me.PictureBox1.Image = Me.myImageList.Images(Me.SelectedIndex)
+      Me.PictureBoxImage.Image = Me.myImageList.Images(Me.SelectedIndex)
     End If
     If oldImage IsNot Nothing Then oldImage.Dispose()
   End Sub
