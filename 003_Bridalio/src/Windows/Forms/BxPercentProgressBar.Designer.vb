@@ -1,18 +1,18 @@
 Namespace Windows.Forms
 Partial Class BxPercentProgressBar
 
-    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents AnimationTimer As System.Windows.Forms.Timer
     Private components As System.ComponentModel.IContainer
 
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.AnimationTimer = New System.Windows.Forms.Timer(Me.components)
         Me.SuspendLayout()
         '
-        'Timer1
+        'AnimationTimer
         '
-        Me.Timer1.Enabled = True
-        Me.Timer1.Interval = 30
+        Me.AnimationTimer.Enabled = True
+        Me.AnimationTimer.Interval = 30
         '
         'MyBase
         '

@@ -50,7 +50,7 @@ Partial Public Class BxPercentProgressBar : Inherits UserControl
                 Me.myUseVisualStyles = value
                 ' The sweep animation is drawn only in the visual-style path, so the timer is
                 ' switched together with this flag.
-                Timer1.Enabled = value
+                AnimationTimer.Enabled = value
                 Me.Invalidate()
             End If
         End Set
@@ -72,7 +72,7 @@ Partial Public Class BxPercentProgressBar : Inherits UserControl
                     ' The timer stops itself once Value reaches 100, so any accepted change below
                     ' that restarts the sweep.
                     If UseVisualStyles Then
-                        Timer1.Enabled = True
+                        AnimationTimer.Enabled = True
                     End If
 
                     RaiseEvent ValueChanged(Me, EventArgs.Empty)
@@ -141,7 +141,7 @@ Partial Public Class BxPercentProgressBar : Inherits UserControl
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(e)
 
-        ' Raised while painting and lowered at the end, so Timer1_Tick does not move the animation
+        ' Raised while painting and lowered at the end, so AnimationTimer_Tick does not move the animation
         ' in the middle of a paint.
         myPaintingCounter += 1
 
@@ -256,14 +256,14 @@ Partial Public Class BxPercentProgressBar : Inherits UserControl
         Return PrefSize
     End Function
 
-    Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+    Private Sub AnimationTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles AnimationTimer.Tick
         If myPaintingCounter > 0 Then Exit Sub
 
 
         ' Without a handle there is nothing to invalidate, so the timer stops. A later accepted
         ' Value change starts it again.
         If Not Me.IsHandleCreated Then
-            Timer1.Enabled = False
+            AnimationTimer.Enabled = False
             Exit Sub
         End If
 
@@ -282,7 +282,7 @@ Partial Public Class BxPercentProgressBar : Inherits UserControl
             myAnimationXpos = Me.Width + 100
 
             Me.Invalidate()
-            Timer1.Enabled = False
+            AnimationTimer.Enabled = False
         Else
             ' Moves 15 px every 30 ms tick. For example, at Width 200 one pass from -100 takes 21
             ' ticks, about 630 ms.
