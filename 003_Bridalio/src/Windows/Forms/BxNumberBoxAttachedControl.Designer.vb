@@ -24,23 +24,23 @@ Partial Class BxNumberboxAttachedControl
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.TrackBar1 = New BxNumberboxAttachedControl.BxNumberTrackbar
+        Me.ValueTrackBar = New BxNumberboxAttachedControl.BxNumberTrackbar
         Me.Label1 = New System.Windows.Forms.Label
         Me.Label2 = New System.Windows.Forms.Label
-        CType(Me.TrackBar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.ValueTrackBar, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'TrackBar1
+        'ValueTrackBar
         '
-        Me.TrackBar1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.ValueTrackBar.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TrackBar1.AutoSize = False
-        Me.TrackBar1.Location = New System.Drawing.Point(7, -1)
-        Me.TrackBar1.Maximum = 255
-        Me.TrackBar1.Name = "TrackBar1"
-        Me.TrackBar1.Size = New System.Drawing.Size(241, 34)
-        Me.TrackBar1.TabIndex = 0
-        Me.TrackBar1.TickStyle = System.Windows.Forms.TickStyle.None
+        Me.ValueTrackBar.AutoSize = False
+        Me.ValueTrackBar.Location = New System.Drawing.Point(7, -1)
+        Me.ValueTrackBar.Maximum = 255
+        Me.ValueTrackBar.Name = "ValueTrackBar"
+        Me.ValueTrackBar.Size = New System.Drawing.Size(241, 34)
+        Me.ValueTrackBar.TabIndex = 0
+        Me.ValueTrackBar.TickStyle = System.Windows.Forms.TickStyle.None
         '
         'Label1
         '
@@ -74,18 +74,18 @@ Partial Class BxNumberboxAttachedControl
         Me.ClientSize = New System.Drawing.Size(253, 66)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.TrackBar1)
+        Me.Controls.Add(Me.ValueTrackBar)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Name = "BxNumberboxAttachedControl"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "BxNumberboxAttachedControl"
         Me.TopMost = True
-        CType(Me.TrackBar1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.ValueTrackBar, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub
-    Private WithEvents TrackBar1 As BxNumberboxAttachedControl.BxNumberTrackbar
+    Private WithEvents ValueTrackBar As BxNumberboxAttachedControl.BxNumberTrackbar
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
 

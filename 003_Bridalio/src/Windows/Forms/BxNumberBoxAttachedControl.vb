@@ -32,10 +32,10 @@ Public Class BxNumberboxAttachedControl
 
     Public Property Maximum() As Integer
         Get
-            Return TrackBar1.Maximum
+            Return ValueTrackBar.Maximum
         End Get
         Set(ByVal value As Integer)
-            TrackBar1.Maximum = value
+            ValueTrackBar.Maximum = value
 
         End Set
     End Property
@@ -46,10 +46,10 @@ Public Class BxNumberboxAttachedControl
     ''' </summary>
     Public Property Value() As Long
         Get
-            Return TrackBar1.Value
+            Return ValueTrackBar.Value
         End Get
         Set(ByVal value As Long)
-            TrackBar1.Value = CInt(value)
+            ValueTrackBar.Value = CInt(value)
             If myNumberbox IsNot Nothing Then
                 ' The labels show the two bases the number box is not displaying. For 200 in
                 ' decimal mode, Label2 shows "HEX: C8". Nothing is updated while no number box is
@@ -114,10 +114,10 @@ Public Class BxNumberboxAttachedControl
         End Set
     End Property
 
-    Private Sub TrackBar1_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackBar1.Scroll
+    Private Sub ValueTrackBar_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles ValueTrackBar.Scroll
         ' NumberBox must be set before the user scrolls. Scroll comes only from user moves, so
         ' setting Value elsewhere does not write back here.
-        myNumberbox.Value = CULng(TrackBar1.Value)
+        myNumberbox.Value = CULng(ValueTrackBar.Value)
     End Sub
 
     Protected Overrides Sub OnShown(ByVal e As System.EventArgs)
