@@ -23,7 +23,7 @@ Partial Class BxOpenFtpFileDialog
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(BxOpenFtpFileDialog))
-        Me.ListView1 = New System.Windows.Forms.ListView()
+        Me.FolderListView = New System.Windows.Forms.ListView()
         Me.NameCol = New System.Windows.Forms.ColumnHeader()
         Me.SizeCol = New System.Windows.Forms.ColumnHeader()
         Me.DateCol = New System.Windows.Forms.ColumnHeader()
@@ -35,20 +35,20 @@ Partial Class BxOpenFtpFileDialog
         Me.OKBtn = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
-        'ListView1
+        'FolderListView
         '
-        Me.ListView1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.FolderListView.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ListView1.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.NameCol, Me.SizeCol, Me.DateCol, Me.PermissionCol})
-        Me.ListView1.FullRowSelect = True
-        Me.ListView1.Location = New System.Drawing.Point(12, 41)
-        Me.ListView1.MultiSelect = False
-        Me.ListView1.Name = "ListView1"
-        Me.ListView1.Size = New System.Drawing.Size(536, 264)
-        Me.ListView1.TabIndex = 0
-        Me.ListView1.UseCompatibleStateImageBehavior = False
-        Me.ListView1.View = System.Windows.Forms.View.Details
+        Me.FolderListView.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.NameCol, Me.SizeCol, Me.DateCol, Me.PermissionCol})
+        Me.FolderListView.FullRowSelect = True
+        Me.FolderListView.Location = New System.Drawing.Point(12, 41)
+        Me.FolderListView.MultiSelect = False
+        Me.FolderListView.Name = "FolderListView"
+        Me.FolderListView.Size = New System.Drawing.Size(536, 264)
+        Me.FolderListView.TabIndex = 0
+        Me.FolderListView.UseCompatibleStateImageBehavior = False
+        Me.FolderListView.View = System.Windows.Forms.View.Details
         '
         'NameCol
         '
@@ -136,7 +136,7 @@ Partial Class BxOpenFtpFileDialog
         Me.Controls.Add(Me.LinkLabel1)
         Me.Controls.Add(Me.ParentFolderButton)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.ListView1)
+        Me.Controls.Add(Me.FolderListView)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "BxOpenFtpFileDialog"
         Me.Text = "FTPBrowser"
@@ -144,7 +144,7 @@ Partial Class BxOpenFtpFileDialog
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents ListView1 As System.Windows.Forms.ListView
+    Friend WithEvents FolderListView As System.Windows.Forms.ListView
     Friend WithEvents NameCol As System.Windows.Forms.ColumnHeader
     Friend WithEvents DateCol As System.Windows.Forms.ColumnHeader
     Friend WithEvents PermissionCol As System.Windows.Forms.ColumnHeader

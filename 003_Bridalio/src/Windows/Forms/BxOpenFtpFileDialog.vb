@@ -31,10 +31,10 @@ Public Class BxOpenFtpFileDialog
 
     ReadOnly Property FtpUri() As String
         Get
-            If ListView1.SelectedItems.Count > 0 Then
+            If FolderListView.SelectedItems.Count > 0 Then
                 ' Only the first selected item counts here, while FtpUris returns all of them.
                 ' With nothing selected the result is an empty string.
-                Return TryCast(ListView1.SelectedItems(0).Tag, BxFtpFolderElement).FtpUri
+                Return TryCast(FolderListView.SelectedItems(0).Tag, BxFtpFolderElement).FtpUri
             End If
             Return String.Empty
         End Get
@@ -43,7 +43,7 @@ Public Class BxOpenFtpFileDialog
     ReadOnly Property FtpUris() As String()
         Get
             Dim result As New List(Of String)
-            For Each lvi As ListViewItem In ListView1.SelectedItems
+            For Each lvi As ListViewItem In FolderListView.SelectedItems
                 Dim folder As BxFtpFolderElement = TryCast(lvi.Tag, BxFtpFolderElement)
                 result.Add(folder.FtpUri)
             Next
@@ -54,10 +54,10 @@ Public Class BxOpenFtpFileDialog
     <System.ComponentModel.DefaultValue(False)> _
     Public Property Multiselect() As Boolean
         Get
-            Return ListView1.MultiSelect
+            Return FolderListView.MultiSelect
         End Get
         Set(ByVal value As Boolean)
-            ListView1.MultiSelect = value
+            FolderListView.MultiSelect = value
         End Set
     End Property
 
@@ -70,7 +70,7 @@ Public Class BxOpenFtpFileDialog
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        ListView1_Resize(Me, EventArgs.Empty)
+        FolderListView_Resize(Me, EventArgs.Empty)
     End Sub
 
     Protected Overrides Sub OnShown(ByVal e As EventArgs)
@@ -81,7 +81,7 @@ Public Class BxOpenFtpFileDialog
         ' tells them apart by that index.
         il.Images.Add(My.Resources.folder_16x16)
         il.Images.Add(My.Resources.file_16x16)
-        ListView1.SmallImageList = il
+        FolderListView.SmallImageList = il
         ' This must be set before UpdateDirectory, which does nothing while the flag is False, so
         ' the server is first contacted only once the form is shown.
         myIsInitialized = True
@@ -92,18 +92,18 @@ Public Class BxOpenFtpFileDialog
         ' This call is required by the designer.
         InitializeComponent()
         UpdateDirectory()
-        ListView1_Resize(Me, EventArgs.Empty)
+        FolderListView_Resize(Me, EventArgs.Empty)
     End Sub
 
     Private Sub UpdateDirectory()
         If myIsInitialized Then
             Cursor = Cursors.WaitCursor
 
-            ListView1.Items.Clear()
+            FolderListView.Items.Clear()
             Dim d As BxFtpFolderInfo = BxFtpClient.ListFtpDirectory(InitialFtpUri, myCredential)
 
             For Each ftpfolder As BxFtpFolderElement In d.Directories
-                Dim lvi As ListViewItem = ListView1.Items.Add(ftpfolder.Name)
+                Dim lvi As ListViewItem = FolderListView.Items.Add(ftpfolder.Name)
                 lvi.SubItems.Add(ftpfolder.Size)
                 lvi.SubItems.Add(ftpfolder.ChangeDate)
                 lvi.SubItems.Add(ftpfolder.Permission)
@@ -111,7 +111,7 @@ Public Class BxOpenFtpFileDialog
                 lvi.ImageIndex = 0
             Next
             For Each ftpfile As BxFtpFolderElement In d.Files
-                Dim lvi As ListViewItem = ListView1.Items.Add(ftpfile.Name)
+                Dim lvi As ListViewItem = FolderListView.Items.Add(ftpfile.Name)
                 lvi.SubItems.Add(ftpfile.Size)
                 lvi.SubItems.Add(ftpfile.ChangeDate)
                 lvi.SubItems.Add(ftpfile.Permission)
@@ -130,14 +130,14 @@ Public Class BxOpenFtpFileDialog
         End If
     End Sub
 
-    Private Sub ListView1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.Resize
+    Private Sub FolderListView_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles FolderListView.Resize
         Dim _orgColumnsWidthSum As Integer
-        For colIndex As Integer = 1 To ListView1.Columns.Count - 1
-            _orgColumnsWidthSum += ListView1.Columns(colIndex).Width
+        For colIndex As Integer = 1 To FolderListView.Columns.Count - 1
+            _orgColumnsWidthSum += FolderListView.Columns(colIndex).Width
         Next
         ' The first column takes whatever width the others leave. A width of 536 with margins of 3
         ' and other columns summing to 239 gives 291.
-        ListView1.Columns(0).Width = ListView1.Width - ListView1.Margin.Left - ListView1.Margin.Right - _orgColumnsWidthSum
+        FolderListView.Columns(0).Width = FolderListView.Width - FolderListView.Margin.Left - FolderListView.Margin.Right - _orgColumnsWidthSum
     End Sub
 
     Private Sub ParentFolderButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ParentFolderButton.Click
@@ -149,9 +149,9 @@ Public Class BxOpenFtpFileDialog
         UpdateDirectory()
     End Sub
 
-    Private Sub ListView1_ItemActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.ItemActivate
-        If ListView1.SelectedItems.Count > 0 Then
-            Dim lvi As ListViewItem = ListView1.SelectedItems(0)
+    Private Sub FolderListView_ItemActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles FolderListView.ItemActivate
+        If FolderListView.SelectedItems.Count > 0 Then
+            Dim lvi As ListViewItem = FolderListView.SelectedItems(0)
             If lvi.ImageIndex = 0 Then
                 Dim folder As BxFtpFolderElement
                 folder = DirectCast(lvi.Tag, BxFtpFolderElement)
@@ -165,7 +165,7 @@ Public Class BxOpenFtpFileDialog
 
     End Sub
 
-    Private Sub ListView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ListView1.KeyDown
+    Private Sub FolderListView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles FolderListView.KeyDown
 
         If e.KeyCode = Keys.Back AndAlso ParentFolderButton.Enabled Then
             ParentFolderButton_Click(Me, EventArgs.Empty)
@@ -176,7 +176,7 @@ Public Class BxOpenFtpFileDialog
 
     Private Sub RemoveSelectedItems()
         ' Each selected entry gets its own confirmation.
-        For Each lvi As ListViewItem In ListView1.SelectedItems
+        For Each lvi As ListViewItem In FolderListView.SelectedItems
             Dim folder As BxFtpFolderElement = DirectCast(lvi.Tag, BxFtpFolderElement)
             If MsgBox("Möchstes du wirklich """ & folder.Name & """ löschen?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 If folder.IsFolder Then
@@ -215,12 +215,12 @@ Public Class BxOpenFtpFileDialog
         Me.Close()
     End Sub
 
-    Private Sub ListView1_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles ListView1.ItemSelectionChanged
+    Private Sub FolderListView_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles FolderListView.ItemSelectionChanged
         CheckOKState()
     End Sub
 
     Private Sub CheckOKState()
-        OKBtn.Enabled = ListView1.SelectedItems.Count > 0
+        OKBtn.Enabled = FolderListView.SelectedItems.Count > 0
     End Sub
 
     Private Sub OKBtn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OKBtn.Click
@@ -228,7 +228,7 @@ Public Class BxOpenFtpFileDialog
         Me.Close()
     End Sub
 
-    Private Sub ListView1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
+    Private Sub FolderListView_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FolderListView.SelectedIndexChanged
 
     End Sub
 End Class
