@@ -28,9 +28,9 @@ Partial Class BxOpenFtpFileDialog
         Me.SizeCol = New System.Windows.Forms.ColumnHeader()
         Me.DateCol = New System.Windows.Forms.ColumnHeader()
         Me.PermissionCol = New System.Windows.Forms.ColumnHeader()
-        Me.Label1 = New System.Windows.Forms.Label()
+        Me.CurrentUriLabel = New System.Windows.Forms.Label()
         Me.ParentFolderButton = New System.Windows.Forms.Button()
-        Me.LinkLabel1 = New System.Windows.Forms.LinkLabel()
+        Me.NewFolderLinkLabel = New System.Windows.Forms.LinkLabel()
         Me.CancelBtn = New System.Windows.Forms.Button()
         Me.OKBtn = New System.Windows.Forms.Button()
         Me.SuspendLayout()
@@ -69,16 +69,16 @@ Partial Class BxOpenFtpFileDialog
         Me.PermissionCol.Text = "Rechte"
         Me.PermissionCol.Width = 77
         '
-        'Label1
+        'CurrentUriLabel
         '
-        Me.Label1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CurrentUriLabel.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label1.AutoEllipsis = True
-        Me.Label1.Location = New System.Drawing.Point(42, 17)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(506, 13)
-        Me.Label1.TabIndex = 1
-        Me.Label1.Text = "..."
+        Me.CurrentUriLabel.AutoEllipsis = True
+        Me.CurrentUriLabel.Location = New System.Drawing.Point(42, 17)
+        Me.CurrentUriLabel.Name = "CurrentUriLabel"
+        Me.CurrentUriLabel.Size = New System.Drawing.Size(506, 13)
+        Me.CurrentUriLabel.TabIndex = 1
+        Me.CurrentUriLabel.Text = "..."
         '
         'ParentFolderButton
         '
@@ -90,17 +90,17 @@ Partial Class BxOpenFtpFileDialog
         Me.ParentFolderButton.Text = "<"
         Me.ParentFolderButton.UseVisualStyleBackColor = True
         '
-        'LinkLabel1
+        'NewFolderLinkLabel
         '
-        Me.LinkLabel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.LinkLabel1.AutoSize = True
-        Me.LinkLabel1.LinkColor = System.Drawing.Color.DodgerBlue
-        Me.LinkLabel1.Location = New System.Drawing.Point(12, 308)
-        Me.LinkLabel1.Name = "LinkLabel1"
-        Me.LinkLabel1.Size = New System.Drawing.Size(71, 13)
-        Me.LinkLabel1.TabIndex = 3
-        Me.LinkLabel1.TabStop = True
-        Me.LinkLabel1.Text = "Neuer Ordner"
+        Me.NewFolderLinkLabel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.NewFolderLinkLabel.AutoSize = True
+        Me.NewFolderLinkLabel.LinkColor = System.Drawing.Color.DodgerBlue
+        Me.NewFolderLinkLabel.Location = New System.Drawing.Point(12, 308)
+        Me.NewFolderLinkLabel.Name = "NewFolderLinkLabel"
+        Me.NewFolderLinkLabel.Size = New System.Drawing.Size(71, 13)
+        Me.NewFolderLinkLabel.TabIndex = 3
+        Me.NewFolderLinkLabel.TabStop = True
+        Me.NewFolderLinkLabel.Text = "Neuer Ordner"
         '
         'CancelBtn
         '
@@ -133,9 +133,9 @@ Partial Class BxOpenFtpFileDialog
         Me.ClientSize = New System.Drawing.Size(560, 373)
         Me.Controls.Add(Me.OKBtn)
         Me.Controls.Add(Me.CancelBtn)
-        Me.Controls.Add(Me.LinkLabel1)
+        Me.Controls.Add(Me.NewFolderLinkLabel)
         Me.Controls.Add(Me.ParentFolderButton)
-        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.CurrentUriLabel)
         Me.Controls.Add(Me.FolderListView)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "BxOpenFtpFileDialog"
@@ -149,9 +149,9 @@ Partial Class BxOpenFtpFileDialog
     Friend WithEvents DateCol As System.Windows.Forms.ColumnHeader
     Friend WithEvents PermissionCol As System.Windows.Forms.ColumnHeader
     Friend WithEvents SizeCol As System.Windows.Forms.ColumnHeader
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents CurrentUriLabel As System.Windows.Forms.Label
     Friend WithEvents ParentFolderButton As System.Windows.Forms.Button
-    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents NewFolderLinkLabel As System.Windows.Forms.LinkLabel
     Friend WithEvents CancelBtn As System.Windows.Forms.Button
     Friend WithEvents OKBtn As System.Windows.Forms.Button
 End Class

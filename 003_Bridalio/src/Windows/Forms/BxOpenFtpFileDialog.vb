@@ -121,7 +121,7 @@ Public Class BxOpenFtpFileDialog
             ' Clearing the items drops the selection, so the OK state is recomputed after every
             ' refresh.
             CheckOKState()
-            Label1.Text = InitialFtpUri
+            CurrentUriLabel.Text = InitialFtpUri
             Dim u As New Uri(InitialFtpUri)
             ' At the server root AbsolutePath is "/", so going up is disabled. This also keeps
             ' Backspace from cutting into the host name.
@@ -197,7 +197,7 @@ Public Class BxOpenFtpFileDialog
         UpdateDirectory()
     End Sub
 
-    Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+    Private Sub NewFolderLinkLabel_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles NewFolderLinkLabel.LinkClicked
         Dim s As String = InputBox("Gib bitte den Namen für den neuen Ordner ein.", "Neuer Ordner")
         If Not String.IsNullOrEmpty(s) Then
             ' The name is appended after the current URI, with a "/" added when it is missing, so
