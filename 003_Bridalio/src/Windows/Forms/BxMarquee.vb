@@ -16,13 +16,13 @@ Namespace Windows.Forms
 
     Public Property ProgressText() As String
         Get
-            Return Label1.Text
+            Return ProgressTextLabel.Text
         End Get
         Set(ByVal value As String)
-            Label1.Text = value
+            ProgressTextLabel.Text = value
             ' Setting the text always resets the label to black text on a transparent background.
-            Label1.BackColor = Color.Transparent
-            Label1.ForeColor = Color.Black
+            ProgressTextLabel.BackColor = Color.Transparent
+            ProgressTextLabel.ForeColor = Color.Black
         End Set
     End Property
 
