@@ -23,27 +23,27 @@ Partial Class BxHeadline
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.BxLabel1 = New Bridalio.Windows.Forms.BxLabel()
+        Me.HeadlineLabel = New Bridalio.Windows.Forms.BxLabel()
         Me.SuspendLayout()
         '
-        'BxLabel1
+        'HeadlineLabel
         '
-        Me.BxLabel1.AutoSize = True
-        Me.BxLabel1.Font = New System.Drawing.Font("Calibri", 12.0!)
-        Me.BxLabel1.ForeColor = System.Drawing.Color.DimGray
-        Me.BxLabel1.Location = New System.Drawing.Point(29, 5)
-        Me.BxLabel1.Name = "BxLabel1"
-        Me.BxLabel1.Size = New System.Drawing.Size(85, 19)
-        Me.BxLabel1.SkipEvents = False
-        Me.BxLabel1.TabIndex = 0
-        Me.BxLabel1.Text = "Überschrift:"
+        Me.HeadlineLabel.AutoSize = True
+        Me.HeadlineLabel.Font = New System.Drawing.Font("Calibri", 12.0!)
+        Me.HeadlineLabel.ForeColor = System.Drawing.Color.DimGray
+        Me.HeadlineLabel.Location = New System.Drawing.Point(29, 5)
+        Me.HeadlineLabel.Name = "HeadlineLabel"
+        Me.HeadlineLabel.Size = New System.Drawing.Size(85, 19)
+        Me.HeadlineLabel.SkipEvents = False
+        Me.HeadlineLabel.TabIndex = 0
+        Me.HeadlineLabel.Text = "Überschrift:"
         '
         'BxHeadline
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
-        Me.Controls.Add(Me.BxLabel1)
+        Me.Controls.Add(Me.HeadlineLabel)
         Me.MaximumSize = New System.Drawing.Size(2000, 28)
         Me.MinimumSize = New System.Drawing.Size(100, 28)
         Me.Name = "BxHeadline"
@@ -52,7 +52,7 @@ Partial Class BxHeadline
         Me.PerformLayout()
 
     End Sub
-    Private WithEvents BxLabel1 As BxLabel
+    Private WithEvents HeadlineLabel As BxLabel
 
 End Class
 End Namespace

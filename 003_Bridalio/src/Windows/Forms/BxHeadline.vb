@@ -36,10 +36,10 @@ Public Class BxHeadline
     <Category("Überschrift"), Description("Text der Überschrift, wenn keine Lokalisierung verwendet wird.")>
     Public Property Headline() As String
         Get
-            Return BxLabel1.Text
+            Return HeadlineLabel.Text
         End Get
         Set(ByVal value As String)
-            BxLabel1.Text = value
+            HeadlineLabel.Text = value
         End Set
     End Property
 
@@ -49,10 +49,10 @@ Public Class BxHeadline
     <Category("Überschrift"), Description("Wählt einen lokalisierten String für die Überschrift")> <Editor(GetType(DesignerStringEditor), GetType(UITypeEditor))> <DisplayName("String ID")> <DefaultValue(-1)>
     Public Property LocalizationID() As Integer
         Get
-            Return BxLabel1.TextStringID
+            Return HeadlineLabel.TextStringID
         End Get
         Set(ByVal Value As Integer)
-            BxLabel1.TextStringID = Value
+            HeadlineLabel.TextStringID = Value
         End Set
     End Property
 
