@@ -1,10 +1,10 @@
 Namespace Windows.Forms
     Partial Class BxNumberBox
 
-        Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+        Friend WithEvents ValueToolTip As System.Windows.Forms.ToolTip
         Private components As System.ComponentModel.IContainer
         Friend WithEvents ToolTip2 As System.Windows.Forms.ToolTip
-        Friend WithEvents Timer1 As System.Windows.Forms.Timer
+        Friend WithEvents ErrorTooltipTimer As System.Windows.Forms.Timer
         Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
         Friend WithEvents CutBtn As BxToolStripMenuItem
         Friend WithEvents CopyBtn As BxToolStripMenuItem
@@ -13,9 +13,9 @@ Namespace Windows.Forms
 
         Private Sub InitializeComponent()
             Me.components = New System.ComponentModel.Container()
-            Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+            Me.ValueToolTip = New System.Windows.Forms.ToolTip(Me.components)
             Me.ToolTip2 = New System.Windows.Forms.ToolTip(Me.components)
-            Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+            Me.ErrorTooltipTimer = New System.Windows.Forms.Timer(Me.components)
             Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
             Me.CutBtn = New Bridalio.Windows.Forms.BxToolStripMenuItem()
             Me.CopyBtn = New Bridalio.Windows.Forms.BxToolStripMenuItem()
@@ -24,17 +24,17 @@ Namespace Windows.Forms
             Me.ContextMenuStrip1.SuspendLayout()
             Me.SuspendLayout()
             '
-            'ToolTip1
+            'ValueToolTip
             '
-            Me.ToolTip1.ShowAlways = True
+            Me.ValueToolTip.ShowAlways = True
             '
             'ToolTip2
             '
             Me.ToolTip2.IsBalloon = True
             '
-            'Timer1
+            'ErrorTooltipTimer
             '
-            Me.Timer1.Interval = 2000
+            Me.ErrorTooltipTimer.Interval = 2000
             '
             'ContextMenuStrip1
             '

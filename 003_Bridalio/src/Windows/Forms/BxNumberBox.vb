@@ -1606,7 +1606,7 @@ Namespace Windows.Forms
 
             Dim aToolTip As String = String.Format("{5}: {1}{0}{6}: {2}{0}{7}: {3}{0}{8}: {4}", vbCrLf, aBinary, aOctal, aDecimal, aHex, Strings.Numbers.Base.BinaryNumber, Strings.Numbers.Base.OctalNumber, Strings.Numbers.Base.DecimalNumber,
                                                Strings.Numbers.Base.HexadecimalNumber)
-            ToolTip1.SetToolTip(Me, aToolTip)
+            ValueToolTip.SetToolTip(Me, aToolTip)
         End Sub
 
         <CLSCompliant(False)>
@@ -1747,9 +1747,9 @@ Namespace Windows.Forms
             RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
 
-        Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+        Private Sub ErrorTooltipTimer_Tick(sender As Object, e As EventArgs) Handles ErrorTooltipTimer.Tick
             AllowErrorTooltip = True
-            Timer1.Stop()
+            ErrorTooltipTimer.Stop()
         End Sub
 
         Private Sub CutBtn_Click(sender As Object, e As EventArgs) Handles CutBtn.Click
