@@ -5,7 +5,7 @@ Namespace Windows.Forms
         Private components As System.ComponentModel.IContainer
         Friend WithEvents ToolTip2 As System.Windows.Forms.ToolTip
         Friend WithEvents ErrorTooltipTimer As System.Windows.Forms.Timer
-        Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+        Friend WithEvents EditContextMenuStrip As System.Windows.Forms.ContextMenuStrip
         Friend WithEvents CutBtn As BxToolStripMenuItem
         Friend WithEvents CopyBtn As BxToolStripMenuItem
         Friend WithEvents PasteBtn As BxToolStripMenuItem
@@ -16,12 +16,12 @@ Namespace Windows.Forms
             Me.ValueToolTip = New System.Windows.Forms.ToolTip(Me.components)
             Me.ToolTip2 = New System.Windows.Forms.ToolTip(Me.components)
             Me.ErrorTooltipTimer = New System.Windows.Forms.Timer(Me.components)
-            Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
+            Me.EditContextMenuStrip = New System.Windows.Forms.ContextMenuStrip(Me.components)
             Me.CutBtn = New Bridalio.Windows.Forms.BxToolStripMenuItem()
             Me.CopyBtn = New Bridalio.Windows.Forms.BxToolStripMenuItem()
             Me.PasteBtn = New Bridalio.Windows.Forms.BxToolStripMenuItem()
             Me.DeleteBtn = New Bridalio.Windows.Forms.BxToolStripMenuItem()
-            Me.ContextMenuStrip1.SuspendLayout()
+            Me.EditContextMenuStrip.SuspendLayout()
             Me.SuspendLayout()
             '
             'ValueToolTip
@@ -36,11 +36,11 @@ Namespace Windows.Forms
             '
             Me.ErrorTooltipTimer.Interval = 2000
             '
-            'ContextMenuStrip1
+            'EditContextMenuStrip
             '
-            Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CutBtn, Me.CopyBtn, Me.PasteBtn, Me.DeleteBtn})
-            Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
-            Me.ContextMenuStrip1.Size = New System.Drawing.Size(192, 92)
+            Me.EditContextMenuStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CutBtn, Me.CopyBtn, Me.PasteBtn, Me.DeleteBtn})
+            Me.EditContextMenuStrip.Name = "EditContextMenuStrip"
+            Me.EditContextMenuStrip.Size = New System.Drawing.Size(192, 92)
             '
             'CutBtn
             '
@@ -80,10 +80,10 @@ Namespace Windows.Forms
             '
             'BxNumberBox
             '
-            Me.ContextMenuStrip = Me.ContextMenuStrip1
+            Me.ContextMenuStrip = Me.EditContextMenuStrip
             Me.Name = "BxNumberBox"
             Me.Size = New System.Drawing.Size(200, 20)
-            Me.ContextMenuStrip1.ResumeLayout(False)
+            Me.EditContextMenuStrip.ResumeLayout(False)
             Me.ResumeLayout(False)
 
         End Sub

@@ -579,7 +579,7 @@ Namespace Windows.Forms
             ' Renderer festlegen
             Dim aTS As New BxToolStripRenderer
             aTS.Theme = BxSoftware.ProgExpress
-            ContextMenuStrip1.Renderer = aTS
+            EditContextMenuStrip.Renderer = aTS
 
         End Sub
 
@@ -1768,7 +1768,7 @@ Namespace Windows.Forms
             Delete()
         End Sub
 
-        Private Sub ContextMenuStrip1_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
+        Private Sub EditContextMenuStrip_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles EditContextMenuStrip.Opening
             ' Paste is enabled for any clipboard text; the characters are checked only when
             ' pasting.
             CutBtn.Enabled = Not SelectionLength = 0
