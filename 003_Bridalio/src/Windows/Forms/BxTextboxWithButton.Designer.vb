@@ -28,7 +28,7 @@ Namespace Windows.Forms
             Me.ExtraBtn = New Bridalio.Windows.Forms.BxGdiButton
             Me.MainTextbox = New Bridalio.Windows.Forms.BxTextbox
             Me.BorderPanel = New Bridalio.Windows.Forms.BxTextboxWithButton.PanelWithBorder
-            Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+            Me.ButtonToolTip = New System.Windows.Forms.ToolTip(Me.components)
             Me.BorderPanel.SuspendLayout()
             Me.SuspendLayout()
             '
@@ -90,7 +90,7 @@ Namespace Windows.Forms
         Private WithEvents BorderPanel As PanelWithBorder
         Private WithEvents ExtraBtn As BxGdiButton
         Public WithEvents MainTextbox As BxTextbox
-        Private WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+        Private WithEvents ButtonToolTip As System.Windows.Forms.ToolTip
 
     End Class
 

@@ -65,12 +65,12 @@ Namespace Windows.Forms
         <DefaultValue("")> _
         Public Property ButtonTooltipText() As String
             Get
-                ' The tooltip text is held by ToolTip1 against ExtraBtn, not stored on this
+                ' The tooltip text is held by ButtonToolTip against ExtraBtn, not stored on this
                 ' control.
-                Return Me.ToolTip1.GetToolTip(Me.ExtraBtn)
+                Return Me.ButtonToolTip.GetToolTip(Me.ExtraBtn)
             End Get
             Set(ByVal value As String)
-                Me.ToolTip1.SetToolTip(Me.ExtraBtn, value)
+                Me.ButtonToolTip.SetToolTip(Me.ExtraBtn, value)
             End Set
         End Property
 
