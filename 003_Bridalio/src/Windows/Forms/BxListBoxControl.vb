@@ -32,7 +32,7 @@ Public Class BxListBoxControl(Of T)
 
         ' Add any initialization after the InitializeComponent() call.
 
-        ListBox1.DrawMode = DrawMode.OwnerDrawVariable
+        ItemListBox.DrawMode = DrawMode.OwnerDrawVariable
 
         myStringFormat = DirectCast(System.Drawing.StringFormat.GenericDefault.Clone, StringFormat)
 
@@ -49,10 +49,10 @@ Public Class BxListBoxControl(Of T)
     ''' </summary>
     Public ReadOnly Property SelectedItem() As T
         Get
-            If ListBox1.SelectedItem Is Nothing Then
+            If ItemListBox.SelectedItem Is Nothing Then
                 Return Nothing
             Else
-                Return CType(ListBox1.SelectedItem, T)
+                Return CType(ItemListBox.SelectedItem, T)
 
             End If
         End Get
@@ -61,7 +61,7 @@ Public Class BxListBoxControl(Of T)
     Public ReadOnly Property SelectedItems() As ObjectModel.ReadOnlyCollection(Of T)
         Get
             Dim myTempList As New List(Of T)
-            For Each numValue As Object In ListBox1.SelectedItems
+            For Each numValue As Object In ItemListBox.SelectedItems
                 myTempList.Add(CType(numValue, T))
             Next
             Return New ObjectModel.ReadOnlyCollection(Of T)(myTempList)
@@ -70,12 +70,12 @@ Public Class BxListBoxControl(Of T)
 
 
     Public Sub Add(ByVal aItem As T)
-        ListBox1.Items.Add(aItem)
+        ItemListBox.Items.Add(aItem)
         RaiseEvent CollectionChanged(Me, EventArgs.Empty)
     End Sub
 
     Public Sub Clear()
-        ListBox1.Items.Clear()
+        ItemListBox.Items.Clear()
         RaiseEvent CollectionChanged(Me, EventArgs.Empty)
     End Sub
 
@@ -83,11 +83,11 @@ Public Class BxListBoxControl(Of T)
     ''' Changes the items without raising CollectionChanged.
     ''' </summary>
     Public Sub ClearSilent()
-        ListBox1.Items.Clear()
+        ItemListBox.Items.Clear()
     End Sub
 
     Public Sub AddSilent(ByVal aItem As T)
-        ListBox1.Items.Add(aItem)
+        ItemListBox.Items.Add(aItem)
     End Sub
 
     ''' <summary>
@@ -96,7 +96,7 @@ Public Class BxListBoxControl(Of T)
     ''' </summary>
     Public ReadOnly Property Items() As IList
         Get
-            Return ListBox1.Items
+            Return ItemListBox.Items
         End Get
 
     End Property
@@ -119,7 +119,7 @@ Public Class BxListBoxControl(Of T)
         End Using
     End Sub
 
-    Private Sub ListBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
+    Private Sub ItemListBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ItemListBox.SelectedIndexChanged
         RaiseEvent SelectedItemsChanged(Me, EventArgs.Empty)
     End Sub
 
@@ -127,18 +127,18 @@ Public Class BxListBoxControl(Of T)
         ' Walks the selected indices from last to first so that each removal does not shift the
         ' indices still to be removed. CollectionChanged fires once per item, so deleting three
         ' items raises it three times.
-        For I As Integer = ListBox1.SelectedIndices.Count - 1 To 0 Step -1
-            ListBox1.Items.RemoveAt(ListBox1.SelectedIndices(I))
+        For I As Integer = ItemListBox.SelectedIndices.Count - 1 To 0 Step -1
+            ItemListBox.Items.RemoveAt(ItemListBox.SelectedIndices(I))
             RaiseEvent CollectionChanged(Me, EventArgs.Empty)
         Next
 
 
     End Sub
 
-    Private Sub ListBox1_MeasureItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MeasureItemEventArgs) Handles ListBox1.MeasureItem
+    Private Sub ItemListBox_MeasureItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MeasureItemEventArgs) Handles ItemListBox.MeasureItem
         e.ItemHeight = 22
     End Sub
-    Private Sub ListBox1_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ListBox1.DrawItem
+    Private Sub ItemListBox_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ItemListBox.DrawItem
         e.DrawBackground()
         e.DrawFocusRectangle()
 
@@ -146,7 +146,7 @@ Public Class BxListBoxControl(Of T)
         ' are painted.
         If e.Index >= 0 Then
             Using sb As New SolidBrush(e.ForeColor)
-                e.Graphics.DrawString(ListBox1.Items(e.Index).ToString, e.Font, sb, e.Bounds, myStringFormat)
+                e.Graphics.DrawString(ItemListBox.Items(e.Index).ToString, e.Font, sb, e.Bounds, myStringFormat)
             End Using
         End If
     End Sub

@@ -24,22 +24,22 @@ Partial Class BxListBoxControl(Of T)
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
+        Me.ButtonToolStrip = New System.Windows.Forms.ToolStrip
         Me.AddButton = New BxToolStripButton
         Me.DeleteButton = New BxToolStripButton
-        Me.ListBox1 = New System.Windows.Forms.ListBox
-        Me.ToolStrip1.SuspendLayout()
+        Me.ItemListBox = New System.Windows.Forms.ListBox
+        Me.ButtonToolStrip.SuspendLayout()
         Me.SuspendLayout()
         '
-        'ToolStrip1
+        'ButtonToolStrip
         '
-        Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddButton, Me.DeleteButton})
-        Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
-        Me.ToolStrip1.Name = "ToolStrip1"
-        Me.ToolStrip1.Size = New System.Drawing.Size(365, 25)
-        Me.ToolStrip1.TabIndex = 0
-        Me.ToolStrip1.Text = "ToolStrip1"
+        Me.ButtonToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.ButtonToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddButton, Me.DeleteButton})
+        Me.ButtonToolStrip.Location = New System.Drawing.Point(0, 0)
+        Me.ButtonToolStrip.Name = "ButtonToolStrip"
+        Me.ButtonToolStrip.Size = New System.Drawing.Size(365, 25)
+        Me.ButtonToolStrip.TabIndex = 0
+        Me.ButtonToolStrip.Text = "ToolStrip1"
         '
         'AddButton
         '
@@ -59,35 +59,35 @@ Partial Class BxListBoxControl(Of T)
         Me.DeleteButton.Size = New System.Drawing.Size(23, 22)
         Me.DeleteButton.Text = "DeleteButton"
         '
-        'ListBox1
+        'ItemListBox
         '
-        Me.ListBox1.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.ListBox1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.ListBox1.FormattingEnabled = True
-        Me.ListBox1.IntegralHeight = False
-        Me.ListBox1.Location = New System.Drawing.Point(0, 25)
-        Me.ListBox1.Name = "ListBox1"
-        Me.ListBox1.Size = New System.Drawing.Size(365, 283)
-        Me.ListBox1.TabIndex = 1
+        Me.ItemListBox.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.ItemListBox.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ItemListBox.FormattingEnabled = True
+        Me.ItemListBox.IntegralHeight = False
+        Me.ItemListBox.Location = New System.Drawing.Point(0, 25)
+        Me.ItemListBox.Name = "ItemListBox"
+        Me.ItemListBox.Size = New System.Drawing.Size(365, 283)
+        Me.ItemListBox.TabIndex = 1
         '
         'BxListBoxControl
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.Controls.Add(Me.ListBox1)
-        Me.Controls.Add(Me.ToolStrip1)
+        Me.Controls.Add(Me.ItemListBox)
+        Me.Controls.Add(Me.ButtonToolStrip)
         Me.Name = "BxListBoxControl"
         Me.Size = New System.Drawing.Size(365, 308)
-        Me.ToolStrip1.ResumeLayout(False)
-        Me.ToolStrip1.PerformLayout()
+        Me.ButtonToolStrip.ResumeLayout(False)
+        Me.ButtonToolStrip.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ButtonToolStrip As System.Windows.Forms.ToolStrip
     Friend WithEvents AddButton As Bridalio.Windows.Forms.BxToolStripButton
     Friend WithEvents DeleteButton As Bridalio.Windows.Forms.BxToolStripButton
-    Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
+    Friend WithEvents ItemListBox As System.Windows.Forms.ListBox
 
 End Class
 End Namespace
