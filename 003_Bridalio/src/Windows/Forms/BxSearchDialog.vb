@@ -105,7 +105,7 @@ Public Class BxSearchDialog
     ''' ExecuteButtons moves whenever a panel above it changes height or visibility, so the window
     ''' height follows.
     ''' </summary>
-    Private Sub BxSearchDialogButtons1_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExecuteButtons.LocationChanged
+    Private Sub ExecuteButtons_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExecuteButtons.LocationChanged
         SizeDependingOptionChanged()
     End Sub
 
