@@ -28,8 +28,8 @@ Partial Class BxSearchDialog
         Me.ButtonQuickfind = New SOLNOZO.SandBar.ButtonItem
         Me.ButtonQuickReplace = New SOLNOZO.SandBar.ButtonItem
         Me.ExecuteButtons = New Bridalio.Windows.Forms.BxSearchDialogButtons
-        Me.BxSearchDialogOptions1 = New Bridalio.Windows.Forms.BxSearchDialogOptions
-        Me.BxSearchDialogLocation1 = New Bridalio.Windows.Forms.BxSearchDialogLocation
+        Me.OptionsControl = New Bridalio.Windows.Forms.BxSearchDialogOptions
+        Me.LocationControl = New Bridalio.Windows.Forms.BxSearchDialogLocation
         Me.ReplaceTextBox = New Bridalio.Windows.Forms.BxSearchDialogTextbox
         Me.SearchTextbox = New Bridalio.Windows.Forms.BxSearchDialogTextbox
         Me.SuspendLayout()
@@ -66,28 +66,28 @@ Partial Class BxSearchDialog
         Me.ExecuteButtons.Size = New System.Drawing.Size(234, 36)
         Me.ExecuteButtons.TabIndex = 6
         '
-        'BxSearchDialogOptions1
+        'OptionsControl
         '
-        Me.BxSearchDialogOptions1.CaseSensitive = False
-        Me.BxSearchDialogOptions1.Dock = System.Windows.Forms.DockStyle.Top
-        Me.BxSearchDialogOptions1.Location = New System.Drawing.Point(0, 159)
-        Me.BxSearchDialogOptions1.MatchWholeWord = False
-        Me.BxSearchDialogOptions1.MinimumSize = New System.Drawing.Size(100, 171)
-        Me.BxSearchDialogOptions1.Name = "BxSearchDialogOptions1"
-        Me.BxSearchDialogOptions1.SearchHiddenText = False
-        Me.BxSearchDialogOptions1.SearchUp = False
-        Me.BxSearchDialogOptions1.Size = New System.Drawing.Size(234, 171)
-        Me.BxSearchDialogOptions1.TabIndex = 1
+        Me.OptionsControl.CaseSensitive = False
+        Me.OptionsControl.Dock = System.Windows.Forms.DockStyle.Top
+        Me.OptionsControl.Location = New System.Drawing.Point(0, 159)
+        Me.OptionsControl.MatchWholeWord = False
+        Me.OptionsControl.MinimumSize = New System.Drawing.Size(100, 171)
+        Me.OptionsControl.Name = "OptionsControl"
+        Me.OptionsControl.SearchHiddenText = False
+        Me.OptionsControl.SearchUp = False
+        Me.OptionsControl.Size = New System.Drawing.Size(234, 171)
+        Me.OptionsControl.TabIndex = 1
         '
-        'BxSearchDialogLocation1
+        'LocationControl
         '
-        Me.BxSearchDialogLocation1.Dock = System.Windows.Forms.DockStyle.Top
-        Me.BxSearchDialogLocation1.Location = New System.Drawing.Point(0, 112)
-        Me.BxSearchDialogLocation1.MinimumSize = New System.Drawing.Size(200, 47)
-        Me.BxSearchDialogLocation1.Name = "BxSearchDialogLocation1"
-        Me.BxSearchDialogLocation1.Padding = New System.Windows.Forms.Padding(5)
-        Me.BxSearchDialogLocation1.Size = New System.Drawing.Size(234, 47)
-        Me.BxSearchDialogLocation1.TabIndex = 2
+        Me.LocationControl.Dock = System.Windows.Forms.DockStyle.Top
+        Me.LocationControl.Location = New System.Drawing.Point(0, 112)
+        Me.LocationControl.MinimumSize = New System.Drawing.Size(200, 47)
+        Me.LocationControl.Name = "LocationControl"
+        Me.LocationControl.Padding = New System.Windows.Forms.Padding(5)
+        Me.LocationControl.Size = New System.Drawing.Size(234, 47)
+        Me.LocationControl.TabIndex = 2
         '
         'ReplaceTextBox
         '
@@ -118,8 +118,8 @@ Partial Class BxSearchDialog
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(234, 369)
         Me.Controls.Add(Me.ExecuteButtons)
-        Me.Controls.Add(Me.BxSearchDialogOptions1)
-        Me.Controls.Add(Me.BxSearchDialogLocation1)
+        Me.Controls.Add(Me.OptionsControl)
+        Me.Controls.Add(Me.LocationControl)
         Me.Controls.Add(Me.ReplaceTextBox)
         Me.Controls.Add(Me.SearchTextbox)
         Me.Controls.Add(Me.ToolBar1)
@@ -138,8 +138,8 @@ Partial Class BxSearchDialog
     Friend WithEvents ToolBar1 As SOLNOZO.SandBar.ToolBar
     Friend WithEvents ButtonQuickfind As SOLNOZO.SandBar.ButtonItem
     Friend WithEvents ButtonQuickReplace As SOLNOZO.SandBar.ButtonItem
-    Private WithEvents BxSearchDialogOptions1 As Bridalio.Windows.Forms.BxSearchDialogOptions
-    Private WithEvents BxSearchDialogLocation1 As Bridalio.Windows.Forms.BxSearchDialogLocation
+    Private WithEvents OptionsControl As Bridalio.Windows.Forms.BxSearchDialogOptions
+    Private WithEvents LocationControl As Bridalio.Windows.Forms.BxSearchDialogLocation
     Private WithEvents ReplaceTextBox As BxSearchDialogTextbox
     Private WithEvents SearchTextbox As BxSearchDialogTextbox
     Private WithEvents ExecuteButtons As BxSearchDialogButtons

@@ -17,7 +17,7 @@ Public Class BxSearchDialog
     'props
     Public ReadOnly Property SearchLocation() As BxSearchDialogLocation
         <DebuggerStepThrough()> Get
-            Return BxSearchDialogLocation1
+            Return LocationControl
         End Get
     End Property
     Public Property HideOnClose() As Boolean = False
@@ -35,7 +35,7 @@ Public Class BxSearchDialog
         End Set
     End Property
 
-    Private Sub BxSearchDialogOptions1_ExpandedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BxSearchDialogOptions1.ExpandedChanged
+    Private Sub OptionsControl_ExpandedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionsControl.ExpandedChanged
         SizeDependingOptionChanged()
     End Sub
 
@@ -45,12 +45,12 @@ Public Class BxSearchDialog
         Get
             ' A new snapshot is built on each read. ChangeSelection is true only in replace mode.
             Return New BxFindReplaceOptions() With { _
-             .FindReplaceMethod = BxSearchDialogOptions1.Algorithm, _
-             .MatchWholeWord = BxSearchDialogOptions1.MatchWholeWord, _
-             .SearchCaseSensitive = BxSearchDialogOptions1.CaseSensitive, _
-             .SearchHiddenText = BxSearchDialogOptions1.SearchHiddenText, _
-             .SearchLocation = BxSearchDialogLocation1.SelectedValue, _
-             .SearchUp = BxSearchDialogOptions1.SearchUp, _
+             .FindReplaceMethod = OptionsControl.Algorithm, _
+             .MatchWholeWord = OptionsControl.MatchWholeWord, _
+             .SearchCaseSensitive = OptionsControl.CaseSensitive, _
+             .SearchHiddenText = OptionsControl.SearchHiddenText, _
+             .SearchLocation = LocationControl.SelectedValue, _
+             .SearchUp = OptionsControl.SearchUp, _
              .SearchPattern = SearchTextbox.Text, _
              .ReplacePattern = ReplaceTextBox.Text, _
              .ChangeSelection = _ReplaceMode}
@@ -110,9 +110,9 @@ Public Class BxSearchDialog
     End Sub
 
 
-    Private Sub BxSearchDialogOptions1_SearchkindChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BxSearchDialogOptions1.SearchkindChanged
-        SearchTextbox.Mode = BxSearchDialogOptions1.Algorithm
-        ReplaceTextBox.Mode = BxSearchDialogOptions1.Algorithm
+    Private Sub OptionsControl_SearchkindChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionsControl.SearchkindChanged
+        SearchTextbox.Mode = OptionsControl.Algorithm
+        ReplaceTextBox.Mode = OptionsControl.Algorithm
     End Sub
 
     Private Sub BxSearchDialog_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
