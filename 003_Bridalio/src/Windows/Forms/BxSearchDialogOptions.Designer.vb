@@ -24,13 +24,13 @@ Partial Class BxSearchDialogOptions
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.BtnExpander = New System.Windows.Forms.Button
-        Me.ComboBox1 = New System.Windows.Forms.ComboBox
+        Me.ComboAlgorithm = New System.Windows.Forms.ComboBox
         Me.BxCheckCase = New Bridalio.Windows.Forms.BxCheckBox
         Me.BxCheckWholeWord = New Bridalio.Windows.Forms.BxCheckBox
         Me.BxCheckUse = New Bridalio.Windows.Forms.BxCheckBox
         Me.BxCheckSearchHidden = New Bridalio.Windows.Forms.BxCheckBox
         Me.BxCheckSearchUp = New Bridalio.Windows.Forms.BxCheckBox
-        Me.BxLabel1 = New Bridalio.Windows.Forms.BxLabel
+        Me.BxLabelTitle = New Bridalio.Windows.Forms.BxLabel
         Me.SuspendLayout()
         '
         'BtnExpander
@@ -43,17 +43,17 @@ Partial Class BxSearchDialogOptions
         Me.BtnExpander.UseMnemonic = False
         Me.BtnExpander.UseVisualStyleBackColor = True
         '
-        'ComboBox1
+        'ComboAlgorithm
         '
-        Me.ComboBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.ComboAlgorithm.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox1.Enabled = False
-        Me.ComboBox1.FormattingEnabled = True
-        Me.ComboBox1.Location = New System.Drawing.Point(29, 138)
-        Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(294, 21)
-        Me.ComboBox1.TabIndex = 12
+        Me.ComboAlgorithm.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboAlgorithm.Enabled = False
+        Me.ComboAlgorithm.FormattingEnabled = True
+        Me.ComboAlgorithm.Location = New System.Drawing.Point(29, 138)
+        Me.ComboAlgorithm.Name = "ComboAlgorithm"
+        Me.ComboAlgorithm.Size = New System.Drawing.Size(294, 21)
+        Me.ComboAlgorithm.TabIndex = 12
         '
         'BxCheckCase
         '
@@ -120,15 +120,15 @@ Partial Class BxSearchDialogOptions
         Me.BxCheckSearchUp.TextStringID = 182
         Me.BxCheckSearchUp.UseVisualStyleBackColor = True
         '
-        'BxLabel1
+        'BxLabelTitle
         '
-        Me.BxLabel1.AutoSize = True
-        Me.BxLabel1.Location = New System.Drawing.Point(28, 2)
-        Me.BxLabel1.Name = "BxLabel1"
-        Me.BxLabel1.Size = New System.Drawing.Size(80, 13)
-        Me.BxLabel1.TabIndex = 0
-        Me.BxLabel1.Text = "Search Options"
-        Me.BxLabel1.TextStringID = 987
+        Me.BxLabelTitle.AutoSize = True
+        Me.BxLabelTitle.Location = New System.Drawing.Point(28, 2)
+        Me.BxLabelTitle.Name = "BxLabelTitle"
+        Me.BxLabelTitle.Size = New System.Drawing.Size(80, 13)
+        Me.BxLabelTitle.TabIndex = 0
+        Me.BxLabelTitle.Text = "Search Options"
+        Me.BxLabelTitle.TextStringID = 987
         '
         'BxSearchDialogOptions
         '
@@ -136,12 +136,12 @@ Partial Class BxSearchDialogOptions
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.Controls.Add(Me.BxCheckCase)
         Me.Controls.Add(Me.BxCheckWholeWord)
-        Me.Controls.Add(Me.ComboBox1)
+        Me.Controls.Add(Me.ComboAlgorithm)
         Me.Controls.Add(Me.BxCheckUse)
         Me.Controls.Add(Me.BxCheckSearchHidden)
         Me.Controls.Add(Me.BxCheckSearchUp)
         Me.Controls.Add(Me.BtnExpander)
-        Me.Controls.Add(Me.BxLabel1)
+        Me.Controls.Add(Me.BxLabelTitle)
         Me.MinimumSize = New System.Drawing.Size(342, 171)
         Me.Name = "BxSearchDialogOptions"
         Me.Size = New System.Drawing.Size(342, 171)
@@ -151,10 +151,10 @@ Partial Class BxSearchDialogOptions
     End Sub
 
     Friend WithEvents BtnExpander As System.Windows.Forms.Button
-    Friend WithEvents BxLabel1 As Bridalio.Windows.Forms.BxLabel
+    Friend WithEvents BxLabelTitle As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents BxCheckCase As Bridalio.Windows.Forms.BxCheckBox
     Friend WithEvents BxCheckWholeWord As Bridalio.Windows.Forms.BxCheckBox
-    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboAlgorithm As System.Windows.Forms.ComboBox
     Friend WithEvents BxCheckUse As Bridalio.Windows.Forms.BxCheckBox
     Friend WithEvents BxCheckSearchHidden As Bridalio.Windows.Forms.BxCheckBox
     Friend WithEvents BxCheckSearchUp As Bridalio.Windows.Forms.BxCheckBox

@@ -24,7 +24,7 @@ Friend Class BxSearchDialogOptions
             Dim alg As SearchAlgorithm = SearchAlgorithm.FullText
             If Me.BxCheckUse.Checked Then
                 ' Any index other than 0, including -1, yields Wildcards.
-                If Me.ComboBox1.SelectedIndex = 0 Then
+                If Me.ComboAlgorithm.SelectedIndex = 0 Then
                     alg = SearchAlgorithm.RegularExpressions
                 Else
                     alg = SearchAlgorithm.Wildcards
@@ -140,7 +140,7 @@ Friend Class BxSearchDialogOptions
     End Sub
 
     Public Sub LanguageChanged(ByVal sender As Object) Implements Bridalio.Localizer.ILanguageObserver.LanguageChanged
-        With Me.ComboBox1
+        With Me.ComboAlgorithm
             .BeginUpdate()
             ' SelectedIndex is -1 while the list is empty, so the first fill selects index 0;
             ' later calls keep the user's choice across a language change.
@@ -156,7 +156,7 @@ Friend Class BxSearchDialogOptions
 
     Private Sub BxCheckUse_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BxCheckUse.CheckStateChanged
         ' The combo box is enabled only while the Use box is checked, matching Algorithm.
-        Me.ComboBox1.Enabled = Me.BxCheckUse.Checked
+        Me.ComboAlgorithm.Enabled = Me.BxCheckUse.Checked
         OnSearchKindChanged()
     End Sub
 
@@ -164,19 +164,19 @@ Friend Class BxSearchDialogOptions
         RaiseEvent SearchkindChanged(Me, EventArgs.Empty)
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ComboBox1.SelectedIndexChanged
+    Private Sub ComboAlgorithm_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ComboAlgorithm.SelectedIndexChanged
         OnSearchKindChanged()
     End Sub
 
-    Private Sub BxLabel1_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles BxLabel1.MouseEnter
-        BxLinkLabel.ReplaceOwnFont(Me.BxLabel1, Me._labelFont, New Font(Me.Font, FontStyle.Underline))
-        Me.BxLabel1.ForeColor = Color.Blue
+    Private Sub BxLabelTitle_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles BxLabelTitle.MouseEnter
+        BxLinkLabel.ReplaceOwnFont(Me.BxLabelTitle, Me._labelFont, New Font(Me.Font, FontStyle.Underline))
+        Me.BxLabelTitle.ForeColor = Color.Blue
     End Sub
-    Private Sub BxLabel1_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles BxLabel1.MouseLeave
-        BxLinkLabel.ReplaceOwnFont(Me.BxLabel1, Me._labelFont, New Font(Me.Font, FontStyle.Regular))
-        Me.BxLabel1.ForeColor = SystemColors.ControlText
+    Private Sub BxLabelTitle_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles BxLabelTitle.MouseLeave
+        BxLinkLabel.ReplaceOwnFont(Me.BxLabelTitle, Me._labelFont, New Font(Me.Font, FontStyle.Regular))
+        Me.BxLabelTitle.ForeColor = SystemColors.ControlText
     End Sub
-    Private Sub BxLabel1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles BxLabel1.MouseDown
+    Private Sub BxLabelTitle_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles BxLabelTitle.MouseDown
         Expanded = Not Expanded
     End Sub
 
