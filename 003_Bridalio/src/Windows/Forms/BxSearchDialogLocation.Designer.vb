@@ -26,38 +26,38 @@ Partial Public Class BxSearchDialogLocation
   'Do not modify it using the code editor.
   <System.Diagnostics.DebuggerStepThrough()> _
 Private Sub InitializeComponent()
-    Me.ComboBox1 = New System.Windows.Forms.ComboBox
-    Me.BxLabel1 = New Bridalio.Windows.Forms.BxLabel
+    Me.ComboLocation = New System.Windows.Forms.ComboBox
+    Me.BxLabelSearchIn = New Bridalio.Windows.Forms.BxLabel
     Me.SuspendLayout()
     '
-    'ComboBox1
+    'ComboLocation
     '
-    Me.ComboBox1.Dock = System.Windows.Forms.DockStyle.Fill
-    Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-    Me.ComboBox1.FormattingEnabled = True
-    Me.ComboBox1.Location = New System.Drawing.Point(5, 18)
-    Me.ComboBox1.Name = "ComboBox1"
-    Me.ComboBox1.Size = New System.Drawing.Size(190, 21)
-    Me.ComboBox1.TabIndex = 0
+    Me.ComboLocation.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.ComboLocation.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+    Me.ComboLocation.FormattingEnabled = True
+    Me.ComboLocation.Location = New System.Drawing.Point(5, 18)
+    Me.ComboLocation.Name = "ComboLocation"
+    Me.ComboLocation.Size = New System.Drawing.Size(190, 21)
+    Me.ComboLocation.TabIndex = 0
     '
-    'BxLabel1
+    'BxLabelSearchIn
     '
-    Me.BxLabel1.AutoSize = True
-    Me.BxLabel1.Dock = System.Windows.Forms.DockStyle.Top
-    Me.BxLabel1.Location = New System.Drawing.Point(5, 5)
-    Me.BxLabel1.Name = "BxLabel1"
-    Me.BxLabel1.Size = New System.Drawing.Size(58, 13)
-    Me.BxLabel1.TabIndex = 1
-    Me.BxLabel1.Text = "Search in: "
-    Me.BxLabel1.TextStringID = 986
-    Me.BxLabel1.TextWithColon = True
+    Me.BxLabelSearchIn.AutoSize = True
+    Me.BxLabelSearchIn.Dock = System.Windows.Forms.DockStyle.Top
+    Me.BxLabelSearchIn.Location = New System.Drawing.Point(5, 5)
+    Me.BxLabelSearchIn.Name = "BxLabelSearchIn"
+    Me.BxLabelSearchIn.Size = New System.Drawing.Size(58, 13)
+    Me.BxLabelSearchIn.TabIndex = 1
+    Me.BxLabelSearchIn.Text = "Search in: "
+    Me.BxLabelSearchIn.TextStringID = 986
+    Me.BxLabelSearchIn.TextWithColon = True
     '
     'BxSearchDialogLocation
     '
     Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
     Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-    Me.Controls.Add(Me.ComboBox1)
-    Me.Controls.Add(Me.BxLabel1)
+    Me.Controls.Add(Me.ComboLocation)
+    Me.Controls.Add(Me.BxLabelSearchIn)
     Me.MinimumSize = New System.Drawing.Size(200, 47)
     Me.Name = "BxSearchDialogLocation"
     Me.Padding = New System.Windows.Forms.Padding(5)
@@ -66,8 +66,8 @@ Private Sub InitializeComponent()
     Me.PerformLayout()
 
   End Sub
-  Private WithEvents ComboBox1 As System.Windows.Forms.ComboBox
-  Private WithEvents BxLabel1 As Bridalio.Windows.Forms.BxLabel
+  Private WithEvents ComboLocation As System.Windows.Forms.ComboBox
+  Private WithEvents BxLabelSearchIn As Bridalio.Windows.Forms.BxLabel
 
 End Class
 End Namespace

@@ -52,21 +52,21 @@ Public Class BxSearchDialogLocation
 
   Default Public ReadOnly Property Items(ByVal index As Integer) As [Shared].SearchLocations
     Get
-      If index < 0 OrElse index >= Me.ComboBox1.Items.Count Then Throw New System.ArgumentOutOfRangeException("index")
-      Return DirectCast(Me.ComboBox1.Items(index), BxSearchDialogLocationItem).value
+      If index < 0 OrElse index >= Me.ComboLocation.Items.Count Then Throw New System.ArgumentOutOfRangeException("index")
+      Return DirectCast(Me.ComboLocation.Items(index), BxSearchDialogLocationItem).value
     End Get
   End Property
   Public ReadOnly Property Count() As Integer
     Get
-      Return Me.ComboBox1.Items.Count
+      Return Me.ComboLocation.Items.Count
     End Get
   End Property
   Public ReadOnly Property SelectedValue() As [Shared].SearchLocations
     Get
       ' Falls back to Normal when nothing is selected.
       Dim _temp As [Shared].SearchLocations = [Shared].SearchLocations.Normal
-      If Me.ComboBox1.SelectedIndex >= 0 AndAlso Me.ComboBox1.SelectedIndex < Me.ComboBox1.Items.Count Then
-        _temp = Me(Me.ComboBox1.SelectedIndex)
+      If Me.ComboLocation.SelectedIndex >= 0 AndAlso Me.ComboLocation.SelectedIndex < Me.ComboLocation.Items.Count Then
+        _temp = Me(Me.ComboLocation.SelectedIndex)
       End If
       Return _temp
     End Get
@@ -92,41 +92,41 @@ Public Class BxSearchDialogLocation
 
 #Region "Protected methods"
   Private Sub UpdateSearchLocationCombobox()
-    Me.ComboBox1.BeginUpdate()
+    Me.ComboLocation.BeginUpdate()
     Dim _selLoc As [Shared].SearchLocations = [Shared].SearchLocations.Normal
     ' Remember the current location so that a rebuild for a new language or location set keeps the
     ' user's choice.
-    If Me.ComboBox1.Items.Count > 0 AndAlso Me.ComboBox1.SelectedIndex >= 0 Then _selLoc = DirectCast(Me.ComboBox1.Items(Me.ComboBox1.SelectedIndex), BxSearchDialogLocationItem).value
-    Me.ComboBox1.Items.Clear()
+    If Me.ComboLocation.Items.Count > 0 AndAlso Me.ComboLocation.SelectedIndex >= 0 Then _selLoc = DirectCast(Me.ComboLocation.Items(Me.ComboLocation.SelectedIndex), BxSearchDialogLocationItem).value
+    Me.ComboLocation.Items.Clear()
     ' With no locations available, the list stays empty and nothing is selected.
     If Me._availableSearchLocations <> 0 Then
       ' Items are always added in this order: selection, file, system, project.
-      If Me.IsLocationAvalible([Shared].SearchLocations.Selection) Then Me.ComboBox1.Items.Add( _
+      If Me.IsLocationAvalible([Shared].SearchLocations.Selection) Then Me.ComboLocation.Items.Add( _
           New BxSearchDialogLocationItem(Localizer.StringProvider.Strings.SearchReplaceAndFilter.SearchWithinSelection, [Shared].SearchLocations.Selection))
-      If Me.IsLocationAvalible([Shared].SearchLocations.File) Then Me.ComboBox1.Items.Add( _
+      If Me.IsLocationAvalible([Shared].SearchLocations.File) Then Me.ComboLocation.Items.Add( _
           New BxSearchDialogLocationItem(Localizer.StringProvider.Strings.SearchReplaceAndFilter.InCurrentFile, [Shared].SearchLocations.File))
-      If Me.IsLocationAvalible([Shared].SearchLocations.System) Then Me.ComboBox1.Items.Add( _
+      If Me.IsLocationAvalible([Shared].SearchLocations.System) Then Me.ComboLocation.Items.Add( _
           New BxSearchDialogLocationItem(Localizer.StringProvider.Strings.SearchReplaceAndFilter.InCurrentSystem, [Shared].SearchLocations.System))
-      If Me.IsLocationAvalible([Shared].SearchLocations.Project) Then Me.ComboBox1.Items.Add( _
+      If Me.IsLocationAvalible([Shared].SearchLocations.Project) Then Me.ComboLocation.Items.Add( _
           New BxSearchDialogLocationItem(Localizer.StringProvider.Strings.Common.Project, [Shared].SearchLocations.Project))
     End If
     Dim i As Integer
     ' Restore the remembered location if it is still offered; otherwise the next step falls back
     ' to the first item.
     If _selLoc <> 0 Then
-      For i = 0 To Me.ComboBox1.Items.Count - 1
+      For i = 0 To Me.ComboLocation.Items.Count - 1
         If Me.Items(i) = _selLoc Then
-          Me.ComboBox1.SelectedIndex = i
+          Me.ComboLocation.SelectedIndex = i
           Exit For
         End If
       Next
     End If
     ' Setting SelectedIndex raises SelectedIndexChanged, so SearchLocationChanged fires on every
     ' rebuild that leaves an item selected.
-    If _selLoc = 0 OrElse Me.ComboBox1.SelectedIndex < 0 Then
-      If Me.ComboBox1.Items.Count > 0 Then Me.ComboBox1.SelectedIndex = 0
+    If _selLoc = 0 OrElse Me.ComboLocation.SelectedIndex < 0 Then
+      If Me.ComboLocation.Items.Count > 0 Then Me.ComboLocation.SelectedIndex = 0
     End If
-    Me.ComboBox1.EndUpdate()
+    Me.ComboLocation.EndUpdate()
   End Sub
   Protected Sub OnSearchLocationChanged(ByVal e As EventArgs)
     RaiseEvent SearchLocationChanged(Me, e)
@@ -134,8 +134,8 @@ Public Class BxSearchDialogLocation
 #End Region
 
 #Region "Event methods"
-  Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _
-      ComboBox1.SelectedIndexChanged
+  Private Sub ComboLocation_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _
+      ComboLocation.SelectedIndexChanged
     OnSearchLocationChanged(e)
   End Sub
 #End Region
