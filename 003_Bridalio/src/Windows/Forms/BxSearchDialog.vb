@@ -59,10 +59,10 @@ Public Class BxSearchDialog
 
     Public Property SearchText() As String
         Get
-            Return SearchTextbox.ComboBox1.Text
+            Return SearchTextbox.ComboText.Text
         End Get
         Set(ByVal Value As String)
-            SearchTextbox.ComboBox1.Text = Value
+            SearchTextbox.ComboText.Text = Value
         End Set
     End Property
 

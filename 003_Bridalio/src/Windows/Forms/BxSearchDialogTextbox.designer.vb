@@ -22,14 +22,14 @@ Partial Class BxSearchDialogTextbox
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.Button1 = New System.Windows.Forms.Button
-        Me.ComboBox1 = New System.Windows.Forms.ComboBox
-        Me.Panel1 = New System.Windows.Forms.Panel
+        Me.BtnTokenMenu = New System.Windows.Forms.Button
+        Me.ComboText = New System.Windows.Forms.ComboBox
+        Me.PanelTokenButton = New System.Windows.Forms.Panel
         Me.MenuBar1 = New SOLNOZO.SandBar.MenuBar
         Me.ContextMenuRegular = New SOLNOZO.SandBar.MenuBarItem
         Me.ContextmenuWildcards = New SOLNOZO.SandBar.MenuBarItem
         Me.ContextmenuReplace = New SOLNOZO.SandBar.MenuBarItem
-        Me.BxLabel1 = New BxLabel
+        Me.BxLabelCaption = New BxLabel
         Me.BtnRegExAnySingleCharacter = New BxSandbarMenuButton
         Me.BtnRegExZeroOrMore = New BxSandbarMenuButton
         Me.BtnRegExOneOrMore = New BxSandbarMenuButton
@@ -57,41 +57,41 @@ Partial Class BxSearchDialogTextbox
         Me.BxSandbarMenuButton8 = New BxSandbarMenuButton
         Me.BxSandbarMenuButton9 = New BxSandbarMenuButton
         Me.BxSandbarMenuButton5 = New BxSandbarMenuButton
-        Me.Panel1.SuspendLayout()
+        Me.PanelTokenButton.SuspendLayout()
         Me.SuspendLayout()
         '
-        'Button1
+        'BtnTokenMenu
         '
-        Me.Button1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Button1.Enabled = False
-        Me.Button1.Font = New System.Drawing.Font("Wingdings 3", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
-        Me.Button1.Location = New System.Drawing.Point(5, 0)
-        Me.Button1.Margin = New System.Windows.Forms.Padding(5, 3, 3, 3)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(33, 21)
-        Me.Button1.TabIndex = 1
-        Me.Button1.Text = "}"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.BtnTokenMenu.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.BtnTokenMenu.Enabled = False
+        Me.BtnTokenMenu.Font = New System.Drawing.Font("Wingdings 3", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
+        Me.BtnTokenMenu.Location = New System.Drawing.Point(5, 0)
+        Me.BtnTokenMenu.Margin = New System.Windows.Forms.Padding(5, 3, 3, 3)
+        Me.BtnTokenMenu.Name = "BtnTokenMenu"
+        Me.BtnTokenMenu.Size = New System.Drawing.Size(33, 21)
+        Me.BtnTokenMenu.TabIndex = 1
+        Me.BtnTokenMenu.Text = "}"
+        Me.BtnTokenMenu.UseVisualStyleBackColor = True
         '
-        'ComboBox1
+        'ComboText
         '
-        Me.ComboBox1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.ComboBox1.FormattingEnabled = True
-        Me.ComboBox1.Location = New System.Drawing.Point(5, 39)
-        Me.ComboBox1.Margin = New System.Windows.Forms.Padding(3, 3, 5, 3)
-        Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(258, 21)
-        Me.ComboBox1.TabIndex = 2
+        Me.ComboText.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ComboText.FormattingEnabled = True
+        Me.ComboText.Location = New System.Drawing.Point(5, 39)
+        Me.ComboText.Margin = New System.Windows.Forms.Padding(3, 3, 5, 3)
+        Me.ComboText.Name = "ComboText"
+        Me.ComboText.Size = New System.Drawing.Size(258, 21)
+        Me.ComboText.TabIndex = 2
         '
-        'Panel1
+        'PanelTokenButton
         '
-        Me.Panel1.Controls.Add(Me.Button1)
-        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Right
-        Me.Panel1.Location = New System.Drawing.Point(263, 39)
-        Me.Panel1.Name = "Panel1"
-        Me.Panel1.Padding = New System.Windows.Forms.Padding(5, 0, 0, 0)
-        Me.Panel1.Size = New System.Drawing.Size(38, 21)
-        Me.Panel1.TabIndex = 3
+        Me.PanelTokenButton.Controls.Add(Me.BtnTokenMenu)
+        Me.PanelTokenButton.Dock = System.Windows.Forms.DockStyle.Right
+        Me.PanelTokenButton.Location = New System.Drawing.Point(263, 39)
+        Me.PanelTokenButton.Name = "PanelTokenButton"
+        Me.PanelTokenButton.Padding = New System.Windows.Forms.Padding(5, 0, 0, 0)
+        Me.PanelTokenButton.Size = New System.Drawing.Size(38, 21)
+        Me.PanelTokenButton.TabIndex = 3
         '
         'MenuBar1
         '
@@ -120,16 +120,16 @@ Partial Class BxSearchDialogTextbox
         Me.ContextmenuReplace.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.BxSandbarMenuButton1, Me.BxSandbarMenuButton2, Me.BxSandbarMenuButton3, Me.BxSandbarMenuButton4, Me.BxSandbarMenuButton6, Me.BxSandbarMenuButton7, Me.BxSandbarMenuButton8, Me.BxSandbarMenuButton9})
         Me.ContextmenuReplace.Text = "Replace"
         '
-        'BxLabel1
+        'BxLabelCaption
         '
-        Me.BxLabel1.Dock = System.Windows.Forms.DockStyle.Top
-        Me.BxLabel1.Location = New System.Drawing.Point(5, 26)
-        Me.BxLabel1.Name = "BxLabel1"
-        Me.BxLabel1.Size = New System.Drawing.Size(296, 13)
-        Me.BxLabel1.TabIndex = 0
-        Me.BxLabel1.Text = "Search for: "
-        Me.BxLabel1.TextStringID = 181
-        Me.BxLabel1.TextWithColon = True
+        Me.BxLabelCaption.Dock = System.Windows.Forms.DockStyle.Top
+        Me.BxLabelCaption.Location = New System.Drawing.Point(5, 26)
+        Me.BxLabelCaption.Name = "BxLabelCaption"
+        Me.BxLabelCaption.Size = New System.Drawing.Size(296, 13)
+        Me.BxLabelCaption.TabIndex = 0
+        Me.BxLabelCaption.Text = "Search for: "
+        Me.BxLabelCaption.TextStringID = 181
+        Me.BxLabelCaption.TextWithColon = True
         '
         'BtnRegExAnySingleCharacter
         '
@@ -299,21 +299,21 @@ Partial Class BxSearchDialogTextbox
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.Controls.Add(Me.ComboBox1)
-        Me.Controls.Add(Me.Panel1)
-        Me.Controls.Add(Me.BxLabel1)
+        Me.Controls.Add(Me.ComboText)
+        Me.Controls.Add(Me.PanelTokenButton)
+        Me.Controls.Add(Me.BxLabelCaption)
         Me.Controls.Add(Me.MenuBar1)
         Me.Name = "BxSearchDialogTextbox"
         Me.Padding = New System.Windows.Forms.Padding(5)
         Me.Size = New System.Drawing.Size(306, 65)
-        Me.Panel1.ResumeLayout(False)
+        Me.PanelTokenButton.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents BxLabel1 As BxLabel
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
-    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents BxLabelCaption As BxLabel
+    Friend WithEvents BtnTokenMenu As System.Windows.Forms.Button
+    Friend WithEvents ComboText As System.Windows.Forms.ComboBox
+    Friend WithEvents PanelTokenButton As System.Windows.Forms.Panel
     Friend WithEvents MenuBar1 As SOLNOZO.SandBar.MenuBar
     Friend WithEvents ContextMenuRegular As SOLNOZO.SandBar.MenuBarItem
     Friend WithEvents BtnRegExAnySingleCharacter As BxSandbarMenuButton

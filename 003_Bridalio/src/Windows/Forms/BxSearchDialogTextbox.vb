@@ -42,7 +42,7 @@ Class BxSearchDialogTextbox
                 ' Recomputed only when Mode changes, so a later IsReplaceTextbox change leaves the
                 ' button state as it was. The rule must match GetActiveContextMenu: a search box
                 ' offers tokens for regex and wildcards, a replace box only for regex.
-                Me.Button1.Enabled = ( _
+                Me.BtnTokenMenu.Enabled = ( _
                         Me._IsReplaceTextbox = False AndAlso ( _
                         value = [Shared].SearchAlgorithm.RegularExpressions OrElse _
                         value = [Shared].SearchAlgorithm.Wildcards) _
@@ -57,7 +57,7 @@ Class BxSearchDialogTextbox
     ''' </summary>
     Public ReadOnly Property Text As String
         Get
-            Return Me.ComboBox1.Text
+            Return Me.ComboText.Text
         End Get
     End Property
     ''' <summary>
@@ -66,10 +66,10 @@ Class BxSearchDialogTextbox
     ''' </summary>
     Public Sub StoreLastEntry()
         'only if the search field is empty is it deemed an invalid entry
-        Dim currentText = RTrim(Me.ComboBox1.Text)
+        Dim currentText = RTrim(Me.ComboText.Text)
 
         If String.IsNullOrEmpty(currentText) = False Then
-            With ComboBox1
+            With ComboText
                 .BeginUpdate()
 
                 If .Items.Contains(currentText) Then
@@ -103,14 +103,14 @@ Class BxSearchDialogTextbox
         End If
     End Sub
     Protected Overridable Sub OnReplaceBoxFlagChanged()
-        Me.BxLabel1.TextStringID = IIf( _
+        Me.BxLabelCaption.TextStringID = IIf( _
             IsReplaceTextbox, _
             175, _
             181 _
         )
     End Sub
     ''' <summary>
-    ''' Returns Nothing for a replace box in wildcard mode and for any other mode. Button1 is
+    ''' Returns Nothing for a replace box in wildcard mode and for any other mode. BtnTokenMenu is
     ''' disabled in those cases.
     ''' </summary>
     Private Function GetActiveContextMenu() As SOLNOZO.SandBar.MenuBarItem
@@ -132,11 +132,11 @@ Class BxSearchDialogTextbox
     End Function
 
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub BtnTokenMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnTokenMenu.Click
         Dim contextmenu = GetActiveContextMenu()
 
         If Not contextmenu Is Nothing Then
-            contextmenu.Show(Button1, New Point(Button1.Bounds.Right, Button1.Bounds.Top))
+            contextmenu.Show(BtnTokenMenu, New Point(BtnTokenMenu.Bounds.Right, BtnTokenMenu.Bounds.Top))
         End If
     End Sub
 
@@ -162,17 +162,17 @@ Class BxSearchDialogTextbox
 
         If button IsNot Nothing Then
             ' Appends the token at the end of the text, not at the caret.
-            Me.ComboBox1.Text &= button.ExtraText
+            Me.ComboText.Text &= button.ExtraText
         End If
 
     End Sub
     Protected Overrides Sub OnGotFocus(ByVal e As System.EventArgs)
         MyBase.OnGotFocus(e)
         ' Forwards focus so typing goes straight into the combo box.
-        Me.ComboBox1.Focus()
+        Me.ComboText.Focus()
     End Sub
 
-    Private Sub ComboBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox1.KeyDown
+    Private Sub ComboText_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboText.KeyDown
         ' The key is not marked handled, so the combo box still processes Enter.
         If e.KeyCode = Keys.Return Then
             RaiseEvent ReturnActivated(Me, EventArgs.Empty)
