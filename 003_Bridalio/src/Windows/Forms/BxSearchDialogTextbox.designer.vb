@@ -48,14 +48,14 @@ Partial Class BxSearchDialogTextbox
         Me.BxWildCard3 = New BxSandbarMenuButton
         Me.BxWildCard4 = New BxSandbarMenuButton
         Me.BxWildCard5 = New BxSandbarMenuButton
-        Me.BxSandbarMenuButton1 = New BxSandbarMenuButton
-        Me.BxSandbarMenuButton2 = New BxSandbarMenuButton
-        Me.BxSandbarMenuButton3 = New BxSandbarMenuButton
-        Me.BxSandbarMenuButton4 = New BxSandbarMenuButton
-        Me.BxSandbarMenuButton6 = New BxSandbarMenuButton
-        Me.BxSandbarMenuButton7 = New BxSandbarMenuButton
-        Me.BxSandbarMenuButton8 = New BxSandbarMenuButton
-        Me.BxSandbarMenuButton9 = New BxSandbarMenuButton
+        Me.BxReplaceGroup1 = New BxSandbarMenuButton
+        Me.BxReplaceGroup2 = New BxSandbarMenuButton
+        Me.BxReplaceGroup3 = New BxSandbarMenuButton
+        Me.BxReplaceGroup4 = New BxSandbarMenuButton
+        Me.BxReplaceGroup5 = New BxSandbarMenuButton
+        Me.BxReplaceGroup6 = New BxSandbarMenuButton
+        Me.BxReplaceWholeMatch = New BxSandbarMenuButton
+        Me.BxReplaceDollar = New BxSandbarMenuButton
         Me.BxSandbarMenuButton5 = New BxSandbarMenuButton
         Me.PanelTokenButton.SuspendLayout()
         Me.SuspendLayout()
@@ -117,7 +117,7 @@ Partial Class BxSearchDialogTextbox
         '
         'ContextmenuReplace
         '
-        Me.ContextmenuReplace.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.BxSandbarMenuButton1, Me.BxSandbarMenuButton2, Me.BxSandbarMenuButton3, Me.BxSandbarMenuButton4, Me.BxSandbarMenuButton6, Me.BxSandbarMenuButton7, Me.BxSandbarMenuButton8, Me.BxSandbarMenuButton9})
+        Me.ContextmenuReplace.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.BxReplaceGroup1, Me.BxReplaceGroup2, Me.BxReplaceGroup3, Me.BxReplaceGroup4, Me.BxReplaceGroup5, Me.BxReplaceGroup6, Me.BxReplaceWholeMatch, Me.BxReplaceDollar})
         Me.ContextmenuReplace.Text = "Replace"
         '
         'BxLabelCaption
@@ -239,55 +239,55 @@ Partial Class BxSearchDialogTextbox
         Me.BxWildCard5.Text = "[!] Any one character not in set"
         Me.BxWildCard5.TextStringID = 1005
         '
-        'BxSandbarMenuButton1
+        'BxReplaceGroup1
         '
-        Me.BxSandbarMenuButton1.ExtraText = "$1"
-        Me.BxSandbarMenuButton1.Text = "Match Group"
-        Me.BxSandbarMenuButton1.TextStringID = 973
+        Me.BxReplaceGroup1.ExtraText = "$1"
+        Me.BxReplaceGroup1.Text = "Match Group"
+        Me.BxReplaceGroup1.TextStringID = 973
         '
-        'BxSandbarMenuButton2
+        'BxReplaceGroup2
         '
-        Me.BxSandbarMenuButton2.ExtraText = "$2"
-        Me.BxSandbarMenuButton2.Text = "Match Group"
-        Me.BxSandbarMenuButton2.TextStringID = 973
+        Me.BxReplaceGroup2.ExtraText = "$2"
+        Me.BxReplaceGroup2.Text = "Match Group"
+        Me.BxReplaceGroup2.TextStringID = 973
         '
-        'BxSandbarMenuButton3
+        'BxReplaceGroup3
         '
-        Me.BxSandbarMenuButton3.ExtraText = "$3"
-        Me.BxSandbarMenuButton3.Text = "Match Group"
-        Me.BxSandbarMenuButton3.TextStringID = 973
+        Me.BxReplaceGroup3.ExtraText = "$3"
+        Me.BxReplaceGroup3.Text = "Match Group"
+        Me.BxReplaceGroup3.TextStringID = 973
         '
-        'BxSandbarMenuButton4
+        'BxReplaceGroup4
         '
-        Me.BxSandbarMenuButton4.ExtraText = "$4"
-        Me.BxSandbarMenuButton4.Text = "Match Group"
-        Me.BxSandbarMenuButton4.TextStringID = 973
+        Me.BxReplaceGroup4.ExtraText = "$4"
+        Me.BxReplaceGroup4.Text = "Match Group"
+        Me.BxReplaceGroup4.TextStringID = 973
         '
-        'BxSandbarMenuButton6
+        'BxReplaceGroup5
         '
-        Me.BxSandbarMenuButton6.ExtraText = "$5"
-        Me.BxSandbarMenuButton6.Text = "Match Group"
-        Me.BxSandbarMenuButton6.TextStringID = 973
+        Me.BxReplaceGroup5.ExtraText = "$5"
+        Me.BxReplaceGroup5.Text = "Match Group"
+        Me.BxReplaceGroup5.TextStringID = 973
         '
-        'BxSandbarMenuButton7
+        'BxReplaceGroup6
         '
-        Me.BxSandbarMenuButton7.ExtraText = "$6"
-        Me.BxSandbarMenuButton7.Text = "Match Group"
-        Me.BxSandbarMenuButton7.TextStringID = 973
+        Me.BxReplaceGroup6.ExtraText = "$6"
+        Me.BxReplaceGroup6.Text = "Match Group"
+        Me.BxReplaceGroup6.TextStringID = 973
         '
-        'BxSandbarMenuButton8
+        'BxReplaceWholeMatch
         '
-        Me.BxSandbarMenuButton8.BeginGroup = True
-        Me.BxSandbarMenuButton8.ExtraText = "$0"
-        Me.BxSandbarMenuButton8.Text = "$0 Whole Match"
-        Me.BxSandbarMenuButton8.TextStringID = 1004
+        Me.BxReplaceWholeMatch.BeginGroup = True
+        Me.BxReplaceWholeMatch.ExtraText = "$0"
+        Me.BxReplaceWholeMatch.Text = "$0 Whole Match"
+        Me.BxReplaceWholeMatch.TextStringID = 1004
         '
-        'BxSandbarMenuButton9
+        'BxReplaceDollar
         '
-        Me.BxSandbarMenuButton9.BeginGroup = True
-        Me.BxSandbarMenuButton9.ExtraText = "$$"
-        Me.BxSandbarMenuButton9.Text = "$$ Insert dollar character"
-        Me.BxSandbarMenuButton9.TextStringID = 959
+        Me.BxReplaceDollar.BeginGroup = True
+        Me.BxReplaceDollar.ExtraText = "$$"
+        Me.BxReplaceDollar.Text = "$$ Insert dollar character"
+        Me.BxReplaceDollar.TextStringID = 959
         '
         'BxSandbarMenuButton5
         '
@@ -337,14 +337,14 @@ Partial Class BxSearchDialogTextbox
     Friend WithEvents BxWildCard4 As BxSandbarMenuButton
     Friend WithEvents BxWildCard5 As BxSandbarMenuButton
     Friend WithEvents ContextmenuReplace As SOLNOZO.SandBar.MenuBarItem
-    Friend WithEvents BxSandbarMenuButton1 As BxSandbarMenuButton
-    Friend WithEvents BxSandbarMenuButton2 As BxSandbarMenuButton
-    Friend WithEvents BxSandbarMenuButton3 As BxSandbarMenuButton
-    Friend WithEvents BxSandbarMenuButton4 As BxSandbarMenuButton
-    Friend WithEvents BxSandbarMenuButton6 As BxSandbarMenuButton
-    Friend WithEvents BxSandbarMenuButton7 As BxSandbarMenuButton
-    Friend WithEvents BxSandbarMenuButton8 As BxSandbarMenuButton
-    Friend WithEvents BxSandbarMenuButton9 As BxSandbarMenuButton
+    Friend WithEvents BxReplaceGroup1 As BxSandbarMenuButton
+    Friend WithEvents BxReplaceGroup2 As BxSandbarMenuButton
+    Friend WithEvents BxReplaceGroup3 As BxSandbarMenuButton
+    Friend WithEvents BxReplaceGroup4 As BxSandbarMenuButton
+    Friend WithEvents BxReplaceGroup5 As BxSandbarMenuButton
+    Friend WithEvents BxReplaceGroup6 As BxSandbarMenuButton
+    Friend WithEvents BxReplaceWholeMatch As BxSandbarMenuButton
+    Friend WithEvents BxReplaceDollar As BxSandbarMenuButton
 
 End Class
 End Namespace

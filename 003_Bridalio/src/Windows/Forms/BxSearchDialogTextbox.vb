@@ -140,11 +140,11 @@ Class BxSearchDialogTextbox
         End If
     End Sub
 
-    Private Sub BxSandbarMenuButton1_LanguageChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BxSandbarMenuButton1.LanguageChanged, BxSandbarMenuButton2.LanguageChanged, BxSandbarMenuButton3.LanguageChanged, BxSandbarMenuButton4.LanguageChanged, BxSandbarMenuButton6.LanguageChanged, BxSandbarMenuButton7.LanguageChanged
+    Private Sub BxReplaceGroup_LanguageChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BxReplaceGroup1.LanguageChanged, BxReplaceGroup2.LanguageChanged, BxReplaceGroup3.LanguageChanged, BxReplaceGroup4.LanguageChanged, BxReplaceGroup5.LanguageChanged, BxReplaceGroup6.LanguageChanged
         Dim button = TryCast(sender, BxSandbarMenuButton)
         If button IsNot Nothing Then
             ' The group number comes from the button's position in ContextmenuReplace, so
-            ' reordering that menu renumbers the labels. For example, BxSandbarMenuButton6 sits at
+            ' reordering that menu renumbers the labels. For example, BxReplaceGroup5 sits at
             ' index 4 and becomes "$5 Match Group 5".
             button.Text = String.Format("${0} {1} {0}", ContextmenuReplace.Items.IndexOf(button) + 1, button.Text)
         End If
@@ -155,8 +155,8 @@ Class BxSearchDialogTextbox
                         BxRegExEndOfLine.Activate, BxRegExWordBoundery.Activate, BxRegExWhitespace.Activate, BxRegExNewline.Activate, _
                         BxRegExAnyInGroup.Activate, BxRegExAnyNotInGroup.Activate, BxRegExOr.Activate, BxRegExEscapeSpecialChar.Activate, _
                          BxWildCard1.Activate, BxWildCard2.Activate, BxWildCard3.Activate, BxWildCard4.Activate, BxWildCard5.Activate, _
-                             BxSandbarMenuButton1.Activate, BxSandbarMenuButton2.Activate, BxSandbarMenuButton3.Activate, BxSandbarMenuButton4.Activate, _
-                             BxSandbarMenuButton6.Activate, BxSandbarMenuButton7.Activate, BxSandbarMenuButton8.Activate, BxSandbarMenuButton9.Activate
+                             BxReplaceGroup1.Activate, BxReplaceGroup2.Activate, BxReplaceGroup3.Activate, BxReplaceGroup4.Activate, _
+                             BxReplaceGroup5.Activate, BxReplaceGroup6.Activate, BxReplaceWholeMatch.Activate, BxReplaceDollar.Activate
 
         Dim button = TryCast(sender, BxSandbarMenuButton)
 
