@@ -43,11 +43,11 @@ Partial Class BxSearchDialogTextbox
         Me.BxRegExAnyNotInGroup = New BxSandbarMenuButton
         Me.BxRegExOr = New BxSandbarMenuButton
         Me.BxRegExEscapeSpecialChar = New BxSandbarMenuButton
-        Me.BxWildCard1 = New BxSandbarMenuButton
-        Me.BxWildCard2 = New BxSandbarMenuButton
-        Me.BxWildCard3 = New BxSandbarMenuButton
-        Me.BxWildCard4 = New BxSandbarMenuButton
-        Me.BxWildCard5 = New BxSandbarMenuButton
+        Me.BxWildCardZeroOrMore = New BxSandbarMenuButton
+        Me.BxWildCardAnySingleCharacter = New BxSandbarMenuButton
+        Me.BxWildCardAnyDigit = New BxSandbarMenuButton
+        Me.BxWildCardAnyInSet = New BxSandbarMenuButton
+        Me.BxWildCardAnyNotInSet = New BxSandbarMenuButton
         Me.BxReplaceGroup1 = New BxSandbarMenuButton
         Me.BxReplaceGroup2 = New BxSandbarMenuButton
         Me.BxReplaceGroup3 = New BxSandbarMenuButton
@@ -112,7 +112,7 @@ Partial Class BxSearchDialogTextbox
         '
         'ContextmenuWildcards
         '
-        Me.ContextmenuWildcards.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.BxWildCard1, Me.BxWildCard2, Me.BxWildCard3, Me.BxWildCard4, Me.BxWildCard5})
+        Me.ContextmenuWildcards.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.BxWildCardZeroOrMore, Me.BxWildCardAnySingleCharacter, Me.BxWildCardAnyDigit, Me.BxWildCardAnyInSet, Me.BxWildCardAnyNotInSet})
         Me.ContextmenuWildcards.Text = "Wildcards"
         '
         'ContextmenuReplace
@@ -209,35 +209,35 @@ Partial Class BxSearchDialogTextbox
         Me.BxRegExEscapeSpecialChar.Text = "\ Escape special character"
         Me.BxRegExEscapeSpecialChar.TextStringID = 963
         '
-        'BxWildCard1
+        'BxWildCardZeroOrMore
         '
-        Me.BxWildCard1.ExtraText = "*"
-        Me.BxWildCard1.Text = "* Zero or more of any character"
-        Me.BxWildCard1.TextStringID = 1009
+        Me.BxWildCardZeroOrMore.ExtraText = "*"
+        Me.BxWildCardZeroOrMore.Text = "* Zero or more of any character"
+        Me.BxWildCardZeroOrMore.TextStringID = 1009
         '
-        'BxWildCard2
+        'BxWildCardAnySingleCharacter
         '
-        Me.BxWildCard2.ExtraText = "?"
-        Me.BxWildCard2.Text = "? Any single character"
-        Me.BxWildCard2.TextStringID = 1006
+        Me.BxWildCardAnySingleCharacter.ExtraText = "?"
+        Me.BxWildCardAnySingleCharacter.Text = "? Any single character"
+        Me.BxWildCardAnySingleCharacter.TextStringID = 1006
         '
-        'BxWildCard3
+        'BxWildCardAnyDigit
         '
-        Me.BxWildCard3.ExtraText = "#"
-        Me.BxWildCard3.Text = "# Any single digit"
-        Me.BxWildCard3.TextStringID = 1007
+        Me.BxWildCardAnyDigit.ExtraText = "#"
+        Me.BxWildCardAnyDigit.Text = "# Any single digit"
+        Me.BxWildCardAnyDigit.TextStringID = 1007
         '
-        'BxWildCard4
+        'BxWildCardAnyInSet
         '
-        Me.BxWildCard4.ExtraText = "[]"
-        Me.BxWildCard4.Text = "[] Any one character in the set"
-        Me.BxWildCard4.TextStringID = 950
+        Me.BxWildCardAnyInSet.ExtraText = "[]"
+        Me.BxWildCardAnyInSet.Text = "[] Any one character in the set"
+        Me.BxWildCardAnyInSet.TextStringID = 950
         '
-        'BxWildCard5
+        'BxWildCardAnyNotInSet
         '
-        Me.BxWildCard5.ExtraText = "[!]"
-        Me.BxWildCard5.Text = "[!] Any one character not in set"
-        Me.BxWildCard5.TextStringID = 1005
+        Me.BxWildCardAnyNotInSet.ExtraText = "[!]"
+        Me.BxWildCardAnyNotInSet.Text = "[!] Any one character not in set"
+        Me.BxWildCardAnyNotInSet.TextStringID = 1005
         '
         'BxReplaceGroup1
         '
@@ -331,11 +331,11 @@ Partial Class BxSearchDialogTextbox
     Friend WithEvents BxRegExEscapeSpecialChar As BxSandbarMenuButton
     Friend WithEvents BxSandbarMenuButton5 As BxSandbarMenuButton
     Friend WithEvents ContextmenuWildcards As SOLNOZO.SandBar.MenuBarItem
-    Friend WithEvents BxWildCard1 As BxSandbarMenuButton
-    Friend WithEvents BxWildCard2 As BxSandbarMenuButton
-    Friend WithEvents BxWildCard3 As BxSandbarMenuButton
-    Friend WithEvents BxWildCard4 As BxSandbarMenuButton
-    Friend WithEvents BxWildCard5 As BxSandbarMenuButton
+    Friend WithEvents BxWildCardZeroOrMore As BxSandbarMenuButton
+    Friend WithEvents BxWildCardAnySingleCharacter As BxSandbarMenuButton
+    Friend WithEvents BxWildCardAnyDigit As BxSandbarMenuButton
+    Friend WithEvents BxWildCardAnyInSet As BxSandbarMenuButton
+    Friend WithEvents BxWildCardAnyNotInSet As BxSandbarMenuButton
     Friend WithEvents ContextmenuReplace As SOLNOZO.SandBar.MenuBarItem
     Friend WithEvents BxReplaceGroup1 As BxSandbarMenuButton
     Friend WithEvents BxReplaceGroup2 As BxSandbarMenuButton

@@ -154,7 +154,7 @@ Class BxSearchDialogTextbox
                         BtnRegExZeroOrMore.Activate, BtnRegExOneOrMore.Activate, BxRegexGroup.Activate, BxRegExBeginnigOfLine.Activate, _
                         BxRegExEndOfLine.Activate, BxRegExWordBoundery.Activate, BxRegExWhitespace.Activate, BxRegExNewline.Activate, _
                         BxRegExAnyInGroup.Activate, BxRegExAnyNotInGroup.Activate, BxRegExOr.Activate, BxRegExEscapeSpecialChar.Activate, _
-                         BxWildCard1.Activate, BxWildCard2.Activate, BxWildCard3.Activate, BxWildCard4.Activate, BxWildCard5.Activate, _
+                         BxWildCardZeroOrMore.Activate, BxWildCardAnySingleCharacter.Activate, BxWildCardAnyDigit.Activate, BxWildCardAnyInSet.Activate, BxWildCardAnyNotInSet.Activate, _
                              BxReplaceGroup1.Activate, BxReplaceGroup2.Activate, BxReplaceGroup3.Activate, BxReplaceGroup4.Activate, _
                              BxReplaceGroup5.Activate, BxReplaceGroup6.Activate, BxReplaceWholeMatch.Activate, BxReplaceDollar.Activate
 
