@@ -27,50 +27,50 @@ Partial Class BxPasswordDialog
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.BxLabel1 = New Bridalio.Windows.Forms.BxLabel
-        Me.TextBox1 = New System.Windows.Forms.TextBox
-        Me.BxPanel1 = New Bridalio.Windows.Forms.BxPanel
+        Me.DescriptionLabel = New Bridalio.Windows.Forms.BxLabel
+        Me.PasswordTextBox = New System.Windows.Forms.TextBox
+        Me.ButtonPanel = New Bridalio.Windows.Forms.BxPanel
         Me.CloseBtn = New Bridalio.Windows.Forms.BxGdiButton
         Me.OKBtn = New Bridalio.Windows.Forms.BxGdiButton
-        Me.BxPanel2 = New Bridalio.Windows.Forms.BxPanel
-        Me.BxLabel2 = New Bridalio.Windows.Forms.BxLabel
-        Me.PictureBox1 = New System.Windows.Forms.PictureBox
-        Me.BxPanel1.SuspendLayout()
-        Me.BxPanel2.SuspendLayout()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.ContentPanel = New Bridalio.Windows.Forms.BxPanel
+        Me.PasswordLabel = New Bridalio.Windows.Forms.BxLabel
+        Me.IconPictureBox = New System.Windows.Forms.PictureBox
+        Me.ButtonPanel.SuspendLayout()
+        Me.ContentPanel.SuspendLayout()
+        CType(Me.IconPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'BxLabel1
+        'DescriptionLabel
         '
-        Me.BxLabel1.AutoSize = True
-        Me.BxLabel1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.BxLabel1.Location = New System.Drawing.Point(12, 12)
-        Me.BxLabel1.Name = "BxLabel1"
-        Me.BxLabel1.Size = New System.Drawing.Size(198, 13)
-        Me.BxLabel1.SkipEvents = False
-        Me.BxLabel1.TabIndex = 1
-        Me.BxLabel1.Text = "Bitte geben Sie das Passwort ein:"
-        Me.BxLabel1.TextStringID = 273
+        Me.DescriptionLabel.AutoSize = True
+        Me.DescriptionLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DescriptionLabel.Location = New System.Drawing.Point(12, 12)
+        Me.DescriptionLabel.Name = "DescriptionLabel"
+        Me.DescriptionLabel.Size = New System.Drawing.Size(198, 13)
+        Me.DescriptionLabel.SkipEvents = False
+        Me.DescriptionLabel.TabIndex = 1
+        Me.DescriptionLabel.Text = "Bitte geben Sie das Passwort ein:"
+        Me.DescriptionLabel.TextStringID = 273
         '
-        'TextBox1
+        'PasswordTextBox
         '
-        Me.TextBox1.Location = New System.Drawing.Point(69, 56)
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(260, 20)
-        Me.TextBox1.TabIndex = 1
+        Me.PasswordTextBox.Location = New System.Drawing.Point(69, 56)
+        Me.PasswordTextBox.Name = "PasswordTextBox"
+        Me.PasswordTextBox.Size = New System.Drawing.Size(260, 20)
+        Me.PasswordTextBox.TabIndex = 1
         '
-        'BxPanel1
+        'ButtonPanel
         '
-        Me.BxPanel1.BackColor = System.Drawing.SystemColors.Control
-        Me.BxPanel1.Controls.Add(Me.CloseBtn)
-        Me.BxPanel1.Controls.Add(Me.OKBtn)
-        Me.BxPanel1.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.BxPanel1.Location = New System.Drawing.Point(0, 106)
-        Me.BxPanel1.Name = "BxPanel1"
-        Me.BxPanel1.PaintBackgroundGradient = False
-        Me.BxPanel1.PaintTopBorder = True
-        Me.BxPanel1.Size = New System.Drawing.Size(341, 55)
-        Me.BxPanel1.TabIndex = 189
+        Me.ButtonPanel.BackColor = System.Drawing.SystemColors.Control
+        Me.ButtonPanel.Controls.Add(Me.CloseBtn)
+        Me.ButtonPanel.Controls.Add(Me.OKBtn)
+        Me.ButtonPanel.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.ButtonPanel.Location = New System.Drawing.Point(0, 106)
+        Me.ButtonPanel.Name = "ButtonPanel"
+        Me.ButtonPanel.PaintBackgroundGradient = False
+        Me.ButtonPanel.PaintTopBorder = True
+        Me.ButtonPanel.Size = New System.Drawing.Size(341, 55)
+        Me.ButtonPanel.TabIndex = 189
         '
         'CloseBtn
         '
@@ -109,42 +109,42 @@ Partial Class BxPasswordDialog
         Me.OKBtn.Title = Nothing
         Me.OKBtn.TitleColor = System.Drawing.SystemColors.WindowText
         '
-        'BxPanel2
+        'ContentPanel
         '
-        Me.BxPanel2.BackColor = System.Drawing.SystemColors.Window
-        Me.BxPanel2.Controls.Add(Me.BxLabel2)
-        Me.BxPanel2.Controls.Add(Me.PictureBox1)
-        Me.BxPanel2.Controls.Add(Me.TextBox1)
-        Me.BxPanel2.Controls.Add(Me.BxLabel1)
-        Me.BxPanel2.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.BxPanel2.Location = New System.Drawing.Point(0, 0)
-        Me.BxPanel2.Name = "BxPanel2"
-        Me.BxPanel2.PaintBackgroundGradient = False
-        Me.BxPanel2.PaintTopBorder = False
-        Me.BxPanel2.Size = New System.Drawing.Size(341, 106)
-        Me.BxPanel2.TabIndex = 190
+        Me.ContentPanel.BackColor = System.Drawing.SystemColors.Window
+        Me.ContentPanel.Controls.Add(Me.PasswordLabel)
+        Me.ContentPanel.Controls.Add(Me.IconPictureBox)
+        Me.ContentPanel.Controls.Add(Me.PasswordTextBox)
+        Me.ContentPanel.Controls.Add(Me.DescriptionLabel)
+        Me.ContentPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ContentPanel.Location = New System.Drawing.Point(0, 0)
+        Me.ContentPanel.Name = "ContentPanel"
+        Me.ContentPanel.PaintBackgroundGradient = False
+        Me.ContentPanel.PaintTopBorder = False
+        Me.ContentPanel.Size = New System.Drawing.Size(341, 106)
+        Me.ContentPanel.TabIndex = 190
         '
-        'BxLabel2
+        'PasswordLabel
         '
-        Me.BxLabel2.AutoSize = True
-        Me.BxLabel2.Location = New System.Drawing.Point(66, 40)
-        Me.BxLabel2.Name = "BxLabel2"
-        Me.BxLabel2.Size = New System.Drawing.Size(56, 13)
-        Me.BxLabel2.SkipEvents = False
-        Me.BxLabel2.TabIndex = 4
-        Me.BxLabel2.Text = "Passwort: "
-        Me.BxLabel2.TextStringID = 155
-        Me.BxLabel2.TextWithColon = True
+        Me.PasswordLabel.AutoSize = True
+        Me.PasswordLabel.Location = New System.Drawing.Point(66, 40)
+        Me.PasswordLabel.Name = "PasswordLabel"
+        Me.PasswordLabel.Size = New System.Drawing.Size(56, 13)
+        Me.PasswordLabel.SkipEvents = False
+        Me.PasswordLabel.TabIndex = 4
+        Me.PasswordLabel.Text = "Passwort: "
+        Me.PasswordLabel.TextStringID = 155
+        Me.PasswordLabel.TextWithColon = True
         '
-        'PictureBox1
+        'IconPictureBox
         '
-        Me.PictureBox1.Image = My.Resources.Resources.app_password_icon_48x48
-        Me.PictureBox1.Location = New System.Drawing.Point(12, 40)
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(48, 48)
-        Me.PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
-        Me.PictureBox1.TabIndex = 3
-        Me.PictureBox1.TabStop = False
+        Me.IconPictureBox.Image = My.Resources.Resources.app_password_icon_48x48
+        Me.IconPictureBox.Location = New System.Drawing.Point(12, 40)
+        Me.IconPictureBox.Name = "IconPictureBox"
+        Me.IconPictureBox.Size = New System.Drawing.Size(48, 48)
+        Me.IconPictureBox.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
+        Me.IconPictureBox.TabIndex = 3
+        Me.IconPictureBox.TabStop = False
         '
         'BxPasswordDialog
         '
@@ -154,8 +154,8 @@ Partial Class BxPasswordDialog
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.CancelButton = Me.CloseBtn
         Me.ClientSize = New System.Drawing.Size(341, 161)
-        Me.Controls.Add(Me.BxPanel2)
-        Me.Controls.Add(Me.BxPanel1)
+        Me.Controls.Add(Me.ContentPanel)
+        Me.Controls.Add(Me.ButtonPanel)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
@@ -165,20 +165,20 @@ Partial Class BxPasswordDialog
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Passwort"
         Me.TextStringID = 155
-        Me.BxPanel1.ResumeLayout(False)
-        Me.BxPanel2.ResumeLayout(False)
-        Me.BxPanel2.PerformLayout()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ButtonPanel.ResumeLayout(False)
+        Me.ContentPanel.ResumeLayout(False)
+        Me.ContentPanel.PerformLayout()
+        CType(Me.IconPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub
-    Private WithEvents BxLabel1 As Bridalio.Windows.Forms.BxLabel
-    Private WithEvents TextBox1 As System.Windows.Forms.TextBox
-    Private WithEvents BxPanel1 As Bridalio.Windows.Forms.BxPanel
+    Private WithEvents DescriptionLabel As Bridalio.Windows.Forms.BxLabel
+    Private WithEvents PasswordTextBox As System.Windows.Forms.TextBox
+    Private WithEvents ButtonPanel As Bridalio.Windows.Forms.BxPanel
     Private WithEvents CloseBtn As Bridalio.Windows.Forms.BxGdiButton
     Private WithEvents OKBtn As Bridalio.Windows.Forms.BxGdiButton
-    Private WithEvents BxPanel2 As Bridalio.Windows.Forms.BxPanel
-    Private WithEvents PictureBox1 As System.Windows.Forms.PictureBox
-    Private WithEvents BxLabel2 As Bridalio.Windows.Forms.BxLabel
+    Private WithEvents ContentPanel As Bridalio.Windows.Forms.BxPanel
+    Private WithEvents IconPictureBox As System.Windows.Forms.PictureBox
+    Private WithEvents PasswordLabel As Bridalio.Windows.Forms.BxLabel
 End Class
 End Namespace

@@ -3,19 +3,19 @@ Partial Public Class BxPasswordDialog
 
     Public Property Password As String
         Get
-            Return TextBox1.Text.Trim()
+            Return PasswordTextBox.Text.Trim()
         End Get
         Set(value As String)
-            TextBox1.Text = value.Trim()
+            PasswordTextBox.Text = value.Trim()
         End Set
     End Property
 
     Public Property DescriptionID As Integer
         Get
-            Return BxLabel1.TextStringID
+            Return DescriptionLabel.TextStringID
         End Get
         Set(value As Integer)
-            BxLabel1.TextStringID = value
+            DescriptionLabel.TextStringID = value
         End Set
     End Property
 
@@ -32,15 +32,15 @@ Partial Public Class BxPasswordDialog
 
     Public Sub New()
         InitializeComponent()
-        TextBox1.PasswordChar = "*"c
+        PasswordTextBox.PasswordChar = "*"c
     End Sub
 
     Protected Overrides Sub OnShown(ByVal e As System.EventArgs)
         MyBase.OnShown(e)
-        TextBox1.Focus()
+        PasswordTextBox.Focus()
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+    Private Sub PasswordTextBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PasswordTextBox.TextChanged
         ' OK stays disabled, as set in the designer, until the trimmed text is non-empty, so blank
         ' or whitespace-only input cannot be confirmed.
         OKBtn.Enabled = Password.Trim().Length > 0
