@@ -25,7 +25,7 @@ Partial Class BxNumericRange
     Private Sub InitializeComponent()
         Me.BxHexDecBox1 = New BxHexDecBox
         Me.BxHexDecBox2 = New BxHexDecBox
-        Me.BxRibbonButton1 = New RibbonStyle.BxRibbonButton
+        Me.BaseRibbonButton = New RibbonStyle.BxRibbonButton
         Me.SuspendLayout()
         '
         'BxHexDecBox1
@@ -54,50 +54,50 @@ Partial Class BxNumericRange
         Me.BxHexDecBox2.TabIndex = 1
         Me.BxHexDecBox2.Text = "0"
         '
-        'BxRibbonButton1
+        'BaseRibbonButton
         '
-        Me.BxRibbonButton1.Arrow = RibbonStyle.BxRibbonButton.e_arrow.None
-        Me.BxRibbonButton1.BackColor = System.Drawing.Color.Transparent
-        Me.BxRibbonButton1.ColorBase = System.Drawing.Color.FromArgb(CType(CType(186, Byte), Integer), CType(CType(209, Byte), Integer), CType(CType(240, Byte), Integer))
-        Me.BxRibbonButton1.ColorBaseStroke = System.Drawing.Color.FromArgb(CType(CType(100, Byte), Integer), CType(CType(69, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(76, Byte), Integer))
-        Me.BxRibbonButton1.ColorOn = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(214, Byte), Integer), CType(CType(78, Byte), Integer))
-        Me.BxRibbonButton1.ColorOnStroke = System.Drawing.Color.FromArgb(CType(CType(196, Byte), Integer), CType(CType(177, Byte), Integer), CType(CType(118, Byte), Integer))
-        Me.BxRibbonButton1.ColorPress = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.BxRibbonButton1.ColorPressStroke = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.BxRibbonButton1.DisableFadeOut = False
-        Me.BxRibbonButton1.FadingSpeed = 35
-        Me.BxRibbonButton1.FlatAppearance.BorderSize = 0
-        Me.BxRibbonButton1.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.BxRibbonButton1.TextFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.BxRibbonButton1.TextColor = System.Drawing.SystemColors.ControlText
-        Me.BxRibbonButton1.GroupPos = RibbonStyle.BxRibbonButton.e_groupPos.None
-        Me.BxRibbonButton1.ImageLocation = RibbonStyle.BxRibbonButton.e_imagelocation.Top
-        Me.BxRibbonButton1.ImageOffset = 0
-        Me.BxRibbonButton1.ImageResizeToFit = False
-        Me.BxRibbonButton1.IsPressed = False
-        Me.BxRibbonButton1.KeepPress = False
-        Me.BxRibbonButton1.Location = New System.Drawing.Point(3, 0)
-        Me.BxRibbonButton1.MaxImageSize = New System.Drawing.Point(0, 0)
-        Me.BxRibbonButton1.MenuPos = New System.Drawing.Point(0, 0)
-        Me.BxRibbonButton1.Name = "BxRibbonButton1"
-        Me.BxRibbonButton1.OffsetImageAndText = 0
-        Me.BxRibbonButton1.Radius = 6
-        Me.BxRibbonButton1.ShowBase = RibbonStyle.BxRibbonButton.e_showbase.Yes
-        Me.BxRibbonButton1.Size = New System.Drawing.Size(41, 23)
-        Me.BxRibbonButton1.SplitButton = RibbonStyle.BxRibbonButton.e_splitbutton.No
-        Me.BxRibbonButton1.SplitDistance = 0
-        Me.BxRibbonButton1.TabIndex = 2
-        Me.BxRibbonButton1.Text = "Hex"
-        Me.BxRibbonButton1.TextStringID = -1
-        Me.BxRibbonButton1.TextWithColon = False
-        Me.BxRibbonButton1.Title = ""
-        Me.BxRibbonButton1.UseVisualStyleBackColor = True
+        Me.BaseRibbonButton.Arrow = RibbonStyle.BxRibbonButton.e_arrow.None
+        Me.BaseRibbonButton.BackColor = System.Drawing.Color.Transparent
+        Me.BaseRibbonButton.ColorBase = System.Drawing.Color.FromArgb(CType(CType(186, Byte), Integer), CType(CType(209, Byte), Integer), CType(CType(240, Byte), Integer))
+        Me.BaseRibbonButton.ColorBaseStroke = System.Drawing.Color.FromArgb(CType(CType(100, Byte), Integer), CType(CType(69, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(76, Byte), Integer))
+        Me.BaseRibbonButton.ColorOn = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(214, Byte), Integer), CType(CType(78, Byte), Integer))
+        Me.BaseRibbonButton.ColorOnStroke = System.Drawing.Color.FromArgb(CType(CType(196, Byte), Integer), CType(CType(177, Byte), Integer), CType(CType(118, Byte), Integer))
+        Me.BaseRibbonButton.ColorPress = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.BaseRibbonButton.ColorPressStroke = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.BaseRibbonButton.DisableFadeOut = False
+        Me.BaseRibbonButton.FadingSpeed = 35
+        Me.BaseRibbonButton.FlatAppearance.BorderSize = 0
+        Me.BaseRibbonButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.BaseRibbonButton.TextFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.BaseRibbonButton.TextColor = System.Drawing.SystemColors.ControlText
+        Me.BaseRibbonButton.GroupPos = RibbonStyle.BxRibbonButton.e_groupPos.None
+        Me.BaseRibbonButton.ImageLocation = RibbonStyle.BxRibbonButton.e_imagelocation.Top
+        Me.BaseRibbonButton.ImageOffset = 0
+        Me.BaseRibbonButton.ImageResizeToFit = False
+        Me.BaseRibbonButton.IsPressed = False
+        Me.BaseRibbonButton.KeepPress = False
+        Me.BaseRibbonButton.Location = New System.Drawing.Point(3, 0)
+        Me.BaseRibbonButton.MaxImageSize = New System.Drawing.Point(0, 0)
+        Me.BaseRibbonButton.MenuPos = New System.Drawing.Point(0, 0)
+        Me.BaseRibbonButton.Name = "BaseRibbonButton"
+        Me.BaseRibbonButton.OffsetImageAndText = 0
+        Me.BaseRibbonButton.Radius = 6
+        Me.BaseRibbonButton.ShowBase = RibbonStyle.BxRibbonButton.e_showbase.Yes
+        Me.BaseRibbonButton.Size = New System.Drawing.Size(41, 23)
+        Me.BaseRibbonButton.SplitButton = RibbonStyle.BxRibbonButton.e_splitbutton.No
+        Me.BaseRibbonButton.SplitDistance = 0
+        Me.BaseRibbonButton.TabIndex = 2
+        Me.BaseRibbonButton.Text = "Hex"
+        Me.BaseRibbonButton.TextStringID = -1
+        Me.BaseRibbonButton.TextWithColon = False
+        Me.BaseRibbonButton.Title = ""
+        Me.BaseRibbonButton.UseVisualStyleBackColor = True
         '
         'BxNumericRange
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.Controls.Add(Me.BxRibbonButton1)
+        Me.Controls.Add(Me.BaseRibbonButton)
         Me.Controls.Add(Me.BxHexDecBox2)
         Me.Controls.Add(Me.BxHexDecBox1)
         Me.Name = "BxNumericRange"
@@ -109,6 +109,6 @@ Partial Class BxNumericRange
 
     Friend WithEvents BxHexDecBox1 As BxHexDecBox
     Friend WithEvents BxHexDecBox2 As BxHexDecBox
-    Friend WithEvents BxRibbonButton1 As RibbonStyle.BxRibbonButton
+    Friend WithEvents BaseRibbonButton As RibbonStyle.BxRibbonButton
 End Class
 End Namespace

@@ -12,9 +12,9 @@ Partial Public Class BxNumericRange
 
     End Sub
 
-    Private Sub BxRibbonButton1_Click(ByVal sender As Object, _
+    Private Sub BaseRibbonButton_Click(ByVal sender As Object, _
                     ByVal e As System.EventArgs) _
-                    Handles BxRibbonButton1.Click
+                    Handles BaseRibbonButton.Click
         NextNumericBase()
     End Sub
 
@@ -41,11 +41,11 @@ Partial Public Class BxNumericRange
                 BxHexDecBox1.DisplayMode = value
                 BxHexDecBox2.DisplayMode = value
                 If value = BxNumberBase.Binary Then
-                    BxRibbonButton1.Text = Localizer.StringProvider.Strings.Numbers.Base.DisplayBinNumbers
+                    BaseRibbonButton.Text = Localizer.StringProvider.Strings.Numbers.Base.DisplayBinNumbers
                 ElseIf value = BxNumberBase.Decimal Then
-                    BxRibbonButton1.Text = Localizer.StringProvider.Strings.Numbers.Base.DisplayDecNumbers
+                    BaseRibbonButton.Text = Localizer.StringProvider.Strings.Numbers.Base.DisplayDecNumbers
                 ElseIf value = BxNumberBase.Hexadecimal Then
-                    BxRibbonButton1.Text = Localizer.StringProvider.Strings.Numbers.Base.DisplayHexNumbers
+                    BaseRibbonButton.Text = Localizer.StringProvider.Strings.Numbers.Base.DisplayHexNumbers
                 End If
             End If
         End Set
