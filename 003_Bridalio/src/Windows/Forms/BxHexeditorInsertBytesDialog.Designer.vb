@@ -23,27 +23,27 @@ Partial Class BxHexeditorInsertBytesDialog
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.BxLabel3 = New BxLabel()
+        Me.QuantityLabel = New BxLabel()
         Me.QuantityNumber = New BxNumberBox()
-        Me.BxLabel2 = New BxLabel()
+        Me.ValueLabel = New BxLabel()
         Me.ValueNumber = New BxNumberBox()
-        Me.BxLabel1 = New BxLabel()
+        Me.DescriptionCaptionLabel = New BxLabel()
         Me.DescriptionLabel = New BxLabel()
         Me.BxGdiButton1 = New BxGdiButton()
         Me.BxGdiButton2 = New BxGdiButton()
         Me.SuspendLayout()
         '
-        'BxLabel3
+        'QuantityLabel
         '
-        Me.BxLabel3.AutoSize = True
-        Me.BxLabel3.Location = New System.Drawing.Point(12, 76)
-        Me.BxLabel3.Name = "BxLabel3"
-        Me.BxLabel3.Size = New System.Drawing.Size(45, 13)
-        Me.BxLabel3.SkipEvents = False
-        Me.BxLabel3.TabIndex = 5
-        Me.BxLabel3.Text = "Anzahl: "
-        Me.BxLabel3.TextStringID = 1542
-        Me.BxLabel3.TextWithColon = True
+        Me.QuantityLabel.AutoSize = True
+        Me.QuantityLabel.Location = New System.Drawing.Point(12, 76)
+        Me.QuantityLabel.Name = "QuantityLabel"
+        Me.QuantityLabel.Size = New System.Drawing.Size(45, 13)
+        Me.QuantityLabel.SkipEvents = False
+        Me.QuantityLabel.TabIndex = 5
+        Me.QuantityLabel.Text = "Anzahl: "
+        Me.QuantityLabel.TextStringID = 1542
+        Me.QuantityLabel.TextWithColon = True
         '
         'QuantityNumber
         '
@@ -67,16 +67,16 @@ Partial Class BxHexeditorInsertBytesDialog
         Me.QuantityNumber.TabIndex = 4
         Me.QuantityNumber.Value = CType(1024, ULong)
         '
-        'BxLabel2
+        'ValueLabel
         '
-        Me.BxLabel2.AutoSize = True
-        Me.BxLabel2.Location = New System.Drawing.Point(12, 120)
-        Me.BxLabel2.Name = "BxLabel2"
-        Me.BxLabel2.Size = New System.Drawing.Size(30, 13)
-        Me.BxLabel2.SkipEvents = False
-        Me.BxLabel2.TabIndex = 3
-        Me.BxLabel2.Text = "Wert"
-        Me.BxLabel2.TextStringID = 1002
+        Me.ValueLabel.AutoSize = True
+        Me.ValueLabel.Location = New System.Drawing.Point(12, 120)
+        Me.ValueLabel.Name = "ValueLabel"
+        Me.ValueLabel.Size = New System.Drawing.Size(30, 13)
+        Me.ValueLabel.SkipEvents = False
+        Me.ValueLabel.TabIndex = 3
+        Me.ValueLabel.Text = "Wert"
+        Me.ValueLabel.TextStringID = 1002
         '
         'ValueNumber
         '
@@ -99,18 +99,18 @@ Partial Class BxHexeditorInsertBytesDialog
         Me.ValueNumber.TabIndex = 2
         Me.ValueNumber.Value = CType(255, ULong)
         '
-        'BxLabel1
+        'DescriptionCaptionLabel
         '
-        Me.BxLabel1.AutoSize = True
-        Me.BxLabel1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.BxLabel1.Location = New System.Drawing.Point(12, 9)
-        Me.BxLabel1.Name = "BxLabel1"
-        Me.BxLabel1.Size = New System.Drawing.Size(92, 13)
-        Me.BxLabel1.SkipEvents = False
-        Me.BxLabel1.TabIndex = 1
-        Me.BxLabel1.Text = "Beschreibung: "
-        Me.BxLabel1.TextStringID = 1054
-        Me.BxLabel1.TextWithColon = True
+        Me.DescriptionCaptionLabel.AutoSize = True
+        Me.DescriptionCaptionLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DescriptionCaptionLabel.Location = New System.Drawing.Point(12, 9)
+        Me.DescriptionCaptionLabel.Name = "DescriptionCaptionLabel"
+        Me.DescriptionCaptionLabel.Size = New System.Drawing.Size(92, 13)
+        Me.DescriptionCaptionLabel.SkipEvents = False
+        Me.DescriptionCaptionLabel.TabIndex = 1
+        Me.DescriptionCaptionLabel.Text = "Beschreibung: "
+        Me.DescriptionCaptionLabel.TextStringID = 1054
+        Me.DescriptionCaptionLabel.TextWithColon = True
         '
         'DescriptionLabel
         '
@@ -165,11 +165,11 @@ Partial Class BxHexeditorInsertBytesDialog
         Me.ClientSize = New System.Drawing.Size(312, 219)
         Me.Controls.Add(Me.BxGdiButton2)
         Me.Controls.Add(Me.BxGdiButton1)
-        Me.Controls.Add(Me.BxLabel3)
+        Me.Controls.Add(Me.QuantityLabel)
         Me.Controls.Add(Me.QuantityNumber)
-        Me.Controls.Add(Me.BxLabel2)
+        Me.Controls.Add(Me.ValueLabel)
         Me.Controls.Add(Me.ValueNumber)
-        Me.Controls.Add(Me.BxLabel1)
+        Me.Controls.Add(Me.DescriptionCaptionLabel)
         Me.Controls.Add(Me.DescriptionLabel)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
@@ -184,11 +184,11 @@ Partial Class BxHexeditorInsertBytesDialog
 
     End Sub
     Friend WithEvents DescriptionLabel As BxLabel
-    Friend WithEvents BxLabel1 As BxLabel
+    Friend WithEvents DescriptionCaptionLabel As BxLabel
     Friend WithEvents ValueNumber As BxNumberBox
-    Friend WithEvents BxLabel2 As BxLabel
+    Friend WithEvents ValueLabel As BxLabel
     Friend WithEvents QuantityNumber As BxNumberBox
-    Friend WithEvents BxLabel3 As BxLabel
+    Friend WithEvents QuantityLabel As BxLabel
     Friend WithEvents BxGdiButton1 As BxGdiButton
     Friend WithEvents BxGdiButton2 As BxGdiButton
 End Class
