@@ -23,22 +23,22 @@ Partial Class BxSelectBaseEditor
     'Ne la modifiez pas à l'aide de l'éditeur de code.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.Label1 = New System.Windows.Forms.Label
+        Me.TitleLabel = New System.Windows.Forms.Label
         Me.BinaryRadioButton = New System.Windows.Forms.RadioButton
         Me.OctalRadioButton = New System.Windows.Forms.RadioButton
         Me.DecimalRadioButton = New System.Windows.Forms.RadioButton
         Me.HexadecimalRadioButton = New System.Windows.Forms.RadioButton
         Me.SuspendLayout()
         '
-        'Label1
+        'TitleLabel
         '
-        Me.Label1.AutoSize = True
-        Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label1.Location = New System.Drawing.Point(13, 7)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(205, 13)
-        Me.Label1.TabIndex = 9
-        Me.Label1.Text = "Wähle die eingestellte Zahlenbasis"
+        Me.TitleLabel.AutoSize = True
+        Me.TitleLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TitleLabel.Location = New System.Drawing.Point(13, 7)
+        Me.TitleLabel.Name = "TitleLabel"
+        Me.TitleLabel.Size = New System.Drawing.Size(205, 13)
+        Me.TitleLabel.TabIndex = 9
+        Me.TitleLabel.Text = "Wähle die eingestellte Zahlenbasis"
         '
         'BinaryRadioButton
         '
@@ -92,14 +92,14 @@ Partial Class BxSelectBaseEditor
         Me.Controls.Add(Me.OctalRadioButton)
         Me.Controls.Add(Me.DecimalRadioButton)
         Me.Controls.Add(Me.BinaryRadioButton)
-        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.TitleLabel)
         Me.Name = "BxSelectBaseEditor"
         Me.Size = New System.Drawing.Size(274, 77)
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TitleLabel As System.Windows.Forms.Label
     Friend WithEvents BinaryRadioButton As System.Windows.Forms.RadioButton
     Friend WithEvents OctalRadioButton As System.Windows.Forms.RadioButton
     Friend WithEvents DecimalRadioButton As System.Windows.Forms.RadioButton
