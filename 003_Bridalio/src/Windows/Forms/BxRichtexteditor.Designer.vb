@@ -23,7 +23,7 @@ Namespace Windows.Forms
         <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
             Me.components = New System.ComponentModel.Container
             Me.MyRichtexteditor1 = New MyRichtexteditor
-            Me.BxContextMenu1 = New BxContextMenu(Me.components)
+            Me.EditContextMenu = New BxContextMenu(Me.components)
             Me.CutBtn = New BxToolStripMenuItem
             Me.CopyBtn = New BxToolStripMenuItem
             Me.PasteBtn = New BxToolStripMenuItem
@@ -44,14 +44,14 @@ Namespace Windows.Forms
             Me.BackcolorButton = New ColorMenu
             Me.BulletsButton = New SOLNOZO.SandBar.ButtonItem
             Me.WordWrapButton = New SOLNOZO.SandBar.ButtonItem
-            Me.BxContextMenu1.SuspendLayout()
+            Me.EditContextMenu.SuspendLayout()
             Me.SuspendLayout()
             '
             'MyRichtexteditor1
             '
             Me.MyRichtexteditor1.AcceptsTab = True
             Me.MyRichtexteditor1.BorderStyle = System.Windows.Forms.BorderStyle.None
-            Me.MyRichtexteditor1.ContextMenuStrip = Me.BxContextMenu1
+            Me.MyRichtexteditor1.ContextMenuStrip = Me.EditContextMenu
             Me.MyRichtexteditor1.Dock = System.Windows.Forms.DockStyle.Fill
             Me.MyRichtexteditor1.Font = New System.Drawing.Font("Courier New", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
             Me.MyRichtexteditor1.HideSelection = False
@@ -62,11 +62,11 @@ Namespace Windows.Forms
             Me.MyRichtexteditor1.Text = ""
             Me.MyRichtexteditor1.WordWrap = False
             '
-            'BxContextMenu1
+            'EditContextMenu
             '
-            Me.BxContextMenu1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CutBtn, Me.CopyBtn, Me.PasteBtn, Me.DeleteBtn, Me.ToolStripSeparator1, Me.SelectAllBtn})
-            Me.BxContextMenu1.Name = "BxContextMenu1"
-            Me.BxContextMenu1.Size = New System.Drawing.Size(203, 120)
+            Me.EditContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CutBtn, Me.CopyBtn, Me.PasteBtn, Me.DeleteBtn, Me.ToolStripSeparator1, Me.SelectAllBtn})
+            Me.EditContextMenu.Name = "EditContextMenu"
+            Me.EditContextMenu.Size = New System.Drawing.Size(203, 120)
             '
             'CutBtn
             '
@@ -200,7 +200,7 @@ Namespace Windows.Forms
             Me.Controls.Add(Me.ToolBar1)
             Me.Name = "BxRichtexteditor"
             Me.Size = New System.Drawing.Size(579, 282)
-            Me.BxContextMenu1.ResumeLayout(False)
+            Me.EditContextMenu.ResumeLayout(False)
             Me.ResumeLayout(False)
 
         End Sub
@@ -219,7 +219,7 @@ Namespace Windows.Forms
         Friend WithEvents BackcolorButton As ColorMenu
         Friend WithEvents BulletsButton As SOLNOZO.SandBar.ButtonItem
         Friend WithEvents WordWrapButton As SOLNOZO.SandBar.ButtonItem
-        Friend WithEvents BxContextMenu1 As BxContextMenu
+        Friend WithEvents EditContextMenu As BxContextMenu
         Friend WithEvents CutBtn As BxToolStripMenuItem
         Friend WithEvents CopyBtn As BxToolStripMenuItem
         Friend WithEvents PasteBtn As BxToolStripMenuItem

@@ -524,7 +524,7 @@ Namespace Windows.Forms
         End Sub
 
 
-        Private Sub BxContextMenu1_Opening(sender As Object, e As CancelEventArgs) Handles BxContextMenu1.Opening
+        Private Sub EditContextMenu_Opening(sender As Object, e As CancelEventArgs) Handles EditContextMenu.Opening
 
             ' Cut, Copy and Delete are disabled without a selection because Clipboard.SetText
             ' throws on an empty string.
