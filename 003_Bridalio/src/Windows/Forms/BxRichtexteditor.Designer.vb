@@ -22,7 +22,7 @@ Namespace Windows.Forms
         'Do not modify it using the code editor.
         <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
             Me.components = New System.ComponentModel.Container
-            Me.MyRichtexteditor1 = New MyRichtexteditor
+            Me.EditorTextBox = New MyRichtexteditor
             Me.EditContextMenu = New BxContextMenu(Me.components)
             Me.CutBtn = New BxToolStripMenuItem
             Me.CopyBtn = New BxToolStripMenuItem
@@ -47,20 +47,20 @@ Namespace Windows.Forms
             Me.EditContextMenu.SuspendLayout()
             Me.SuspendLayout()
             '
-            'MyRichtexteditor1
+            'EditorTextBox
             '
-            Me.MyRichtexteditor1.AcceptsTab = True
-            Me.MyRichtexteditor1.BorderStyle = System.Windows.Forms.BorderStyle.None
-            Me.MyRichtexteditor1.ContextMenuStrip = Me.EditContextMenu
-            Me.MyRichtexteditor1.Dock = System.Windows.Forms.DockStyle.Fill
-            Me.MyRichtexteditor1.Font = New System.Drawing.Font("Courier New", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-            Me.MyRichtexteditor1.HideSelection = False
-            Me.MyRichtexteditor1.Location = New System.Drawing.Point(0, 24)
-            Me.MyRichtexteditor1.Name = "MyRichtexteditor1"
-            Me.MyRichtexteditor1.Size = New System.Drawing.Size(579, 258)
-            Me.MyRichtexteditor1.TabIndex = 0
-            Me.MyRichtexteditor1.Text = ""
-            Me.MyRichtexteditor1.WordWrap = False
+            Me.EditorTextBox.AcceptsTab = True
+            Me.EditorTextBox.BorderStyle = System.Windows.Forms.BorderStyle.None
+            Me.EditorTextBox.ContextMenuStrip = Me.EditContextMenu
+            Me.EditorTextBox.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.EditorTextBox.Font = New System.Drawing.Font("Courier New", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+            Me.EditorTextBox.HideSelection = False
+            Me.EditorTextBox.Location = New System.Drawing.Point(0, 24)
+            Me.EditorTextBox.Name = "EditorTextBox"
+            Me.EditorTextBox.Size = New System.Drawing.Size(579, 258)
+            Me.EditorTextBox.TabIndex = 0
+            Me.EditorTextBox.Text = ""
+            Me.EditorTextBox.WordWrap = False
             '
             'EditContextMenu
             '
@@ -196,7 +196,7 @@ Namespace Windows.Forms
             '
             Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
             Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-            Me.Controls.Add(Me.MyRichtexteditor1)
+            Me.Controls.Add(Me.EditorTextBox)
             Me.Controls.Add(Me.ToolBar1)
             Me.Name = "BxRichtexteditor"
             Me.Size = New System.Drawing.Size(579, 282)
@@ -204,7 +204,7 @@ Namespace Windows.Forms
             Me.ResumeLayout(False)
 
         End Sub
-        Friend WithEvents MyRichtexteditor1 As MyRichtexteditor
+        Friend WithEvents EditorTextBox As MyRichtexteditor
         Friend WithEvents FontCombobox As BxSandbarCombobox
         Friend WithEvents ToolBar1 As SOLNOZO.SandBar.ToolBar
         Friend WithEvents FontSizeCombobox As BxSandbarCombobox

@@ -69,43 +69,43 @@ Namespace Windows.Forms
 
         Public ReadOnly Property TextLength() As Integer
             Get
-                Return MyRichtexteditor1.TextLength
+                Return EditorTextBox.TextLength
             End Get
         End Property
 
         Public Property Text() As String Implements IEditor.Text
             Get
-                Return MyRichtexteditor1.Text
+                Return EditorTextBox.Text
             End Get
             Set(value As String)
-                MyRichtexteditor1.Text = value
+                EditorTextBox.Text = value
             End Set
         End Property
 
         Public Property SelectedText() As String Implements IEditor.SelectedText
             Get
-                Return MyRichtexteditor1.SelectedText
+                Return EditorTextBox.SelectedText
             End Get
             Set(value As String)
-                MyRichtexteditor1.SelectedText = value
+                EditorTextBox.SelectedText = value
             End Set
         End Property
 
         Public Property SelectionFont() As Font
             Get
-                Return MyRichtexteditor1.SelectionFont
+                Return EditorTextBox.SelectionFont
             End Get
             Set(value As Font)
-                MyRichtexteditor1.SelectionFont = value
+                EditorTextBox.SelectionFont = value
             End Set
         End Property
 
         Public Property SelectionColor() As Color
             Get
-                Return MyRichtexteditor1.SelectionColor
+                Return EditorTextBox.SelectionColor
             End Get
             Set(value As Color)
-                MyRichtexteditor1.SelectionColor = value
+                EditorTextBox.SelectionColor = value
             End Set
         End Property
 
@@ -118,10 +118,10 @@ Namespace Windows.Forms
 
         Public ReadOnly Property Column() As Long
             Get
-                Dim line As Integer = MyRichtexteditor1.GetLineFromCharIndex(CInt(Me.Offset))
+                Dim line As Integer = EditorTextBox.GetLineFromCharIndex(CInt(Me.Offset))
                 ' Column is zero-based. An offset of 23 on a line starting at character 20 gives
                 ' column 3.
-                Dim charIndex As Integer = MyRichtexteditor1.GetFirstCharIndexFromLine(line)
+                Dim charIndex As Integer = EditorTextBox.GetFirstCharIndexFromLine(line)
                 Return Me.Offset - charIndex
             End Get
         End Property
@@ -129,13 +129,13 @@ Namespace Windows.Forms
 
         Public ReadOnly Property Line() As Long
             Get
-                Return MyRichtexteditor1.GetLineFromCharIndex(CInt(Me.Offset))
+                Return EditorTextBox.GetLineFromCharIndex(CInt(Me.Offset))
             End Get
         End Property
 
         Public ReadOnly Property Offset() As Long
             Get
-                Return MyRichtexteditor1.SelectionStart
+                Return EditorTextBox.SelectionStart
             End Get
         End Property
 
@@ -178,15 +178,15 @@ Namespace Windows.Forms
             ' LoadFile without a format reads rich text and fails on other content, so any failure
             ' is retried as plain text. A failure in the retry propagates to the caller.
             Try
-                MyRichtexteditor1.LoadFile(filename)
+                EditorTextBox.LoadFile(filename)
             Catch ex As Exception
-                MyRichtexteditor1.LoadFile(filename, RichTextBoxStreamType.PlainText)
+                EditorTextBox.LoadFile(filename, RichTextBoxStreamType.PlainText)
             End Try
 
             ' LoadFile raises TextChanged while mOriginalText still holds the previous file's
             ' text, which can set the flag. Updating the baseline first and then clearing the flag
             ' leaves the editor unmodified after a load.
-            mOriginalText = MyRichtexteditor1.Text
+            mOriginalText = EditorTextBox.Text
             mFilename = filename
             SetModifiedFlag(False)
 
@@ -201,9 +201,9 @@ Namespace Windows.Forms
             BxFileChangeObserver.StartFileOperation()
             Try
 
-            MyRichtexteditor1.LoadFile(filename, format)
+            EditorTextBox.LoadFile(filename, format)
 
-            mOriginalText = MyRichtexteditor1.Text
+            mOriginalText = EditorTextBox.Text
             mFilename = filename
             SetModifiedFlag(False)
 
@@ -219,8 +219,8 @@ Namespace Windows.Forms
             BxFileChangeObserver.StartFileOperation()
             Try
 
-            MyRichtexteditor1.SaveFile(filename)
-            mOriginalText = MyRichtexteditor1.Text
+            EditorTextBox.SaveFile(filename)
+            mOriginalText = EditorTextBox.Text
             mFilename = filename
             SetModifiedFlag(False)
 
@@ -248,7 +248,7 @@ Namespace Windows.Forms
             ' Text that is not an integer, for example "10.5", is ignored and the current size
             ' stays.
             If Integer.TryParse(FontSizeCombobox.Combobox.Text, fontsize) Then
-                MyRichtexteditor1.SetSelectedFontSize(fontsize)
+                EditorTextBox.SetSelectedFontSize(fontsize)
             End If
 
         End Sub
@@ -258,7 +258,7 @@ Namespace Windows.Forms
                 SelectedFontFamilyChanged(sender, EventArgs.Empty)
                 ' After Enter applies the family, focus returns to the text so typing continues
                 ' there.
-                MyRichtexteditor1.Focus()
+                EditorTextBox.Focus()
             End If
         End Sub
 
@@ -275,21 +275,21 @@ Namespace Windows.Forms
                 Exit Sub
             End Try
 
-            MyRichtexteditor1.SetSelectedTextFamily(fontfamily)
+            EditorTextBox.SetSelectedTextFamily(fontfamily)
 
         End Sub
 
-        Private Sub mRtb_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MyRichtexteditor1.SelectionChanged
+        Private Sub mRtb_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles EditorTextBox.SelectionChanged
 
             RaiseEvent CaretMoved(Me, e)
 
         End Sub
 
-        Private Sub mRtb_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MyRichtexteditor1.TextChanged
+        Private Sub mRtb_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles EditorTextBox.TextChanged
 
             ' The flag compares plain text with the text at the last load or save. Undoing back to
             ' that text clears it, and formatting-only changes never set it.
-            If Not MyRichtexteditor1.Text = mOriginalText Then
+            If Not EditorTextBox.Text = mOriginalText Then
                 Me.SetModifiedFlag(True)
             Else
                 Me.SetModifiedFlag(False)
@@ -305,14 +305,14 @@ Namespace Windows.Forms
         Public Function Find(ByVal options As BxFindReplaceOptions) As BxFindReplaceResult Implements ISupportTextSearch.Find
             ' Searching down starts after the selection so the current match is not found again.
             ' Searching up starts at the selection's start.
-            Return Find(options, CInt(IIf(options.SearchUp, MyRichtexteditor1.SelectionStart, MyRichtexteditor1.SelectionStart + MyRichtexteditor1.SelectionLength)))
+            Return Find(options, CInt(IIf(options.SearchUp, EditorTextBox.SelectionStart, EditorTextBox.SelectionStart + EditorTextBox.SelectionLength)))
         End Function
 
         Public Function Find(ByVal options As BxFindReplaceOptions, ByVal offset As Long) As BxFindReplaceResult Implements ISupportTextSearch.Find
 
             ' The searcher gets a fresh copy of the text on each call because the box may have
             ' changed since the last search.
-            genericTextSearcher.Text = MyRichtexteditor1.Text
+            genericTextSearcher.Text = EditorTextBox.Text
 
             Dim searchResult As BxFindReplaceResult = genericTextSearcher.Find(options, offset)
 
@@ -326,7 +326,7 @@ Namespace Windows.Forms
                         Throw New Exception("searchResult.Offset > Integer.MaxValue")
                     End If
 
-                    MyRichtexteditor1.Select(CInt(searchResult.Offset), searchResult.Text.Length)
+                    EditorTextBox.Select(CInt(searchResult.Offset), searchResult.Text.Length)
 
                 End If
 
@@ -343,17 +343,17 @@ Namespace Windows.Forms
 
             ' The selection only has to contain a match, and every match inside it is replaced,
             ' not just the first.
-            If searchregex.IsMatch(MyRichtexteditor1.SelectedText) Then
+            If searchregex.IsMatch(EditorTextBox.SelectedText) Then
 
                 Dim replacepattern As String = BxTextSearcher.GetRegExReplacePattern(options)
 
                 'replace selection
-                Dim replacedstring As String = searchregex.Replace(MyRichtexteditor1.SelectedText, replacepattern)
+                Dim replacedstring As String = searchregex.Replace(EditorTextBox.SelectedText, replacepattern)
 
-                MyRichtexteditor1.SelectedText = replacedstring
+                EditorTextBox.SelectedText = replacedstring
 
                 'search new start= beginn of replacement
-                offset = CInt(IIf(options.SearchUp, MyRichtexteditor1.SelectionStart - replacedstring.Length, MyRichtexteditor1.SelectionStart))
+                offset = CInt(IIf(options.SearchUp, EditorTextBox.SelectionStart - replacedstring.Length, EditorTextBox.SelectionStart))
             End If
 
             Return Find(options, offset)
@@ -370,19 +370,19 @@ Namespace Windows.Forms
 
         Public Function ReplaceAll(ByVal options As BxFindReplaceOptions) As Integer Implements ISupportTextSearch.ReplaceAll
 
-            genericTextSearcher.Text = MyRichtexteditor1.Text
+            genericTextSearcher.Text = EditorTextBox.Text
 
             ReplaceAll = genericTextSearcher.ReplaceAll(options)
 
             ' Assigning Text raises TextChanged, so the modified flag is updated against the saved
             ' text.
-            MyRichtexteditor1.Text = genericTextSearcher.Text
+            EditorTextBox.Text = genericTextSearcher.Text
 
         End Function
 
         Public Function ReplaceNext(ByVal Options As BxFindReplaceOptions) As BxFindReplaceResult Implements ISupportTextSearch.ReplaceNext
 
-            Dim offset As Integer = CInt(IIf(Options.SearchUp, MyRichtexteditor1.SelectionStart, MyRichtexteditor1.SelectionStart + MyRichtexteditor1.SelectionLength))
+            Dim offset As Integer = CInt(IIf(Options.SearchUp, EditorTextBox.SelectionStart, EditorTextBox.SelectionStart + EditorTextBox.SelectionLength))
 
             Return Replace(Options, offset)
 
@@ -397,8 +397,8 @@ Namespace Windows.Forms
 #End Region
 
         Public Sub SelectText(ByVal offset As Long, ByVal length As Long) Implements IEditor.SelectText
-            MyRichtexteditor1.SelectionStart = CInt(offset)
-            MyRichtexteditor1.SelectionLength = CInt(length)
+            EditorTextBox.SelectionStart = CInt(offset)
+            EditorTextBox.SelectionLength = CInt(length)
         End Sub
 
         Public Sub Save(ByVal filename As String, ByVal format As HexFileFormat) Implements IEditor.Save
@@ -425,10 +425,10 @@ Namespace Windows.Forms
 
         Public Property [Readonly]() As Boolean Implements IEditor.ReadOnly
             Get
-                Return MyRichtexteditor1.ReadOnly
+                Return EditorTextBox.ReadOnly
             End Get
             Set(value As Boolean)
-                MyRichtexteditor1.ReadOnly = value
+                EditorTextBox.ReadOnly = value
             End Set
         End Property
 
@@ -454,15 +454,15 @@ Namespace Windows.Forms
 
         'SelectionAlignment
         Private Sub AlignLeftClicked(ByVal sender As Object, ByVal e As EventArgs) Handles LeftAlignmentButton.Activate
-            MyRichtexteditor1.SelectionAlignment = HorizontalAlignment.Left
+            EditorTextBox.SelectionAlignment = HorizontalAlignment.Left
         End Sub
 
         Private Sub AlignCenterClicked(ByVal sender As Object, ByVal e As EventArgs) Handles CenterAlignmentButton.Activate
-            MyRichtexteditor1.SelectionAlignment = HorizontalAlignment.Center
+            EditorTextBox.SelectionAlignment = HorizontalAlignment.Center
         End Sub
 
         Private Sub AlignRightClicked(ByVal sender As Object, ByVal e As EventArgs) Handles RightAlignmentButton.Activate
-            MyRichtexteditor1.SelectionAlignment = HorizontalAlignment.Right
+            EditorTextBox.SelectionAlignment = HorizontalAlignment.Right
         End Sub
 
         Private Sub BulletsButtonClicked(ByVal sender As Object, ByVal e As EventArgs) Handles BulletsButton.Activate
@@ -473,29 +473,29 @@ Namespace Windows.Forms
         ''' text.
         ''' </summary>
         Protected Overrides Sub OnGotFocus(ByVal e As System.EventArgs)
-            MyRichtexteditor1.Focus()
+            EditorTextBox.Focus()
         End Sub
 
 
         Private Sub ForecolorSelected(ByVal sender As Object, ByVal e As ColorChangedEventArgs) Handles ForecolorButton.ColorSelected
-            MyRichtexteditor1.SelectionColor = e.Color
+            EditorTextBox.SelectionColor = e.Color
             LastSelectedForecolor = e.Color
         End Sub
 
         Private Sub BackcolorSelected(ByVal sender As Object, ByVal e As ColorChangedEventArgs) Handles BackcolorButton.ColorSelected
-            MyRichtexteditor1.SelectionBackColor = e.Color
+            EditorTextBox.SelectionBackColor = e.Color
             LastSelectedBackcolor = e.Color
         End Sub
 
         Private Sub ForecolorButtonClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ForecolorButton.Activate
-            MyRichtexteditor1.SelectionColor = LastSelectedForecolor
+            EditorTextBox.SelectionColor = LastSelectedForecolor
         End Sub
 
         Private Sub BackcolorButtonClicked(ByVal sender As Object, ByVal e As EventArgs) Handles BackcolorButton.Activate
-            MyRichtexteditor1.SelectionBackColor = LastSelectedBackcolor
+            EditorTextBox.SelectionBackColor = LastSelectedBackcolor
         End Sub
 
-        Private Sub MyRichtexteditor1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyRichtexteditor1.KeyUp
+        Private Sub EditorTextBox_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles EditorTextBox.KeyUp
             If e.Control Then
                 If e.KeyCode = Keys.B Then
                     BoldButtonActivate(Me, e)
@@ -511,7 +511,7 @@ Namespace Windows.Forms
         ''' </summary>
         Private Sub WordWrapButton_Activate(ByVal sender As Object, ByVal e As EventArgs) Handles WordWrapButton.Activate
             WordWrapButton.Checked = Not WordWrapButton.Checked
-            MyRichtexteditor1.WordWrap = WordWrapButton.Checked
+            EditorTextBox.WordWrap = WordWrapButton.Checked
         End Sub
 
         Public Sub Reload() Implements IEditor.Reload
@@ -618,7 +618,7 @@ Namespace Windows.Forms
             Marshal.StructureToPtr(fmtRange, wpar, False)
 
             ' Send the message
-            Dim res As IntPtr = SendMessage(MyRichtexteditor1.Handle, EM_FORMATRANGE, lparam, wpar)
+            Dim res As IntPtr = SendMessage(EditorTextBox.Handle, EM_FORMATRANGE, lparam, wpar)
 
             ' SendMessage returns only after the control has read the structure, so the memory can
             ' be freed here. The hdc must be released before anything else draws on e.Graphics.
