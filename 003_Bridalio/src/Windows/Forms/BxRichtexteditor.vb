@@ -279,13 +279,13 @@ Namespace Windows.Forms
 
         End Sub
 
-        Private Sub mRtb_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles EditorTextBox.SelectionChanged
+        Private Sub EditorTextBox_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles EditorTextBox.SelectionChanged
 
             RaiseEvent CaretMoved(Me, e)
 
         End Sub
 
-        Private Sub mRtb_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles EditorTextBox.TextChanged
+        Private Sub EditorTextBox_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles EditorTextBox.TextChanged
 
             ' The flag compares plain text with the text at the last load or save. Undoing back to
             ' that text clears it, and formatting-only changes never set it.
