@@ -209,50 +209,50 @@ Namespace Windows.Forms
 #Region "Private Methods"
 
 #Region "RightSideEvents"
-    Private Sub BarsToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightSideBarsButton.Click
+    Private Sub RightSideBarsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightSideBarsButton.Click
       RightEditorType = UIViewType.Bars
     End Sub
-    Private Sub DecimalToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightSideDecimalButton.Click
+    Private Sub RightSideDecimalButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightSideDecimalButton.Click
       RightEditorType = UIViewType.DecimalEdit
     End Sub
-    Private Sub ByteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightSideHexButton.Click
+    Private Sub RightSideHexButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightSideHexButton.Click
       RightEditorType = UIViewType.ByteEdit
     End Sub
     Private Sub RightSideTextButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightSideTextButton.Click
       RightEditorType = UIViewType.TextWord
     End Sub
-    Private Sub ProcentToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightSidePercentButton.Click
+    Private Sub RightSidePercentButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightSidePercentButton.Click
       RightEditorType = UIViewType.Procent
     End Sub
-    Private Sub DeltaToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightSideDeltaButton.Click
+    Private Sub RightSideDeltaButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightSideDeltaButton.Click
       RightEditorType = UIViewType.Delta
     End Sub
-    Private Sub BitEditorRight_Clicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightSideBitButton.Click
+    Private Sub RightSideBitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightSideBitButton.Click
       RightEditorType = UIViewType.Bit
     End Sub
 #End Region
 
 #Region "LeftSideEvents"
-    Private Sub BarsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftSideBarsButton.Click
+    Private Sub LeftSideBarsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftSideBarsButton.Click
       LeftEditorType = UIViewType.Bars
     End Sub
-    Private Sub BitEditorLeft_Clicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftSideBitButton.Click
+    Private Sub LeftSideBitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftSideBitButton.Click
       LeftEditorType = UIViewType.Bit
     End Sub
-    Private Sub DecimalToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftSideDecimalButton.Click
+    Private Sub LeftSideDecimalButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftSideDecimalButton.Click
       LeftEditorType = UIViewType.DecimalEdit
     End Sub
-    Private Sub HexToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftSideHexButton.Click
+    Private Sub LeftSideHexButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftSideHexButton.Click
       LeftEditorType = UIViewType.ByteEdit
     End Sub
 
     Private Sub LeftSideTextButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftSideTextButton.Click
       LeftEditorType = UIViewType.TextWord
     End Sub
-    Private Sub ProcentToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftSidePercentButton.Click
+    Private Sub LeftSidePercentButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftSidePercentButton.Click
       LeftEditorType = UIViewType.Procent
     End Sub
-    Private Sub DeltaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftSideDeltaButton.Click
+    Private Sub LeftSideDeltaButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftSideDeltaButton.Click
       LeftEditorType = UIViewType.Delta
     End Sub
 #End Region
