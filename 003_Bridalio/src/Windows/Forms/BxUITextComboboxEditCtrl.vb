@@ -42,8 +42,8 @@ Namespace Windows.Forms
 
     Private myTextBeforeEdit As String
 
-    Protected Overrides Sub OnHost_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-      MyBase.OnHost_MouseClick(sender, e)
+    Protected Overrides Sub OnHost_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+      MyBase.OnHost_MouseDown(sender, e)
 
       If IsHit(e.Location) = True Then
 

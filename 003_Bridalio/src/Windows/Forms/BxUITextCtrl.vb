@@ -100,7 +100,7 @@ Namespace Windows.Forms
   ''' <summary>
   ''' This empty hook runs on the host's MouseDown, so subclasses react to presses by overriding it.
   ''' </summary>
-  Protected Overridable Sub OnHost_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles myHost.MouseDown
+  Protected Overridable Sub OnHost_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles myHost.MouseDown
 
   End Sub
 

@@ -20,8 +20,8 @@ Namespace Windows.Forms
 #End Region
 
 
-  Protected Overrides Sub OnHost_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-   MyBase.OnHost_MouseClick(sender, e)
+  Protected Overrides Sub OnHost_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+   MyBase.OnHost_MouseDown(sender, e)
    If (Me.IsHit(e.Location)) Then
 
     ' Blocks the calling thread, polling every 10 ms, while a previous edit box is still being
