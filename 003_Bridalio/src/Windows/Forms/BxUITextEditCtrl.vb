@@ -48,13 +48,13 @@ Namespace Windows.Forms
     ' A click outside the text commits an open edit, the same way losing focus does.
     If Not myTextEditControl Is Nothing Then
      'Bestätigen 
-     Me.myEditControl_LostFocus(myTextEditControl, EventArgs.Empty)
+     Me.myTextEditControl_LostFocus(myTextEditControl, EventArgs.Empty)
     End If
    End If ' hit
 
   End Sub
 
-  Private Sub myEditControl_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles myTextEditControl.LostFocus
+  Private Sub myTextEditControl_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles myTextEditControl.LostFocus
    ' Skips the commit when the box is already being disposed.
    If (myTextEditControl.Disposing = False) Then
     Dim box As TextBox = myTextEditControl
@@ -65,7 +65,7 @@ Namespace Windows.Forms
    End If
   End Sub
 
-  Private Sub myEditControl_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles myTextEditControl.KeyDown
+  Private Sub myTextEditControl_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles myTextEditControl.KeyDown
    ' Enter commits the typed text. Escape discards it and leaves Text unchanged.
    If e.KeyCode = Keys.Enter Then
     Me.Text = myTextEditControl.Text
