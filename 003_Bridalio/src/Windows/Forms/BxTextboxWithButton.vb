@@ -97,7 +97,7 @@ Namespace Windows.Forms
 
         End Sub
 
-        Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExtraBtn.Click
+        Private Sub ExtraBtn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExtraBtn.Click
             RaiseEvent ButtonClicked(Me, e)
         End Sub
 
