@@ -42,14 +42,14 @@ Namespace Windows.Forms
             Me.ByteOrderButton = New SOLNOZO.SandBar.ButtonItem
             Me.DecreaseLineIndentButton = New SOLNOZO.SandBar.ButtonItem
             Me.IncreaseLineIndentButton = New SOLNOZO.SandBar.ButtonItem
-            Me.DropDownMenuItem1 = New SOLNOZO.SandBar.DropDownMenuItem
+            Me.LeftViewMenu = New SOLNOZO.SandBar.DropDownMenuItem
             Me.LeftViewHexButton = New SOLNOZO.SandBar.MenuButtonItem
             Me.LeftViewDecButton = New SOLNOZO.SandBar.MenuButtonItem
             Me.LeftViewTextButton = New SOLNOZO.SandBar.MenuButtonItem
             Me.LeftViewBarsButton = New SOLNOZO.SandBar.MenuButtonItem
             Me.LeftViewProcentButton = New SOLNOZO.SandBar.MenuButtonItem
             Me.LeftViewDeltaButton = New SOLNOZO.SandBar.MenuButtonItem
-            Me.DropDownMenuItem2 = New SOLNOZO.SandBar.DropDownMenuItem
+            Me.RightViewMenu = New SOLNOZO.SandBar.DropDownMenuItem
             Me.RightViewHexButton = New SOLNOZO.SandBar.MenuButtonItem
             Me.RightViewDecButton = New SOLNOZO.SandBar.MenuButtonItem
             Me.RightViewTextButton = New SOLNOZO.SandBar.MenuButtonItem
@@ -62,7 +62,7 @@ Namespace Windows.Forms
             Me.GotoNextNotFFByteButton = New SOLNOZO.SandBar.ButtonItem
             Me.GotoLastNotFFByteButton = New SOLNOZO.SandBar.ButtonItem
             Me.Dasm51Button = New SOLNOZO.SandBar.ButtonItem
-            Me.ButtonItem1 = New SOLNOZO.SandBar.ButtonItem
+            Me.ContentAreasButton = New SOLNOZO.SandBar.ButtonItem
             Me.BxHexeditor1 = New BxHexeditor
             Me.SuspendLayout()
             '
@@ -74,7 +74,7 @@ Namespace Windows.Forms
             'ToolBar1
             '
             Me.ToolBar1.Guid = New System.Guid("74bb183d-a509-4f58-ae2c-38425e20ec05")
-            Me.ToolBar1.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.DecreaseWidthButton, Me.IncreaseWidthButton, Me.Block8BitButton, Me.Block16BitButton, Me.Block32BitButton, Me.Block64BitButton, Me.ByteOrderButton, Me.DecreaseLineIndentButton, Me.IncreaseLineIndentButton, Me.DropDownMenuItem1, Me.DropDownMenuItem2, Me.ShowLeadingZeros, Me.GotoFirstNotFFByteButton, Me.GotoPreviousNotFFButton, Me.GotoNextNotFFByteButton, Me.GotoLastNotFFByteButton, Me.Dasm51Button, Me.ButtonItem1})
+            Me.ToolBar1.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.DecreaseWidthButton, Me.IncreaseWidthButton, Me.Block8BitButton, Me.Block16BitButton, Me.Block32BitButton, Me.Block64BitButton, Me.ByteOrderButton, Me.DecreaseLineIndentButton, Me.IncreaseLineIndentButton, Me.LeftViewMenu, Me.RightViewMenu, Me.ShowLeadingZeros, Me.GotoFirstNotFFByteButton, Me.GotoPreviousNotFFButton, Me.GotoNextNotFFByteButton, Me.GotoLastNotFFByteButton, Me.Dasm51Button, Me.ContentAreasButton})
             Me.ToolBar1.Location = New System.Drawing.Point(0, 0)
             Me.ToolBar1.Name = "ToolBar1"
             Me.ToolBar1.Size = New System.Drawing.Size(663, 24)
@@ -121,10 +121,10 @@ Namespace Windows.Forms
             '
             Me.IncreaseLineIndentButton.Image = My.Resources.Resources.offset_indent
             '
-            'DropDownMenuItem1
+            'LeftViewMenu
             '
-            Me.DropDownMenuItem1.Image = My.Resources.Resources.Text_Left_Side
-            Me.DropDownMenuItem1.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.LeftViewHexButton, Me.LeftViewDecButton, Me.LeftViewTextButton, Me.LeftViewBarsButton, Me.LeftViewProcentButton, Me.LeftViewDeltaButton})
+            Me.LeftViewMenu.Image = My.Resources.Resources.Text_Left_Side
+            Me.LeftViewMenu.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.LeftViewHexButton, Me.LeftViewDecButton, Me.LeftViewTextButton, Me.LeftViewBarsButton, Me.LeftViewProcentButton, Me.LeftViewDeltaButton})
             '
             'LeftViewHexButton
             '
@@ -156,10 +156,10 @@ Namespace Windows.Forms
             Me.LeftViewDeltaButton.Image = My.Resources.Resources.view_delta
             Me.LeftViewDeltaButton.Text = "Delta"
             '
-            'DropDownMenuItem2
+            'RightViewMenu
             '
-            Me.DropDownMenuItem2.Image = My.Resources.Resources.Text_Right_Side
-            Me.DropDownMenuItem2.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.RightViewHexButton, Me.RightViewDecButton, Me.RightViewTextButton, Me.RightViewBarsButton, Me.RightViewProcentButton, Me.RightViewDeltaButton})
+            Me.RightViewMenu.Image = My.Resources.Resources.Text_Right_Side
+            Me.RightViewMenu.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.RightViewHexButton, Me.RightViewDecButton, Me.RightViewTextButton, Me.RightViewBarsButton, Me.RightViewProcentButton, Me.RightViewDeltaButton})
             '
             'RightViewHexButton
             '
@@ -219,10 +219,10 @@ Namespace Windows.Forms
             Me.Dasm51Button.Image = My.Resources.Resources.asm_16x16
             Me.Dasm51Button.Visible = False
             '
-            'ButtonItem1
+            'ContentAreasButton
             '
-            Me.ButtonItem1.Text = "Content"
-            Me.ButtonItem1.Visible = False
+            Me.ContentAreasButton.Text = "Content"
+            Me.ContentAreasButton.Visible = False
             '
             'BxHexeditor1
             '
@@ -274,13 +274,13 @@ Namespace Windows.Forms
         Friend WithEvents ByteOrderButton As SOLNOZO.SandBar.ButtonItem
         Friend WithEvents DecreaseLineIndentButton As SOLNOZO.SandBar.ButtonItem
         Friend WithEvents IncreaseLineIndentButton As SOLNOZO.SandBar.ButtonItem
-        Friend WithEvents DropDownMenuItem1 As SOLNOZO.SandBar.DropDownMenuItem
+        Friend WithEvents LeftViewMenu As SOLNOZO.SandBar.DropDownMenuItem
         Friend WithEvents LeftViewHexButton As SOLNOZO.SandBar.MenuButtonItem
         Friend WithEvents LeftViewDecButton As SOLNOZO.SandBar.MenuButtonItem
         Friend WithEvents LeftViewTextButton As SOLNOZO.SandBar.MenuButtonItem
         Friend WithEvents LeftViewProcentButton As SOLNOZO.SandBar.MenuButtonItem
         Friend WithEvents LeftViewDeltaButton As SOLNOZO.SandBar.MenuButtonItem
-        Friend WithEvents DropDownMenuItem2 As SOLNOZO.SandBar.DropDownMenuItem
+        Friend WithEvents RightViewMenu As SOLNOZO.SandBar.DropDownMenuItem
         Friend WithEvents RightViewHexButton As SOLNOZO.SandBar.MenuButtonItem
         Friend WithEvents RightViewDecButton As SOLNOZO.SandBar.MenuButtonItem
         Friend WithEvents RightViewTextButton As SOLNOZO.SandBar.MenuButtonItem
@@ -294,7 +294,7 @@ Namespace Windows.Forms
         Friend WithEvents GotoLastNotFFByteButton As SOLNOZO.SandBar.ButtonItem
         Friend WithEvents GotoPreviousNotFFButton As SOLNOZO.SandBar.ButtonItem
         Friend WithEvents Dasm51Button As SOLNOZO.SandBar.ButtonItem
-        Friend WithEvents ButtonItem1 As SOLNOZO.SandBar.ButtonItem
+        Friend WithEvents ContentAreasButton As SOLNOZO.SandBar.ButtonItem
         Friend WithEvents BxBinaryDocument1 As Bridalio.Shared.BXIO.BxBinaryDocument
 
     End Class

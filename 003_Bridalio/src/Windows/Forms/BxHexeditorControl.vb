@@ -326,7 +326,7 @@ Namespace Windows.Forms
         ''' The check marks are rebuilt just before the menu opens, so a view type set through
         ''' Editor is also shown correctly.
         ''' </summary>
-        Private Sub DropDownMenuItem1_BeforePopup(ByVal sender As Object, ByVal e As SOLNOZO.SandBar.MenuPopupEventArgs) Handles DropDownMenuItem1.BeforePopup
+        Private Sub LeftViewMenu_BeforePopup(ByVal sender As Object, ByVal e As SOLNOZO.SandBar.MenuPopupEventArgs) Handles LeftViewMenu.BeforePopup
             Dim vt As UIViewType = Me.BxHexeditor1.LeftEditorType
             Me.LeftViewHexButton.Checked = vt = UIViewType.ByteEdit
             Me.LeftViewDecButton.Checked = vt = UIViewType.DecimalEdit
@@ -336,7 +336,7 @@ Namespace Windows.Forms
             Me.LeftViewDeltaButton.Checked = vt = UIViewType.Delta
 
         End Sub
-        Private Sub DropDownMenuItem2_BeforePopup(ByVal sender As Object, ByVal e As SOLNOZO.SandBar.MenuPopupEventArgs) Handles DropDownMenuItem2.BeforePopup
+        Private Sub RightViewMenu_BeforePopup(ByVal sender As Object, ByVal e As SOLNOZO.SandBar.MenuPopupEventArgs) Handles RightViewMenu.BeforePopup
             Dim vt As UIViewType = Me.BxHexeditor1.RightEditorType
             Me.RightViewHexButton.Checked = vt = UIViewType.ByteEdit
             Me.RightViewDecButton.Checked = vt = UIViewType.DecimalEdit
@@ -351,7 +351,7 @@ Namespace Windows.Forms
         ''' Clicking the drop-down item itself opens its menu. Without this, only the arrow part
         ''' would open it.
         ''' </summary>
-        Private Sub DropDownMenuItem2_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDownMenuItem1.Activate, DropDownMenuItem2.Activate
+        Private Sub ViewMenu_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftViewMenu.Activate, RightViewMenu.Activate
             CType(sender, SOLNOZO.SandBar.DropDownMenuItem).Show()
         End Sub
 
@@ -390,11 +390,11 @@ Namespace Windows.Forms
         End Sub
 
 
-        Private Sub ButtonItem1_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItem1.Activate
+        Private Sub ContentAreasButton_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContentAreasButton.Activate
             ' The button keeps its own checked state, and PaintContentAreas follows it. If the
             ' editor property is changed elsewhere, the two can differ.
-            ButtonItem1.Checked = Not ButtonItem1.Checked
-            Me.BxHexeditor1.PaintContentAreas = ButtonItem1.Checked
+            ContentAreasButton.Checked = Not ContentAreasButton.Checked
+            Me.BxHexeditor1.PaintContentAreas = ContentAreasButton.Checked
         End Sub
 #End Region
 
