@@ -63,7 +63,7 @@ Namespace Windows.Forms
             Me.GotoLastNotFFByteButton = New SOLNOZO.SandBar.ButtonItem
             Me.Dasm51Button = New SOLNOZO.SandBar.ButtonItem
             Me.ContentAreasButton = New SOLNOZO.SandBar.ButtonItem
-            Me.BxHexeditor1 = New BxHexeditor
+            Me.HexEditor = New BxHexeditor
             Me.SuspendLayout()
             '
             'BxBinaryDocument1
@@ -224,38 +224,38 @@ Namespace Windows.Forms
             Me.ContentAreasButton.Text = "Content"
             Me.ContentAreasButton.Visible = False
             '
-            'BxHexeditor1
+            'HexEditor
             '
-            Me.BxHexeditor1.ByteOrder = Bridalio.Shared.BxTypes.BxByteOrder.BigEndian
-            Me.BxHexeditor1.Cursor = System.Windows.Forms.Cursors.Default
-            Me.BxHexeditor1.DisplayAddressesAsHexnumbers = True
-            Me.BxHexeditor1.Dock = System.Windows.Forms.DockStyle.Fill
-            Me.BxHexeditor1.Font = New System.Drawing.Font("Courier New", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-            Me.BxHexeditor1.LeftEditorType = Bridalio.Windows.Forms.UIViewType.ByteEdit
-            Me.BxHexeditor1.Location = New System.Drawing.Point(0, 24)
-            Me.BxHexeditor1.MaximumBarValue = 255
-            Me.BxHexeditor1.MinimumBarValue = 0
-            Me.BxHexeditor1.Mode = Bridalio.Windows.Forms.HexeditorMode.Normal
-            Me.BxHexeditor1.ModificationBackcolor = System.Drawing.Color.Transparent
-            Me.BxHexeditor1.ModificationForecolor = System.Drawing.Color.DarkRed
-            Me.BxHexeditor1.Name = "BxHexeditor1"
-            Me.BxHexeditor1.PaintContentAreas = False
-            Me.BxHexeditor1.Readonly = False
-            Me.BxHexeditor1.RightEditorType = Bridalio.Windows.Forms.UIViewType.TextByte
-            Me.BxHexeditor1.SelectedText = ""
-            Me.BxHexeditor1.ShowLeadingZeros = True
-            Me.BxHexeditor1.ShowOffsetInsteadOfAddresses = False
-            Me.BxHexeditor1.Size = New System.Drawing.Size(663, 341)
-            Me.BxHexeditor1.TabIndex = 0
-            Me.BxHexeditor1.Text = ""
-            Me.BxHexeditor1.TopLine = 0
-            Me.BxHexeditor1.WordsPerLine = 16
+            Me.HexEditor.ByteOrder = Bridalio.Shared.BxTypes.BxByteOrder.BigEndian
+            Me.HexEditor.Cursor = System.Windows.Forms.Cursors.Default
+            Me.HexEditor.DisplayAddressesAsHexnumbers = True
+            Me.HexEditor.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.HexEditor.Font = New System.Drawing.Font("Courier New", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+            Me.HexEditor.LeftEditorType = Bridalio.Windows.Forms.UIViewType.ByteEdit
+            Me.HexEditor.Location = New System.Drawing.Point(0, 24)
+            Me.HexEditor.MaximumBarValue = 255
+            Me.HexEditor.MinimumBarValue = 0
+            Me.HexEditor.Mode = Bridalio.Windows.Forms.HexeditorMode.Normal
+            Me.HexEditor.ModificationBackcolor = System.Drawing.Color.Transparent
+            Me.HexEditor.ModificationForecolor = System.Drawing.Color.DarkRed
+            Me.HexEditor.Name = "HexEditor"
+            Me.HexEditor.PaintContentAreas = False
+            Me.HexEditor.Readonly = False
+            Me.HexEditor.RightEditorType = Bridalio.Windows.Forms.UIViewType.TextByte
+            Me.HexEditor.SelectedText = ""
+            Me.HexEditor.ShowLeadingZeros = True
+            Me.HexEditor.ShowOffsetInsteadOfAddresses = False
+            Me.HexEditor.Size = New System.Drawing.Size(663, 341)
+            Me.HexEditor.TabIndex = 0
+            Me.HexEditor.Text = ""
+            Me.HexEditor.TopLine = 0
+            Me.HexEditor.WordsPerLine = 16
             '
             'BxHexeditorControl
             '
             Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
             Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-            Me.Controls.Add(Me.BxHexeditor1)
+            Me.Controls.Add(Me.HexEditor)
             Me.Controls.Add(Me.ToolBar1)
             Me.Name = "BxHexeditorControl"
             Me.Size = New System.Drawing.Size(663, 365)
@@ -263,7 +263,7 @@ Namespace Windows.Forms
 
         End Sub
 
-        Friend WithEvents BxHexeditor1 As BxHexeditor
+        Friend WithEvents HexEditor As BxHexeditor
         Friend WithEvents ToolBar1 As SOLNOZO.SandBar.ToolBar
         Friend WithEvents DecreaseWidthButton As SOLNOZO.SandBar.ButtonItem
         Friend WithEvents Block32BitButton As SOLNOZO.SandBar.ButtonItem

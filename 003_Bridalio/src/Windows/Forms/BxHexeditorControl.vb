@@ -27,7 +27,7 @@ Namespace Windows.Forms
             RaiseEvent CaretMoved(Me, e)
             ' The disassembler button is enabled only while a selection of nonzero length exists.
             ' Its visibility is set separately through DissassemblerButton.
-            Dasm51Button.Enabled = Me.BxHexeditor1.SelectionManager.SelectionLength <> 0
+            Dasm51Button.Enabled = Me.HexEditor.SelectionManager.SelectionLength <> 0
 
         End Sub
         ''' <summary>
@@ -49,83 +49,83 @@ Namespace Windows.Forms
 
         Public ReadOnly Property Column() As Long
             Get
-                Return Me.BxHexeditor1.Column
+                Return Me.HexEditor.Column
             End Get
         End Property
 
         Public ReadOnly Property FileName() As String Implements Bridalio.Shared.IEditor.FileName
             Get
-                Return Me.BxHexeditor1.FileName
+                Return Me.HexEditor.FileName
             End Get
         End Property
 
         Public ReadOnly Property IsModified() As Boolean Implements Bridalio.Shared.IEditor.IsModified
             Get
-                Return Me.BxHexeditor1.IsModified
+                Return Me.HexEditor.IsModified
             End Get
         End Property
 
         Public ReadOnly Property Line() As Long
             Get
-                Return Me.BxHexeditor1.Line
+                Return Me.HexEditor.Line
             End Get
         End Property
 
         Public Sub Load(ByVal filename As String) Implements Bridalio.Shared.IEditor.Load
             ' The document is loaded with HexFileFormat.Auto, so the caller does not pass a
             ' format.
-            Me.BxHexeditor1.Document.LoadFile(filename, Bridalio.Shared.HexFileFormat.Auto, 0, False)
+            Me.HexEditor.Document.LoadFile(filename, Bridalio.Shared.HexFileFormat.Auto, 0, False)
         End Sub
 
         Public ReadOnly Property Offset() As Long
             Get
-                Return Me.BxHexeditor1.Offset
+                Return Me.HexEditor.Offset
             End Get
         End Property
 
         Public Property [Readonly]() As Boolean Implements Bridalio.Shared.IEditor.Readonly
             Get
-                Return Me.BxHexeditor1.Readonly
+                Return Me.HexEditor.Readonly
             End Get
             Set(ByVal Value As Boolean)
-                Me.BxHexeditor1.Readonly = Value
+                Me.HexEditor.Readonly = Value
             End Set
         End Property
 
         Public Sub Save(ByVal filename As String) Implements Bridalio.Shared.IEditor.Save
             ' This overload saves with HexFileFormat.Auto. The second overload passes an explicit
             ' format through.
-            Me.BxHexeditor1.Save(filename, Bridalio.Shared.HexFileFormat.Auto)
+            Me.HexEditor.Save(filename, Bridalio.Shared.HexFileFormat.Auto)
         End Sub
         Public Sub Save(ByVal filename As String, ByVal format As Bridalio.Shared.HexFileFormat) Implements Bridalio.Shared.IEditor.Save
-            Me.BxHexeditor1.Save(filename, format)
+            Me.HexEditor.Save(filename, format)
         End Sub
 
         Public ReadOnly Property SearchInterface() As Bridalio.Shared.ISupportTextSearch Implements Bridalio.Shared.IEditor.SearchInterface
             Get
-                Return Me.BxHexeditor1.SearchInterface
+                Return Me.HexEditor.SearchInterface
             End Get
         End Property
 
         Public Property SelectedText() As String Implements Bridalio.Shared.IEditor.SelectedText
             Get
-                Return Me.BxHexeditor1.SelectedText
+                Return Me.HexEditor.SelectedText
             End Get
             Set(ByVal Value As String)
-                Me.BxHexeditor1.SelectedText = Value
+                Me.HexEditor.SelectedText = Value
             End Set
         End Property
 
         Public Sub SelectText(ByVal offset As Long, ByVal length As Long) Implements Bridalio.Shared.IEditor.SelectText
-            Me.BxHexeditor1.SelectText(offset, length)
+            Me.HexEditor.SelectText(offset, length)
         End Sub
 
         Public Property Text() As String Implements Bridalio.Shared.IEditor.Text
             Get
-                Return BxHexeditor1.Text
+                Return HexEditor.Text
             End Get
             Set(ByVal Value As String)
-                BxHexeditor1.Text = Value
+                HexEditor.Text = Value
             End Set
         End Property
 
@@ -139,7 +139,7 @@ Namespace Windows.Forms
         ''' </summary>
         Public ReadOnly Property Editor() As BxHexeditor
             Get
-                Return Me.BxHexeditor1
+                Return Me.HexEditor
             End Get
         End Property
 
@@ -181,11 +181,11 @@ Namespace Windows.Forms
 
             'This call is required by the Windows Form Designer.
             InitializeComponent()
-            ' BxHexeditor1 is created inside InitializeComponent, so these handlers can only be
+            ' HexEditor is created inside InitializeComponent, so these handlers can only be
             ' attached after that call. Moving them above it would dereference Nothing.
-            AddHandler Me.BxHexeditor1.Caret.CaretMoved, AddressOf Me.MyCaretMoved
-            AddHandler Me.BxHexeditor1.Document.DocumentChanged, AddressOf Me.myDocumentChanged
-            AddHandler Me.BxHexeditor1.Document.IsModifiedChanged, AddressOf Me.MyIsModifiedChanged
+            AddHandler Me.HexEditor.Caret.CaretMoved, AddressOf Me.MyCaretMoved
+            AddHandler Me.HexEditor.Document.DocumentChanged, AddressOf Me.myDocumentChanged
+            AddHandler Me.HexEditor.Document.IsModifiedChanged, AddressOf Me.MyIsModifiedChanged
 
             Me.Dasm51Button.ToolTipText = Localizer.StringProvider.Strings.Disassembler.Disassemble
 
@@ -197,10 +197,10 @@ Namespace Windows.Forms
         Private Sub BxHexeditor1_BytesPerBlockChanged(ByVal sender As Object, ByVal e As System.EventArgs)
             ' Exactly one block button is checked for word sizes 1, 2, 4 and 8. Any other size
             ' leaves all four unchecked.
-            Block8BitButton.Checked = BxHexeditor1.BytesPerWord = 1
-            Block16BitButton.Checked = BxHexeditor1.BytesPerWord = 2
-            Block32BitButton.Checked = BxHexeditor1.BytesPerWord = 4
-            Block64BitButton.Checked = BxHexeditor1.BytesPerWord = 8
+            Block8BitButton.Checked = HexEditor.BytesPerWord = 1
+            Block16BitButton.Checked = HexEditor.BytesPerWord = 2
+            Block32BitButton.Checked = HexEditor.BytesPerWord = 4
+            Block64BitButton.Checked = HexEditor.BytesPerWord = 8
 
             ' The toolbar state that depends on word size is refreshed after the block buttons are
             ' updated.
@@ -222,15 +222,15 @@ Namespace Windows.Forms
 
             ' The toolbar does not set BytesPerWord directly. The editor's SetBytesPerWordButSmart
             ' decides how the new size is applied.
-            BxHexeditor1.SetBytesPerWordButSmart(bytes)
+            HexEditor.SetBytesPerWordButSmart(bytes)
         End Sub
 
 
         Private Sub DecreaseWidthButton_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles DecreaseWidthButton.Activate, IncreaseWidthButton.Activate
             If sender Is IncreaseWidthButton Then
-                Me.BxHexeditor1.IncreaseWidth()
+                Me.HexEditor.IncreaseWidth()
             Else
-                Me.BxHexeditor1.DecreaseWidth()
+                Me.HexEditor.DecreaseWidth()
             End If
 
         End Sub
@@ -239,13 +239,13 @@ Namespace Windows.Forms
             ' Narrowing is allowed only while a line holds more than one word. For example, with 4
             ' bytes per word and 16 bytes per line the button is enabled, but at 4 and 4 it is
             ' not.
-            Me.DecreaseWidthButton.Enabled = Me.BxHexeditor1.BytesPerWord < Me.BxHexeditor1.BytesPerLine
+            Me.DecreaseWidthButton.Enabled = Me.HexEditor.BytesPerWord < Me.HexEditor.BytesPerLine
             ' Widening stops once a line reaches 512 bytes.
-            Me.IncreaseWidthButton.Enabled = Me.BxHexeditor1.BytesPerLine < 512
+            Me.IncreaseWidthButton.Enabled = Me.HexEditor.BytesPerLine < 512
         End Sub
 
         Private Sub UpdateByteorderButton(ByVal sender As Object, ByVal e As System.EventArgs)
-            With Me.BxHexeditor1
+            With Me.HexEditor
                 ' Byte order has no effect on single-byte words, so the button is greyed out for
                 ' 8-bit blocks.
                 If .BytesPerWord > 1 Then
@@ -266,7 +266,7 @@ Namespace Windows.Forms
         ''' This toggles the byte order. Any value other than LittleEndian switches to LittleEndian.
         ''' </summary>
         Private Sub ByteOrderButton_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles ByteOrderButton.Activate
-            With Me.BxHexeditor1
+            With Me.HexEditor
                 If .ByteOrder = BxByteOrder.LittleEndian Then
                     .ByteOrder = BxByteOrder.BigEndian
                 Else
@@ -278,46 +278,46 @@ Namespace Windows.Forms
         Private Sub LineIndentButtonClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles DecreaseLineIndentButton.Activate, IncreaseLineIndentButton.Activate
             ' The new value is computed here without a lower bound. At an indent of 0, the
             ' decrease button passes -1 to SetLineIndentByValue.
-            Dim l As Integer = Me.BxHexeditor1.LineIndent
+            Dim l As Integer = Me.HexEditor.LineIndent
             If sender Is DecreaseLineIndentButton Then
                 l -= 1
             Else
                 l += 1
             End If
 
-            Me.BxHexeditor1.SetLineIndentByValue(l)
+            Me.HexEditor.SetLineIndentByValue(l)
         End Sub
 
         Private Sub LeftViewButtonClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftViewHexButton.Activate, LeftViewDecButton.Activate, LeftViewTextButton.Activate, LeftViewBarsButton.Activate, LeftViewDeltaButton.Activate, LeftViewProcentButton.Activate
             ' A sender that matches none of the buttons leaves the left view unchanged.
             If sender Is LeftViewHexButton Then
-                Me.BxHexeditor1.LeftEditorType = UIViewType.ByteEdit
+                Me.HexEditor.LeftEditorType = UIViewType.ByteEdit
             ElseIf sender Is LeftViewDecButton Then
-                Me.BxHexeditor1.LeftEditorType = UIViewType.DecimalEdit
+                Me.HexEditor.LeftEditorType = UIViewType.DecimalEdit
             ElseIf sender Is LeftViewTextButton Then
-                Me.BxHexeditor1.LeftEditorType = UIViewType.TextByte
+                Me.HexEditor.LeftEditorType = UIViewType.TextByte
             ElseIf sender Is LeftViewBarsButton Then
-                Me.BxHexeditor1.LeftEditorType = UIViewType.Bars
+                Me.HexEditor.LeftEditorType = UIViewType.Bars
             ElseIf sender Is LeftViewProcentButton Then
-                Me.BxHexeditor1.LeftEditorType = UIViewType.Procent
+                Me.HexEditor.LeftEditorType = UIViewType.Procent
             ElseIf sender Is LeftViewDeltaButton Then
-                Me.BxHexeditor1.LeftEditorType = UIViewType.Delta
+                Me.HexEditor.LeftEditorType = UIViewType.Delta
             End If
         End Sub
         Private Sub RightViewButtonClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightViewHexButton.Activate, RightViewDecButton.Activate, RightViewTextButton.Activate, RightViewBarsButton.Activate, RightViewDeltaButton.Activate, RightViewProcentButton.Activate
             ' A sender that matches none of the buttons leaves the right view unchanged.
             If sender Is RightViewHexButton Then
-                Me.BxHexeditor1.RightEditorType = UIViewType.ByteEdit
+                Me.HexEditor.RightEditorType = UIViewType.ByteEdit
             ElseIf sender Is RightViewDecButton Then
-                Me.BxHexeditor1.RightEditorType = UIViewType.DecimalEdit
+                Me.HexEditor.RightEditorType = UIViewType.DecimalEdit
             ElseIf sender Is RightViewTextButton Then
-                Me.BxHexeditor1.RightEditorType = UIViewType.TextByte
+                Me.HexEditor.RightEditorType = UIViewType.TextByte
             ElseIf sender Is RightViewBarsButton Then
-                Me.BxHexeditor1.RightEditorType = UIViewType.Bars
+                Me.HexEditor.RightEditorType = UIViewType.Bars
             ElseIf sender Is RightViewProcentButton Then
-                Me.BxHexeditor1.RightEditorType = UIViewType.Procent
+                Me.HexEditor.RightEditorType = UIViewType.Procent
             ElseIf sender Is RightViewDeltaButton Then
-                Me.BxHexeditor1.RightEditorType = UIViewType.Delta
+                Me.HexEditor.RightEditorType = UIViewType.Delta
             End If
 
         End Sub
@@ -327,7 +327,7 @@ Namespace Windows.Forms
         ''' Editor is also shown correctly.
         ''' </summary>
         Private Sub LeftViewMenu_BeforePopup(ByVal sender As Object, ByVal e As SOLNOZO.SandBar.MenuPopupEventArgs) Handles LeftViewMenu.BeforePopup
-            Dim vt As UIViewType = Me.BxHexeditor1.LeftEditorType
+            Dim vt As UIViewType = Me.HexEditor.LeftEditorType
             Me.LeftViewHexButton.Checked = vt = UIViewType.ByteEdit
             Me.LeftViewDecButton.Checked = vt = UIViewType.DecimalEdit
             Me.LeftViewTextButton.Checked = vt = UIViewType.TextByte
@@ -337,7 +337,7 @@ Namespace Windows.Forms
 
         End Sub
         Private Sub RightViewMenu_BeforePopup(ByVal sender As Object, ByVal e As SOLNOZO.SandBar.MenuPopupEventArgs) Handles RightViewMenu.BeforePopup
-            Dim vt As UIViewType = Me.BxHexeditor1.RightEditorType
+            Dim vt As UIViewType = Me.HexEditor.RightEditorType
             Me.RightViewHexButton.Checked = vt = UIViewType.ByteEdit
             Me.RightViewDecButton.Checked = vt = UIViewType.DecimalEdit
             Me.RightViewTextButton.Checked = vt = UIViewType.TextByte
@@ -355,10 +355,10 @@ Namespace Windows.Forms
             CType(sender, SOLNOZO.SandBar.DropDownMenuItem).Show()
         End Sub
 
-        Private Sub BxHexeditor1_ShowLeadingZerosChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub HexEditor_ShowLeadingZerosChanged(ByVal sender As Object, ByVal e As System.EventArgs)
             ' The image shows the current state, which matches the designer default of
             ' ShowLeadingZeros = True.
-            If Me.BxHexeditor1.ShowLeadingZeros Then
+            If Me.HexEditor.ShowLeadingZeros Then
                 Me.ShowLeadingZeros.Image = My.Resources.Text_Show_Leading_Zeros
             Else
                 Me.ShowLeadingZeros.Image = My.Resources.Text_Leading_Zeros
@@ -367,22 +367,22 @@ Namespace Windows.Forms
 
         Private Sub ShowLeadingZeros_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles ShowLeadingZeros.Activate
             ' This only flips the editor setting. The button image follows in
-            ' BxHexeditor1_ShowLeadingZerosChanged.
-            Me.BxHexeditor1.ShowLeadingZeros = Not Me.BxHexeditor1.ShowLeadingZeros
+            ' HexEditor_ShowLeadingZerosChanged.
+            Me.HexEditor.ShowLeadingZeros = Not Me.HexEditor.ShowLeadingZeros
         End Sub
 
         Private Sub GotoFirstNotFFByteButton_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles GotoFirstNotFFByteButton.Activate
-            Me.BxHexeditor1.SetCaretToFirstNotFFPos()
+            Me.HexEditor.SetCaretToFirstNotFFPos()
         End Sub
         Private Sub GotoNextNotFFByteButton_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles GotoNextNotFFByteButton.Activate
-            Me.BxHexeditor1.SetCaretToNextNotFFPos()
+            Me.HexEditor.SetCaretToNextNotFFPos()
         End Sub
         Private Sub GotoLastNotFFByteButton_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles GotoLastNotFFByteButton.Activate
-            Me.BxHexeditor1.SetCaretToLastNotFFPos()
+            Me.HexEditor.SetCaretToLastNotFFPos()
         End Sub
 
         Private Sub GotoPreviousNotFFButton_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles GotoPreviousNotFFButton.Activate
-            Me.BxHexeditor1.SetCaretToPreviousNotFFPos()
+            Me.HexEditor.SetCaretToPreviousNotFFPos()
         End Sub
 
         Private Sub Dasm51Button_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Dasm51Button.Activate
@@ -394,7 +394,7 @@ Namespace Windows.Forms
             ' The button keeps its own checked state, and PaintContentAreas follows it. If the
             ' editor property is changed elsewhere, the two can differ.
             ContentAreasButton.Checked = Not ContentAreasButton.Checked
-            Me.BxHexeditor1.PaintContentAreas = ContentAreasButton.Checked
+            Me.HexEditor.PaintContentAreas = ContentAreasButton.Checked
         End Sub
 #End Region
 
