@@ -24,7 +24,7 @@ Partial Class BxHexeditorLab
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(BxHexeditorLab))
-        Me.PropertyGrid1 = New System.Windows.Forms.PropertyGrid()
+        Me.EditorPropertyGrid = New System.Windows.Forms.PropertyGrid()
         Me.TabControl1 = New Bridalio.Windows.Forms.BxWinFormsTabcontrol()
         Me.TabPage1 = New System.Windows.Forms.TabPage()
         Me.TabPage3 = New System.Windows.Forms.TabPage()
@@ -32,23 +32,23 @@ Partial Class BxHexeditorLab
         Me.ToolStrip3 = New Bridalio.Windows.Forms.BxWindowsFormsToolbar()
         Me.RefreshDeltaListBtn = New System.Windows.Forms.ToolStripButton()
         Me.TabPage2 = New System.Windows.Forms.TabPage()
-        Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.PcInfoTextBox = New System.Windows.Forms.TextBox()
         Me.ToolStrip1 = New Bridalio.Windows.Forms.BxWindowsFormsToolbar()
-        Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton()
+        Me.RefreshPcInfoBtn = New System.Windows.Forms.ToolStripButton()
         Me.TabControl2 = New Bridalio.Windows.Forms.BxWinFormsTabcontrol()
         Me.TabPage4 = New System.Windows.Forms.TabPage()
         Me.TraceRtb = New System.Windows.Forms.RichTextBox()
         Me.ToolStrip2 = New Bridalio.Windows.Forms.BxWindowsFormsToolbar()
         Me.EnableTraceBtn = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
-        Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton()
+        Me.ClearTraceBtn = New System.Windows.Forms.ToolStripButton()
         Me.AutomaticScroll = New System.Windows.Forms.ToolStripButton()
         Me.TabPage5 = New System.Windows.Forms.TabPage()
         Me.ExcludeCheckBox = New System.Windows.Forms.CheckBox()
         Me.IncludeComboBox = New System.Windows.Forms.CheckBox()
         Me.ExcludePattern = New System.Windows.Forms.TextBox()
         Me.IncludePattern = New System.Windows.Forms.TextBox()
-        Me.BxHexeditorDeltaView1 = New Bridalio.Windows.Forms.BxHexeditorDeltaView()
+        Me.DeltaView = New Bridalio.Windows.Forms.BxHexeditorDeltaView()
         Me.TabControl1.SuspendLayout()
         Me.TabPage1.SuspendLayout()
         Me.TabPage3.SuspendLayout()
@@ -62,13 +62,13 @@ Partial Class BxHexeditorLab
         Me.TabPage5.SuspendLayout()
         Me.SuspendLayout()
         '
-        'PropertyGrid1
+        'EditorPropertyGrid
         '
-        Me.PropertyGrid1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.PropertyGrid1.Location = New System.Drawing.Point(3, 3)
-        Me.PropertyGrid1.Name = "PropertyGrid1"
-        Me.PropertyGrid1.Size = New System.Drawing.Size(530, 424)
-        Me.PropertyGrid1.TabIndex = 0
+        Me.EditorPropertyGrid.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.EditorPropertyGrid.Location = New System.Drawing.Point(3, 3)
+        Me.EditorPropertyGrid.Name = "EditorPropertyGrid"
+        Me.EditorPropertyGrid.Size = New System.Drawing.Size(530, 424)
+        Me.EditorPropertyGrid.TabIndex = 0
         '
         'TabControl1
         '
@@ -85,7 +85,7 @@ Partial Class BxHexeditorLab
         '
         'TabPage1
         '
-        Me.TabPage1.Controls.Add(Me.PropertyGrid1)
+        Me.TabPage1.Controls.Add(Me.EditorPropertyGrid)
         Me.TabPage1.Location = New System.Drawing.Point(4, 22)
         Me.TabPage1.Name = "TabPage1"
         Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
@@ -107,7 +107,7 @@ Partial Class BxHexeditorLab
         '
         'TabPage6
         '
-        Me.TabPage6.Controls.Add(Me.BxHexeditorDeltaView1)
+        Me.TabPage6.Controls.Add(Me.DeltaView)
         Me.TabPage6.Controls.Add(Me.ToolStrip3)
         Me.TabPage6.Location = New System.Drawing.Point(4, 22)
         Me.TabPage6.Name = "TabPage6"
@@ -138,7 +138,7 @@ Partial Class BxHexeditorLab
         '
         'TabPage2
         '
-        Me.TabPage2.Controls.Add(Me.TextBox1)
+        Me.TabPage2.Controls.Add(Me.PcInfoTextBox)
         Me.TabPage2.Controls.Add(Me.ToolStrip1)
         Me.TabPage2.Location = New System.Drawing.Point(4, 22)
         Me.TabPage2.Name = "TabPage2"
@@ -148,20 +148,20 @@ Partial Class BxHexeditorLab
         Me.TabPage2.Text = "PC Info"
         Me.TabPage2.UseVisualStyleBackColor = True
         '
-        'TextBox1
+        'PcInfoTextBox
         '
-        Me.TextBox1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.TextBox1.Location = New System.Drawing.Point(3, 3)
-        Me.TextBox1.Multiline = True
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.ReadOnly = True
-        Me.TextBox1.Size = New System.Drawing.Size(530, 424)
-        Me.TextBox1.TabIndex = 0
+        Me.PcInfoTextBox.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PcInfoTextBox.Location = New System.Drawing.Point(3, 3)
+        Me.PcInfoTextBox.Multiline = True
+        Me.PcInfoTextBox.Name = "PcInfoTextBox"
+        Me.PcInfoTextBox.ReadOnly = True
+        Me.PcInfoTextBox.Size = New System.Drawing.Size(530, 424)
+        Me.PcInfoTextBox.TabIndex = 0
         '
         'ToolStrip1
         '
         Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton1})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RefreshPcInfoBtn})
         Me.ToolStrip1.Location = New System.Drawing.Point(3, 3)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(530, 25)
@@ -169,14 +169,14 @@ Partial Class BxHexeditorLab
         Me.ToolStrip1.Text = "ToolStrip1"
         Me.ToolStrip1.Visible = False
         '
-        'ToolStripButton1
+        'RefreshPcInfoBtn
         '
-        Me.ToolStripButton1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton1.Image = Global.Bridalio.My.Resources.Resources.refresh_16x16_32
-        Me.ToolStripButton1.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton1.Name = "ToolStripButton1"
-        Me.ToolStripButton1.Size = New System.Drawing.Size(23, 22)
-        Me.ToolStripButton1.Text = "Refresh"
+        Me.RefreshPcInfoBtn.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.RefreshPcInfoBtn.Image = Global.Bridalio.My.Resources.Resources.refresh_16x16_32
+        Me.RefreshPcInfoBtn.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.RefreshPcInfoBtn.Name = "RefreshPcInfoBtn"
+        Me.RefreshPcInfoBtn.Size = New System.Drawing.Size(23, 22)
+        Me.RefreshPcInfoBtn.Text = "Refresh"
         '
         'TabControl2
         '
@@ -214,7 +214,7 @@ Partial Class BxHexeditorLab
         'ToolStrip2
         '
         Me.ToolStrip2.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EnableTraceBtn, Me.ToolStripSeparator1, Me.ToolStripButton2, Me.AutomaticScroll})
+        Me.ToolStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EnableTraceBtn, Me.ToolStripSeparator1, Me.ClearTraceBtn, Me.AutomaticScroll})
         Me.ToolStrip2.Location = New System.Drawing.Point(3, 3)
         Me.ToolStrip2.Name = "ToolStrip2"
         Me.ToolStrip2.Size = New System.Drawing.Size(516, 25)
@@ -235,14 +235,14 @@ Partial Class BxHexeditorLab
         Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
         Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 25)
         '
-        'ToolStripButton2
+        'ClearTraceBtn
         '
-        Me.ToolStripButton2.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton2.Image = Global.Bridalio.My.Resources.Resources.delete_16x16_32
-        Me.ToolStripButton2.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton2.Name = "ToolStripButton2"
-        Me.ToolStripButton2.Size = New System.Drawing.Size(23, 22)
-        Me.ToolStripButton2.Text = "Alle Trace Meldungen löschen"
+        Me.ClearTraceBtn.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ClearTraceBtn.Image = Global.Bridalio.My.Resources.Resources.delete_16x16_32
+        Me.ClearTraceBtn.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ClearTraceBtn.Name = "ClearTraceBtn"
+        Me.ClearTraceBtn.Size = New System.Drawing.Size(23, 22)
+        Me.ClearTraceBtn.Text = "Alle Trace Meldungen löschen"
         '
         'AutomaticScroll
         '
@@ -309,15 +309,15 @@ Partial Class BxHexeditorLab
         Me.IncludePattern.TabIndex = 1
         Me.IncludePattern.Text = "*"
         '
-        'BxHexeditorDeltaView1
+        'DeltaView
         '
-        Me.BxHexeditorDeltaView1.AutoScroll = True
-        Me.BxHexeditorDeltaView1.AutoScrollMinSize = New System.Drawing.Size(500, 20)
-        Me.BxHexeditorDeltaView1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.BxHexeditorDeltaView1.Location = New System.Drawing.Point(3, 28)
-        Me.BxHexeditorDeltaView1.Name = "BxHexeditorDeltaView1"
-        Me.BxHexeditorDeltaView1.Size = New System.Drawing.Size(530, 399)
-        Me.BxHexeditorDeltaView1.TabIndex = 0
+        Me.DeltaView.AutoScroll = True
+        Me.DeltaView.AutoScrollMinSize = New System.Drawing.Size(500, 20)
+        Me.DeltaView.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DeltaView.Location = New System.Drawing.Point(3, 28)
+        Me.DeltaView.Name = "DeltaView"
+        Me.DeltaView.Size = New System.Drawing.Size(530, 399)
+        Me.DeltaView.TabIndex = 0
         '
         'BxHexeditorLab
         '
@@ -350,13 +350,13 @@ Partial Class BxHexeditorLab
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents PropertyGrid1 As PropertyGrid
+    Friend WithEvents EditorPropertyGrid As PropertyGrid
     Friend WithEvents TabControl1 As BxWinFormsTabcontrol
     Friend WithEvents TabPage1 As TabPage
     Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
     Friend WithEvents TraceRtb As System.Windows.Forms.RichTextBox
     Friend WithEvents ToolStrip2 As BxWindowsFormsToolbar
-    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ClearTraceBtn As System.Windows.Forms.ToolStripButton
     Friend WithEvents TabControl2 As BxWinFormsTabcontrol
     Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
     Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
@@ -366,14 +366,14 @@ Partial Class BxHexeditorLab
     Friend WithEvents IncludeComboBox As System.Windows.Forms.CheckBox
     Friend WithEvents AutomaticScroll As System.Windows.Forms.ToolStripButton
     Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
-    Friend WithEvents BxHexeditorDeltaView1 As BxHexeditorDeltaView
+    Friend WithEvents DeltaView As BxHexeditorDeltaView
     Friend WithEvents ToolStrip3 As BxWindowsFormsToolbar
     Friend WithEvents RefreshDeltaListBtn As System.Windows.Forms.ToolStripButton
     Friend WithEvents EnableTraceBtn As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents PcInfoTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ToolStrip1 As BxWindowsFormsToolbar
-    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents RefreshPcInfoBtn As System.Windows.Forms.ToolStripButton
 End Class
 End Namespace

@@ -19,8 +19,8 @@ Public Class BxHexeditorLab
             ' Nothing is ignored, so the previous editor and its event handlers stay attached.
             If Not value Is Nothing Then
                 myEditor = value
-                PropertyGrid1.SelectedObject = value
-                BxHexeditorDeltaView1.Document = myEditor.BinaryDocument
+                EditorPropertyGrid.SelectedObject = value
+                DeltaView.Document = myEditor.BinaryDocument
             End If
         End Set
     End Property
@@ -79,7 +79,7 @@ Public Class BxHexeditorLab
 
     End Sub
 
-    Private Sub ClearButton_Click(sender As Object, e As EventArgs) Handles ToolStripButton2.Click
+    Private Sub ClearTraceBtn_Click(sender As Object, e As EventArgs) Handles ClearTraceBtn.Click
         TraceRtb.Clear()
     End Sub
 
@@ -98,9 +98,9 @@ Public Class BxHexeditorLab
     Private Sub UpdateDeltaList()
         ' Editor must be set before this runs. The document is taken again from the editor so the
         ' view shows its current BinaryDocument.
-        BxHexeditorDeltaView1.Document = Editor.BinaryDocument
-        BxHexeditorDeltaView1.UpdateItemList()
-        BxHexeditorDeltaView1.Invalidate()
+        DeltaView.Document = Editor.BinaryDocument
+        DeltaView.UpdateItemList()
+        DeltaView.Invalidate()
     End Sub
 
     Private Sub EnableTraceBtn_Click(sender As Object, e As EventArgs) Handles EnableTraceBtn.Click
@@ -116,13 +116,13 @@ Public Class BxHexeditorLab
     Private Sub BxHexeditorLab_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The toolbar holding the refresh button is hidden, so the computer information is filled
         ' in once, here on load.
-        ToolStripButton1_Click(Me, e)
+        RefreshPcInfoBtn_Click(Me, e)
     End Sub
 
-    Private Sub ToolStripButton1_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton1.Click
+    Private Sub RefreshPcInfoBtn_Click(sender As System.Object, e As System.EventArgs) Handles RefreshPcInfoBtn.Click
         Using str As New StringWriter
             [Shared].Utitilities.BxBugReportWriter.WriteComputerInformation(str)
-            Me.TextBox1.Text = str.ToString
+            Me.PcInfoTextBox.Text = str.ToString
         End Using
     End Sub
 End Class
