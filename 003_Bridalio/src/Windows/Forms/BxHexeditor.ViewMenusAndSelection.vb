@@ -508,18 +508,18 @@ Namespace Windows.Forms
           If SelectedSpanOffsetBased = value Then Exit Property
 
           Dim oldSpan = SelectedSpanOffsetBased
-          Dim tempSpan = New BxLongSpan(value.Start, value.Length)
+          Dim newSpan = New BxLongSpan(value.Start, value.Length)
 
-          If tempSpan.First < 0 Then tempSpan = New BxLongSpan(tempSpan.Start, tempSpan.Length - tempSpan.First)
+          If newSpan.First < 0 Then newSpan = New BxLongSpan(newSpan.Start, newSpan.Length - newSpan.First)
           Dim docBytes = Document.ByteCount
           ' A span may end up to BytesPerWord - 1 bytes past the last document byte without
           ' change. Only from docBytes + BytesPerWord on is the length cut back so that Last lands
           ' on docBytes - 1.
-          If tempSpan.Last >= docBytes + Editor.BytesPerWord Then
-            tempSpan = New BxLongSpan(tempSpan.Start, tempSpan.Length - (tempSpan.Last - (docBytes - 1)))
+          If newSpan.Last >= docBytes + Editor.BytesPerWord Then
+            newSpan = New BxLongSpan(newSpan.Start, newSpan.Length - (newSpan.Last - (docBytes - 1)))
           End If
 
-          mySelectedSpan = tempSpan
+          mySelectedSpan = newSpan
 
           ' The caret is moved before the repaint and before the event, so SelectionChanged
           ' handlers already see the new caret position.
