@@ -64,11 +64,11 @@ Public Class BxSearchDialogLocation
   Public ReadOnly Property SelectedValue() As [Shared].SearchLocations
     Get
       ' Falls back to Normal when nothing is selected.
-      Dim _temp As [Shared].SearchLocations = [Shared].SearchLocations.Normal
+      Dim selectedLocation As [Shared].SearchLocations = [Shared].SearchLocations.Normal
       If Me.ComboLocation.SelectedIndex >= 0 AndAlso Me.ComboLocation.SelectedIndex < Me.ComboLocation.Items.Count Then
-        _temp = Me(Me.ComboLocation.SelectedIndex)
+        selectedLocation = Me(Me.ComboLocation.SelectedIndex)
       End If
-      Return _temp
+      Return selectedLocation
     End Get
   End Property
 #End Region
