@@ -87,10 +87,9 @@ Public Class BxUIElementCollection
         ''' </summary>
         Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As Bridalio.Windows.Forms.IBxUIELement)
             Dim e1 = Me(index)
-            Dim e2 = item
             MyBase.SetItem(index, item)
             Me.UIElementRemoved(e1)
-            Me.UIElementAdded(e2)
+            Me.UIElementAdded(item)
         End Sub
 
         ''' <summary>
