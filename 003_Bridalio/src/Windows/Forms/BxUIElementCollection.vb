@@ -86,9 +86,9 @@ Public Class BxUIElementCollection
         ''' before the new one is attached.
         ''' </summary>
         Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As Bridalio.Windows.Forms.IBxUIELement)
-            Dim e1 = Me(index)
+            Dim oldElement = Me(index)
             MyBase.SetItem(index, item)
-            Me.UIElementRemoved(e1)
+            Me.UIElementRemoved(oldElement)
             Me.UIElementAdded(item)
         End Sub
 
