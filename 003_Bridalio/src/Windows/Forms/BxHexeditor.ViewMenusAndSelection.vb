@@ -797,9 +797,9 @@ Namespace Windows.Forms
         Throw New ArgumentOutOfRangeException("Argumentfehler bei dem Parameter length.")
       End If
 
-      Dim c = 0
+      Dim byteIndex = 0
 
-      ' Only elements 0 to 3 are filled and read, because c wraps modulo 4.
+      ' Only elements 0 to 3 are filled and read, because byteIndex wraps modulo 4.
       Dim bytes = New Byte(4) {}
       bytes(0) = CByte(value >> 24 And &HFFUL)
       bytes(1) = CByte(value >> 16 And &HFFUL)
@@ -808,8 +808,8 @@ Namespace Windows.Forms
 
       ' The four bytes repeat from index: 0x11223344 over 6 bytes gives 11 22 33 44 11 22.
       For i As Integer = CInt(index) To CInt(index + length) - 1
-        array(i) = bytes(c)
-        c = (c + 1) Mod 4
+        array(i) = bytes(byteIndex)
+        byteIndex = (byteIndex + 1) Mod 4
       Next
     End Sub
 
@@ -822,7 +822,7 @@ Namespace Windows.Forms
         Throw New ArgumentOutOfRangeException("Argumentfehler bei dem Parameter length.")
       End If
 
-      Dim c = 0
+      Dim byteIndex = 0
 
       ' Elements 0 to 7 hold the value, most significant byte first.
       Dim bytes = New Byte(8) {}
@@ -839,8 +839,8 @@ Namespace Windows.Forms
       ' The eight bytes repeat from index, so a length that is not a multiple of 8 ends part-way
       ' through the value.
       For i As Integer = CInt(index) To CInt(index + length) - 1
-        array(i) = bytes(c)
-        c = (c + 1) Mod 8
+        array(i) = bytes(byteIndex)
+        byteIndex = (byteIndex + 1) Mod 8
       Next
     End Sub
 
