@@ -683,8 +683,8 @@ Namespace Windows.Forms
             ' is used because it is wide, so the count also fits narrower glyphs.
             Do While linesFilled > 1
                 CharCount -= 1
-                Dim c As Integer
-                g.MeasureString(New String("W"c, CharCount), myFont, layout, format, c, linesFilled)
+                Dim charsFitted As Integer
+                g.MeasureString(New String("W"c, CharCount), myFont, layout, format, charsFitted, linesFilled)
             Loop
             Return CharCount
         End Function
