@@ -248,8 +248,8 @@ Namespace Windows.Forms
                 Next
                 ' The whole fill is recorded as one Replace, so a single undo restores the
                 ' selection.
-                Dim mod1 As IUndoableBxAction = Hexeditor.CreateModification(originalBytes, newValues, Hexeditor.SelectionManager.SelectedSpanOffsetBased.First, "Inserted Sequence", BxHexeditorDocumentModificationType.Replace, Hexeditor.Caret.Position, Hexeditor.Caret.Position)
-                Hexeditor.Document.AddAndExecute(mod1)
+                Dim fillModification As IUndoableBxAction = Hexeditor.CreateModification(originalBytes, newValues, Hexeditor.SelectionManager.SelectedSpanOffsetBased.First, "Inserted Sequence", BxHexeditorDocumentModificationType.Replace, Hexeditor.Caret.Position, Hexeditor.Caret.Position)
+                Hexeditor.Document.AddAndExecute(fillModification)
             End If
         End Sub
     End Class
