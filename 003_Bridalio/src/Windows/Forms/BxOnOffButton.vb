@@ -47,25 +47,25 @@ Public Class BxOnOffButton
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(e)
         System.Windows.Forms.ButtonRenderer.DrawButton(e.Graphics, Me.ClientRectangle, System.Windows.Forms.VisualStyles.PushButtonState.Normal)
-        Dim myrec2 As Rectangle = Me.ClientRectangle
-        myrec2.Inflate(-2, -2)
+        Dim myInnerRect As Rectangle = Me.ClientRectangle
+        myInnerRect.Inflate(-2, -2)
         Dim mycolor As Color = Color.Red
         If Me.TurnedOn Then
             mycolor = Color.Green
         End If
 
         Using mybrush As New SolidBrush(Color.FromArgb(100, mycolor))
-            e.Graphics.FillRectangle(mybrush, myrec2)
+            e.Graphics.FillRectangle(mybrush, myInnerRect)
         End Using
 
         ' The knob is half the inner width and sits left when off, right when on. At 88x26 the
         ' inner area is 84x22, so the knob is 42 wide and sits at X = 88 - 42 = 46 when on.
-        Dim mybutrec As Rectangle = Me.ClientRectangle
-        mybutrec.Width = myrec2.Width \ 2
+        Dim myKnobRect As Rectangle = Me.ClientRectangle
+        myKnobRect.Width = myInnerRect.Width \ 2
         If Me.TurnedOn Then
-            mybutrec.X = Me.Width - mybutrec.Width
+            myKnobRect.X = Me.Width - myKnobRect.Width
         End If
-        System.Windows.Forms.ButtonRenderer.DrawButton(e.Graphics, mybutrec, System.Windows.Forms.VisualStyles.PushButtonState.Normal)
+        System.Windows.Forms.ButtonRenderer.DrawButton(e.Graphics, myKnobRect, System.Windows.Forms.VisualStyles.PushButtonState.Normal)
     End Sub
 
 #End Region
