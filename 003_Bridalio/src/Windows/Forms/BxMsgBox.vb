@@ -344,28 +344,28 @@ Namespace Windows.Forms
         ''' uses Button1 as default and shows no checkbox.
         ''' </summary>
         Public Shared Function ShowDialog(ByVal owner As Form, ByVal promt As String, ByVal buttons As MessageBoxButtons, ByVal aIcon As MessageBoxIcon, ByVal acaption As String) As DialogResult
-            Dim s As Image
+            Dim iconImage As Image
             Select Case aIcon
                 Case MessageBoxIcon.None
-                    s = Nothing
+                    iconImage = Nothing
                     Exit Select
                 Case MessageBoxIcon.Information
-                    s = My.Resources.information_32x32
+                    iconImage = My.Resources.information_32x32
                     Exit Select
                 Case MessageBoxIcon.Error
-                    s = My.Resources.critical_32x32
+                    iconImage = My.Resources.critical_32x32
                     Exit Select
                 Case MessageBoxIcon.Warning
-                    s = My.Resources.exclamation_32x32
+                    iconImage = My.Resources.exclamation_32x32
                     Exit Select
                 Case MessageBoxIcon.Question
-                    s = My.Resources.question_32x32
+                    iconImage = My.Resources.question_32x32
                     Exit Select
                 Case Else
-                    s = Nothing
+                    iconImage = Nothing
                     Exit Select
             End Select
-            Return ShowDialog(promt, buttons, s, MessageBoxDefaultButton.Button1, Nothing, acaption, owner)
+            Return ShowDialog(promt, buttons, iconImage, MessageBoxDefaultButton.Button1, Nothing, acaption, owner)
         End Function
 
         ''' <summary>
