@@ -381,36 +381,36 @@ Public Class BxHexDecBox
     ''' </summary>
     Public Function IsValid() As ValidateResultsEnum
 
-        Dim tmpValueIsDigit As Boolean
-        Dim tmpLongValue As Long
+        Dim valueIsDigit As Boolean
+        Dim parsedValue As Long
 
         Select Case DisplayMode
             Case BxNumberBase.Decimal
-                tmpValueIsDigit = Number.IsNumeric(Text, False)
-                tmpLongValue = CLng(Number.BxValPlus(Text.Trim))
+                valueIsDigit = Number.IsNumeric(Text, False)
+                parsedValue = CLng(Number.BxValPlus(Text.Trim))
             Case BxNumberBase.Hexadecimal
-                tmpValueIsDigit = Number.IsHexadecimal(Text, True, True)
-                tmpLongValue = Formating.ConvertToLongDecimal(Text)
+                valueIsDigit = Number.IsHexadecimal(Text, True, True)
+                parsedValue = Formating.ConvertToLongDecimal(Text)
         End Select
 
-        If Text = "" Then tmpValueIsDigit = True : tmpLongValue = 0
+        If Text = "" Then valueIsDigit = True : parsedValue = 0
 
 
 
         Dim res As ValidateResultsEnum
 
-        If tmpLongValue < mMinValue Then
+        If parsedValue < mMinValue Then
             Me.BackColor = Color.Red
             res = ValidateResultsEnum.ToLow
-        ElseIf tmpLongValue > mMaxValue Then
+        ElseIf parsedValue > mMaxValue Then
             Me.BackColor = Color.Red
             res = ValidateResultsEnum.ToHigh
-        ElseIf tmpValueIsDigit = False Then
+        ElseIf valueIsDigit = False Then
             Me.BackColor = Color.Red
             res = ValidateResultsEnum.Invalid
-        ElseIf tmpValueIsDigit = True Then
+        ElseIf valueIsDigit = True Then
             Me.BackColor = mBackColor
-            mValue = tmpLongValue
+            mValue = parsedValue
             res = ValidateResultsEnum.Valid
         End If
 
