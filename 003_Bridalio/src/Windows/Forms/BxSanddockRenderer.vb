@@ -17,11 +17,11 @@ Public Class BxSanddockRenderer
 	''' passed in for them.
 	''' </summary>
 	<DebuggerStepThrough()> _
-	Private Shared Sub DrawTabStrip(ByVal graphics1 As Graphics, ByVal bounds As Rectangle, ByVal image1 As Image, ByVal text1 As String, ByVal font1 As Font, ByVal gradientStartColor As Color, ByVal gradientEndColor As Color, ByVal documentBorderColor As Color, ByVal innerShadowColor As Color, ByVal outerShadowBorderColor As Color, ByVal isTabActive As Boolean, ByVal xOffsetTop As Integer, ByVal xOffsetBottom As Integer, ByVal flags1 As TextFormatFlags, ByVal drawFocusRect As Boolean)
+	Private Shared Sub DrawTabStrip(ByVal graphics As Graphics, ByVal bounds As Rectangle, ByVal image As Image, ByVal text As String, ByVal font As Font, ByVal gradientStartColor As Color, ByVal gradientEndColor As Color, ByVal documentBorderColor As Color, ByVal innerShadowColor As Color, ByVal outerShadowBorderColor As Color, ByVal isTabActive As Boolean, ByVal xOffsetTop As Integer, ByVal xOffsetBottom As Integer, ByVal flags As TextFormatFlags, ByVal drawFocusRect As Boolean)
 		' The container keeps antialiasing from reaching the caller; it is closed after the If
 		' below.
-		Dim state As GraphicsContainer = graphics1.BeginContainer()
-		graphics1.SmoothingMode = SmoothingMode.AntiAlias
+		Dim state As GraphicsContainer = graphics.BeginContainer()
+		graphics.SmoothingMode = SmoothingMode.AntiAlias
 
 
 		' LinearGradientBrush throws on a rectangle with zero width or height, so empty tabs draw
@@ -35,29 +35,29 @@ Public Class BxSanddockRenderer
 				' Left line
 				' Diagonal line tab is left line.
 				' Diagonal line draws instead of normal border line.
-				graphics1.DrawLine(shadowPen, bounds.Left, _
+				graphics.DrawLine(shadowPen, bounds.Left, _
 				bounds.Bottom - 2, bounds.Left + 1, bounds.Bottom - 2)
 				' Diagonal line.
-				graphics1.DrawLine(shadowPen, bounds.Left + 1, bounds.Bottom - 2, bounds.Left + xOffsetTop - 3, _
+				graphics.DrawLine(shadowPen, bounds.Left + 1, bounds.Bottom - 2, bounds.Left + xOffsetTop - 3, _
 				bounds.Top + 2)
 				' Diagonal line ends.
-				graphics1.DrawLine(shadowPen, bounds.Left + xOffsetTop - 3, bounds.Top + 2, bounds.Left + xOffsetTop - 2, _
+				graphics.DrawLine(shadowPen, bounds.Left + xOffsetTop - 3, bounds.Top + 2, bounds.Left + xOffsetTop - 2, _
 				bounds.Top + 2)
 
 				' Left line ends
 				' Top line
-				graphics1.DrawLine(shadowPen, bounds.Left + xOffsetTop - 1, bounds.Top + 1, bounds.Left + xOffsetTop, _
+				graphics.DrawLine(shadowPen, bounds.Left + xOffsetTop - 1, bounds.Top + 1, bounds.Left + xOffsetTop, _
 				bounds.Top + 1)
-				graphics1.DrawLine(shadowPen, bounds.Left + xOffsetTop + 1, bounds.Top, bounds.Right - 3, _
+				graphics.DrawLine(shadowPen, bounds.Left + xOffsetTop + 1, bounds.Top, bounds.Right - 3, _
 				bounds.Top)
 				' Top line ends
 				' Right line
 				' Diagonal line tab is right line.
 				' Diagonal line draws instead of normal border line.
-				graphics1.DrawLine(shadowPen, bounds.Right - 3, bounds.Top, bounds.Right - 1, _
+				graphics.DrawLine(shadowPen, bounds.Right - 3, bounds.Top, bounds.Right - 1, _
 				bounds.Top + 2)
 				' Diagonal line.
-				graphics1.DrawLine(shadowPen, bounds.Right - 1, bounds.Top + 2, bounds.Right - 1, _
+				graphics.DrawLine(shadowPen, bounds.Right - 1, bounds.Top + 2, bounds.Right - 1, _
 				bounds.Bottom - 2)
 				' Right line ends.
 			End Using
@@ -66,17 +66,17 @@ Public Class BxSanddockRenderer
 			Using shadowPen As New Pen(innerShadowColor)
 				' Left line
 				' Diagonal line tab is left line.
-				graphics1.DrawLine(shadowPen, bounds.Left + 2, _
+				graphics.DrawLine(shadowPen, bounds.Left + 2, _
 				bounds.Bottom - 2, bounds.Left + xOffsetTop - 3, bounds.Top + 3)
 				' Diagonal line.
-				graphics1.DrawLine(shadowPen, bounds.Left + xOffsetTop - 3, bounds.Top + 3, bounds.Left + xOffsetTop - 2, _
+				graphics.DrawLine(shadowPen, bounds.Left + xOffsetTop - 3, bounds.Top + 3, bounds.Left + xOffsetTop - 2, _
 				bounds.Top + 3)
 				' Diagonal line ends.
 				' Left line ends
 				' Top line
-				graphics1.DrawLine(shadowPen, bounds.Left + xOffsetTop - 1, bounds.Top + 2, bounds.Left + xOffsetTop, _
+				graphics.DrawLine(shadowPen, bounds.Left + xOffsetTop - 1, bounds.Top + 2, bounds.Left + xOffsetTop, _
 				bounds.Top + 2)
-				graphics1.DrawLine(shadowPen, bounds.Left + xOffsetTop + 1, bounds.Top + 1, bounds.Right - 4, _
+				graphics.DrawLine(shadowPen, bounds.Left + xOffsetTop + 1, bounds.Top + 1, bounds.Right - 4, _
 				bounds.Top + 1)
 				' Top line ends
 			End Using
@@ -88,10 +88,10 @@ Public Class BxSanddockRenderer
 				' Right line
 				' Diagonal line tab is right line.
 				' Diagonal line draws instead of normal border line.
-				graphics1.DrawLine(shadowPen, bounds.Right - 3, bounds.Top + 1, bounds.Right - 2, _
+				graphics.DrawLine(shadowPen, bounds.Right - 3, bounds.Top + 1, bounds.Right - 2, _
 				bounds.Top + 2)
 				' Diagonal line.
-				graphics1.DrawLine(shadowPen, bounds.Right - 2, bounds.Top + 2, bounds.Right - 2, _
+				graphics.DrawLine(shadowPen, bounds.Right - 2, bounds.Top + 2, bounds.Right - 2, _
 				bounds.Bottom - 2)
 				' Right line ends.
 			End Using
@@ -121,14 +121,14 @@ Public Class BxSanddockRenderer
 			End If
 
 			Using fillBrush As New LinearGradientBrush(bounds, gradientStartColor, gradientEndColor, LinearGradientMode.Vertical)
-				graphics1.FillPolygon(fillBrush, shape)
+				graphics.FillPolygon(fillBrush, shape)
 			End Using
 
 			' Drawn after the fill, so this line covers the polygon's bottom row.
 			If isTabActive Then
 				gradientEndColor = Color.FromArgb(236, 226, 202)
 				Using bottomLine As New Pen(gradientEndColor)
-					graphics1.DrawLine(bottomLine, bounds.Left, bounds.Bottom - 1, bounds.Right - 1, bounds.Bottom - 1)
+					graphics.DrawLine(bottomLine, bounds.Left, bounds.Bottom - 1, bounds.Right - 1, bounds.Bottom - 1)
 				End Using
 			End If
 			' Client ends
@@ -139,8 +139,8 @@ Public Class BxSanddockRenderer
 
 			' The image is always scaled to 16 by 16; the 20 pixels taken off are the 4 pixel
 			' margin plus the image.
-			If Not (image1 Is Nothing) Then
-				graphics1.DrawImage(image1, bounds.X + 4, bounds.Y + 2, 16, 16)
+			If Not (image Is Nothing) Then
+				graphics.DrawImage(image, bounds.X + 4, bounds.Y + 2, 16, 16)
 				bounds.X += 20
 				bounds.Width -= 20
 			End If
@@ -156,9 +156,9 @@ Public Class BxSanddockRenderer
 				Using stringFormat1 As StringFormat = CType(StringFormat.GenericTypographic.Clone, StringFormat)
 				stringFormat1.LineAlignment = StringAlignment.Center
 
-				Using drawFont As New Font(font1, fontStyle)
+				Using drawFont As New Font(font, fontStyle)
 					Using foreBrush As Brush = New SolidBrush(foreColor)
-						graphics1.DrawString(text1, drawFont, foreBrush, textBounds, stringFormat1)
+						graphics.DrawString(text, drawFont, foreBrush, textBounds, stringFormat1)
 					End Using
 				End Using
 				End Using
@@ -174,10 +174,10 @@ Public Class BxSanddockRenderer
 				rc.X += 1
 				rc.Width -= 1
 
-				ControlPaint.DrawFocusRectangle(graphics1, rc)
+				ControlPaint.DrawFocusRectangle(graphics, rc)
 			End If
 		End If
-		graphics1.EndContainer(state)
+		graphics.EndContainer(state)
 	End Sub
 	#End Region
 	#Region "Protected Internal Methods Overridden"
