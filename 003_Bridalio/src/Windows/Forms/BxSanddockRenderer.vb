@@ -153,12 +153,12 @@ Public Class BxSanddockRenderer
 				textBounds.X += 5
 
 				' GenericTypographic adds no padding around the text; centring is vertical only.
-				Using stringFormat1 As StringFormat = CType(StringFormat.GenericTypographic.Clone, StringFormat)
-				stringFormat1.LineAlignment = StringAlignment.Center
+				Using textFormat As StringFormat = CType(StringFormat.GenericTypographic.Clone, StringFormat)
+				textFormat.LineAlignment = StringAlignment.Center
 
 				Using drawFont As New Font(font, fontStyle)
 					Using foreBrush As Brush = New SolidBrush(foreColor)
-						graphics.DrawString(text, drawFont, foreBrush, textBounds, stringFormat1)
+						graphics.DrawString(text, drawFont, foreBrush, textBounds, textFormat)
 					End Using
 				End Using
 				End Using
@@ -190,17 +190,17 @@ Public Class BxSanddockRenderer
 
 			Dim inactiveTabNormalShadowColor As Color = SystemColors.Window
 			Dim inactiveTabNormalBorderColor As Color = SystemColors.Window
-			Dim textFormatFlags1 As TextFormatFlags = TextFormatFlags.EndEllipsis Or TextFormatFlags.SingleLine Or TextFormatFlags.VerticalCenter
+			Dim textFlags As TextFormatFlags = TextFormatFlags.EndEllipsis Or TextFormatFlags.SingleLine Or TextFormatFlags.VerticalCenter
 
 
 			If (state And DrawItemState.Selected) = DrawItemState.Selected Then
 				' IIf evaluates both arguments and returns Object, so each result is cast back to
 				' Color.
 				DrawTabStrip(graphics, bounds, image, text, font, CType((IIf(SystemInformation.HighContrast, inactiveTabNormalBorderColor, SystemColors.ControlLightLight)), Color), CType((IIf(SystemInformation.HighContrast, inactiveTabNormalBorderColor, SystemColors.ControlLightLight)), Color), ActiveDocumentBorderColor, inactiveTabNormalShadowColor, inactiveTabNormalBorderColor, True, DocumentTabSize, DocumentTabExtra, _
-								textFormatFlags1, drawFocusRect)
+								textFlags, drawFocusRect)
 			Else
 				DrawTabStrip(graphics, bounds, image, text, font, CType((IIf(SystemInformation.HighContrast, inactiveTabNormalBorderColor, SystemColors.ControlLightLight)), Color), CType((IIf(SystemInformation.HighContrast, inactiveTabNormalBorderColor, backColor)), Color), InactiveDocumentBorderColor, inactiveTabNormalShadowColor, inactiveTabNormalBorderColor, False, DocumentTabSize, DocumentTabExtra, _
-								textFormatFlags1, drawFocusRect)
+								textFlags, drawFocusRect)
 			End If
 		Catch ex As Exception
 		End Try
