@@ -435,25 +435,25 @@ Namespace Windows.Forms
         End Sub
 
         Private Sub UpdateDragWordsPerlineHelperRect()
-            Dim sz1 As Size
-            Dim sz2 As Size
+            Dim leftSize As Size
+            Dim rightSize As Size
             Dim decreaseRect As Rectangle
             ' With a single word per line there is nothing to shrink, so the decrease areas are
             ' cleared.
             If WordsPerLine > 1 Then
-                sz1 = LeftEditor.GetPreferredSize(WordsPerLine - 1)
-                sz2 = RightEditor.GetPreferredSize(WordsPerLine - 1)
+                leftSize = LeftEditor.GetPreferredSize(WordsPerLine - 1)
+                rightSize = RightEditor.GetPreferredSize(WordsPerLine - 1)
                 With LeftEditor.Bounds
                     ' The strip of the left view that would disappear with one word fewer.
                     ' Dragging left of its X removes a word.
-                    decreaseRect.X = .X + sz1.Width
+                    decreaseRect.X = .X + leftSize.Width
                     decreaseRect.Y = .Y
-                    decreaseRect.Width = .Width - sz1.Width
+                    decreaseRect.Width = .Width - leftSize.Width
                     decreaseRect.Height = .Height
                 End With
                 DragWordsPerLineDecreaseRect = decreaseRect
-                Dim leftExpressPixelCount = LeftEditor.Bounds.Width - sz1.Width
-                Dim rightExpressPixelCount = RightEditor.Bounds.Width - sz2.Width
+                Dim leftExpressPixelCount = LeftEditor.Bounds.Width - leftSize.Width
+                Dim rightExpressPixelCount = RightEditor.Bounds.Width - rightSize.Width
                 With RightEditor.Bounds
                     ' Both views shrink at once, so the right edge moves by the sum of both
                     ' losses. For example, 24 px plus 8 px gives a 32 px strip ending at the right
@@ -468,20 +468,20 @@ Namespace Windows.Forms
                 DragWordsPerLineDecreaseRect = Nothing
                 DragWordsPerLineDecreaseRect2 = Nothing
             End If
-            sz1 = LeftEditor.GetPreferredSize(WordsPerLine + 1)
-            sz2 = RightEditor.GetPreferredSize(WordsPerLine + 1)
+            leftSize = LeftEditor.GetPreferredSize(WordsPerLine + 1)
+            rightSize = RightEditor.GetPreferredSize(WordsPerLine + 1)
             Dim increateRect As Rectangle
             With LeftEditor.Bounds
                 increateRect.X = .Right
                 increateRect.Y = .Y
                 ' The width the left view would gain with one more word. Dragging past this
                 ' strip's Right adds a word.
-                increateRect.Width = sz1.Width - .Width
+                increateRect.Width = leftSize.Width - .Width
                 increateRect.Height = .Height
             End With
             DragWordsPerLineIncreaseRect = increateRect
-            Dim leftIncreasePixelCount = sz1.Width - LeftEditor.Bounds.Width
-            Dim rightIncreasePixelCount = sz2.Width - RightEditor.Bounds.Width
+            Dim leftIncreasePixelCount = leftSize.Width - LeftEditor.Bounds.Width
+            Dim rightIncreasePixelCount = rightSize.Width - RightEditor.Bounds.Width
             With RightEditor.Bounds
                 increateRect.X = .Right
                 increateRect.Y = .Y
