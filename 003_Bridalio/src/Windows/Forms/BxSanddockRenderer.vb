@@ -274,7 +274,7 @@ Public Class BxSanddockRenderer
 		If orientation = orientation.Vertical Then
 
 			Using darkpen As New Pen(Color.FromArgb(190, 181, 162), 1)
-				Using pen3 As New Pen(Color.FromArgb(236, 225, 201))
+				Using lightPen As New Pen(Color.FromArgb(236, 225, 201))
 					Dim top As Integer = bounds.Y + (bounds.Height \ 2) - 12
 					Dim x As Integer
 					top -= 10
@@ -282,7 +282,7 @@ Public Class BxSanddockRenderer
 						top += 3
 						graphics.DrawLine(darkpen, bounds.Left, top, bounds.Right - 1, _
 						top)
-						graphics.DrawLine(pen3, bounds.Left, top + 1, bounds.Right - 1, _
+						graphics.DrawLine(lightPen, bounds.Left, top + 1, bounds.Right - 1, _
 						top + 1)
 					Next x
 
