@@ -31,7 +31,7 @@ Namespace Windows.Forms
             Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
             Me.SelectAllBtn = New BxToolStripMenuItem
             Me.FontCombobox = New BxSandbarCombobox
-            Me.ToolBar1 = New SOLNOZO.SandBar.ToolBar
+            Me.FormatToolBar = New SOLNOZO.SandBar.ToolBar
             Me.FontSizeCombobox = New BxSandbarCombobox
             Me.BoldButton = New SOLNOZO.SandBar.ButtonItem
             Me.ItalicButton = New SOLNOZO.SandBar.ButtonItem
@@ -129,16 +129,16 @@ Namespace Windows.Forms
             Me.FontCombobox.MinimumControlWidth = 150
             Me.FontCombobox.MinimumSize = 5
             '
-            'ToolBar1
+            'FormatToolBar
             '
-            Me.ToolBar1.Guid = New System.Guid("4e12ad68-f0d5-4fbc-83a9-6cf26e0aeda2")
-            Me.ToolBar1.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.FontCombobox, Me.FontSizeCombobox, Me.BoldButton, Me.ItalicButton, Me.UnderlineButton, Me.StrikeoutButton, Me.LeftAlignmentButton, Me.CenterAlignmentButton, Me.RightAlignmentButton, Me.ForecolorButton, Me.BackcolorButton, Me.BulletsButton, Me.WordWrapButton})
-            Me.ToolBar1.Location = New System.Drawing.Point(0, 0)
-            Me.ToolBar1.MinimumSize = New System.Drawing.Size(0, 27)
-            Me.ToolBar1.Name = "ToolBar1"
-            Me.ToolBar1.Size = New System.Drawing.Size(579, 24)
-            Me.ToolBar1.TabIndex = 1
-            Me.ToolBar1.Text = "ToolBar1"
+            Me.FormatToolBar.Guid = New System.Guid("4e12ad68-f0d5-4fbc-83a9-6cf26e0aeda2")
+            Me.FormatToolBar.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.FontCombobox, Me.FontSizeCombobox, Me.BoldButton, Me.ItalicButton, Me.UnderlineButton, Me.StrikeoutButton, Me.LeftAlignmentButton, Me.CenterAlignmentButton, Me.RightAlignmentButton, Me.ForecolorButton, Me.BackcolorButton, Me.BulletsButton, Me.WordWrapButton})
+            Me.FormatToolBar.Location = New System.Drawing.Point(0, 0)
+            Me.FormatToolBar.MinimumSize = New System.Drawing.Size(0, 27)
+            Me.FormatToolBar.Name = "FormatToolBar"
+            Me.FormatToolBar.Size = New System.Drawing.Size(579, 24)
+            Me.FormatToolBar.TabIndex = 1
+            Me.FormatToolBar.Text = "ToolBar1"
             '
             'FontSizeCombobox
             '
@@ -197,7 +197,7 @@ Namespace Windows.Forms
             Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
             Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
             Me.Controls.Add(Me.EditorTextBox)
-            Me.Controls.Add(Me.ToolBar1)
+            Me.Controls.Add(Me.FormatToolBar)
             Me.Name = "BxRichtexteditor"
             Me.Size = New System.Drawing.Size(579, 282)
             Me.EditContextMenu.ResumeLayout(False)
@@ -206,7 +206,7 @@ Namespace Windows.Forms
         End Sub
         Friend WithEvents EditorTextBox As MyRichtexteditor
         Friend WithEvents FontCombobox As BxSandbarCombobox
-        Friend WithEvents ToolBar1 As SOLNOZO.SandBar.ToolBar
+        Friend WithEvents FormatToolBar As SOLNOZO.SandBar.ToolBar
         Friend WithEvents FontSizeCombobox As BxSandbarCombobox
         Friend WithEvents BoldButton As SOLNOZO.SandBar.ButtonItem
         Friend WithEvents ItalicButton As SOLNOZO.SandBar.ButtonItem

@@ -60,10 +60,10 @@ Namespace Windows.Forms
 
         Public Property Renderer() As SOLNOZO.SandBar.IToolBarRenderer
             Get
-                Return ToolBar1.Renderer
+                Return FormatToolBar.Renderer
             End Get
             Set(value As SOLNOZO.SandBar.IToolBarRenderer)
-                ToolBar1.Renderer = value
+                FormatToolBar.Renderer = value
             End Set
         End Property
 
