@@ -32,7 +32,7 @@ Namespace Windows.Forms
         Private Sub InitializeComponent()
             Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(BxHexeditorControl))
             Me.BxBinaryDocument1 = New Bridalio.Shared.BXIO.BxBinaryDocument
-            Me.ToolBar1 = New SOLNOZO.SandBar.ToolBar
+            Me.EditorToolBar = New SOLNOZO.SandBar.ToolBar
             Me.DecreaseWidthButton = New SOLNOZO.SandBar.ButtonItem
             Me.IncreaseWidthButton = New SOLNOZO.SandBar.ButtonItem
             Me.Block8BitButton = New SOLNOZO.SandBar.ButtonItem
@@ -71,15 +71,15 @@ Namespace Windows.Forms
             Me.BxBinaryDocument1.FillValue = 255
             Me.BxBinaryDocument1.Position = 0
             '
-            'ToolBar1
+            'EditorToolBar
             '
-            Me.ToolBar1.Guid = New System.Guid("74bb183d-a509-4f58-ae2c-38425e20ec05")
-            Me.ToolBar1.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.DecreaseWidthButton, Me.IncreaseWidthButton, Me.Block8BitButton, Me.Block16BitButton, Me.Block32BitButton, Me.Block64BitButton, Me.ByteOrderButton, Me.DecreaseLineIndentButton, Me.IncreaseLineIndentButton, Me.LeftViewMenu, Me.RightViewMenu, Me.ShowLeadingZeros, Me.GotoFirstNotFFByteButton, Me.GotoPreviousNotFFButton, Me.GotoNextNotFFByteButton, Me.GotoLastNotFFByteButton, Me.Dasm51Button, Me.ContentAreasButton})
-            Me.ToolBar1.Location = New System.Drawing.Point(0, 0)
-            Me.ToolBar1.Name = "ToolBar1"
-            Me.ToolBar1.Size = New System.Drawing.Size(663, 24)
-            Me.ToolBar1.TabIndex = 1
-            Me.ToolBar1.Text = "ToolBar1"
+            Me.EditorToolBar.Guid = New System.Guid("74bb183d-a509-4f58-ae2c-38425e20ec05")
+            Me.EditorToolBar.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.DecreaseWidthButton, Me.IncreaseWidthButton, Me.Block8BitButton, Me.Block16BitButton, Me.Block32BitButton, Me.Block64BitButton, Me.ByteOrderButton, Me.DecreaseLineIndentButton, Me.IncreaseLineIndentButton, Me.LeftViewMenu, Me.RightViewMenu, Me.ShowLeadingZeros, Me.GotoFirstNotFFByteButton, Me.GotoPreviousNotFFButton, Me.GotoNextNotFFByteButton, Me.GotoLastNotFFByteButton, Me.Dasm51Button, Me.ContentAreasButton})
+            Me.EditorToolBar.Location = New System.Drawing.Point(0, 0)
+            Me.EditorToolBar.Name = "EditorToolBar"
+            Me.EditorToolBar.Size = New System.Drawing.Size(663, 24)
+            Me.EditorToolBar.TabIndex = 1
+            Me.EditorToolBar.Text = "ToolBar1"
             '
             'DecreaseWidthButton
             '
@@ -256,7 +256,7 @@ Namespace Windows.Forms
             Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
             Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
             Me.Controls.Add(Me.HexEditor)
-            Me.Controls.Add(Me.ToolBar1)
+            Me.Controls.Add(Me.EditorToolBar)
             Me.Name = "BxHexeditorControl"
             Me.Size = New System.Drawing.Size(663, 365)
             Me.ResumeLayout(False)
@@ -264,7 +264,7 @@ Namespace Windows.Forms
         End Sub
 
         Friend WithEvents HexEditor As BxHexeditor
-        Friend WithEvents ToolBar1 As SOLNOZO.SandBar.ToolBar
+        Friend WithEvents EditorToolBar As SOLNOZO.SandBar.ToolBar
         Friend WithEvents DecreaseWidthButton As SOLNOZO.SandBar.ButtonItem
         Friend WithEvents Block32BitButton As SOLNOZO.SandBar.ButtonItem
         Friend WithEvents Block8BitButton As SOLNOZO.SandBar.ButtonItem

@@ -166,10 +166,10 @@ Namespace Windows.Forms
         ''' </summary>
         Public Property Renderer() As SOLNOZO.SandBar.IToolBarRenderer
             Get
-                Return Me.ToolBar1.Renderer
+                Return Me.EditorToolBar.Renderer
             End Get
             Set(ByVal Value As SOLNOZO.SandBar.IToolBarRenderer)
-                Me.ToolBar1.Renderer = Value
+                Me.EditorToolBar.Renderer = Value
             End Set
         End Property
 #End Region
