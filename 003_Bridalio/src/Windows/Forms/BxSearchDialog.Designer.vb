@@ -24,7 +24,7 @@ Partial Class BxSearchDialog
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.ToolBar1 = New SOLNOZO.SandBar.ToolBar
+        Me.ModeToolBar = New SOLNOZO.SandBar.ToolBar
         Me.ButtonQuickfind = New SOLNOZO.SandBar.ButtonItem
         Me.ButtonQuickReplace = New SOLNOZO.SandBar.ButtonItem
         Me.ExecuteButtons = New Bridalio.Windows.Forms.BxSearchDialogButtons
@@ -34,15 +34,15 @@ Partial Class BxSearchDialog
         Me.SearchTextbox = New Bridalio.Windows.Forms.BxSearchDialogTextbox
         Me.SuspendLayout()
         '
-        'ToolBar1
+        'ModeToolBar
         '
-        Me.ToolBar1.Guid = New System.Guid("13aba4d0-e0aa-45a5-bc04-43c4726e44c1")
-        Me.ToolBar1.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.ButtonQuickfind, Me.ButtonQuickReplace})
-        Me.ToolBar1.Location = New System.Drawing.Point(0, 0)
-        Me.ToolBar1.Name = "ToolBar1"
-        Me.ToolBar1.Size = New System.Drawing.Size(234, 24)
-        Me.ToolBar1.TabIndex = 5
-        Me.ToolBar1.Text = "ToolBar1"
+        Me.ModeToolBar.Guid = New System.Guid("13aba4d0-e0aa-45a5-bc04-43c4726e44c1")
+        Me.ModeToolBar.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.ButtonQuickfind, Me.ButtonQuickReplace})
+        Me.ModeToolBar.Location = New System.Drawing.Point(0, 0)
+        Me.ModeToolBar.Name = "ModeToolBar"
+        Me.ModeToolBar.Size = New System.Drawing.Size(234, 24)
+        Me.ModeToolBar.TabIndex = 5
+        Me.ModeToolBar.Text = "ToolBar1"
         '
         'ButtonQuickfind
         '
@@ -122,7 +122,7 @@ Partial Class BxSearchDialog
         Me.Controls.Add(Me.LocationControl)
         Me.Controls.Add(Me.ReplaceTextBox)
         Me.Controls.Add(Me.SearchTextbox)
-        Me.Controls.Add(Me.ToolBar1)
+        Me.Controls.Add(Me.ModeToolBar)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.SizableToolWindow
         Me.MaximizeBox = False
         Me.MinimizeBox = False
@@ -135,7 +135,7 @@ Partial Class BxSearchDialog
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents ToolBar1 As SOLNOZO.SandBar.ToolBar
+    Friend WithEvents ModeToolBar As SOLNOZO.SandBar.ToolBar
     Friend WithEvents ButtonQuickfind As SOLNOZO.SandBar.ButtonItem
     Friend WithEvents ButtonQuickReplace As SOLNOZO.SandBar.ButtonItem
     Private WithEvents OptionsControl As Bridalio.Windows.Forms.BxSearchDialogOptions
