@@ -25,7 +25,7 @@ Partial Class BxSearchDialogTextbox
         Me.BtnTokenMenu = New System.Windows.Forms.Button
         Me.ComboText = New System.Windows.Forms.ComboBox
         Me.PanelTokenButton = New System.Windows.Forms.Panel
-        Me.MenuBar1 = New SOLNOZO.SandBar.MenuBar
+        Me.TokenMenuBar = New SOLNOZO.SandBar.MenuBar
         Me.ContextMenuRegular = New SOLNOZO.SandBar.MenuBarItem
         Me.ContextmenuWildcards = New SOLNOZO.SandBar.MenuBarItem
         Me.ContextmenuReplace = New SOLNOZO.SandBar.MenuBarItem
@@ -93,17 +93,17 @@ Partial Class BxSearchDialogTextbox
         Me.PanelTokenButton.Size = New System.Drawing.Size(38, 21)
         Me.PanelTokenButton.TabIndex = 3
         '
-        'MenuBar1
+        'TokenMenuBar
         '
-        Me.MenuBar1.Guid = New System.Guid("e9d29f98-d91a-45a6-b278-d1074d97aed3")
-        Me.MenuBar1.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.ContextMenuRegular, Me.ContextmenuWildcards, Me.ContextmenuReplace})
-        Me.MenuBar1.Location = New System.Drawing.Point(5, 5)
-        Me.MenuBar1.Name = "MenuBar1"
-        Me.MenuBar1.OwnerForm = Nothing
-        Me.MenuBar1.Size = New System.Drawing.Size(296, 21)
-        Me.MenuBar1.TabIndex = 4
-        Me.MenuBar1.Text = "MenuBar1"
-        Me.MenuBar1.Visible = False
+        Me.TokenMenuBar.Guid = New System.Guid("e9d29f98-d91a-45a6-b278-d1074d97aed3")
+        Me.TokenMenuBar.Items.AddRange(New SOLNOZO.SandBar.ToolbarItemBase() {Me.ContextMenuRegular, Me.ContextmenuWildcards, Me.ContextmenuReplace})
+        Me.TokenMenuBar.Location = New System.Drawing.Point(5, 5)
+        Me.TokenMenuBar.Name = "TokenMenuBar"
+        Me.TokenMenuBar.OwnerForm = Nothing
+        Me.TokenMenuBar.Size = New System.Drawing.Size(296, 21)
+        Me.TokenMenuBar.TabIndex = 4
+        Me.TokenMenuBar.Text = "MenuBar1"
+        Me.TokenMenuBar.Visible = False
         '
         'ContextMenuRegular
         '
@@ -302,7 +302,7 @@ Partial Class BxSearchDialogTextbox
         Me.Controls.Add(Me.ComboText)
         Me.Controls.Add(Me.PanelTokenButton)
         Me.Controls.Add(Me.BxLabelCaption)
-        Me.Controls.Add(Me.MenuBar1)
+        Me.Controls.Add(Me.TokenMenuBar)
         Me.Name = "BxSearchDialogTextbox"
         Me.Padding = New System.Windows.Forms.Padding(5)
         Me.Size = New System.Drawing.Size(306, 65)
@@ -314,7 +314,7 @@ Partial Class BxSearchDialogTextbox
     Friend WithEvents BtnTokenMenu As System.Windows.Forms.Button
     Friend WithEvents ComboText As System.Windows.Forms.ComboBox
     Friend WithEvents PanelTokenButton As System.Windows.Forms.Panel
-    Friend WithEvents MenuBar1 As SOLNOZO.SandBar.MenuBar
+    Friend WithEvents TokenMenuBar As SOLNOZO.SandBar.MenuBar
     Friend WithEvents ContextMenuRegular As SOLNOZO.SandBar.MenuBarItem
     Friend WithEvents BtnRegExAnySingleCharacter As BxSandbarMenuButton
     Friend WithEvents BtnRegExZeroOrMore As BxSandbarMenuButton
