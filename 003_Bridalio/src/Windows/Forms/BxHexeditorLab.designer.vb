@@ -25,41 +25,41 @@ Partial Class BxHexeditorLab
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(BxHexeditorLab))
         Me.EditorPropertyGrid = New System.Windows.Forms.PropertyGrid()
-        Me.TabControl1 = New Bridalio.Windows.Forms.BxWinFormsTabcontrol()
-        Me.TabPage1 = New System.Windows.Forms.TabPage()
-        Me.TabPage3 = New System.Windows.Forms.TabPage()
-        Me.TabPage6 = New System.Windows.Forms.TabPage()
-        Me.ToolStrip3 = New Bridalio.Windows.Forms.BxWindowsFormsToolbar()
+        Me.MainTabControl = New Bridalio.Windows.Forms.BxWinFormsTabcontrol()
+        Me.PropertiesTabPage = New System.Windows.Forms.TabPage()
+        Me.TraceTabPage = New System.Windows.Forms.TabPage()
+        Me.DeltasTabPage = New System.Windows.Forms.TabPage()
+        Me.DeltasToolStrip = New Bridalio.Windows.Forms.BxWindowsFormsToolbar()
         Me.RefreshDeltaListBtn = New System.Windows.Forms.ToolStripButton()
-        Me.TabPage2 = New System.Windows.Forms.TabPage()
+        Me.PcInfoTabPage = New System.Windows.Forms.TabPage()
         Me.PcInfoTextBox = New System.Windows.Forms.TextBox()
-        Me.ToolStrip1 = New Bridalio.Windows.Forms.BxWindowsFormsToolbar()
+        Me.PcInfoToolStrip = New Bridalio.Windows.Forms.BxWindowsFormsToolbar()
         Me.RefreshPcInfoBtn = New System.Windows.Forms.ToolStripButton()
-        Me.TabControl2 = New Bridalio.Windows.Forms.BxWinFormsTabcontrol()
-        Me.TabPage4 = New System.Windows.Forms.TabPage()
+        Me.TraceTabControl = New Bridalio.Windows.Forms.BxWinFormsTabcontrol()
+        Me.MessagesTabPage = New System.Windows.Forms.TabPage()
         Me.TraceRtb = New System.Windows.Forms.RichTextBox()
-        Me.ToolStrip2 = New Bridalio.Windows.Forms.BxWindowsFormsToolbar()
+        Me.TraceToolStrip = New Bridalio.Windows.Forms.BxWindowsFormsToolbar()
         Me.EnableTraceBtn = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
         Me.ClearTraceBtn = New System.Windows.Forms.ToolStripButton()
         Me.AutomaticScroll = New System.Windows.Forms.ToolStripButton()
-        Me.TabPage5 = New System.Windows.Forms.TabPage()
+        Me.RegExFilterTabPage = New System.Windows.Forms.TabPage()
         Me.ExcludeCheckBox = New System.Windows.Forms.CheckBox()
         Me.IncludeComboBox = New System.Windows.Forms.CheckBox()
         Me.ExcludePattern = New System.Windows.Forms.TextBox()
         Me.IncludePattern = New System.Windows.Forms.TextBox()
         Me.DeltaView = New Bridalio.Windows.Forms.BxHexeditorDeltaView()
-        Me.TabControl1.SuspendLayout()
-        Me.TabPage1.SuspendLayout()
-        Me.TabPage3.SuspendLayout()
-        Me.TabPage6.SuspendLayout()
-        Me.ToolStrip3.SuspendLayout()
-        Me.TabPage2.SuspendLayout()
-        Me.ToolStrip1.SuspendLayout()
-        Me.TabControl2.SuspendLayout()
-        Me.TabPage4.SuspendLayout()
-        Me.ToolStrip2.SuspendLayout()
-        Me.TabPage5.SuspendLayout()
+        Me.MainTabControl.SuspendLayout()
+        Me.PropertiesTabPage.SuspendLayout()
+        Me.TraceTabPage.SuspendLayout()
+        Me.DeltasTabPage.SuspendLayout()
+        Me.DeltasToolStrip.SuspendLayout()
+        Me.PcInfoTabPage.SuspendLayout()
+        Me.PcInfoToolStrip.SuspendLayout()
+        Me.TraceTabControl.SuspendLayout()
+        Me.MessagesTabPage.SuspendLayout()
+        Me.TraceToolStrip.SuspendLayout()
+        Me.RegExFilterTabPage.SuspendLayout()
         Me.SuspendLayout()
         '
         'EditorPropertyGrid
@@ -70,62 +70,62 @@ Partial Class BxHexeditorLab
         Me.EditorPropertyGrid.Size = New System.Drawing.Size(530, 424)
         Me.EditorPropertyGrid.TabIndex = 0
         '
-        'TabControl1
+        'MainTabControl
         '
-        Me.TabControl1.Controls.Add(Me.TabPage1)
-        Me.TabControl1.Controls.Add(Me.TabPage3)
-        Me.TabControl1.Controls.Add(Me.TabPage6)
-        Me.TabControl1.Controls.Add(Me.TabPage2)
-        Me.TabControl1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.TabControl1.Location = New System.Drawing.Point(0, 0)
-        Me.TabControl1.Name = "TabControl1"
-        Me.TabControl1.SelectedIndex = 0
-        Me.TabControl1.Size = New System.Drawing.Size(544, 456)
-        Me.TabControl1.TabIndex = 1
+        Me.MainTabControl.Controls.Add(Me.PropertiesTabPage)
+        Me.MainTabControl.Controls.Add(Me.TraceTabPage)
+        Me.MainTabControl.Controls.Add(Me.DeltasTabPage)
+        Me.MainTabControl.Controls.Add(Me.PcInfoTabPage)
+        Me.MainTabControl.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.MainTabControl.Location = New System.Drawing.Point(0, 0)
+        Me.MainTabControl.Name = "MainTabControl"
+        Me.MainTabControl.SelectedIndex = 0
+        Me.MainTabControl.Size = New System.Drawing.Size(544, 456)
+        Me.MainTabControl.TabIndex = 1
         '
-        'TabPage1
+        'PropertiesTabPage
         '
-        Me.TabPage1.Controls.Add(Me.EditorPropertyGrid)
-        Me.TabPage1.Location = New System.Drawing.Point(4, 22)
-        Me.TabPage1.Name = "TabPage1"
-        Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage1.Size = New System.Drawing.Size(536, 430)
-        Me.TabPage1.TabIndex = 0
-        Me.TabPage1.Text = "Eigenschaften"
-        Me.TabPage1.UseVisualStyleBackColor = True
+        Me.PropertiesTabPage.Controls.Add(Me.EditorPropertyGrid)
+        Me.PropertiesTabPage.Location = New System.Drawing.Point(4, 22)
+        Me.PropertiesTabPage.Name = "PropertiesTabPage"
+        Me.PropertiesTabPage.Padding = New System.Windows.Forms.Padding(3)
+        Me.PropertiesTabPage.Size = New System.Drawing.Size(536, 430)
+        Me.PropertiesTabPage.TabIndex = 0
+        Me.PropertiesTabPage.Text = "Eigenschaften"
+        Me.PropertiesTabPage.UseVisualStyleBackColor = True
         '
-        'TabPage3
+        'TraceTabPage
         '
-        Me.TabPage3.Controls.Add(Me.TabControl2)
-        Me.TabPage3.Location = New System.Drawing.Point(4, 22)
-        Me.TabPage3.Name = "TabPage3"
-        Me.TabPage3.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage3.Size = New System.Drawing.Size(536, 430)
-        Me.TabPage3.TabIndex = 2
-        Me.TabPage3.Text = "Trace"
-        Me.TabPage3.UseVisualStyleBackColor = True
+        Me.TraceTabPage.Controls.Add(Me.TraceTabControl)
+        Me.TraceTabPage.Location = New System.Drawing.Point(4, 22)
+        Me.TraceTabPage.Name = "TraceTabPage"
+        Me.TraceTabPage.Padding = New System.Windows.Forms.Padding(3)
+        Me.TraceTabPage.Size = New System.Drawing.Size(536, 430)
+        Me.TraceTabPage.TabIndex = 2
+        Me.TraceTabPage.Text = "Trace"
+        Me.TraceTabPage.UseVisualStyleBackColor = True
         '
-        'TabPage6
+        'DeltasTabPage
         '
-        Me.TabPage6.Controls.Add(Me.DeltaView)
-        Me.TabPage6.Controls.Add(Me.ToolStrip3)
-        Me.TabPage6.Location = New System.Drawing.Point(4, 22)
-        Me.TabPage6.Name = "TabPage6"
-        Me.TabPage6.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage6.Size = New System.Drawing.Size(536, 430)
-        Me.TabPage6.TabIndex = 3
-        Me.TabPage6.Text = "Deltas"
-        Me.TabPage6.UseVisualStyleBackColor = True
+        Me.DeltasTabPage.Controls.Add(Me.DeltaView)
+        Me.DeltasTabPage.Controls.Add(Me.DeltasToolStrip)
+        Me.DeltasTabPage.Location = New System.Drawing.Point(4, 22)
+        Me.DeltasTabPage.Name = "DeltasTabPage"
+        Me.DeltasTabPage.Padding = New System.Windows.Forms.Padding(3)
+        Me.DeltasTabPage.Size = New System.Drawing.Size(536, 430)
+        Me.DeltasTabPage.TabIndex = 3
+        Me.DeltasTabPage.Text = "Deltas"
+        Me.DeltasTabPage.UseVisualStyleBackColor = True
         '
-        'ToolStrip3
+        'DeltasToolStrip
         '
-        Me.ToolStrip3.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip3.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RefreshDeltaListBtn})
-        Me.ToolStrip3.Location = New System.Drawing.Point(3, 3)
-        Me.ToolStrip3.Name = "ToolStrip3"
-        Me.ToolStrip3.Size = New System.Drawing.Size(530, 25)
-        Me.ToolStrip3.TabIndex = 1
-        Me.ToolStrip3.Text = "ToolStrip3"
+        Me.DeltasToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.DeltasToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RefreshDeltaListBtn})
+        Me.DeltasToolStrip.Location = New System.Drawing.Point(3, 3)
+        Me.DeltasToolStrip.Name = "DeltasToolStrip"
+        Me.DeltasToolStrip.Size = New System.Drawing.Size(530, 25)
+        Me.DeltasToolStrip.TabIndex = 1
+        Me.DeltasToolStrip.Text = "ToolStrip3"
         '
         'RefreshDeltaListBtn
         '
@@ -136,17 +136,17 @@ Partial Class BxHexeditorLab
         Me.RefreshDeltaListBtn.Size = New System.Drawing.Size(23, 22)
         Me.RefreshDeltaListBtn.Text = "Refresh"
         '
-        'TabPage2
+        'PcInfoTabPage
         '
-        Me.TabPage2.Controls.Add(Me.PcInfoTextBox)
-        Me.TabPage2.Controls.Add(Me.ToolStrip1)
-        Me.TabPage2.Location = New System.Drawing.Point(4, 22)
-        Me.TabPage2.Name = "TabPage2"
-        Me.TabPage2.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage2.Size = New System.Drawing.Size(536, 430)
-        Me.TabPage2.TabIndex = 4
-        Me.TabPage2.Text = "PC Info"
-        Me.TabPage2.UseVisualStyleBackColor = True
+        Me.PcInfoTabPage.Controls.Add(Me.PcInfoTextBox)
+        Me.PcInfoTabPage.Controls.Add(Me.PcInfoToolStrip)
+        Me.PcInfoTabPage.Location = New System.Drawing.Point(4, 22)
+        Me.PcInfoTabPage.Name = "PcInfoTabPage"
+        Me.PcInfoTabPage.Padding = New System.Windows.Forms.Padding(3)
+        Me.PcInfoTabPage.Size = New System.Drawing.Size(536, 430)
+        Me.PcInfoTabPage.TabIndex = 4
+        Me.PcInfoTabPage.Text = "PC Info"
+        Me.PcInfoTabPage.UseVisualStyleBackColor = True
         '
         'PcInfoTextBox
         '
@@ -158,16 +158,16 @@ Partial Class BxHexeditorLab
         Me.PcInfoTextBox.Size = New System.Drawing.Size(530, 424)
         Me.PcInfoTextBox.TabIndex = 0
         '
-        'ToolStrip1
+        'PcInfoToolStrip
         '
-        Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RefreshPcInfoBtn})
-        Me.ToolStrip1.Location = New System.Drawing.Point(3, 3)
-        Me.ToolStrip1.Name = "ToolStrip1"
-        Me.ToolStrip1.Size = New System.Drawing.Size(530, 25)
-        Me.ToolStrip1.TabIndex = 2
-        Me.ToolStrip1.Text = "ToolStrip1"
-        Me.ToolStrip1.Visible = False
+        Me.PcInfoToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.PcInfoToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RefreshPcInfoBtn})
+        Me.PcInfoToolStrip.Location = New System.Drawing.Point(3, 3)
+        Me.PcInfoToolStrip.Name = "PcInfoToolStrip"
+        Me.PcInfoToolStrip.Size = New System.Drawing.Size(530, 25)
+        Me.PcInfoToolStrip.TabIndex = 2
+        Me.PcInfoToolStrip.Text = "ToolStrip1"
+        Me.PcInfoToolStrip.Visible = False
         '
         'RefreshPcInfoBtn
         '
@@ -178,28 +178,28 @@ Partial Class BxHexeditorLab
         Me.RefreshPcInfoBtn.Size = New System.Drawing.Size(23, 22)
         Me.RefreshPcInfoBtn.Text = "Refresh"
         '
-        'TabControl2
+        'TraceTabControl
         '
-        Me.TabControl2.Controls.Add(Me.TabPage4)
-        Me.TabControl2.Controls.Add(Me.TabPage5)
-        Me.TabControl2.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.TabControl2.Location = New System.Drawing.Point(3, 3)
-        Me.TabControl2.Name = "TabControl2"
-        Me.TabControl2.SelectedIndex = 0
-        Me.TabControl2.Size = New System.Drawing.Size(530, 424)
-        Me.TabControl2.TabIndex = 2
+        Me.TraceTabControl.Controls.Add(Me.MessagesTabPage)
+        Me.TraceTabControl.Controls.Add(Me.RegExFilterTabPage)
+        Me.TraceTabControl.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TraceTabControl.Location = New System.Drawing.Point(3, 3)
+        Me.TraceTabControl.Name = "TraceTabControl"
+        Me.TraceTabControl.SelectedIndex = 0
+        Me.TraceTabControl.Size = New System.Drawing.Size(530, 424)
+        Me.TraceTabControl.TabIndex = 2
         '
-        'TabPage4
+        'MessagesTabPage
         '
-        Me.TabPage4.Controls.Add(Me.TraceRtb)
-        Me.TabPage4.Controls.Add(Me.ToolStrip2)
-        Me.TabPage4.Location = New System.Drawing.Point(4, 25)
-        Me.TabPage4.Name = "TabPage4"
-        Me.TabPage4.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage4.Size = New System.Drawing.Size(522, 395)
-        Me.TabPage4.TabIndex = 0
-        Me.TabPage4.Text = "Nachrichten"
-        Me.TabPage4.UseVisualStyleBackColor = True
+        Me.MessagesTabPage.Controls.Add(Me.TraceRtb)
+        Me.MessagesTabPage.Controls.Add(Me.TraceToolStrip)
+        Me.MessagesTabPage.Location = New System.Drawing.Point(4, 25)
+        Me.MessagesTabPage.Name = "MessagesTabPage"
+        Me.MessagesTabPage.Padding = New System.Windows.Forms.Padding(3)
+        Me.MessagesTabPage.Size = New System.Drawing.Size(522, 395)
+        Me.MessagesTabPage.TabIndex = 0
+        Me.MessagesTabPage.Text = "Nachrichten"
+        Me.MessagesTabPage.UseVisualStyleBackColor = True
         '
         'TraceRtb
         '
@@ -211,15 +211,15 @@ Partial Class BxHexeditorLab
         Me.TraceRtb.TabIndex = 0
         Me.TraceRtb.Text = ""
         '
-        'ToolStrip2
+        'TraceToolStrip
         '
-        Me.ToolStrip2.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EnableTraceBtn, Me.ToolStripSeparator1, Me.ClearTraceBtn, Me.AutomaticScroll})
-        Me.ToolStrip2.Location = New System.Drawing.Point(3, 3)
-        Me.ToolStrip2.Name = "ToolStrip2"
-        Me.ToolStrip2.Size = New System.Drawing.Size(516, 25)
-        Me.ToolStrip2.TabIndex = 1
-        Me.ToolStrip2.Text = "ToolStrip2"
+        Me.TraceToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.TraceToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EnableTraceBtn, Me.ToolStripSeparator1, Me.ClearTraceBtn, Me.AutomaticScroll})
+        Me.TraceToolStrip.Location = New System.Drawing.Point(3, 3)
+        Me.TraceToolStrip.Name = "TraceToolStrip"
+        Me.TraceToolStrip.Size = New System.Drawing.Size(516, 25)
+        Me.TraceToolStrip.TabIndex = 1
+        Me.TraceToolStrip.Text = "ToolStrip2"
         '
         'EnableTraceBtn
         '
@@ -256,19 +256,19 @@ Partial Class BxHexeditorLab
         Me.AutomaticScroll.Size = New System.Drawing.Size(23, 22)
         Me.AutomaticScroll.Text = "AutoScroll"
         '
-        'TabPage5
+        'RegExFilterTabPage
         '
-        Me.TabPage5.Controls.Add(Me.ExcludeCheckBox)
-        Me.TabPage5.Controls.Add(Me.IncludeComboBox)
-        Me.TabPage5.Controls.Add(Me.ExcludePattern)
-        Me.TabPage5.Controls.Add(Me.IncludePattern)
-        Me.TabPage5.Location = New System.Drawing.Point(4, 25)
-        Me.TabPage5.Name = "TabPage5"
-        Me.TabPage5.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage5.Size = New System.Drawing.Size(522, 395)
-        Me.TabPage5.TabIndex = 1
-        Me.TabPage5.Text = "RegEx Filter"
-        Me.TabPage5.UseVisualStyleBackColor = True
+        Me.RegExFilterTabPage.Controls.Add(Me.ExcludeCheckBox)
+        Me.RegExFilterTabPage.Controls.Add(Me.IncludeComboBox)
+        Me.RegExFilterTabPage.Controls.Add(Me.ExcludePattern)
+        Me.RegExFilterTabPage.Controls.Add(Me.IncludePattern)
+        Me.RegExFilterTabPage.Location = New System.Drawing.Point(4, 25)
+        Me.RegExFilterTabPage.Name = "RegExFilterTabPage"
+        Me.RegExFilterTabPage.Padding = New System.Windows.Forms.Padding(3)
+        Me.RegExFilterTabPage.Size = New System.Drawing.Size(522, 395)
+        Me.RegExFilterTabPage.TabIndex = 1
+        Me.RegExFilterTabPage.Text = "RegEx Filter"
+        Me.RegExFilterTabPage.UseVisualStyleBackColor = True
         '
         'ExcludeCheckBox
         '
@@ -324,56 +324,56 @@ Partial Class BxHexeditorLab
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(544, 456)
-        Me.Controls.Add(Me.TabControl1)
+        Me.Controls.Add(Me.MainTabControl)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "BxHexeditorLab"
         Me.Text = "Hexeditor Lab"
         Me.TopMost = True
-        Me.TabControl1.ResumeLayout(False)
-        Me.TabPage1.ResumeLayout(False)
-        Me.TabPage3.ResumeLayout(False)
-        Me.TabPage6.ResumeLayout(False)
-        Me.TabPage6.PerformLayout()
-        Me.ToolStrip3.ResumeLayout(False)
-        Me.ToolStrip3.PerformLayout()
-        Me.TabPage2.ResumeLayout(False)
-        Me.TabPage2.PerformLayout()
-        Me.ToolStrip1.ResumeLayout(False)
-        Me.ToolStrip1.PerformLayout()
-        Me.TabControl2.ResumeLayout(False)
-        Me.TabPage4.ResumeLayout(False)
-        Me.TabPage4.PerformLayout()
-        Me.ToolStrip2.ResumeLayout(False)
-        Me.ToolStrip2.PerformLayout()
-        Me.TabPage5.ResumeLayout(False)
-        Me.TabPage5.PerformLayout()
+        Me.MainTabControl.ResumeLayout(False)
+        Me.PropertiesTabPage.ResumeLayout(False)
+        Me.TraceTabPage.ResumeLayout(False)
+        Me.DeltasTabPage.ResumeLayout(False)
+        Me.DeltasTabPage.PerformLayout()
+        Me.DeltasToolStrip.ResumeLayout(False)
+        Me.DeltasToolStrip.PerformLayout()
+        Me.PcInfoTabPage.ResumeLayout(False)
+        Me.PcInfoTabPage.PerformLayout()
+        Me.PcInfoToolStrip.ResumeLayout(False)
+        Me.PcInfoToolStrip.PerformLayout()
+        Me.TraceTabControl.ResumeLayout(False)
+        Me.MessagesTabPage.ResumeLayout(False)
+        Me.MessagesTabPage.PerformLayout()
+        Me.TraceToolStrip.ResumeLayout(False)
+        Me.TraceToolStrip.PerformLayout()
+        Me.RegExFilterTabPage.ResumeLayout(False)
+        Me.RegExFilterTabPage.PerformLayout()
         Me.ResumeLayout(False)
 
     End Sub
     Friend WithEvents EditorPropertyGrid As PropertyGrid
-    Friend WithEvents TabControl1 As BxWinFormsTabcontrol
-    Friend WithEvents TabPage1 As TabPage
-    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents MainTabControl As BxWinFormsTabcontrol
+    Friend WithEvents PropertiesTabPage As TabPage
+    Friend WithEvents TraceTabPage As System.Windows.Forms.TabPage
     Friend WithEvents TraceRtb As System.Windows.Forms.RichTextBox
-    Friend WithEvents ToolStrip2 As BxWindowsFormsToolbar
+    Friend WithEvents TraceToolStrip As BxWindowsFormsToolbar
     Friend WithEvents ClearTraceBtn As System.Windows.Forms.ToolStripButton
-    Friend WithEvents TabControl2 As BxWinFormsTabcontrol
-    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
-    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents TraceTabControl As BxWinFormsTabcontrol
+    Friend WithEvents MessagesTabPage As System.Windows.Forms.TabPage
+    Friend WithEvents RegExFilterTabPage As System.Windows.Forms.TabPage
     Friend WithEvents ExcludePattern As System.Windows.Forms.TextBox
     Friend WithEvents IncludePattern As System.Windows.Forms.TextBox
     Friend WithEvents ExcludeCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents IncludeComboBox As System.Windows.Forms.CheckBox
     Friend WithEvents AutomaticScroll As System.Windows.Forms.ToolStripButton
-    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents DeltasTabPage As System.Windows.Forms.TabPage
     Friend WithEvents DeltaView As BxHexeditorDeltaView
-    Friend WithEvents ToolStrip3 As BxWindowsFormsToolbar
+    Friend WithEvents DeltasToolStrip As BxWindowsFormsToolbar
     Friend WithEvents RefreshDeltaListBtn As System.Windows.Forms.ToolStripButton
     Friend WithEvents EnableTraceBtn As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents PcInfoTabPage As System.Windows.Forms.TabPage
     Friend WithEvents PcInfoTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents ToolStrip1 As BxWindowsFormsToolbar
+    Friend WithEvents PcInfoToolStrip As BxWindowsFormsToolbar
     Friend WithEvents RefreshPcInfoBtn As System.Windows.Forms.ToolStripButton
 End Class
 End Namespace
