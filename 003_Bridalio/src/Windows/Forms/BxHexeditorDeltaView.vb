@@ -87,12 +87,12 @@ Namespace Windows.Forms
                 If Me.myDocument IsNot Nothing Then
                     ' The walk starts after the sentinel. Starting i at 1 counts the sentinel cell
                     ' that OnPaint also draws, e.g. 3 entries give itmCount 4.
-                    Dim e As IBxBinaryDocumentMetaInfoDelta = myDocument.DeltaList.Next
+                    Dim deltaEntry As IBxBinaryDocumentMetaInfoDelta = myDocument.DeltaList.Next
                     Dim i As Integer = 1
 
-                    Do Until e.IsSentinel
+                    Do Until deltaEntry.IsSentinel
                         i += 1
-                        e = e.Next
+                        deltaEntry = deltaEntry.Next
                     Loop
 
                     Me.itmCount = i
