@@ -250,12 +250,12 @@ Public Class BxHexeditorCaret
         ' The offset comes from the focused editor here, not from the hex editor itself as in the
         ' Position setter.
         Me.myOffset = Me.myHexEditor.FocusedEditor.PositionToOffset(Me.myPosition)
-        Dim rR As Rectangle = Me.myHexEditor.FocusedEditor.Bounds
+        Dim visibleArea As Rectangle = Me.myHexEditor.FocusedEditor.Bounds
         ' The visible area is the focused editor's bounds, minus the headline rows at the top.
-        rR.Y = myHexEditor.HeadlineHeightInPixel
-        rR.Height -= myHexEditor.HeadlineHeightInPixel
+        visibleArea.Y = myHexEditor.HeadlineHeightInPixel
+        visibleArea.Height -= myHexEditor.HeadlineHeightInPixel
 
-        If ((rR.Contains(clientPosition)) = False) Then
+        If ((visibleArea.Contains(clientPosition)) = False) Then
             Me.Hide()
         End If
         myCaret.Hide()
