@@ -278,14 +278,14 @@ Namespace Windows.Forms
         Private Sub LineIndentButtonClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles DecreaseLineIndentButton.Activate, IncreaseLineIndentButton.Activate
             ' The new value is computed here without a lower bound. At an indent of 0, the
             ' decrease button passes -1 to SetLineIndentByValue.
-            Dim l As Integer = Me.HexEditor.LineIndent
+            Dim newIndent As Integer = Me.HexEditor.LineIndent
             If sender Is DecreaseLineIndentButton Then
-                l -= 1
+                newIndent -= 1
             Else
-                l += 1
+                newIndent += 1
             End If
 
-            Me.HexEditor.SetLineIndentByValue(l)
+            Me.HexEditor.SetLineIndentByValue(newIndent)
         End Sub
 
         Private Sub LeftViewButtonClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftViewHexButton.Activate, LeftViewDecButton.Activate, LeftViewTextButton.Activate, LeftViewBarsButton.Activate, LeftViewDeltaButton.Activate, LeftViewProcentButton.Activate
