@@ -23,9 +23,7 @@ Namespace Windows.Forms
         Public Overrides Sub Execute()
             ' The indent change is handed to the undo manager as an undoable action instead of
             ' calling SetLineIndent here directly.
-            Dim c As IUndoableBxAction = New IncreaseOrDecreaseLineIndent(Me.Hexeditor, m_Increase)
-
-            Hexeditor.UndoRedoManager.AddAndExecute(c)
+            Hexeditor.UndoRedoManager.AddAndExecute(New IncreaseOrDecreaseLineIndent(Me.Hexeditor, m_Increase))
         End Sub
 
         Public Sub New(ByVal owner As BxHexeditor, ByVal increase As Boolean)
