@@ -264,13 +264,13 @@ Namespace Windows.Forms
                 Dim rHeader As Rectangle = r
                 rHeader.Height = 22
 
-                Dim transparentRed As Color = Color.FromArgb(50, Color.Blue)
-                Using hatch As New Drawing2D.HatchBrush(Drawing2D.HatchStyle.DarkDownwardDiagonal, transparentRed, Color.Transparent)
+                Dim markColor As Color = Color.FromArgb(50, Color.Blue)
+                Using hatch As New Drawing2D.HatchBrush(Drawing2D.HatchStyle.DarkDownwardDiagonal, markColor, Color.Transparent)
                     e.Graphics.FillRectangle(hatch, r)
                 End Using
 
-                transparentRed = Color.FromArgb(200, Color.Red)
-                Using pen As New Pen(transparentRed)
+                markColor = Color.FromArgb(200, Color.Red)
+                Using pen As New Pen(markColor)
                     e.Graphics.DrawRectangle(pen, r)
                 End Using
 
