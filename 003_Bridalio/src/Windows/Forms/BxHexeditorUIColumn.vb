@@ -261,8 +261,6 @@ Namespace Windows.Forms
                 ' DrawRectangle draws one pixel wider and taller than the rectangle. Shrinking by
                 ' one keeps the bottom edge inside.
                 r.Height -= 1
-                Dim rHeader As Rectangle = r
-                rHeader.Height = 22
 
                 Dim markColor As Color = Color.FromArgb(50, Color.Blue)
                 Using hatch As New Drawing2D.HatchBrush(Drawing2D.HatchStyle.DarkDownwardDiagonal, markColor, Color.Transparent)
