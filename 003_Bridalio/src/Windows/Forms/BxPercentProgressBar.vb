@@ -153,11 +153,11 @@ Partial Public Class BxPercentProgressBar : Inherits UserControl
 
         If myUseVisualStyles AndAlso VisualStyleRenderer.IsSupported Then
 
-            Dim bk As New VisualStyleRenderer(VisualStyleElement.ProgressBar.Bar.Normal)
-            bk.DrawBackground(e.Graphics, Me.ClientRectangle)
+            Dim barRenderer As New VisualStyleRenderer(VisualStyleElement.ProgressBar.Bar.Normal)
+            barRenderer.DrawBackground(e.Graphics, Me.ClientRectangle)
 
-            Dim b As New VisualStyleRenderer(VisualStyleElement.ProgressBar.Chunk.Normal)
-            b.DrawBackground(e.Graphics, ProgRect)
+            Dim chunkRenderer As New VisualStyleRenderer(VisualStyleElement.ProgressBar.Chunk.Normal)
+            chunkRenderer.DrawBackground(e.Graphics, ProgRect)
 
             PaintAnimation(e)
         Else
