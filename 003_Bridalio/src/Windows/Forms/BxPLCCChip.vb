@@ -89,8 +89,6 @@ Namespace Windows.Forms
             Me.Items.AddRect(Me.Origin, Me.Size)
 
             ' 2. insert BxPins
-            Dim pinWith As Integer = PinWidth
-
             ' left pins
             Dim pinOrigin As Point = Me.Origin
             ' Left side runs top-down at a 20-unit pitch, starting 20 below the origin.
