@@ -194,7 +194,7 @@ Namespace Windows.Forms
 #End Region
 
 #Region " Hexeditor-EventHandling "
-        Private Sub BxHexeditor1_BytesPerBlockChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub HexEditor_BytesPerBlockChanged(ByVal sender As Object, ByVal e As System.EventArgs)
             ' Exactly one block button is checked for word sizes 1, 2, 4 and 8. Any other size
             ' leaves all four unchecked.
             Block8BitButton.Checked = HexEditor.BytesPerWord = 1
