@@ -8,7 +8,7 @@ Partial Class BxHexeditor
     Private Sub InitializeComponent()
         components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(BxHexeditor))
-        Me.ContextMenuStrip1 = New Bridalio.Windows.Forms.BxContextMenu(Me.components)
+        Me.EditorContextMenu = New Bridalio.Windows.Forms.BxContextMenu(Me.components)
         Me.BtnUndo = New Bridalio.Windows.Forms.BxToolStripMenuItem()
         Me.BtnRedo = New Bridalio.Windows.Forms.BxToolStripMenuItem()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripSeparator()
@@ -70,15 +70,15 @@ Partial Class BxHexeditor
         Me.VScrollTimer = New System.Windows.Forms.Timer(Me.components)
         Me.Progress1 = New Bridalio.Windows.Forms.Progress()
         Me.HeavyLoadProgressBackgroundWorker = New Bridalio.Windows.Forms.BxBackgroundWorker()
-        Me.ContextMenuStrip1.SuspendLayout()
+        Me.EditorContextMenu.SuspendLayout()
         Me.AddressContextMenu.SuspendLayout()
         Me.SuspendLayout()
         '
-        'ContextMenuStrip1
+        'EditorContextMenu
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BtnUndo, Me.BtnRedo, Me.ToolStripMenuItem1, Me.LabsMenu, Me.LabsSeparator, Me.LeftSideMenu, Me.RightSideMenu, Me.ToolStripMenuItem5, Me.BtnCut, Me.BtnCopy, Me.BtnCopyFormated, Me.BtnPaste, Me.BtnDelete, Me.ToolStripMenuItem2, Me.BtnSelectAll, Me.BtnManualSelect, Me.ToolStripMenuItem3, Me.BtnCalculateChecksum, Me.ToolStripMenuItem4, Me.BtnFillInto, Me.BtnFillSelection, Me.BtnIncreaseDecrease, Me.BtnCopySelection, Me.BtnSwapData, Me.BtnSwapDataBlocks})
-        Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
-        Me.ContextMenuStrip1.Size = New System.Drawing.Size(206, 458)
+        Me.EditorContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BtnUndo, Me.BtnRedo, Me.ToolStripMenuItem1, Me.LabsMenu, Me.LabsSeparator, Me.LeftSideMenu, Me.RightSideMenu, Me.ToolStripMenuItem5, Me.BtnCut, Me.BtnCopy, Me.BtnCopyFormated, Me.BtnPaste, Me.BtnDelete, Me.ToolStripMenuItem2, Me.BtnSelectAll, Me.BtnManualSelect, Me.ToolStripMenuItem3, Me.BtnCalculateChecksum, Me.ToolStripMenuItem4, Me.BtnFillInto, Me.BtnFillSelection, Me.BtnIncreaseDecrease, Me.BtnCopySelection, Me.BtnSwapData, Me.BtnSwapDataBlocks})
+        Me.EditorContextMenu.Name = "EditorContextMenu"
+        Me.EditorContextMenu.Size = New System.Drawing.Size(206, 458)
         '
         'BtnUndo
         '
@@ -529,12 +529,12 @@ Partial Class BxHexeditor
         'BxHexeditor
         '
         Me.BackColor = System.Drawing.SystemColors.Control
-        Me.ContextMenuStrip = Me.ContextMenuStrip1
+        Me.ContextMenuStrip = Me.EditorContextMenu
         Me.Controls.Add(Me.Progress1)
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Me.Name = "BxHexeditor"
         Me.Size = New System.Drawing.Size(479, 229)
-        Me.ContextMenuStrip1.ResumeLayout(False)
+        Me.EditorContextMenu.ResumeLayout(False)
         Me.AddressContextMenu.ResumeLayout(False)
         Me.ResumeLayout(False)
 

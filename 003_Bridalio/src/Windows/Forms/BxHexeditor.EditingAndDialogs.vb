@@ -503,7 +503,7 @@ Partial Public Class BxHexeditor
 
 #Region "Context Menu"
 
-    Private Sub ContextMenuStrip1_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
+    Private Sub EditorContextMenu_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles EditorContextMenu.Opening
         ' The flag is reset before Show because Show raises Opening again. Without the reset, the
         ' handler would keep reopening the menu.
         If ContextMenuOpenedByKeyboard Then
@@ -513,7 +513,7 @@ Partial Public Class BxHexeditor
             ' mouse position.
             lCaretPosition = Caret.ClientBounds.Location
             lCaretPosition.Y += Caret.ClientBounds.Height 'oberen Rand entfernen
-            ContextMenuStrip1.Show(PointToScreen(lCaretPosition))
+            EditorContextMenu.Show(PointToScreen(lCaretPosition))
         End If
 
         Dim button As MouseButtons = Control.MouseButtons

@@ -87,7 +87,7 @@ Namespace Windows.Forms
             Document.SetModified(False)
             Dim renderer As New BxToolStripRenderer()
             renderer.Theme = BxSoftware.ProgExpress
-            ContextMenuStrip1.Renderer = renderer
+            EditorContextMenu.Renderer = renderer
             AddressContextMenu.Renderer = renderer
             AddHandler Document.IsModifiedChanged, AddressOf DocumentModifiedFlagChanged
             AddressColumn.HeaderContextmenu = AddressContextMenu

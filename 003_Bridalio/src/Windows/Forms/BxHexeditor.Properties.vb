@@ -390,7 +390,7 @@ Namespace Windows.Forms
                     ' Turning the flag off clears ContextMenuStrip entirely, including any menu
                     ' assigned from outside.
                     If value Then
-                        Me.ContextMenuStrip = Me.ContextMenuStrip1
+                        Me.ContextMenuStrip = Me.EditorContextMenu
                     Else
                         Me.ContextMenuStrip = Nothing
                     End If

@@ -28,7 +28,7 @@ Namespace Windows.Forms
         Implements ISupportsEdit
         Implements ISupportTextSearch
         Implements ILanguageObserver
-        Private WithEvents ContextMenuStrip1 As BxContextMenu
+        Private WithEvents EditorContextMenu As BxContextMenu
         Private WithEvents BtnUndo As BxToolStripMenuItem
         Private WithEvents BtnRedo As BxToolStripMenuItem
         Private WithEvents ToolStripMenuItem1 As ToolStripSeparator
