@@ -68,7 +68,7 @@ Partial Class BxHexeditor
         Me.ToolStripMenuItem7 = New System.Windows.Forms.ToolStripSeparator()
         Me.ShowLeadingZerosButton = New Bridalio.Windows.Forms.BxToolStripMenuItem()
         Me.VScrollTimer = New System.Windows.Forms.Timer(Me.components)
-        Me.Progress1 = New Bridalio.Windows.Forms.Progress()
+        Me.ProgressDisplay = New Bridalio.Windows.Forms.Progress()
         Me.HeavyLoadProgressBackgroundWorker = New Bridalio.Windows.Forms.BxBackgroundWorker()
         Me.EditorContextMenu.SuspendLayout()
         Me.AddressContextMenu.SuspendLayout()
@@ -509,17 +509,17 @@ Partial Class BxHexeditor
         Me.ShowLeadingZerosButton.Text = "Show Leading Zeros"
         Me.ShowLeadingZerosButton.TextStringID = 1690
         '
-        'Progress1
+        'ProgressDisplay
         '
-        Me.Progress1.BackColor = System.Drawing.Color.White
-        Me.Progress1.Description = "Saving File. Please Wait...."
-        Me.Progress1.Location = New System.Drawing.Point(0, 0)
-        Me.Progress1.Name = "Progress1"
-        Me.Progress1.ShowBorder = False
-        Me.Progress1.Size = New System.Drawing.Size(479, 71)
-        Me.Progress1.TabIndex = 2
-        Me.Progress1.Visible = False
-        Me.Progress1.WaitAnimationON = False
+        Me.ProgressDisplay.BackColor = System.Drawing.Color.White
+        Me.ProgressDisplay.Description = "Saving File. Please Wait...."
+        Me.ProgressDisplay.Location = New System.Drawing.Point(0, 0)
+        Me.ProgressDisplay.Name = "ProgressDisplay"
+        Me.ProgressDisplay.ShowBorder = False
+        Me.ProgressDisplay.Size = New System.Drawing.Size(479, 71)
+        Me.ProgressDisplay.TabIndex = 2
+        Me.ProgressDisplay.Visible = False
+        Me.ProgressDisplay.WaitAnimationON = False
         '
         'HeavyLoadProgressBackgroundWorker
         '
@@ -530,7 +530,7 @@ Partial Class BxHexeditor
         '
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.ContextMenuStrip = Me.EditorContextMenu
-        Me.Controls.Add(Me.Progress1)
+        Me.Controls.Add(Me.ProgressDisplay)
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Me.Name = "BxHexeditor"
         Me.Size = New System.Drawing.Size(479, 229)

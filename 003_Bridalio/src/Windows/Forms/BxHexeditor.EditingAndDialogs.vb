@@ -110,15 +110,15 @@ Partial Public Class BxHexeditor
     Public Sub ShowProgressMessage(message As String)
         ' The caret is hidden while the overlay is visible. RemoveProgressMessage shows it again,
         ' so the two calls have to be paired.
-        Progress1.WaitAnimationON = True
-        Progress1.Description = message
-        Progress1.Visible = True
+        ProgressDisplay.WaitAnimationON = True
+        ProgressDisplay.Description = message
+        ProgressDisplay.Visible = True
         Caret.Hide()
     End Sub
 
     Public Sub RemoveProgressMessage()
-        Progress1.WaitAnimationON = False
-        Progress1.Visible = False
+        ProgressDisplay.WaitAnimationON = False
+        ProgressDisplay.Visible = False
         Caret.Show()
     End Sub
 

@@ -313,7 +313,7 @@ Namespace Windows.Forms
                 If Mode = HexeditorMode.DraggingWordsPerLine1 OrElse Mode = HexeditorMode.DraggingWordsPerLine2 Then
                     DrawDraggingWordsPerLineHints(e)
                 End If
-                If Progress1.Visible Then
+                If ProgressDisplay.Visible Then
                     Dim r As Rectangle = ClientRectangle
                     ' While progress is shown, the whole control is darkened by a translucent
                     ' overlay.
@@ -342,7 +342,7 @@ Namespace Windows.Forms
             CalculateVisibleLineCount()
 
             LayoutBounds()
-            Progress1.Width = Width
+            ProgressDisplay.Width = Width
             MyBase.Invalidate()
             UpdateScrollBars()
         End Sub

@@ -85,7 +85,7 @@ Namespace Windows.Forms
         Private WithEvents ToolStripSeparator2 As ToolStripSeparator
         Private WithEvents RightSideCurrentValuesButton As BxToolStripMenuItem
         Private WithEvents RightSideOriginalValuesButton As BxToolStripMenuItem
-        Private WithEvents Progress1 As Progress
+        Private WithEvents ProgressDisplay As Progress
         Private WithEvents BtnCopyFormated As BxToolStripMenuItem
         Private WithEvents VScrollTimer As System.Windows.Forms.Timer
         Private WithEvents LabsMenu As System.Windows.Forms.ToolStripMenuItem
