@@ -344,7 +344,7 @@ Namespace Windows
                 Sub(dlg)
                     dlg.ValueNumber.Value = &HAA
                     dlg.QuantityNumber.Value = 3
-                    dlg.BxGdiButton1.PerformClick()
+                    dlg.OkayButton.PerformClick()
                 End Sub)
             mEditor.OpenFillIntoDialog()
             Assert.Equal(New Byte() {&HFF, &HFF, &HAA, &HAA, &HAA, 1, 2, 3, 4, &HFF, 5}, Bytes())

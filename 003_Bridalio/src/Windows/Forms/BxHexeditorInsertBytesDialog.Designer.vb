@@ -29,8 +29,8 @@ Partial Class BxHexeditorInsertBytesDialog
         Me.ValueNumber = New BxNumberBox()
         Me.DescriptionCaptionLabel = New BxLabel()
         Me.DescriptionLabel = New BxLabel()
-        Me.BxGdiButton1 = New BxGdiButton()
-        Me.BxGdiButton2 = New BxGdiButton()
+        Me.OkayButton = New BxGdiButton()
+        Me.AbortButton = New BxGdiButton()
         Me.SuspendLayout()
         '
         'QuantityLabel
@@ -123,39 +123,39 @@ Partial Class BxHexeditorInsertBytesDialog
     "leer, werden die Bytes eingefügt."
         Me.DescriptionLabel.TextStringID = 1541
         '
-        'BxGdiButton1
+        'OkayButton
         '
-        Me.BxGdiButton1.BackColor = System.Drawing.Color.Transparent
-        Me.BxGdiButton1.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.BxGdiButton1.FakeEnabled = False
-        Me.BxGdiButton1.Image = Nothing
-        Me.BxGdiButton1.Location = New System.Drawing.Point(144, 184)
-        Me.BxGdiButton1.Name = "BxGdiButton1"
-        Me.BxGdiButton1.Renderer = BxRenderer.ProgExpress
-        Me.BxGdiButton1.Size = New System.Drawing.Size(75, 23)
-        Me.BxGdiButton1.TabIndex = 10
-        Me.BxGdiButton1.TextAreaPadding = New System.Windows.Forms.Padding(0)
-        Me.BxGdiButton1.TextStringID = 148
-        Me.BxGdiButton1.TextWithColon = False
-        Me.BxGdiButton1.Title = Nothing
-        Me.BxGdiButton1.TitleColor = System.Drawing.SystemColors.WindowText
+        Me.OkayButton.BackColor = System.Drawing.Color.Transparent
+        Me.OkayButton.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.OkayButton.FakeEnabled = False
+        Me.OkayButton.Image = Nothing
+        Me.OkayButton.Location = New System.Drawing.Point(144, 184)
+        Me.OkayButton.Name = "OkayButton"
+        Me.OkayButton.Renderer = BxRenderer.ProgExpress
+        Me.OkayButton.Size = New System.Drawing.Size(75, 23)
+        Me.OkayButton.TabIndex = 10
+        Me.OkayButton.TextAreaPadding = New System.Windows.Forms.Padding(0)
+        Me.OkayButton.TextStringID = 148
+        Me.OkayButton.TextWithColon = False
+        Me.OkayButton.Title = Nothing
+        Me.OkayButton.TitleColor = System.Drawing.SystemColors.WindowText
         '
-        'BxGdiButton2
+        'AbortButton
         '
-        Me.BxGdiButton2.BackColor = System.Drawing.Color.Transparent
-        Me.BxGdiButton2.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.BxGdiButton2.FakeEnabled = False
-        Me.BxGdiButton2.Image = Nothing
-        Me.BxGdiButton2.Location = New System.Drawing.Point(225, 184)
-        Me.BxGdiButton2.Name = "BxGdiButton2"
-        Me.BxGdiButton2.Renderer = BxRenderer.ProgExpress
-        Me.BxGdiButton2.Size = New System.Drawing.Size(75, 23)
-        Me.BxGdiButton2.TabIndex = 11
-        Me.BxGdiButton2.TextAreaPadding = New System.Windows.Forms.Padding(0)
-        Me.BxGdiButton2.TextStringID = 544
-        Me.BxGdiButton2.TextWithColon = False
-        Me.BxGdiButton2.Title = Nothing
-        Me.BxGdiButton2.TitleColor = System.Drawing.SystemColors.WindowText
+        Me.AbortButton.BackColor = System.Drawing.Color.Transparent
+        Me.AbortButton.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.AbortButton.FakeEnabled = False
+        Me.AbortButton.Image = Nothing
+        Me.AbortButton.Location = New System.Drawing.Point(225, 184)
+        Me.AbortButton.Name = "AbortButton"
+        Me.AbortButton.Renderer = BxRenderer.ProgExpress
+        Me.AbortButton.Size = New System.Drawing.Size(75, 23)
+        Me.AbortButton.TabIndex = 11
+        Me.AbortButton.TextAreaPadding = New System.Windows.Forms.Padding(0)
+        Me.AbortButton.TextStringID = 544
+        Me.AbortButton.TextWithColon = False
+        Me.AbortButton.Title = Nothing
+        Me.AbortButton.TitleColor = System.Drawing.SystemColors.WindowText
         '
         'BxHexeditorInsertBytesDialog
         '
@@ -163,8 +163,8 @@ Partial Class BxHexeditorInsertBytesDialog
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.ClientSize = New System.Drawing.Size(312, 219)
-        Me.Controls.Add(Me.BxGdiButton2)
-        Me.Controls.Add(Me.BxGdiButton1)
+        Me.Controls.Add(Me.AbortButton)
+        Me.Controls.Add(Me.OkayButton)
         Me.Controls.Add(Me.QuantityLabel)
         Me.Controls.Add(Me.QuantityNumber)
         Me.Controls.Add(Me.ValueLabel)
@@ -189,7 +189,7 @@ Partial Class BxHexeditorInsertBytesDialog
     Friend WithEvents ValueLabel As BxLabel
     Friend WithEvents QuantityNumber As BxNumberBox
     Friend WithEvents QuantityLabel As BxLabel
-    Friend WithEvents BxGdiButton1 As BxGdiButton
-    Friend WithEvents BxGdiButton2 As BxGdiButton
+    Friend WithEvents OkayButton As BxGdiButton
+    Friend WithEvents AbortButton As BxGdiButton
 End Class
 End Namespace

@@ -47,15 +47,15 @@ Public Class BxHexeditorInsertBytesDialog
         MyBase.OnShown(e)
 
         ' Focus is set after the base OnShown so it applies once the form is visible.
-        Me.BxGdiButton1.Focus()
+        Me.OkayButton.Focus()
     End Sub
 
-    Private Sub OkayButton_Click(sender As Object, e As EventArgs) Handles BxGdiButton1.ButtonClicked
+    Private Sub OkayButton_Click(sender As Object, e As EventArgs) Handles OkayButton.ButtonClicked
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
 
-    Private Sub AbortButton_Click(sender As Object, e As EventArgs) Handles BxGdiButton2.ButtonClicked
+    Private Sub AbortButton_Click(sender As Object, e As EventArgs) Handles AbortButton.ButtonClicked
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
