@@ -22,13 +22,13 @@ Partial Class BxSplashscreen
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(BxSplashscreen))
-        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.FadeTimer = New System.Windows.Forms.Timer(Me.components)
         Me.panelFooter = New System.Windows.Forms.Panel
         Me.LblStatus = New System.Windows.Forms.Label
         Me.ProductHeader = New Bridalio.Windows.Forms.BxProductBackground
         Me.lblProductInfo = New Bridalio.Windows.Forms.BxLabel
         Me.picProduct = New System.Windows.Forms.PictureBox
-        Me.Label3 = New Bridalio.Windows.Forms.BxLabel
+        Me.LblInfoText = New Bridalio.Windows.Forms.BxLabel
         Me.mProgressbar = New Bridalio.Windows.Forms.BxSplashscreenProgressbar
         Me.TopHeader = New Bridalio.Windows.Forms.BxHeader
         Me.panelFooter.SuspendLayout()
@@ -36,10 +36,10 @@ Partial Class BxSplashscreen
         CType(Me.picProduct, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'Timer1
+        'FadeTimer
         '
-        Me.Timer1.Enabled = True
-        Me.Timer1.Interval = 15
+        Me.FadeTimer.Enabled = True
+        Me.FadeTimer.Interval = 15
         '
         'panelFooter
         '
@@ -67,7 +67,7 @@ Partial Class BxSplashscreen
         Me.ProductHeader.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
         Me.ProductHeader.Controls.Add(Me.lblProductInfo)
         Me.ProductHeader.Controls.Add(Me.picProduct)
-        Me.ProductHeader.Controls.Add(Me.Label3)
+        Me.ProductHeader.Controls.Add(Me.LblInfoText)
         Me.ProductHeader.Controls.Add(Me.mProgressbar)
         Me.ProductHeader.Location = New System.Drawing.Point(0, 31)
         Me.ProductHeader.Name = "ProductHeader"
@@ -100,17 +100,17 @@ Partial Class BxSplashscreen
         Me.picProduct.TabIndex = 10
         Me.picProduct.TabStop = False
         '
-        'Label3
+        'LblInfoText
         '
-        Me.Label3.BackColor = System.Drawing.Color.Transparent
-        Me.Label3.Font = New System.Drawing.Font("Microsoft Sans Serif", 6.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label3.ForeColor = System.Drawing.Color.Gray
-        Me.Label3.Location = New System.Drawing.Point(222, 254)
-        Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(308, 13)
-        Me.Label3.SkipEvents = False
-        Me.Label3.TabIndex = 8
-        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.LblInfoText.BackColor = System.Drawing.Color.Transparent
+        Me.LblInfoText.Font = New System.Drawing.Font("Microsoft Sans Serif", 6.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblInfoText.ForeColor = System.Drawing.Color.Gray
+        Me.LblInfoText.Location = New System.Drawing.Point(222, 254)
+        Me.LblInfoText.Name = "LblInfoText"
+        Me.LblInfoText.Size = New System.Drawing.Size(308, 13)
+        Me.LblInfoText.SkipEvents = False
+        Me.LblInfoText.TabIndex = 8
+        Me.LblInfoText.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'mProgressbar
         '
@@ -155,12 +155,12 @@ Partial Class BxSplashscreen
     End Sub
     Private WithEvents panelFooter As System.Windows.Forms.Panel
     Private WithEvents ProductHeader As BxProductBackground
-    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents FadeTimer As System.Windows.Forms.Timer
     Friend WithEvents LblStatus As System.Windows.Forms.Label
     Friend WithEvents TopHeader As BxHeader
     Friend WithEvents lblProductInfo As BxLabel
     Friend WithEvents mProgressbar As BxSplashscreenProgressbar
     Friend WithEvents picProduct As System.Windows.Forms.PictureBox
-    Private WithEvents Label3 As BxLabel
+    Private WithEvents LblInfoText As BxLabel
 End Class
 End Namespace

@@ -132,7 +132,7 @@ Public Class BxSplashscreen
             End If
 
             .ProductHeader.Product = Product
-            ' ShowDialog runs this thread's message loop and blocks until the form closes; Timer1
+            ' ShowDialog runs this thread's message loop and blocks until the form closes; FadeTimer
             ' ticks on this thread.
             .ShowDialog()
         End With
@@ -201,7 +201,7 @@ Public Class BxSplashscreen
         End Set
     End Property
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+    Private Sub FadeTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FadeTimer.Tick
         ' Alphablending, Auf den Fensterrahmen
         If mOpacityIncrement > 0 Then
             ' Fade-in stops at 0.99. From 0 with a 0.1 step that takes ten 15 ms ticks.
@@ -213,7 +213,7 @@ Public Class BxSplashscreen
             Close()
         End If
         LblStatus.Text = sStatusText
-        Label3.Text = InfoText
+        LblInfoText.Text = InfoText
         ' With no previous startup time, or once the bar is full, LastStartupTime is cleared so
         ' the estimate stays off for the rest of this splash and the bar shows Progress as set by
         ' callers.
