@@ -26,19 +26,19 @@ Partial Class BxTextDataView
         Me.components = New System.ComponentModel.Container()
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.DeleteButton = New System.Windows.Forms.PictureBox()
-        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
-        Me.RichTextBox1 = New BxTextDataViewRichtextbox()
+        Me.EditPictureBox = New System.Windows.Forms.PictureBox()
+        Me.ContentToolTip = New System.Windows.Forms.ToolTip(Me.components)
+        Me.ContentTextBox = New BxTextDataViewRichtextbox()
         Me.Panel1.SuspendLayout()
         CType(Me.DeleteButton, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.EditPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'Panel1
         '
         Me.Panel1.BackColor = System.Drawing.Color.White
         Me.Panel1.Controls.Add(Me.DeleteButton)
-        Me.Panel1.Controls.Add(Me.PictureBox1)
+        Me.Panel1.Controls.Add(Me.EditPictureBox)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Left
         Me.Panel1.Location = New System.Drawing.Point(0, 0)
         Me.Panel1.Name = "Panel1"
@@ -56,41 +56,41 @@ Partial Class BxTextDataView
         Me.DeleteButton.TabStop = False
         Me.DeleteButton.Visible = False
         '
-        'PictureBox1
+        'EditPictureBox
         '
-        Me.PictureBox1.Image = My.Resources.Resources.edit_16x16_32
-        Me.PictureBox1.Location = New System.Drawing.Point(3, 7)
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(16, 16)
-        Me.PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
-        Me.PictureBox1.TabIndex = 2
-        Me.PictureBox1.TabStop = False
-        Me.PictureBox1.Visible = False
+        Me.EditPictureBox.Image = My.Resources.Resources.edit_16x16_32
+        Me.EditPictureBox.Location = New System.Drawing.Point(3, 7)
+        Me.EditPictureBox.Name = "EditPictureBox"
+        Me.EditPictureBox.Size = New System.Drawing.Size(16, 16)
+        Me.EditPictureBox.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
+        Me.EditPictureBox.TabIndex = 2
+        Me.EditPictureBox.TabStop = False
+        Me.EditPictureBox.Visible = False
         '
-        'ToolTip1
+        'ContentToolTip
         '
-        Me.ToolTip1.ShowAlways = True
-        Me.ToolTip1.ToolTipIcon = System.Windows.Forms.ToolTipIcon.Info
-        Me.ToolTip1.ToolTipTitle = "Information"
+        Me.ContentToolTip.ShowAlways = True
+        Me.ContentToolTip.ToolTipIcon = System.Windows.Forms.ToolTipIcon.Info
+        Me.ContentToolTip.ToolTipTitle = "Information"
         '
-        'RichTextBox1
+        'ContentTextBox
         '
-        Me.RichTextBox1.BackColor = System.Drawing.Color.White
-        Me.RichTextBox1.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.RichTextBox1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.RichTextBox1.Location = New System.Drawing.Point(23, 0)
-        Me.RichTextBox1.Name = "RichTextBox1"
-        Me.RichTextBox1.ReadOnly = True
-        Me.RichTextBox1.ScrollBars = System.Windows.Forms.RichTextBoxScrollBars.None
-        Me.RichTextBox1.Size = New System.Drawing.Size(535, 105)
-        Me.RichTextBox1.TabIndex = 0
-        Me.RichTextBox1.Text = ""
+        Me.ContentTextBox.BackColor = System.Drawing.Color.White
+        Me.ContentTextBox.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.ContentTextBox.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ContentTextBox.Location = New System.Drawing.Point(23, 0)
+        Me.ContentTextBox.Name = "ContentTextBox"
+        Me.ContentTextBox.ReadOnly = True
+        Me.ContentTextBox.ScrollBars = System.Windows.Forms.RichTextBoxScrollBars.None
+        Me.ContentTextBox.Size = New System.Drawing.Size(535, 105)
+        Me.ContentTextBox.TabIndex = 0
+        Me.ContentTextBox.Text = ""
         '
         'BxTextDataView
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.Controls.Add(Me.RichTextBox1)
+        Me.Controls.Add(Me.ContentTextBox)
         Me.Controls.Add(Me.Panel1)
         Me.Name = "BxTextDataView"
         Me.Padding = New System.Windows.Forms.Padding(0, 0, 4, 0)
@@ -98,14 +98,14 @@ Partial Class BxTextDataView
         Me.Panel1.ResumeLayout(False)
         Me.Panel1.PerformLayout()
         CType(Me.DeleteButton, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.EditPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents EditPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents DeleteButton As System.Windows.Forms.PictureBox
-    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
-    Private WithEvents RichTextBox1 As BxTextDataViewRichtextbox
+    Friend WithEvents ContentToolTip As System.Windows.Forms.ToolTip
+    Private WithEvents ContentTextBox As BxTextDataViewRichtextbox
 End Class
 End Namespace

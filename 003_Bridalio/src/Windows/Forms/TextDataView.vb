@@ -81,7 +81,7 @@ Public Class BxTextDataView
             myTooltipText = Value
             ' The tooltip is attached to the text box, not to this control, so it appears when
             ' hovering over the text area.
-            ToolTip1.SetToolTip(RichTextBox1, Value)
+            ContentToolTip.SetToolTip(ContentTextBox, Value)
         End Set
     End Property
 
@@ -145,28 +145,28 @@ Public Class BxTextDataView
     Public Sub SetLineBig(ByVal aLineNumber As Integer)
         ' aLineNumber must be a valid line index, because Lines(aLineNumber) throws outside that
         ' range.
-        Dim startIndex As Integer = RichTextBox1.GetFirstCharIndexFromLine(aLineNumber)
-        Dim lineLength As Integer = RichTextBox1.Lines(aLineNumber).Length
-        RichTextBox1.Select(startIndex, lineLength)
-        RichTextBox1.SelectionFont = New Font("Calibri", 18, RichTextBox1.SelectionFont.Style, GraphicsUnit.Point)
+        Dim startIndex As Integer = ContentTextBox.GetFirstCharIndexFromLine(aLineNumber)
+        Dim lineLength As Integer = ContentTextBox.Lines(aLineNumber).Length
+        ContentTextBox.Select(startIndex, lineLength)
+        ContentTextBox.SelectionFont = New Font("Calibri", 18, ContentTextBox.SelectionFont.Style, GraphicsUnit.Point)
         ' Collapsing the selection afterwards leaves the enlarged line unhighlighted.
-        RichTextBox1.Select(0, 0)
+        ContentTextBox.Select(0, 0)
     End Sub
     Public Sub RefreshTextView()
         Dim newText As String = GetDataText()
         ' When the text is unchanged, the font, formatting, height and PresentationTextChanged are
         ' all left alone.
-        If RichTextBox1.Text <> newText Then
+        If ContentTextBox.Text <> newText Then
 
             'Label zurücksetzen. Sonst bleibt wg. richItem etwas hängen. Refresh geht aber nicht, weil die Font nicht geupdated wird.
-            RichTextBox1.Font = New Font("Calibri", 9.75!, FontStyle.Regular, GraphicsUnit.Point)
+            ContentTextBox.Font = New Font("Calibri", 9.75!, FontStyle.Regular, GraphicsUnit.Point)
 
             ' Order matters: clear, set the new text, then format, so FormatDataText works on the
             ' current lines.
-            RichTextBox1.Clear()
-            RichTextBox1.Text = newText
+            ContentTextBox.Clear()
+            ContentTextBox.Text = newText
             FormatDataText()
-            myContentHeight = CInt(1.2 * RichTextBox1.Font.Height + RichTextBox1.GetLineFromCharIndex(RichTextBox1.Text.Length + 1) * RichTextBox1.Font.Height + 1 + RichTextBox1.Margin.Vertical)
+            myContentHeight = CInt(1.2 * ContentTextBox.Font.Height + ContentTextBox.GetLineFromCharIndex(ContentTextBox.Text.Length + 1) * ContentTextBox.Font.Height + 1 + ContentTextBox.Margin.Vertical)
             myContentHeight += 10
             ' No scrollbars are shown, so the control's height grows to fit the content.
             Me.Height = ContentHeight
@@ -188,7 +188,7 @@ Public Class BxTextDataView
     End Sub
 #End Region
 
-    Private Sub EditButton_Clicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.Click, RichTextBox1.DoubleClick
+    Private Sub EditButton_Clicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditPictureBox.Click, ContentTextBox.DoubleClick
         ' The dialog is disposed when this block ends, so EditFinished must read its results.
         Using _Form As Form = GetEditDialog()
             If _Form.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
@@ -199,19 +199,19 @@ Public Class BxTextDataView
         End Using
     End Sub
 
-    Private Sub RichTextBox1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.Enter
-        PictureBox1.Visible = True
+    Private Sub ContentTextBox_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContentTextBox.Enter
+        EditPictureBox.Visible = True
         ' The icons show only while the text has focus; changing IsDeleteable during focus takes
         ' effect on the next Enter.
         DeleteButton.Visible = IsDeleteable
     End Sub
 
-    Private Sub RichTextBox1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.Leave
-        PictureBox1.Visible = False
+    Private Sub ContentTextBox_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContentTextBox.Leave
+        EditPictureBox.Visible = False
         DeleteButton.Visible = False
     End Sub
 
-    Private Sub RichTextBox1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles RichTextBox1.LinkClicked
+    Private Sub ContentTextBox_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles ContentTextBox.LinkClicked
         ' Opens the clicked link text with the shell's default handler.
         System.Diagnostics.Process.Start(e.LinkText)
     End Sub
