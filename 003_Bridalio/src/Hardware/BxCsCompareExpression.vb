@@ -166,38 +166,38 @@ Namespace Hardware
                 Else
                     ' In Pin("D1") == 1 the name is at 4 and the operator at 6. With a bare pin
                     ' name the operator is at 3. The right side must be the literal 1 or 0.
-                    Dim vo As Integer
-                    Dim pi As Byte()
+                    Dim pinOpOffset As Integer
+                    Dim pinNumbers As Byte()
                     If (CsDs.Token(2)) = "Pin" Then 'if Pin then get Pinnumbers, Pin("D1","D2">
-                        vo = 6
-                        pi = CsDs.GetPinNumbers(CsDs.Token(4))
+                        pinOpOffset = 6
+                        pinNumbers = CsDs.GetPinNumbers(CsDs.Token(4))
                     Else
-                        vo = 3
-                        pi = CsDs.GetPinNumbers(CsDs.Token(2))
+                        pinOpOffset = 3
+                        pinNumbers = CsDs.GetPinNumbers(CsDs.Token(2))
                     End If
                     ' In jump-if-true mode, "== 1" and "!= 0" jump on a high pin, and "== 0" and
                     ' "!= 1" on a low one. The el/nei swap inverts this for jump-if-false mode.
-                    If ((CsDs.Token(vo)) = el And (CsDs.Token(vo + 1)) = "1") Then
+                    If ((CsDs.Token(pinOpOffset)) = el And (CsDs.Token(pinOpOffset + 1)) = "1") Then
                         JumptCommand = CsDs.GetNewSnippetCommand(BxCsCommands.JPHIGH, BxCsSpecialCommands.NONE)
-                    ElseIf ((CsDs.Token(vo)) = el And (CsDs.Token(vo + 1)) = "0") Then
+                    ElseIf ((CsDs.Token(pinOpOffset)) = el And (CsDs.Token(pinOpOffset + 1)) = "0") Then
                         JumptCommand = CsDs.GetNewSnippetCommand(BxCsCommands.JPLOW, BxCsSpecialCommands.NONE)
-                    ElseIf ((CsDs.Token(vo)) = nei And (CsDs.Token(vo + 1)) = "1") Then
+                    ElseIf ((CsDs.Token(pinOpOffset)) = nei And (CsDs.Token(pinOpOffset + 1)) = "1") Then
                         JumptCommand = CsDs.GetNewSnippetCommand(BxCsCommands.JPLOW, BxCsSpecialCommands.NONE)
-                    ElseIf ((CsDs.Token(vo)) = nei And (CsDs.Token(vo + 1)) = "0") Then
+                    ElseIf ((CsDs.Token(pinOpOffset)) = nei And (CsDs.Token(pinOpOffset + 1)) = "0") Then
                         JumptCommand = CsDs.GetNewSnippetCommand(BxCsCommands.JPHIGH, BxCsSpecialCommands.NONE)
                     Else
                         CsDs.SetCompilerError(BxCsCompilerErrors.UnknownParameter)
                         Return Nothing
                     End If
 
-                    If (pi Is Nothing) Then
+                    If (pinNumbers Is Nothing) Then
                         CsDs.SetCompilerError(BxCsCompilerErrors.UnknownParameter)
                         Return Nothing
-                    ElseIf pi.GetUpperBound(0) > 0 Then     ' abfrage auf mehr als 1 pin nicht angepasst, daher gleichnamige pins behandeln
+                    ElseIf pinNumbers.GetUpperBound(0) > 0 Then     ' abfrage auf mehr als 1 pin nicht angepasst, daher gleichnamige pins behandeln
                         CsDs.SetCompilerError(BxCsCompilerErrors.ComparingMultipleUsedPinNamesNotAllowed)
                         Return Nothing
                     Else
-                        JumptCommand.InsertPinNumber(pi(0))
+                        JumptCommand.InsertPinNumber(pinNumbers(0))
                     End If
 
                 End If
