@@ -52,22 +52,22 @@ Public Class BxCsWhile
             End If
 
 
-            Dim Command1 As BxCodesnippetCommand = CsDs.GetNewSnippetCommand(BxCsCommands.JUMP, BxCsSpecialCommands.NONE)
+            Dim JumpBackCommand As BxCodesnippetCommand = CsDs.GetNewSnippetCommand(BxCsCommands.JUMP, BxCsSpecialCommands.NONE)
             ' The jump takes the source line and snippet of the last command emitted before it.
-            Command1.SourceCodeLineNumber = CsDs.SnippetCommands(CsDs.SnippetCommands.Count - 1).SourceCodeLineNumber
-            Command1.SourceCodeCodeSnippet = CsDs.SnippetCommands(CsDs.SnippetCommands.Count - 1).SourceCodeCodeSnippet
+            JumpBackCommand.SourceCodeLineNumber = CsDs.SnippetCommands(CsDs.SnippetCommands.Count - 1).SourceCodeLineNumber
+            JumpBackCommand.SourceCodeCodeSnippet = CsDs.SnippetCommands(CsDs.SnippetCommands.Count - 1).SourceCodeCodeSnippet
 
 
             ' Do the jump back
-            Command1.InsertJumpTarget(ComparisonCommand.csAddress)
+            JumpBackCommand.InsertJumpTarget(ComparisonCommand.csAddress)
 
             ' Do the jump out of the WHILE loop
             If ComparisonCommand.Command <> BxCsCommands.NONE Then
-                ComparisonCommand.InsertJumpTarget(Command1.GetFirstCsAddressBehind)
+                ComparisonCommand.InsertJumpTarget(JumpBackCommand.GetFirstCsAddressBehind)
             End If
 
             For Each loopBreakCommand As BxCodesnippetCommand In loopBreakContinue.BreakCollection
-                loopBreakCommand.InsertJumpTarget(Command1.GetFirstCsAddressBehind)
+                loopBreakCommand.InsertJumpTarget(JumpBackCommand.GetFirstCsAddressBehind)
             Next
 
             For Each loopContinueCommand As BxCodesnippetCommand In loopBreakContinue.ContinueCollection
