@@ -234,14 +234,14 @@ Public Class BxChipData
 
    ''' <summary>
    ''' Returns the largest BufferLastUsedWordAddress over all memories. It is 0 when there are no
-   ''' memories, because P starts at 0.
+   ''' memories, because LastUsedAddress starts at 0.
    ''' </summary>
    Public Function GetLastUsedBufferByteNumber_() As Int64
-      Dim P As Int64
+      Dim LastUsedAddress As Int64
       For Each Mem As BxChipMemory In Me.ChipMemories
-         P = Math.Max(P, Mem.UserSettings.BufferLastUsedWordAddress)
+         LastUsedAddress = Math.Max(LastUsedAddress, Mem.UserSettings.BufferLastUsedWordAddress)
       Next
-      Return P
+      Return LastUsedAddress
    End Function
 
    ''' <summary>
