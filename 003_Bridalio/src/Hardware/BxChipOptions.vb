@@ -347,47 +347,47 @@ Public Class BxChipOptions
     ''' Addresses are four-byte cells, bit counts one-byte cells, and all are shown in decimal.
     ''' </summary>
     Private Function CreateMemoryTableRow(ByVal Name As String, ByVal Enabled As Boolean, ByVal ChipOffset As Integer, ByVal ChipLastAddress As Integer, ByVal BitsPerAddress As Integer, ByVal BufferOffset As Integer, ByVal BufferLastAddress As Integer, ByVal BufferBitsPerAddress As Integer) As FastRow
-        Dim r As New FastRow
+        Dim MemoryRow As New FastRow
 
-        Dim c As New FastTextCell
-        c.Text = Name
-        r.Cells.Add(c)
+        Dim NameCell As New FastTextCell
+        NameCell.Text = Name
+        MemoryRow.Cells.Add(NameCell)
 
-        Dim c2 As New FastCheckBoxCell
-        c2.Value = Enabled
-        r.Cells.Add(c2)
+        Dim EnabledCell As New FastCheckBoxCell
+        EnabledCell.Value = Enabled
+        MemoryRow.Cells.Add(EnabledCell)
 
-        Dim c3 As New FastIntegerCell(FastIntegerCell.WordDataLength.FourByte)
-        c3.Value = ChipOffset
-        c3.Base = BxNumberBase.Decimal
-        r.Cells.Add(c3)
+        Dim NumberCell As New FastIntegerCell(FastIntegerCell.WordDataLength.FourByte)
+        NumberCell.Value = ChipOffset
+        NumberCell.Base = BxNumberBase.Decimal
+        MemoryRow.Cells.Add(NumberCell)
 
-        c3 = New FastIntegerCell(FastIntegerCell.WordDataLength.FourByte)
-        c3.Value = ChipLastAddress
-        c3.Base = BxNumberBase.Decimal
-        r.Cells.Add(c3)
+        NumberCell = New FastIntegerCell(FastIntegerCell.WordDataLength.FourByte)
+        NumberCell.Value = ChipLastAddress
+        NumberCell.Base = BxNumberBase.Decimal
+        MemoryRow.Cells.Add(NumberCell)
 
-        c3 = New FastIntegerCell(FastIntegerCell.WordDataLength.OneByte)
-        c3.Value = BitsPerAddress
-        c3.Base = BxNumberBase.Decimal
-        r.Cells.Add(c3)
+        NumberCell = New FastIntegerCell(FastIntegerCell.WordDataLength.OneByte)
+        NumberCell.Value = BitsPerAddress
+        NumberCell.Base = BxNumberBase.Decimal
+        MemoryRow.Cells.Add(NumberCell)
 
-        c3 = New FastIntegerCell(FastIntegerCell.WordDataLength.FourByte)
-        c3.Value = BufferOffset
-        c3.Base = BxNumberBase.Decimal
-        r.Cells.Add(c3)
+        NumberCell = New FastIntegerCell(FastIntegerCell.WordDataLength.FourByte)
+        NumberCell.Value = BufferOffset
+        NumberCell.Base = BxNumberBase.Decimal
+        MemoryRow.Cells.Add(NumberCell)
 
-        c3 = New FastIntegerCell(FastIntegerCell.WordDataLength.FourByte)
-        c3.Value = BufferLastAddress
-        c3.Base = BxNumberBase.Decimal
-        r.Cells.Add(c3)
+        NumberCell = New FastIntegerCell(FastIntegerCell.WordDataLength.FourByte)
+        NumberCell.Value = BufferLastAddress
+        NumberCell.Base = BxNumberBase.Decimal
+        MemoryRow.Cells.Add(NumberCell)
 
-        c3 = New FastIntegerCell(FastIntegerCell.WordDataLength.OneByte)
-        c3.Value = BufferBitsPerAddress
-        c3.Base = BxNumberBase.Decimal
-        r.Cells.Add(c3)
+        NumberCell = New FastIntegerCell(FastIntegerCell.WordDataLength.OneByte)
+        NumberCell.Value = BufferBitsPerAddress
+        NumberCell.Base = BxNumberBase.Decimal
+        MemoryRow.Cells.Add(NumberCell)
 
-        Return r
+        Return MemoryRow
     End Function
 
     ''' <summary>
