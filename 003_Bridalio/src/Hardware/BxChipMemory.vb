@@ -354,53 +354,53 @@ Public Class BxChipMemory
         SQL = " SELECT * FROM ChipMemory cm"
         SQL &= " WHERE cm.ChipID = " & ChipID
         SQL &= "   AND cm.ChipMemoryID = " & ChipMemoryID
-        Dim t As DataTable = mDb.GetDataTable(SQL)
-        Dim r As DataRow = t.Rows(0)
+        Dim dt As DataTable = mDb.GetDataTable(SQL)
+        Dim ChipMemoryRow As DataRow = dt.Rows(0)
 
-        mName = r("Name").ToString
-        mMemoryIsOTP = r("MemoryIsOTP").ToString
+        mName = ChipMemoryRow("Name").ToString
+        mMemoryIsOTP = ChipMemoryRow("MemoryIsOTP").ToString
         ' Asked per chip, not per memory area, so only ChipID is passed.
         mNonOTPMemoryAreaAvailable = mDb.CheckIfNonOTPMemoryAreaAvailable(ChipID)
-        mChipMemoryFirstWordAddress = r("ChipFirstAddress")
-        mChipMemoryLastWordAddress = r("ChipLastAddress")
-        mBitsPerAddress = r("BitsPerAddress")
-        mBufferStandardFirstWordAddress = r("BufferWordOffset")
+        mChipMemoryFirstWordAddress = ChipMemoryRow("ChipFirstAddress")
+        mChipMemoryLastWordAddress = ChipMemoryRow("ChipLastAddress")
+        mBitsPerAddress = ChipMemoryRow("BitsPerAddress")
+        mBufferStandardFirstWordAddress = ChipMemoryRow("BufferWordOffset")
 
-        mWordsPerPage = r("WordsPerPage")
-        mSpareWordsPerPage = r("SpareWordsPerPage")
-        mPartialPagesPerPage = r("PartialPagesPerPage")
-        mWordsPerBlock = r("WordsPerBlock")
+        mWordsPerPage = ChipMemoryRow("WordsPerPage")
+        mSpareWordsPerPage = ChipMemoryRow("SpareWordsPerPage")
+        mPartialPagesPerPage = ChipMemoryRow("PartialPagesPerPage")
+        mWordsPerBlock = ChipMemoryRow("WordsPerBlock")
 
-        mMaximumInvalidBlocks = r("MaximumInvalidBlocks")
+        mMaximumInvalidBlocks = ChipMemoryRow("MaximumInvalidBlocks")
 
         ' If the stored number matches no enum member, the field keeps its default value of 0.
         For Each pos As BxInvalidBlockMarkupPosition In [Enum].GetValues(GetType(BxInvalidBlockMarkupPosition))
-            If CType(r("BadBlockMarkupPosition"), Integer) = pos Then
+            If CType(ChipMemoryRow("BadBlockMarkupPosition"), Integer) = pos Then
                 mInvalidBlockMarkupPosition = pos
             End If
         Next pos
 
-        mDataMaskAnd = r("DataMaskAnd")
-        mProgramAfterVerify = r("ProgramAfterVerify")
-        mProgWith00BeforeErase = r("ProgWith00BeforeErase")
+        mDataMaskAnd = ChipMemoryRow("DataMaskAnd")
+        mProgramAfterVerify = ChipMemoryRow("ProgramAfterVerify")
+        mProgWith00BeforeErase = ChipMemoryRow("ProgWith00BeforeErase")
 
-        mCheckEmptyByReadChipMethod = r("CheckEmptyByReadChipMethod")
-        mMemoryInChipOptionsVisible = r("MemoryInChipOptionsVisible")
-        mMemoryInChipOptionsEditable = r("MemoryInChipOptionsEditable")
-        mBufferInChipOptionsVisible = r("BufferInChipOptionsVisible")
-        mBufferInChipOptionsEditable = r("BufferInChipOptionsEditable")
+        mCheckEmptyByReadChipMethod = ChipMemoryRow("CheckEmptyByReadChipMethod")
+        mMemoryInChipOptionsVisible = ChipMemoryRow("MemoryInChipOptionsVisible")
+        mMemoryInChipOptionsEditable = ChipMemoryRow("MemoryInChipOptionsEditable")
+        mBufferInChipOptionsVisible = ChipMemoryRow("BufferInChipOptionsVisible")
+        mBufferInChipOptionsEditable = ChipMemoryRow("BufferInChipOptionsEditable")
 
-        mDataSourceAndTarget = r("DataSourceAndTarget")
+        mDataSourceAndTarget = ChipMemoryRow("DataSourceAndTarget")
 
         ' In autodetect mode the routine fields stay Nothing, the USB limits stay 0, and both
         ' method collections stay empty.
         If ForAutodetectOnly = False Then
-            ReadChipMethod = New BxMethod(r("ReadChipID"), ChipID, ChipMemoryID)
-            ReadChipOptionsMethod = New BxMethod(r("ReadChipOptionsID"), ChipID, ChipMemoryID)
-            ProgramChipMethod = New BxMethod(r("ProgramChipID"), ChipID, ChipMemoryID)
-            EraseChipMethod = New BxMethod(r("EraseChipID"), ChipID, ChipMemoryID)
-            ProtectChipmethod = New BxMethod(r("ProtectChipID"), ChipID, ChipMemoryID)
-            UnprotectChipMethod = New BxMethod(r("UnprotectChipID"), ChipID, ChipMemoryID)
+            ReadChipMethod = New BxMethod(ChipMemoryRow("ReadChipID"), ChipID, ChipMemoryID)
+            ReadChipOptionsMethod = New BxMethod(ChipMemoryRow("ReadChipOptionsID"), ChipID, ChipMemoryID)
+            ProgramChipMethod = New BxMethod(ChipMemoryRow("ProgramChipID"), ChipID, ChipMemoryID)
+            EraseChipMethod = New BxMethod(ChipMemoryRow("EraseChipID"), ChipID, ChipMemoryID)
+            ProtectChipmethod = New BxMethod(ChipMemoryRow("ProtectChipID"), ChipID, ChipMemoryID)
+            UnprotectChipMethod = New BxMethod(ChipMemoryRow("UnprotectChipID"), ChipID, ChipMemoryID)
 
             ' Added in the same order as ChipCodeSnippetMethods below: read, read options,
             ' program, erase, protect, unprotect. The two lists line up by index.
@@ -411,12 +411,12 @@ Public Class BxChipMemory
             ChipMemoryMethods.Add(ProtectChipmethod)
             ChipMemoryMethods.Add(UnprotectChipMethod)
 
-            ReadChipCodeSnippetMethod = New BxCodeSnippetMethod(r("ReadChipCodeSnippetID"), ChipID, ChipMemoryID)
-            ReadChipOptionsCodeSnippetMethod = New BxCodeSnippetMethod(r("ReadChipOptionsCodeSnippetID"), ChipID, ChipMemoryID)
-            ProgramChipCodeSnippetMethod = New BxCodeSnippetMethod(r("ProgramChipCodeSnippetID"), ChipID, ChipMemoryID)
-            EraseChipCodeSnippetMethod = New BxCodeSnippetMethod(r("EraseChipCodeSnippetID"), ChipID, ChipMemoryID)
-            ProtectChipCodeSnippetMethod = New BxCodeSnippetMethod(r("ProtectChipCodeSnippetID"), ChipID, ChipMemoryID)
-            UnprotectChipCodeSnippetMethod = New BxCodeSnippetMethod(r("UnprotectChipCodeSnippetID"), ChipID, ChipMemoryID)
+            ReadChipCodeSnippetMethod = New BxCodeSnippetMethod(ChipMemoryRow("ReadChipCodeSnippetID"), ChipID, ChipMemoryID)
+            ReadChipOptionsCodeSnippetMethod = New BxCodeSnippetMethod(ChipMemoryRow("ReadChipOptionsCodeSnippetID"), ChipID, ChipMemoryID)
+            ProgramChipCodeSnippetMethod = New BxCodeSnippetMethod(ChipMemoryRow("ProgramChipCodeSnippetID"), ChipID, ChipMemoryID)
+            EraseChipCodeSnippetMethod = New BxCodeSnippetMethod(ChipMemoryRow("EraseChipCodeSnippetID"), ChipID, ChipMemoryID)
+            ProtectChipCodeSnippetMethod = New BxCodeSnippetMethod(ChipMemoryRow("ProtectChipCodeSnippetID"), ChipID, ChipMemoryID)
+            UnprotectChipCodeSnippetMethod = New BxCodeSnippetMethod(ChipMemoryRow("UnprotectChipCodeSnippetID"), ChipID, ChipMemoryID)
 
             ChipCodeSnippetMethods.Add(ReadChipCodeSnippetMethod)
             ChipCodeSnippetMethods.Add(ReadChipOptionsCodeSnippetMethod)
@@ -427,17 +427,17 @@ Public Class BxChipMemory
 
             ' These are only set here. The fields are ReadOnly, so nothing else can change them
             ' after construction.
-            ReadChipLimitUSBTransfer = r("ReadChipLimitUSBTransfer")
-            ProgramChipLimitUSBTransfer = r("ProgramChipLimitUSBTransfer")
+            ReadChipLimitUSBTransfer = ChipMemoryRow("ReadChipLimitUSBTransfer")
+            ProgramChipLimitUSBTransfer = ChipMemoryRow("ProgramChipLimitUSBTransfer")
         End If
 
-        mDataAdjustmentID = r("DataAdjustmentID")
+        mDataAdjustmentID = ChipMemoryRow("DataAdjustmentID")
         ' The DataAdjustment row named by the memory must exist, or Rows(0) throws.
         SQL = "SELECT * FROM DataAdjustment WHERE DataAdjustmentID = " & mDataAdjustmentID
         Dim dtOneDesign As DataTable = mDb.GetDataTable(SQL)
         mDataAdjustmentName = dtOneDesign.Rows(0)("Name").ToString
 
-        mDataAdjustmentID = r("DataAdjustmentID")
+        mDataAdjustmentID = ChipMemoryRow("DataAdjustmentID")
 
         Dim maxBlockIndex As Integer
         ' Guards the division. A memory with no block size gets a single block index of 0.
@@ -448,16 +448,16 @@ Public Class BxChipMemory
         End If
         ' Built after the address range and WordsPerBlock are known, because both feed the block
         ' count.
-        mBlockStructure = New BxBlockStructure(r("ChipBlockStructureID"), maxBlockIndex, WordsPerBlock)
+        mBlockStructure = New BxBlockStructure(ChipMemoryRow("ChipBlockStructureID"), maxBlockIndex, WordsPerBlock)
 
-        t = mDb.GetDataTable("SELECT * FROM ChipMemoryDataSource" _
+        dt = mDb.GetDataTable("SELECT * FROM ChipMemoryDataSource" _
                        & " WHERE ChipMemoryID = " & ChipMemoryID)
         ' The dictionaries are created only when rows exist. This is what leaves them Nothing for
         ' memories without a source mapping.
-        If t.Rows.Count > 0 Then
+        If dt.Rows.Count > 0 Then
             mDataAddressSourceToChip = New Dictionary(Of Long, Long)
             mDataAddressChipToSource = New Dictionary(Of Long, Long)
-            For Each dr As DataRow In t.Rows
+            For Each dr As DataRow In dt.Rows
                 ' Add throws on a repeated key. Each source address and each chip address may
                 ' appear only once, so the mapping must be one-to-one.
                 mDataAddressSourceToChip.Add(dr("SourceWordAddress"), dr("ChipWordAddress"))
@@ -470,10 +470,10 @@ Public Class BxChipMemory
 
         ' ORDER BY FirstAddress adds the spans in ascending start order. Each span length is
         ' inclusive, so FirstAddress &H10 to LastAddress &H1F gives 16 words.
-        t = mDb.GetDataTable("SELECT * FROM ChipMemorySpecials" _
+        dt = mDb.GetDataTable("SELECT * FROM ChipMemorySpecials" _
                            & " WHERE ChipMemoryID = " & ChipMemoryID _
                            & " AND Restore = 1 ORDER BY FirstAddress")
-        For Each dr As DataRow In t.Rows
+        For Each dr As DataRow In dt.Rows
             Dim SpecialSpan As New BxLongSpanWithTag(CLng(dr("FirstAddress")),
                                                      CLng(dr("LastAddress")) - CLng(dr("FirstAddress")) + 1,
                                                      dr("BitMask"))
@@ -482,40 +482,40 @@ Public Class BxChipMemory
 
         ' One ChipMemorySpecials row can set several flags, so the same range can appear in
         ' several of these collections.
-        t = mDb.GetDataTable("SELECT * FROM ChipMemorySpecials" _
+        dt = mDb.GetDataTable("SELECT * FROM ChipMemorySpecials" _
                            & " WHERE ChipMemoryID = " & ChipMemoryID _
                            & " AND SkipRead = 1 ORDER BY FirstAddress")
-        For Each dr As DataRow In t.Rows
+        For Each dr As DataRow In dt.Rows
             Dim SpecialSpan As New BxLongSpanWithTag(CLng(dr("FirstAddress")),
                                                      CLng(dr("LastAddress")) - CLng(dr("FirstAddress")) + 1,
                                                      Nothing)
             SkipReadSpans.Add(SpecialSpan)
         Next
 
-        t = mDb.GetDataTable("SELECT * FROM ChipMemorySpecials" _
+        dt = mDb.GetDataTable("SELECT * FROM ChipMemorySpecials" _
                            & " WHERE ChipMemoryID = " & ChipMemoryID _
                            & " AND SkipEmptyCheck = 1 ORDER BY FirstAddress")
-        For Each dr As DataRow In t.Rows
+        For Each dr As DataRow In dt.Rows
             Dim SpecialSpan As New BxLongSpanWithTag(CLng(dr("FirstAddress")),
                                                      CLng(dr("LastAddress")) - CLng(dr("FirstAddress")) + 1,
                                                      Nothing)
             SkipEmptyCheckSpans.Add(SpecialSpan)
         Next
 
-        t = mDb.GetDataTable("SELECT * FROM ChipMemorySpecials" _
+        dt = mDb.GetDataTable("SELECT * FROM ChipMemorySpecials" _
                            & " WHERE ChipMemoryID = " & ChipMemoryID _
                            & " AND SkipProgram = 1 ORDER BY FirstAddress")
-        For Each dr As DataRow In t.Rows
+        For Each dr As DataRow In dt.Rows
             Dim SpecialSpan As New BxLongSpanWithTag(CLng(dr("FirstAddress")),
                                                      CLng(dr("LastAddress")) - CLng(dr("FirstAddress")) + 1,
                                                      Nothing)
             SkipProgramSpans.Add(SpecialSpan)
         Next
 
-        t = mDb.GetDataTable("SELECT * FROM ChipMemorySpecials" _
+        dt = mDb.GetDataTable("SELECT * FROM ChipMemorySpecials" _
                            & " WHERE ChipMemoryID = " & ChipMemoryID _
                            & " AND SkipVerify = 1 ORDER BY FirstAddress")
-        For Each dr As DataRow In t.Rows
+        For Each dr As DataRow In dt.Rows
             Dim SpecialSpan As New BxLongSpanWithTag(CLng(dr("FirstAddress")),
                                                      CLng(dr("LastAddress")) - CLng(dr("FirstAddress")) + 1,
                                                      Nothing)
