@@ -42,7 +42,7 @@ Partial Class BX48HardwareTest
         Me.numVCCIO = New System.Windows.Forms.NumericUpDown()
         Me.numV2 = New System.Windows.Forms.NumericUpDown()
         Me.numVCC = New System.Windows.Forms.NumericUpDown()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.btnReadCalibration = New System.Windows.Forms.Button()
         Me.cboDacChannel = New System.Windows.Forms.ComboBox()
         Me.numVHH = New System.Windows.Forms.NumericUpDown()
         Me.Label21 = New System.Windows.Forms.Label()
@@ -244,7 +244,7 @@ Partial Class BX48HardwareTest
         Me.GroupBox1.Controls.Add(Me.numVCCIO)
         Me.GroupBox1.Controls.Add(Me.numV2)
         Me.GroupBox1.Controls.Add(Me.numVCC)
-        Me.GroupBox1.Controls.Add(Me.Button1)
+        Me.GroupBox1.Controls.Add(Me.btnReadCalibration)
         Me.GroupBox1.Controls.Add(Me.cboDacChannel)
         Me.GroupBox1.Controls.Add(Me.numVHH)
         Me.GroupBox1.Controls.Add(Me.Label21)
@@ -338,14 +338,14 @@ Partial Class BX48HardwareTest
         Me.numVCC.TabIndex = 173
         Me.numVCC.Value = New Decimal(New Integer() {5000, 0, 0, 0})
         '
-        'Button1
+        'btnReadCalibration
         '
-        Me.Button1.Location = New System.Drawing.Point(39, 97)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(108, 21)
-        Me.Button1.TabIndex = 12
-        Me.Button1.Text = "Kalibr. Auslesen"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.btnReadCalibration.Location = New System.Drawing.Point(39, 97)
+        Me.btnReadCalibration.Name = "btnReadCalibration"
+        Me.btnReadCalibration.Size = New System.Drawing.Size(108, 21)
+        Me.btnReadCalibration.TabIndex = 12
+        Me.btnReadCalibration.Text = "Kalibr. Auslesen"
+        Me.btnReadCalibration.UseVisualStyleBackColor = True
         '
         'cboDacChannel
         '
@@ -1170,7 +1170,7 @@ Partial Class BX48HardwareTest
     Friend WithEvents numMainMCPort As NumericUpDown
     Friend WithEvents btnSetMainMCPort As Button
     Friend WithEvents btnPinDriverReset As Button
-    Friend WithEvents Button1 As Button
+    Friend WithEvents btnReadCalibration As Button
     Friend WithEvents btnBuzzerSound As Button
     Friend WithEvents cboSoundSelector As ComboBox
     Friend WithEvents numV1 As NumericUpDown

@@ -540,7 +540,7 @@ Public Class BX48HardwareTest
     End Sub
 
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub btnReadCalibration_Click(sender As Object, e As EventArgs) Handles btnReadCalibration.Click
         txtLog.Text = BxProgrammerReadCalibrationValues.ReadCalibrationValues(SelectedProgrammer)
     End Sub
 
