@@ -674,15 +674,15 @@ Public Class BXProductionControl
     ''' Defaults to True, so a new panel takes part. The setter swaps only the images. Font, labels
     ''' and buttons are refreshed by ToggleUsedInProduction.
     ''' </summary>
-    Private myUnsedInProduction As Boolean = True
+    Private myUsedInProduction As Boolean = True
     Public Property UsedInProduction() As Boolean
         Get
-            Return myUnsedInProduction
+            Return myUsedInProduction
         End Get
         Set(ByVal value As Boolean)
-            If Not myUnsedInProduction = value Then
-                myUnsedInProduction = value
-                If myUnsedInProduction Then
+            If Not myUsedInProduction = value Then
+                myUsedInProduction = value
+                If myUsedInProduction Then
                     UsedInProductionButton.Image = My.Resources.programmer_on_24x24_32
                     PictureBox1.Image = My.Resources.production_programmer_enabled
                 Else
