@@ -28,7 +28,7 @@ Partial Class BXProductionControl
         Me.OpenFileDialog = New System.Windows.Forms.OpenFileDialog
         Me.lblInfoOrProgressBar = New System.Windows.Forms.Label
         Me.picActualJob = New System.Windows.Forms.PictureBox
-        Me.PictureBox1 = New System.Windows.Forms.PictureBox
+        Me.picUsedInProduction = New System.Windows.Forms.PictureBox
         Me.pbProgress = New Bridalio.Windows.Forms.BxPercentProgressBar
         Me.BxWindowsFormsToolbar1 = New Bridalio.Windows.Forms.BxWindowsFormsToolbar
         Me.UsedInProductionButton = New Bridalio.Windows.Forms.BxToolStripButton
@@ -40,7 +40,7 @@ Partial Class BXProductionControl
         Me.StartProcessButton = New Bridalio.Windows.Forms.BxToolStripButton
         Me.PassCounterLabel = New System.Windows.Forms.ToolStripLabel
         CType(Me.picActualJob, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.picUsedInProduction, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.BxWindowsFormsToolbar1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -89,14 +89,14 @@ Partial Class BXProductionControl
         Me.picActualJob.TabIndex = 20
         Me.picActualJob.TabStop = False
         '
-        'PictureBox1
+        'picUsedInProduction
         '
-        Me.PictureBox1.Image = My.Resources.Resources.production_programmer_enabled
-        Me.PictureBox1.Location = New System.Drawing.Point(3, 7)
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(39, 40)
-        Me.PictureBox1.TabIndex = 17
-        Me.PictureBox1.TabStop = False
+        Me.picUsedInProduction.Image = My.Resources.Resources.production_programmer_enabled
+        Me.picUsedInProduction.Location = New System.Drawing.Point(3, 7)
+        Me.picUsedInProduction.Name = "picUsedInProduction"
+        Me.picUsedInProduction.Size = New System.Drawing.Size(39, 40)
+        Me.picUsedInProduction.TabIndex = 17
+        Me.picUsedInProduction.TabStop = False
         '
         'pbProgress
         '
@@ -207,13 +207,13 @@ Partial Class BXProductionControl
         Me.Controls.Add(Me.picActualJob)
         Me.Controls.Add(Me.lblCurrentJob)
         Me.Controls.Add(Me.lblProgrammer)
-        Me.Controls.Add(Me.PictureBox1)
+        Me.Controls.Add(Me.picUsedInProduction)
         Me.Controls.Add(Me.pbProgress)
         Me.Controls.Add(Me.BxWindowsFormsToolbar1)
         Me.Name = "BXProductionControl"
         Me.Size = New System.Drawing.Size(317, 82)
         CType(Me.picActualJob, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.picUsedInProduction, System.ComponentModel.ISupportInitialize).EndInit()
         Me.BxWindowsFormsToolbar1.ResumeLayout(False)
         Me.BxWindowsFormsToolbar1.PerformLayout()
         Me.ResumeLayout(False)
@@ -221,7 +221,7 @@ Partial Class BXProductionControl
 
     End Sub
     Public WithEvents pbProgress As Bridalio.Windows.Forms.BxPercentProgressBar
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents picUsedInProduction As System.Windows.Forms.PictureBox
     Friend WithEvents lblCurrentJob As System.Windows.Forms.Label
     Friend WithEvents lblProgrammer As System.Windows.Forms.Label
     Friend WithEvents picActualJob As System.Windows.Forms.PictureBox

@@ -684,10 +684,10 @@ Public Class BXProductionControl
                 myUsedInProduction = value
                 If myUsedInProduction Then
                     UsedInProductionButton.Image = My.Resources.programmer_on_24x24_32
-                    PictureBox1.Image = My.Resources.production_programmer_enabled
+                    picUsedInProduction.Image = My.Resources.production_programmer_enabled
                 Else
                     UsedInProductionButton.Image = My.Resources.programmer_off_24x24_32
-                    PictureBox1.Image = My.Resources.production_programmer_diabled
+                    picUsedInProduction.Image = My.Resources.production_programmer_diabled
 
                 End If
             End If
@@ -709,7 +709,7 @@ Public Class BXProductionControl
     Private Sub UsedInProductionButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UsedInProductionButton.Click
         ToggleUsedInProduction()
     End Sub
-    Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
+    Private Sub picUsedInProduction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picUsedInProduction.Click
         ToggleUsedInProduction()
     End Sub
 
