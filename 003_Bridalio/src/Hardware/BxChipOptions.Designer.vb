@@ -32,7 +32,7 @@ Partial Class BxChipOptions
         Me.R_Third = New Bridalio.Windows.Forms.BxRadioButton()
         Me.R_Second = New Bridalio.Windows.Forms.BxRadioButton()
         Me.Panel1 = New System.Windows.Forms.Panel()
-        Me.BxWinFormsTabcontrol1 = New Bridalio.Windows.Forms.BxWinFormsTabcontrol()
+        Me.OptionsTabControl = New Bridalio.Windows.Forms.BxWinFormsTabcontrol()
         Me.TabPageChipOptions = New Bridalio.Windows.Forms.BxTabPageWinForms()
         Me.TabPageISP = New Bridalio.Windows.Forms.BxTabPageWinForms()
         Me.IspChipControl = New Bridalio.Hardware.BxISPControl()
@@ -45,7 +45,7 @@ Partial Class BxChipOptions
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.BxWinFormsTabcontrol1.SuspendLayout()
+        Me.OptionsTabControl.SuspendLayout()
         Me.TabPageChipOptions.SuspendLayout()
         Me.TabPageISP.SuspendLayout()
         Me.TabPageSplit.SuspendLayout()
@@ -210,17 +210,17 @@ Partial Class BxChipOptions
         Me.Panel1.Size = New System.Drawing.Size(560, 317)
         Me.Panel1.TabIndex = 0
         '
-        'BxWinFormsTabcontrol1
+        'OptionsTabControl
         '
-        Me.BxWinFormsTabcontrol1.Controls.Add(Me.TabPageChipOptions)
-        Me.BxWinFormsTabcontrol1.Controls.Add(Me.TabPageISP)
-        Me.BxWinFormsTabcontrol1.Controls.Add(Me.TabPageSplit)
-        Me.BxWinFormsTabcontrol1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.BxWinFormsTabcontrol1.Location = New System.Drawing.Point(0, 0)
-        Me.BxWinFormsTabcontrol1.Name = "BxWinFormsTabcontrol1"
-        Me.BxWinFormsTabcontrol1.SelectedIndex = 0
-        Me.BxWinFormsTabcontrol1.Size = New System.Drawing.Size(574, 352)
-        Me.BxWinFormsTabcontrol1.TabIndex = 0
+        Me.OptionsTabControl.Controls.Add(Me.TabPageChipOptions)
+        Me.OptionsTabControl.Controls.Add(Me.TabPageISP)
+        Me.OptionsTabControl.Controls.Add(Me.TabPageSplit)
+        Me.OptionsTabControl.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.OptionsTabControl.Location = New System.Drawing.Point(0, 0)
+        Me.OptionsTabControl.Name = "OptionsTabControl"
+        Me.OptionsTabControl.SelectedIndex = 0
+        Me.OptionsTabControl.Size = New System.Drawing.Size(574, 352)
+        Me.OptionsTabControl.TabIndex = 0
         '
         'TabPageChipOptions
         '
@@ -345,7 +345,7 @@ Partial Class BxChipOptions
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.btnAbort
         Me.ClientSize = New System.Drawing.Size(574, 407)
-        Me.Controls.Add(Me.BxWinFormsTabcontrol1)
+        Me.Controls.Add(Me.OptionsTabControl)
         Me.Controls.Add(Me.Panel2)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
@@ -359,7 +359,7 @@ Partial Class BxChipOptions
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.BxWinFormsTabcontrol1.ResumeLayout(False)
+        Me.OptionsTabControl.ResumeLayout(False)
         Me.TabPageChipOptions.ResumeLayout(False)
         Me.TabPageISP.ResumeLayout(False)
         Me.TabPageSplit.ResumeLayout(False)
@@ -384,7 +384,7 @@ Partial Class BxChipOptions
     Friend WithEvents btnReset As Bridalio.Windows.Forms.BxGdiButton
     Friend WithEvents IspChipControl As BxISPControl
     Friend WithEvents Panel2 As Bridalio.Windows.Forms.BxPanel
-    Friend WithEvents BxWinFormsTabcontrol1 As Bridalio.Windows.Forms.BxWinFormsTabcontrol
+    Friend WithEvents OptionsTabControl As Bridalio.Windows.Forms.BxWinFormsTabcontrol
     Friend WithEvents TabPageChipOptions As Bridalio.Windows.Forms.BxTabPageWinForms
     Friend WithEvents TabPageISP As Bridalio.Windows.Forms.BxTabPageWinForms
     Friend WithEvents TabPageSplit As Bridalio.Windows.Forms.BxTabPageWinForms

@@ -117,7 +117,7 @@ Public Class BxChipOptions
                 IspChipControl.numIspAdditionallyWaitAfterResetOn_ms.Value = ChipOptionSettings.ChipWorkDataSettings.IspAdditionallyWaitAfterResetOn_ms
             Else
                 ' Without ISP access the ISP tab is dropped entirely.
-                BxWinFormsTabcontrol1.TabPages.Remove(TabPageISP)
+                OptionsTabControl.TabPages.Remove(TabPageISP)
             End If
 
             If ChipOptionSettings.ChipWorkDataSettings.ChipIsNandFlash Then
@@ -266,7 +266,7 @@ Public Class BxChipOptions
             Dim memOption As BxChipMemoryOptions = TryCast(Panel1.Controls(i), BxChipMemoryOptions)
             If memOption IsNot Nothing Then
                 If Not memOption.ValidateControl Then
-                    BxWinFormsTabcontrol1.SelectedTab = Me.TabPageChipOptions
+                    OptionsTabControl.SelectedTab = Me.TabPageChipOptions
                     Return False
                 End If
             End If
@@ -335,9 +335,9 @@ Public Class BxChipOptions
     Public Sub ShowTabPage(ByVal number As Integer)
         Select Case number
             Case 1
-                BxWinFormsTabcontrol1.SelectedTab = TabPageSplit
+                OptionsTabControl.SelectedTab = TabPageSplit
             Case 2
-                BxWinFormsTabcontrol1.SelectedTab = TabPageChipOptions
+                OptionsTabControl.SelectedTab = TabPageChipOptions
         End Select
         Return
     End Sub
