@@ -68,14 +68,14 @@ Public Class BxCsALU
                             Exit Function
 
                     End Select
-                    Dim Tokens As Integer
+                    Dim PositionBehindCall As Integer
                     If OperandType = BxCsOperandType.Function Then
-                        Tokens = BxCsCall.Compile(CsDs, TokenPosition + 1, True)
+                        PositionBehindCall = BxCsCall.Compile(CsDs, TokenPosition + 1, True)
                         If CsDs.CompilerError <> 0 Then 'Leave function if an error occurred
                             Exit Function
                         Else
                             'Skip all tokens which are consumed by the new function call
-                            TokenPosition = Tokens - 2
+                            TokenPosition = PositionBehindCall - 2
                         End If
                     End If
             End Select

@@ -50,7 +50,7 @@ Public Class BxCsCall
                             NewSnippetCommand.Insert32BitDataValue(ParameterValue)
                         Case BxCsOperandType.Function
                             'First compile this function
-                            Dim Tokens As Integer = Compile(CsDs, TokenPosition, True)
+                            Dim PositionBehindCall As Integer = Compile(CsDs, TokenPosition, True)
                             If CsDs.CompilerError <> 0 Then 'Leave function if an error occurred
                                 Exit Function
                             Else
@@ -61,7 +61,7 @@ Public Class BxCsCall
                                 NewSnippetCommand.InsertRegister1(FunctionVariable)
                                 NewSnippetCommand.InsertRegister2(CsDs.GetVariable("CompilerWorkingRegister"))
                                 'Skip all tokens which are consumed by the new function call
-                                TokenPosition = Tokens - 1
+                                TokenPosition = PositionBehindCall - 1
                             End If
                         Case Else   'Call was bad...
                             CsDs.SetCompilerError(BxCsCompilerErrors.FunctionParameterExpected)
