@@ -37,26 +37,26 @@ Namespace Hardware
         Friend Sub New(ByVal Command As BxCsCommands, Optional ByVal CtrlCommand As BxCsSpecialCommands = BxCsSpecialCommands.NONE)
 
             ' Length in bytes is 4 or 8. NONE, LABEL and FUNCTION emit no bytes.
-            Dim bcl As Integer
+            Dim byteCodeLength As Integer
             Select Case Command
                 Case BxCsCommands.SETPIN, BxCsCommands.CLRPIN, BxCsCommands.JPHIGH, BxCsCommands.JPLOW, BxCsCommands.ICJANE, BxCsCommands.MOVR, BxCsCommands.STORE, BxCsCommands.LOAD, BxCsCommands.JUMP, BxCsCommands.CTRL, BxCsCommands.SL, BxCsCommands.SR, BxCsCommands.ADDR, BxCsCommands.SUBBR, BxCsCommands.ORLR, BxCsCommands.ANLR, BxCsCommands.XRLR
-                    bcl = 4
+                    byteCodeLength = 4
                 Case BxCsCommands.CALL, BxCsCommands.RET
-                    bcl = 4
+                    byteCodeLength = 4
                 Case BxCsCommands.MOVD, BxCsCommands.CMPJE, BxCsCommands.CMPJNE, BxCsCommands.CMPJER, BxCsCommands.CMPJNER, BxCsCommands.ADD, BxCsCommands.SUBB, BxCsCommands.ORL, BxCsCommands.ANL, BxCsCommands.XRL, BxCsCommands.WAIT
-                    bcl = 8
+                    byteCodeLength = 8
                 Case BxCsCommands.NONE, BxCsCommands.LABEL, BxCsCommands.FUNCTION
-                    bcl = 0
+                    byteCodeLength = 0
                 ' Unlisted commands are reported and get no bytes.
                 Case Else
                     MsgBox(String.Format("Die Anzahl der Codebytes für den Befehl {0} müssen noch definiert werden.", Command))
-                    bcl = 0
+                    byteCodeLength = 0
             End Select
-            ' For bcl = 0 this makes an empty array, not Nothing.
-            ReDim mByteCode(bcl - 1)
+            ' For byteCodeLength = 0 this makes an empty array, not Nothing.
+            ReDim mByteCode(byteCodeLength - 1)
 
             mCommand = Command
-            If bcl > 0 Then
+            If byteCodeLength > 0 Then
                 ' The enum value must fit in a byte.
                 mByteCode(0) = Command
             End If
