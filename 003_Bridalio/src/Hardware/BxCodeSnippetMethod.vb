@@ -88,7 +88,7 @@ Public Class BxCodeSnippetMethod
 
         Dim i As Integer
         Dim value As String
-        Dim uomp As BxChipMethodParameterUserSpecific = Nothing
+        Dim userOptionParameter As BxChipMethodParameterUserSpecific = Nothing
 
         mUserOptionMethodParameters.Clear()
         For Each row As DataRow In rv.Rows
@@ -120,11 +120,11 @@ Public Class BxCodeSnippetMethod
                 description = row("Description").ToString
             End If
 
-            uomp = New BxChipMethodParameterUserSpecific(
+            userOptionParameter = New BxChipMethodParameterUserSpecific(
                 CType(row("ID"), Integer), row("Name").ToString(), description, 0, i)
             ' Each parameter starts with its user value equal to its default.
-            uomp.UserValue = uomp.DefaultValue
-            mUserOptionMethodParameters.Add(uomp)
+            userOptionParameter.UserValue = userOptionParameter.DefaultValue
+            mUserOptionMethodParameters.Add(userOptionParameter)
 
         Next
 
