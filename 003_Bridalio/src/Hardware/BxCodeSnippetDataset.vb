@@ -207,7 +207,7 @@ Public Class BxCodeSnippetDataset
                         n -= 1
                     End If
                 Case "#ifdef", "#ifndef", "#if"
-                    Dim intPos0 As Integer = n
+                    Dim intDirectivePos As Integer = n
                     Dim blnIfFound As Boolean = False
                     Dim cpIfStart As Integer = -1
                     Dim cpIfEnd As Integer = -1
@@ -220,7 +220,7 @@ Public Class BxCodeSnippetDataset
                             Return
                         End If
                         If Me.CodeToken(n).Token = "#if" Then
-                            If (n <> intPos0) Then
+                            If (n <> intDirectivePos) Then
                                 Me.SetCompilerError(BxCsCompilerErrors.DefError)
                                 Return
                             Else
@@ -251,7 +251,7 @@ Public Class BxCodeSnippetDataset
                                 End If
                             End If
                         ElseIf Me.CodeToken(n).Token = "#ifdef" Then
-                            If (n <> intPos0) Then
+                            If (n <> intDirectivePos) Then
                                 Me.SetCompilerError(BxCsCompilerErrors.DefError)
                                 Return
                             ElseIf Me.CsMacroReplacement.ContainsKey(Me.Token(n + 1)) AndAlso Not blnIfFound Then
@@ -259,7 +259,7 @@ Public Class BxCodeSnippetDataset
                                 cpIfStart = n + 2
                             End If
                         ElseIf Me.CodeToken(n).Token = "#ifndef" Then
-                            If (n <> intPos0) Then
+                            If (n <> intDirectivePos) Then
                                 Me.SetCompilerError(BxCsCompilerErrors.DefError)
                                 Return
                             ElseIf Not Me.CsMacroReplacement.ContainsKey(Me.Token(n + 1)) AndAlso Not blnIfFound Then
@@ -305,12 +305,12 @@ Public Class BxCodeSnippetDataset
                     For cpCount As Integer = 1 To n - cpIfEnd
                         Me.mCodeTokens.RemoveAt(cpIfEnd + 1)
                     Next
-                    For cpCount As Integer = 1 To cpIfStart - intPos0
-                        Me.mCodeTokens.RemoveAt(intPos0)
+                    For cpCount As Integer = 1 To cpIfStart - intDirectivePos
+                        Me.mCodeTokens.RemoveAt(intDirectivePos)
                     Next
                     ' Rewinds so the kept branch is scanned again, which expands its macros and
                     ' handles its own directives.
-                    n = intPos0 - 1
+                    n = intDirectivePos - 1
                 Case Else
                     If Me.CsMacroReplacement.ContainsKey(Me.Token(n)) Then
                         Dim ReplaceCodeLine As Collections.ObjectModel.Collection(Of BxCodeToken) = Me.CsMacroReplacement(Me.Token(n))
