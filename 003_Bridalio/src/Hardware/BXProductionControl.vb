@@ -628,12 +628,12 @@ Public Class BXProductionControl
             ChipVariantID = Me.ProgrammerSpecificChipVariantID
         End If
 
-        Dim NotSpecificFileNam As String
+        Dim DataSourceFileName As String
         ' Without a device file, the shared file is passed to the options form.
         If mProgrammerSpecificFileEnabled = False Then
-            NotSpecificFileNam = NotSpecificFileName
+            DataSourceFileName = NotSpecificFileName
         Else
-            NotSpecificFileNam = mProgrammerSpecificFileName
+            DataSourceFileName = mProgrammerSpecificFileName
         End If
 
 
@@ -643,7 +643,7 @@ Public Class BXProductionControl
             tmpDataOptimization = Me.BXProgrammer.UsesCodeSnippets
         End If
 
-        ProgrammerSpecificChipOptions = BxChipOptions.ShowChipOptionForm(ChipVariantID, ProgrammerSpecificChipOptions, NotSpecificFileNam, ProcessControlMode.ProductionMode, tmpDataOptimization)
+        ProgrammerSpecificChipOptions = BxChipOptions.ShowChipOptionForm(ChipVariantID, ProgrammerSpecificChipOptions, DataSourceFileName, ProcessControlMode.ProductionMode, tmpDataOptimization)
         'Show Tooltips
         OptionsButton.ToolTipText = BxChipSettingsUtilities.GetNonStandardOptionsString(Me.ProgrammerSpecificChipOptions, tmpDataOptimization)
 
