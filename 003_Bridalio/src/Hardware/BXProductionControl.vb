@@ -637,15 +637,15 @@ Public Class BXProductionControl
         End If
 
 
-        Dim tmpDataOptimization As Boolean = False
-        ' Data optimization is off when there is no programmer.
+        Dim ForCodeSnippetProgrammer As Boolean = False
+        ' Code snippet mode is off when there is no programmer.
         If Not Me.BXProgrammer Is Nothing Then
-            tmpDataOptimization = Me.BXProgrammer.UsesCodeSnippets
+            ForCodeSnippetProgrammer = Me.BXProgrammer.UsesCodeSnippets
         End If
 
-        ProgrammerSpecificChipOptions = BxChipOptions.ShowChipOptionForm(ChipVariantID, ProgrammerSpecificChipOptions, DataSourceFileName, ProcessControlMode.ProductionMode, tmpDataOptimization)
+        ProgrammerSpecificChipOptions = BxChipOptions.ShowChipOptionForm(ChipVariantID, ProgrammerSpecificChipOptions, DataSourceFileName, ProcessControlMode.ProductionMode, ForCodeSnippetProgrammer)
         'Show Tooltips
-        OptionsButton.ToolTipText = BxChipSettingsUtilities.GetNonStandardOptionsString(Me.ProgrammerSpecificChipOptions, tmpDataOptimization)
+        OptionsButton.ToolTipText = BxChipSettingsUtilities.GetNonStandardOptionsString(Me.ProgrammerSpecificChipOptions, ForCodeSnippetProgrammer)
 
     End Sub
 
