@@ -397,9 +397,9 @@ Namespace Hardware
           ' Seek position is the rounded-up buffer start plus the chip byte offset times the lane
           ' count. Example: buffer start 0x100, first used chip byte 0, firstChipAddress 0x10,
           ' Even gives 0x100 + 0x10*2 = 0x120.
-          Dim k As Long = ChipMemory.UserSettings.BufferFirstUsedByteAddress_RoundedUp + ((firstChipAddress - ChipMemory.UserSettings.ChipMemoryFirstUsedByteAddress) * splitFactor)
+          Dim bufferByteAddress As Long = ChipMemory.UserSettings.BufferFirstUsedByteAddress_RoundedUp + ((firstChipAddress - ChipMemory.UserSettings.ChipMemoryFirstUsedByteAddress) * splitFactor)
           ' Lese die Daten (das "dataArray")
-          binaryDocument.Seek(k, System.IO.SeekOrigin.Begin)
+          binaryDocument.Seek(bufferByteAddress, System.IO.SeekOrigin.Begin)
           binaryDocument.Read(dataWorkArray, 0, dataWorkArray.Length)
         Else
           For i As Integer = 0 To dataWorkArray.Length - 1
