@@ -177,7 +177,7 @@ Public Class BX48HardwareTest
         End If
     End Sub
 
-    Private Sub btnDataByteSend_Click(sender As Object, e As EventArgs) Handles btnSetChipSignals.Click
+    Private Sub btnSetChipSignals_Click(sender As Object, e As EventArgs) Handles btnSetChipSignals.Click
         If Me.SelectedProgrammer IsNot Nothing Then
 
             ' The command is 11 bytes: &HE0, data D31..D0 high byte first, address A31..A0 high
@@ -259,7 +259,7 @@ Public Class BX48HardwareTest
         End If
     End Sub
 
-    Private Sub btnSendeTestdaten_Click(sender As Object, e As EventArgs) Handles btnSendTestdata.Click
+    Private Sub btnSendTestdata_Click(sender As Object, e As EventArgs) Handles btnSendTestdata.Click
         Dim returnvalue As Integer, dataBytesPerPaket As Integer, packetCount As Integer, i As Integer
         If Me.SelectedProgrammer IsNot Nothing Then
             dataBytesPerPaket = numSendTestdataBytesPerPaket.Value
@@ -414,7 +414,7 @@ Public Class BX48HardwareTest
             MsgBox(msg)
         End If
     End Sub
-    Private Sub btnUpdateFPGA_Click(sender As Object, e As EventArgs) Handles btnExecuteSpecialFunction.Click
+    Private Sub btnExecuteSpecialFunction_Click(sender As Object, e As EventArgs) Handles btnExecuteSpecialFunction.Click
         Dim start As DateTime = DateTime.Now
         Dim bxreturnvalue(524288) As Byte
         Dim msg As String
