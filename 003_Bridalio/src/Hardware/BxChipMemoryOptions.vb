@@ -820,11 +820,11 @@ Public Class BxChipMemoryOptions
     End Function
 #End Region
 
-#Region "chkAdjustMemoryStartAddress_CheckedChanged"
+#Region "chkAdjustBuffer_CheckedChanged"
     ''' <summary>
     ''' Unchecking restores the standard buffer start address.
     ''' </summary>
-    Private Sub chkAdjustMemoryStartAddress_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAdjustBuffer.CheckedChanged
+    Private Sub chkAdjustBuffer_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAdjustBuffer.CheckedChanged
         BxNumberBox2.Enabled = chkAdjustBuffer.Checked
         If Not chkAdjustBuffer.Checked Then
             BxNumberBox2.LongValue = mChipMemory.BufferStandardFirstWordAddress
@@ -832,12 +832,12 @@ Public Class BxChipMemoryOptions
     End Sub
 #End Region
 
-#Region " chkAdjustMemoryLastAddress_CheckedChanged "
+#Region " chkAdjustChipMemory_CheckedChanged "
 
     ''' <summary>
     ''' Unchecking restores the full chip memory range.
     ''' </summary>
-    Private Sub chkAdjustMemoryLastAddress_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAdjustChipMemory.CheckedChanged
+    Private Sub chkAdjustChipMemory_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAdjustChipMemory.CheckedChanged
         BxNumberBox1.Enabled = chkAdjustChipMemory.Checked
         BxNumberBox3.Enabled = chkAdjustChipMemory.Checked
         If Not chkAdjustChipMemory.Checked Then
