@@ -22,7 +22,7 @@ Partial Public Class BxFirmwareUpdate
 
     Public Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Integer) As Short
 
-    Private Sub UC_ChooseProgrammer_ProgrammerSelectionChanged(ByVal sender As Object, ByVal Programmer As Hardware.BXProgrammer) Handles btnChooseProgrammer.ProgrammerSelectionChanged
+    Private Sub btnChooseProgrammer_ProgrammerSelectionChanged(ByVal sender As Object, ByVal Programmer As Hardware.BXProgrammer) Handles btnChooseProgrammer.ProgrammerSelectionChanged
         If Not UpdateInWork Then
             CheckFirmwareUpdatePossible()
         End If
@@ -103,11 +103,11 @@ Partial Public Class BxFirmwareUpdate
         FlashBtn.Enabled = False
     End Sub
 
-    Private Sub btnAbort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseBtn.ButtonClicked
+    Private Sub CloseBtn_ButtonClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseBtn.ButtonClicked
         Me.Close()
     End Sub
 
-    Private Sub btnFlashFirmware_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FlashBtn.ButtonClicked
+    Private Sub FlashBtn_ButtonClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FlashBtn.ButtonClicked
         Dim Programmer As BXProgrammer = btnChooseProgrammer.SelectedBxProgrammer
         If chkIAgree.Checked Then
             Dim ProgrammerHardwareInfo As BxProgrammerHardwareInfo
