@@ -30,7 +30,7 @@ Partial Class BXProductionControl
         Me.picActualJob = New System.Windows.Forms.PictureBox
         Me.picUsedInProduction = New System.Windows.Forms.PictureBox
         Me.pbProgress = New Bridalio.Windows.Forms.BxPercentProgressBar
-        Me.BxWindowsFormsToolbar1 = New Bridalio.Windows.Forms.BxWindowsFormsToolbar
+        Me.ProgrammerToolbar = New Bridalio.Windows.Forms.BxWindowsFormsToolbar
         Me.UsedInProductionButton = New Bridalio.Windows.Forms.BxToolStripButton
         Me.BlinkLEDButton = New Bridalio.Windows.Forms.BxToolStripButton
         Me.ChipButton = New Bridalio.Windows.Forms.BxToolStripButton
@@ -41,7 +41,7 @@ Partial Class BXProductionControl
         Me.PassCounterLabel = New System.Windows.Forms.ToolStripLabel
         CType(Me.picActualJob, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picUsedInProduction, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.BxWindowsFormsToolbar1.SuspendLayout()
+        Me.ProgrammerToolbar.SuspendLayout()
         Me.SuspendLayout()
         '
         'lblCurrentJob
@@ -109,16 +109,16 @@ Partial Class BXProductionControl
         Me.pbProgress.TabIndex = 14
         Me.pbProgress.Value = 0
         '
-        'BxWindowsFormsToolbar1
+        'ProgrammerToolbar
         '
-        Me.BxWindowsFormsToolbar1.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.BxWindowsFormsToolbar1.ImageScalingSize = New System.Drawing.Size(24, 24)
-        Me.BxWindowsFormsToolbar1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.UsedInProductionButton, Me.BlinkLEDButton, Me.ChipButton, Me.AutoIdentifyBtn, Me.OpenFileButton, Me.OptionsButton, Me.StartProcessButton, Me.PassCounterLabel})
-        Me.BxWindowsFormsToolbar1.Location = New System.Drawing.Point(0, 51)
-        Me.BxWindowsFormsToolbar1.Name = "BxWindowsFormsToolbar1"
-        Me.BxWindowsFormsToolbar1.Size = New System.Drawing.Size(317, 31)
-        Me.BxWindowsFormsToolbar1.TabIndex = 22
-        Me.BxWindowsFormsToolbar1.Text = "BxWindowsFormsToolbar1"
+        Me.ProgrammerToolbar.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.ProgrammerToolbar.ImageScalingSize = New System.Drawing.Size(24, 24)
+        Me.ProgrammerToolbar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.UsedInProductionButton, Me.BlinkLEDButton, Me.ChipButton, Me.AutoIdentifyBtn, Me.OpenFileButton, Me.OptionsButton, Me.StartProcessButton, Me.PassCounterLabel})
+        Me.ProgrammerToolbar.Location = New System.Drawing.Point(0, 51)
+        Me.ProgrammerToolbar.Name = "ProgrammerToolbar"
+        Me.ProgrammerToolbar.Size = New System.Drawing.Size(317, 31)
+        Me.ProgrammerToolbar.TabIndex = 22
+        Me.ProgrammerToolbar.Text = "BxWindowsFormsToolbar1"
         '
         'UsedInProductionButton
         '
@@ -209,13 +209,13 @@ Partial Class BXProductionControl
         Me.Controls.Add(Me.lblProgrammer)
         Me.Controls.Add(Me.picUsedInProduction)
         Me.Controls.Add(Me.pbProgress)
-        Me.Controls.Add(Me.BxWindowsFormsToolbar1)
+        Me.Controls.Add(Me.ProgrammerToolbar)
         Me.Name = "BXProductionControl"
         Me.Size = New System.Drawing.Size(317, 82)
         CType(Me.picActualJob, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.picUsedInProduction, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.BxWindowsFormsToolbar1.ResumeLayout(False)
-        Me.BxWindowsFormsToolbar1.PerformLayout()
+        Me.ProgrammerToolbar.ResumeLayout(False)
+        Me.ProgrammerToolbar.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -227,7 +227,7 @@ Partial Class BXProductionControl
     Friend WithEvents picActualJob As System.Windows.Forms.PictureBox
     Friend WithEvents OpenFileDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents lblInfoOrProgressBar As System.Windows.Forms.Label
-    Friend WithEvents BxWindowsFormsToolbar1 As Bridalio.Windows.Forms.BxWindowsFormsToolbar
+    Friend WithEvents ProgrammerToolbar As Bridalio.Windows.Forms.BxWindowsFormsToolbar
     Friend WithEvents BlinkLEDButton As Bridalio.Windows.Forms.BxToolStripButton
     Friend WithEvents ChipButton As Bridalio.Windows.Forms.BxToolStripButton
     Friend WithEvents OpenFileButton As Bridalio.Windows.Forms.BxToolStripButton

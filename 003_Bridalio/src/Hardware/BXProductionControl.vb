@@ -188,7 +188,7 @@ Public Class BXProductionControl
     ''' Hooked to the whole toolbar's Click, not to the include button. Any toolbar click refreshes
     ''' tooltips, font and job label.
     ''' </summary>
-    Private Sub btnUsedInProduction_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles BxWindowsFormsToolbar1.Click
+    Private Sub ProgrammerToolbar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProgrammerToolbar.Click
         UsedInProductionButtonUpdate()
 
     End Sub

@@ -2757,7 +2757,7 @@ Public MustInherit Class BXProgrammer
         Me.ProdControl.StartProcessButton.Visible = True
         ' The result of this first read is not used.
         If DeviceModel = BxDeviceModel.BX48 Then BX48GetTouchKey()
-        Me.ProdControl.BxWindowsFormsToolbar1.Refresh()
+        Me.ProdControl.ProgrammerToolbar.Refresh()
         Do
             System.Threading.Thread.Sleep(100)
             System.Windows.Forms.Application.DoEvents()
@@ -2772,7 +2772,7 @@ Public MustInherit Class BXProgrammer
             Counter += 1
             If Counter = MaxCounter Then
                 Me.ProdControl.StartProcessButton.Checked = Not Me.ProdControl.StartProcessButton.Checked
-                Me.ProdControl.BxWindowsFormsToolbar1.Refresh()
+                Me.ProdControl.ProgrammerToolbar.Refresh()
                 Me.ProdControl.Invalidate()
                 Counter = 0
             End If
@@ -2783,7 +2783,7 @@ Public MustInherit Class BXProgrammer
         Loop While Me.ProdControl.PlayButtonPressed = False
         Me.ProdControl.StartProcessButton.Checked = False
         Me.ProdControl.StartProcessButton.Visible = False
-        Me.ProdControl.BxWindowsFormsToolbar1.Refresh()
+        Me.ProdControl.ProgrammerToolbar.Refresh()
     End Sub
 
     Private Sub WaitForChipIsInserted(ByVal ChipWorkData As BxChipWorkData, ByVal worker As BackgroundWorker, ByVal e As DoWorkEventArgs)
