@@ -607,7 +607,7 @@ Partial Public Class BxHardwareTestGui
         End If
     End Sub
 
-    Private Sub btnTestStepAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddStepButton.Click
+    Private Sub AddStepButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddStepButton.Click
         ' A new step is sized by the programmer's pin count, so a programmer type is required
         ' first.
         If mTestProgrammer Is Nothing Then
