@@ -30,7 +30,7 @@ Public Class BxChipListExport
    Public Sub SaveChipListFile(ByVal ProgrammerShortName As String, ByVal HardwareVersion As Integer, ByVal Filename As String)
       ' Creating the writer overwrites any existing file, even when the query then returns no
       ' rows.
-      Dim str As New StreamWriter(Filename)
+      Dim Writer As New StreamWriter(Filename)
 
       Application.UseWaitCursor = True
 
@@ -68,7 +68,7 @@ Public Class BxChipListExport
             ' yet.
             If CInt(row("ChipVariantID")) <> LastID Then
                If LastID > -1 Then
-                  str.WriteLine(man & "; " & name & ";" & [variant] & ";" & LastID.ToString & ";" & DataLine)
+                  Writer.WriteLine(man & "; " & name & ";" & [variant] & ";" & LastID.ToString & ";" & DataLine)
                End If
                man = row("Manufacturer").ToString
                name = row("Name").ToString
@@ -91,11 +91,11 @@ Public Class BxChipListExport
 
          ' The last variant is written here, because no later change of ID writes it out.
          If LastID > -1 Then
-            str.WriteLine(man & "; " & name & ";" & [variant] & ";" & LastID.ToString & ";" & DataLine)
+            Writer.WriteLine(man & "; " & name & ";" & [variant] & ";" & LastID.ToString & ";" & DataLine)
          End If
       End If
 
-      str.Close()
+      Writer.Close()
 
       Application.UseWaitCursor = False
 
