@@ -57,7 +57,7 @@ Public Class BxChipListExport
       If Tab.Rows.Count > 0 Then
          Dim LastID As Integer = -1
          Dim DataLine As String = ""
-         Dim man As String = ""
+         Dim manufacturerName As String = ""
          Dim name As String = ""
          Dim [variant] As String = ""
 
@@ -68,9 +68,9 @@ Public Class BxChipListExport
             ' yet.
             If CInt(row("ChipVariantID")) <> LastID Then
                If LastID > -1 Then
-                  Writer.WriteLine(man & "; " & name & ";" & [variant] & ";" & LastID.ToString & ";" & DataLine)
+                  Writer.WriteLine(manufacturerName & "; " & name & ";" & [variant] & ";" & LastID.ToString & ";" & DataLine)
                End If
-               man = row("Manufacturer").ToString
+               manufacturerName = row("Manufacturer").ToString
                name = row("Name").ToString
                [variant] = row("Variant").ToString
 
@@ -91,7 +91,7 @@ Public Class BxChipListExport
 
          ' The last variant is written here, because no later change of ID writes it out.
          If LastID > -1 Then
-            Writer.WriteLine(man & "; " & name & ";" & [variant] & ";" & LastID.ToString & ";" & DataLine)
+            Writer.WriteLine(manufacturerName & "; " & name & ";" & [variant] & ";" & LastID.ToString & ";" & DataLine)
          End If
       End If
 
