@@ -123,9 +123,9 @@ Namespace Hardware
     Public Shared Function GetBytesProAddress(ByVal MapType As BxEngineMapTypes) As Integer
       Select Case MapType
         Case BxEngineMapTypes.Map8Bit
-          Return 1
+          Return BxEngineControlData.BxEditorBytesProAddress.OneByte
         Case BxEngineMapTypes.Map16BitLH, BxEngineMapTypes.Map16BitHL
-          Return 2
+          Return BxEngineControlData.BxEditorBytesProAddress.TwoBytes
       End Select
     End Function
 
