@@ -564,7 +564,7 @@ Public Class BX48HardwareTest
         If SelectedProgrammer IsNot Nothing Then
             ' 2 MiB in 512-byte steps gives 4096 requests. Each request asks for bytesPerPacket *
             ' 2 = 1024 bytes.
-            Dim bytesPerPacket As Integer = 512, totalBytes As Integer = 1024 * 1024 * 2
+            Dim bytesPerPacket As Integer = 512, totalBytes As Integer = BxConstants.Megabyte * 2
             Dim packetCount As Integer = CInt(totalBytes / bytesPerPacket)
             Dim dataOut As Byte() = New Byte(3) {}, dataIn((bytesPerPacket * 2) - 1) As Byte, sw As New BxStopWatch()
 
