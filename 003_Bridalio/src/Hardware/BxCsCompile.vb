@@ -70,7 +70,7 @@ Namespace Hardware
         ''' </summary>
         Friend Shared Sub Compile(ByVal CsDs As BxCodeSnippetDataset, Optional ByVal ReturnAfterFirstStatementOrBlock As Boolean = False)
             'base = 32 = "{" z.B. main(), do, 33 = if, for...
-            Dim [myBase] As Integer = CsDs.CurrentNestedLevel
+            Dim EntryNestedLevel As Integer = CsDs.CurrentNestedLevel
             Do Until CsDs.GotoNextFreshToken() = False
 
                 CsDs.TokenCompiled = False
@@ -148,7 +148,7 @@ Namespace Hardware
                     Case "}"
                         CsDs.GetNewSnippetCommand(BxCsCommands.NONE, BxCsSpecialCommands.NONE)
                         CsDs.CurrentNestedLevel -= 1
-                        If CsDs.CurrentNestedLevel <= [myBase] Then  '{ }-Pair found
+                        If CsDs.CurrentNestedLevel <= EntryNestedLevel Then  '{ }-Pair found
                             Return
                         End If
                         CsDs.TokenConsumed = 1
@@ -171,7 +171,7 @@ Namespace Hardware
                         ' is back at the entry nesting level.
                         If ReturnAfterFirstStatementOrBlock = True Then
                             CsDs.GotoNextFreshToken()
-                            If [myBase] = CsDs.CurrentNestedLevel Then Return
+                            If EntryNestedLevel = CsDs.CurrentNestedLevel Then Return
                         End If
 
                         CsDs.TokenConsumed = 1
