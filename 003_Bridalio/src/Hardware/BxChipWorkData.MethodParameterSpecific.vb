@@ -147,13 +147,12 @@ Namespace Hardware
         Public Function Clone() As BxChipMethodParameterUserSpecific
             ' Rebuilding through the constructor derives ChipAddress and copy visibility again
             ' from the description; only the user state is copied over.
-            Dim NewMethodParameterU As New BxChipMethodParameterUserSpecific(Me.mParameterNumber, Me.mParameterName, Me.mDescription, Me.mPresetValue, Me.mDefaultValue) With
+            Return New BxChipMethodParameterUserSpecific(Me.mParameterNumber, Me.mParameterName, Me.mDescription, Me.mPresetValue, Me.mDefaultValue) With
             {
                 .UserValue = Me.UserValue,
                 .UserValueCopyToBufferEnabled = Me.UserValueCopyToBufferEnabled,
                 .UserValueCopyToBufferByteAddress = Me.UserValueCopyToBufferByteAddress
             }
-            Return NewMethodParameterU
 
         End Function
 
