@@ -975,9 +975,9 @@ Namespace Hardware
         ' Proposes a smaller count only if more than 3 blocks would be unused. Yes adopts it, No
         ' keeps the setting, Cancel stops the job.
         If ChipWorkDataSettings.UserAreaNumberOfBlocks > OptimumBlockCount + 3 Then
-          Dim Buttons As System.Windows.Forms.DialogResult = BxMsgBox.ShowDialog(String.Format(StringProvider.Strings.Chip.Process.NandBlockCountOptimizeProposal, ChipWorkDataSettings.UserAreaNumberOfBlocks, OptimumBlockCount), System.Windows.Forms.MessageBoxButtons.YesNoCancel, Nothing, System.Windows.Forms.MessageBoxDefaultButton.Button1, Nothing, Nothing, Nothing)
-          If Buttons = System.Windows.Forms.DialogResult.Cancel Then Return True
-          If Buttons = System.Windows.Forms.DialogResult.Yes Then
+          Dim Answer As System.Windows.Forms.DialogResult = BxMsgBox.ShowDialog(String.Format(StringProvider.Strings.Chip.Process.NandBlockCountOptimizeProposal, ChipWorkDataSettings.UserAreaNumberOfBlocks, OptimumBlockCount), System.Windows.Forms.MessageBoxButtons.YesNoCancel, Nothing, System.Windows.Forms.MessageBoxDefaultButton.Button1, Nothing, Nothing, Nothing)
+          If Answer = System.Windows.Forms.DialogResult.Cancel Then Return True
+          If Answer = System.Windows.Forms.DialogResult.Yes Then
             ChipWorkDataSettings.UserAreaNumberOfBlocks = OptimumBlockCount
           End If
         End If
