@@ -31,7 +31,7 @@ Partial Class BxChipOptions
         Me.R_First = New Bridalio.Windows.Forms.BxRadioButton()
         Me.R_Third = New Bridalio.Windows.Forms.BxRadioButton()
         Me.R_Second = New Bridalio.Windows.Forms.BxRadioButton()
-        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.ChipOptionsPanel = New System.Windows.Forms.Panel()
         Me.OptionsTabControl = New Bridalio.Windows.Forms.BxWinFormsTabcontrol()
         Me.TabPageChipOptions = New Bridalio.Windows.Forms.BxTabPageWinForms()
         Me.TabPageISP = New Bridalio.Windows.Forms.BxTabPageWinForms()
@@ -200,15 +200,15 @@ Partial Class BxChipOptions
         Me.R_Second.TextWithColon = False
         Me.R_Second.UseVisualStyleBackColor = True
         '
-        'Panel1
+        'ChipOptionsPanel
         '
-        Me.Panel1.AutoScroll = True
-        Me.Panel1.BackColor = System.Drawing.SystemColors.Window
-        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Panel1.Location = New System.Drawing.Point(3, 3)
-        Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(560, 317)
-        Me.Panel1.TabIndex = 0
+        Me.ChipOptionsPanel.AutoScroll = True
+        Me.ChipOptionsPanel.BackColor = System.Drawing.SystemColors.Window
+        Me.ChipOptionsPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ChipOptionsPanel.Location = New System.Drawing.Point(3, 3)
+        Me.ChipOptionsPanel.Name = "ChipOptionsPanel"
+        Me.ChipOptionsPanel.Size = New System.Drawing.Size(560, 317)
+        Me.ChipOptionsPanel.TabIndex = 0
         '
         'OptionsTabControl
         '
@@ -224,7 +224,7 @@ Partial Class BxChipOptions
         '
         'TabPageChipOptions
         '
-        Me.TabPageChipOptions.Controls.Add(Me.Panel1)
+        Me.TabPageChipOptions.Controls.Add(Me.ChipOptionsPanel)
         Me.TabPageChipOptions.Location = New System.Drawing.Point(4, 25)
         Me.TabPageChipOptions.Name = "TabPageChipOptions"
         Me.TabPageChipOptions.Padding = New System.Windows.Forms.Padding(3)
@@ -378,7 +378,7 @@ Partial Class BxChipOptions
     Private WithEvents R_First As Bridalio.Windows.Forms.BxRadioButton
     Private WithEvents R_Third As Bridalio.Windows.Forms.BxRadioButton
     Private WithEvents R_Second As Bridalio.Windows.Forms.BxRadioButton
-    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents ChipOptionsPanel As System.Windows.Forms.Panel
     Friend WithEvents btnAbort As Bridalio.Windows.Forms.BxGdiButton
     Friend WithEvents btnOK As Bridalio.Windows.Forms.BxGdiButton
     Friend WithEvents btnReset As Bridalio.Windows.Forms.BxGdiButton

@@ -97,10 +97,10 @@ Public Class BxChipOptions
             mChipVariantID = ChipOptionSettings.ChipWorkDataSettings.ChipVariantID
 
             ' Cleared because reset calls this method again on the same form.
-            For i As Integer = Panel1.Controls.Count - 1 To 0 Step -1
-                Panel1.Controls(i).Dispose()
+            For i As Integer = ChipOptionsPanel.Controls.Count - 1 To 0 Step -1
+                ChipOptionsPanel.Controls(i).Dispose()
             Next
-            Panel1.Controls.Clear()
+            ChipOptionsPanel.Controls.Clear()
 
             If ChipOptionSettings.ChipWorkDataSettings.IspAccess Then
                 ' ISP power settings
@@ -148,7 +148,7 @@ Public Class BxChipOptions
                 NandChipControl.numAllowedNumberOfInvalidBlocksInDevice.IntegerValue = ChipOptionSettings.ChipWorkDataSettings.AllowedNumberOfInvalidBlocksInDevice
 
                 NandChipControl.Dock = DockStyle.Top
-                Panel1.Controls.Add(NandChipControl)
+                ChipOptionsPanel.Controls.Add(NandChipControl)
             End If
 
             ' Memories are added last-to-first because, with Top docking, the control added last
@@ -158,7 +158,7 @@ Public Class BxChipOptions
             For i As Integer = ChipOptionSettings.ChipMemories.Count - 1 To 0 Step -1
                 Dim ctlNew As New BxChipMemoryOptions(ChipOptionSettings.ChipMemories(i), ChipOptionSettings.ChipMemories.Count, DataSourceAvailableOrNotRequired, ForCodeSnippetProgrammer)
                 ctlNew.Dock = DockStyle.Top
-                Panel1.Controls.Add(ctlNew)
+                ChipOptionsPanel.Controls.Add(ctlNew)
             Next
 
             ' An option without a matching case leaves the current check, which on a new form is
@@ -183,15 +183,15 @@ Public Class BxChipOptions
             ' All controls are docked at the top, so the largest bottom edge equals the stacked
             ' height of the content.
             Dim pnlMaxBottom As Integer
-            For Each ctl As System.Windows.Forms.Control In Panel1.Controls
+            For Each ctl As System.Windows.Forms.Control In ChipOptionsPanel.Controls
                 pnlMaxBottom = Math.Max(pnlMaxBottom, ctl.Top + ctl.Height)
             Next
 
             Dim sRect As Rectangle = Screen.GetBounds(Me.Location)
-            ' Worked example: Panel1.Top 3, content bottom 600, and form chrome 446 - 323 = 123
+            ' Worked example: ChipOptionsPanel.Top 3, content bottom 600, and form chrome 446 - 323 = 123
             ' give 3 + 600 + 5 + 123 = 731. The result is at least 440 and at most the screen
             ' height minus 100 (980 on a 1080 screen).
-            Me.Height = Math.Min(sRect.Height - 100, Math.Max(440, Panel1.Top + pnlMaxBottom + 5 + (Me.Height - TabPageChipOptions.Height)))
+            Me.Height = Math.Min(sRect.Height - 100, Math.Max(440, ChipOptionsPanel.Top + pnlMaxBottom + 5 + (Me.Height - TabPageChipOptions.Height)))
         End If
     End Sub
 
@@ -206,12 +206,12 @@ Public Class BxChipOptions
 
         ' Walking backwards reverses the reversed add order from ShowOptionSet, so ChipMemories
         ' comes back in its original order.
-        For i As Integer = Panel1.Controls.Count - 1 To 0 Step -1
-            Dim memOption As BxChipMemoryOptions = TryCast(Panel1.Controls(i), BxChipMemoryOptions)
+        For i As Integer = ChipOptionsPanel.Controls.Count - 1 To 0 Step -1
+            Dim memOption As BxChipMemoryOptions = TryCast(ChipOptionsPanel.Controls(i), BxChipMemoryOptions)
             If memOption IsNot Nothing Then
                 ChipOptionSettings.ChipMemories.Add(memOption.GetSettings(ForCodeSnippetProgrammer))
             End If
-            Dim NAND As BxNandChipControl = TryCast(Panel1.Controls(i), BxNandChipControl)
+            Dim NAND As BxNandChipControl = TryCast(ChipOptionsPanel.Controls(i), BxNandChipControl)
             If NAND IsNot Nothing Then
                 ChipOptionSettings.ChipWorkDataSettings.NandSpareAreaUsage = NAND.NandSpareAreaUsage
                 ChipOptionSettings.ChipWorkDataSettings.InvalidBlockManagment = NAND.InvalidBlockManagment
@@ -262,8 +262,8 @@ Public Class BxChipOptions
     ''' selected, so the user sees the entry at fault.
     ''' </summary>
     Private Function ValidateSettings() As Boolean
-        For i As Integer = Panel1.Controls.Count - 1 To 0 Step -1
-            Dim memOption As BxChipMemoryOptions = TryCast(Panel1.Controls(i), BxChipMemoryOptions)
+        For i As Integer = ChipOptionsPanel.Controls.Count - 1 To 0 Step -1
+            Dim memOption As BxChipMemoryOptions = TryCast(ChipOptionsPanel.Controls(i), BxChipMemoryOptions)
             If memOption IsNot Nothing Then
                 If Not memOption.ValidateControl Then
                     OptionsTabControl.SelectedTab = Me.TabPageChipOptions

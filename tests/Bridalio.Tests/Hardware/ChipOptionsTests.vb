@@ -12,7 +12,7 @@ Namespace Hardware
             App.AppTestEnvironment.UseBuiltDatabases()
             Global.Bridalio.Tests.Windows.HexEditorTests.WhenShown(Of BxChipOptions)(
                 Sub(dialog)
-                    Dim memory = dialog.Panel1.Controls.OfType(Of BxChipMemoryOptions)().Single()
+                    Dim memory = dialog.ChipOptionsPanel.Controls.OfType(Of BxChipMemoryOptions)().Single()
                     memory.chkAdjustChipMemory.Checked = True
                     memory.BxNumberBox1.LongValue = &H100
                     memory.BxNumberBox3.LongValue = &H1FFF
@@ -30,7 +30,7 @@ Namespace Hardware
             App.AppTestEnvironment.UseBuiltDatabases()
             Global.Bridalio.Tests.Windows.HexEditorTests.WhenShown(Of BxChipOptions)(
                 Sub(dialog)
-                    Dim memory = dialog.Panel1.Controls.OfType(Of BxChipMemoryOptions)().Single()
+                    Dim memory = dialog.ChipOptionsPanel.Controls.OfType(Of BxChipMemoryOptions)().Single()
                     Dim sectors = memory.pnlChipOptions.Controls.OfType(Of BxSectorProtectionControl)().FirstOrDefault()
                     If sectors IsNot Nothing Then sectors.txtSectorArray.Text = "0,3"
                     dialog.DialogResult = DialogResult.OK
