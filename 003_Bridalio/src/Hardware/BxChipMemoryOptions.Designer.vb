@@ -26,10 +26,10 @@ Partial Class BxChipMemoryOptions
         Me.components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(BxChipMemoryOptions))
         Me.grpChipMemory = New Bridalio.Windows.Forms.BxGroupBox
-        Me.BxNumberBox4 = New Bridalio.Windows.Forms.BxNumberBox
-        Me.BxNumberBox3 = New Bridalio.Windows.Forms.BxNumberBox
-        Me.BxNumberBox2 = New Bridalio.Windows.Forms.BxNumberBox
-        Me.BxNumberBox1 = New Bridalio.Windows.Forms.BxNumberBox
+        Me.numBufferLastAddress = New Bridalio.Windows.Forms.BxNumberBox
+        Me.numChipLastAddress = New Bridalio.Windows.Forms.BxNumberBox
+        Me.numBufferFirstAddress = New Bridalio.Windows.Forms.BxNumberBox
+        Me.numChipFirstAddress = New Bridalio.Windows.Forms.BxNumberBox
         Me.pnlChipOptions = New System.Windows.Forms.Panel
         Me.lblBufferOrganisation = New Bridalio.Windows.Forms.BxLabel
         Me.lblChipMemoryOrganisation = New Bridalio.Windows.Forms.BxLabel
@@ -52,10 +52,10 @@ Partial Class BxChipMemoryOptions
         Me.grpChipMemory.BorderLineColor1 = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
         Me.grpChipMemory.BorderLineColor2 = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.grpChipMemory.BorderStyle = Bridalio.Windows.Forms.BxGroupBox.BorderStyleEnum.TopLine
-        Me.grpChipMemory.Controls.Add(Me.BxNumberBox4)
-        Me.grpChipMemory.Controls.Add(Me.BxNumberBox3)
-        Me.grpChipMemory.Controls.Add(Me.BxNumberBox2)
-        Me.grpChipMemory.Controls.Add(Me.BxNumberBox1)
+        Me.grpChipMemory.Controls.Add(Me.numBufferLastAddress)
+        Me.grpChipMemory.Controls.Add(Me.numChipLastAddress)
+        Me.grpChipMemory.Controls.Add(Me.numBufferFirstAddress)
+        Me.grpChipMemory.Controls.Add(Me.numChipFirstAddress)
         Me.grpChipMemory.Controls.Add(Me.pnlChipOptions)
         Me.grpChipMemory.Controls.Add(Me.lblBufferOrganisation)
         Me.grpChipMemory.Controls.Add(Me.lblChipMemoryOrganisation)
@@ -76,82 +76,82 @@ Partial Class BxChipMemoryOptions
         Me.grpChipMemory.TextStringID = -1
         Me.grpChipMemory.TextWithColon = False
         '
-        'BxNumberBox4
+        'numBufferLastAddress
         '
-        Me.BxNumberBox4.AllowedBases = Bridalio.Windows.Forms.BxAllowedNumberBase.Decimal Or Bridalio.Windows.Forms.BxAllowedNumberBase.Hexadecimal
-        Me.BxNumberBox4.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BxNumberBox4.BackColor = System.Drawing.SystemColors.Window
-        Me.BxNumberBox4.Enabled = False
-        Me.BxNumberBox4.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.BxNumberBox4.Location = New System.Drawing.Point(433, 55)
-        Me.BxNumberBox4.Maximum = CType(2147483647, ULong)
-        Me.BxNumberBox4.MaximumSize = New System.Drawing.Size(5000, 20)
-        Me.BxNumberBox4.MinimumSize = New System.Drawing.Size(100, 20)
-        Me.BxNumberBox4.Name = "BxNumberBox4"
-        Me.BxNumberBox4.NumberFont = New System.Drawing.Font("Courier New", 8.25!)
-        Me.BxNumberBox4.NumberText = "0"
-        Me.BxNumberBox4.SelectionLength = 0
-        Me.BxNumberBox4.SelectionStart = 0
-        Me.BxNumberBox4.Size = New System.Drawing.Size(117, 20)
-        Me.BxNumberBox4.TabIndex = 58
-        Me.BxNumberBox4.Value = CType(0, ULong)
+        Me.numBufferLastAddress.AllowedBases = Bridalio.Windows.Forms.BxAllowedNumberBase.Decimal Or Bridalio.Windows.Forms.BxAllowedNumberBase.Hexadecimal
+        Me.numBufferLastAddress.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.numBufferLastAddress.BackColor = System.Drawing.SystemColors.Window
+        Me.numBufferLastAddress.Enabled = False
+        Me.numBufferLastAddress.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.numBufferLastAddress.Location = New System.Drawing.Point(433, 55)
+        Me.numBufferLastAddress.Maximum = CType(2147483647, ULong)
+        Me.numBufferLastAddress.MaximumSize = New System.Drawing.Size(5000, 20)
+        Me.numBufferLastAddress.MinimumSize = New System.Drawing.Size(100, 20)
+        Me.numBufferLastAddress.Name = "numBufferLastAddress"
+        Me.numBufferLastAddress.NumberFont = New System.Drawing.Font("Courier New", 8.25!)
+        Me.numBufferLastAddress.NumberText = "0"
+        Me.numBufferLastAddress.SelectionLength = 0
+        Me.numBufferLastAddress.SelectionStart = 0
+        Me.numBufferLastAddress.Size = New System.Drawing.Size(117, 20)
+        Me.numBufferLastAddress.TabIndex = 58
+        Me.numBufferLastAddress.Value = CType(0, ULong)
         '
-        'BxNumberBox3
+        'numChipLastAddress
         '
-        Me.BxNumberBox3.AllowedBases = Bridalio.Windows.Forms.BxAllowedNumberBase.Decimal Or Bridalio.Windows.Forms.BxAllowedNumberBase.Hexadecimal
-        Me.BxNumberBox3.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BxNumberBox3.BackColor = System.Drawing.SystemColors.Window
-        Me.BxNumberBox3.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.BxNumberBox3.Location = New System.Drawing.Point(433, 32)
-        Me.BxNumberBox3.Maximum = CType(2147483647, ULong)
-        Me.BxNumberBox3.MaximumSize = New System.Drawing.Size(5000, 20)
-        Me.BxNumberBox3.MinimumSize = New System.Drawing.Size(100, 20)
-        Me.BxNumberBox3.Name = "BxNumberBox3"
-        Me.BxNumberBox3.NumberFont = New System.Drawing.Font("Courier New", 8.25!)
-        Me.BxNumberBox3.NumberText = "0"
-        Me.BxNumberBox3.SelectionLength = 0
-        Me.BxNumberBox3.SelectionStart = 0
-        Me.BxNumberBox3.Size = New System.Drawing.Size(117, 20)
-        Me.BxNumberBox3.TabIndex = 57
-        Me.BxNumberBox3.Value = CType(0, ULong)
+        Me.numChipLastAddress.AllowedBases = Bridalio.Windows.Forms.BxAllowedNumberBase.Decimal Or Bridalio.Windows.Forms.BxAllowedNumberBase.Hexadecimal
+        Me.numChipLastAddress.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.numChipLastAddress.BackColor = System.Drawing.SystemColors.Window
+        Me.numChipLastAddress.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.numChipLastAddress.Location = New System.Drawing.Point(433, 32)
+        Me.numChipLastAddress.Maximum = CType(2147483647, ULong)
+        Me.numChipLastAddress.MaximumSize = New System.Drawing.Size(5000, 20)
+        Me.numChipLastAddress.MinimumSize = New System.Drawing.Size(100, 20)
+        Me.numChipLastAddress.Name = "numChipLastAddress"
+        Me.numChipLastAddress.NumberFont = New System.Drawing.Font("Courier New", 8.25!)
+        Me.numChipLastAddress.NumberText = "0"
+        Me.numChipLastAddress.SelectionLength = 0
+        Me.numChipLastAddress.SelectionStart = 0
+        Me.numChipLastAddress.Size = New System.Drawing.Size(117, 20)
+        Me.numChipLastAddress.TabIndex = 57
+        Me.numChipLastAddress.Value = CType(0, ULong)
         '
-        'BxNumberBox2
+        'numBufferFirstAddress
         '
-        Me.BxNumberBox2.AllowedBases = Bridalio.Windows.Forms.BxAllowedNumberBase.Decimal Or Bridalio.Windows.Forms.BxAllowedNumberBase.Hexadecimal
-        Me.BxNumberBox2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BxNumberBox2.BackColor = System.Drawing.SystemColors.Window
-        Me.BxNumberBox2.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.BxNumberBox2.Location = New System.Drawing.Point(310, 55)
-        Me.BxNumberBox2.Maximum = CType(2147483647, ULong)
-        Me.BxNumberBox2.MaximumSize = New System.Drawing.Size(5000, 20)
-        Me.BxNumberBox2.MinimumSize = New System.Drawing.Size(100, 20)
-        Me.BxNumberBox2.Name = "BxNumberBox2"
-        Me.BxNumberBox2.NumberFont = New System.Drawing.Font("Courier New", 8.25!)
-        Me.BxNumberBox2.NumberText = "0"
-        Me.BxNumberBox2.SelectionLength = 0
-        Me.BxNumberBox2.SelectionStart = 0
-        Me.BxNumberBox2.Size = New System.Drawing.Size(117, 20)
-        Me.BxNumberBox2.TabIndex = 56
-        Me.BxNumberBox2.Value = CType(0, ULong)
+        Me.numBufferFirstAddress.AllowedBases = Bridalio.Windows.Forms.BxAllowedNumberBase.Decimal Or Bridalio.Windows.Forms.BxAllowedNumberBase.Hexadecimal
+        Me.numBufferFirstAddress.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.numBufferFirstAddress.BackColor = System.Drawing.SystemColors.Window
+        Me.numBufferFirstAddress.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.numBufferFirstAddress.Location = New System.Drawing.Point(310, 55)
+        Me.numBufferFirstAddress.Maximum = CType(2147483647, ULong)
+        Me.numBufferFirstAddress.MaximumSize = New System.Drawing.Size(5000, 20)
+        Me.numBufferFirstAddress.MinimumSize = New System.Drawing.Size(100, 20)
+        Me.numBufferFirstAddress.Name = "numBufferFirstAddress"
+        Me.numBufferFirstAddress.NumberFont = New System.Drawing.Font("Courier New", 8.25!)
+        Me.numBufferFirstAddress.NumberText = "0"
+        Me.numBufferFirstAddress.SelectionLength = 0
+        Me.numBufferFirstAddress.SelectionStart = 0
+        Me.numBufferFirstAddress.Size = New System.Drawing.Size(117, 20)
+        Me.numBufferFirstAddress.TabIndex = 56
+        Me.numBufferFirstAddress.Value = CType(0, ULong)
         '
-        'BxNumberBox1
+        'numChipFirstAddress
         '
-        Me.BxNumberBox1.AllowedBases = Bridalio.Windows.Forms.BxAllowedNumberBase.Decimal Or Bridalio.Windows.Forms.BxAllowedNumberBase.Hexadecimal
-        Me.BxNumberBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BxNumberBox1.BackColor = System.Drawing.SystemColors.Window
-        Me.BxNumberBox1.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.BxNumberBox1.Location = New System.Drawing.Point(309, 32)
-        Me.BxNumberBox1.Maximum = CType(2147483647, ULong)
-        Me.BxNumberBox1.MaximumSize = New System.Drawing.Size(5000, 20)
-        Me.BxNumberBox1.MinimumSize = New System.Drawing.Size(100, 20)
-        Me.BxNumberBox1.Name = "BxNumberBox1"
-        Me.BxNumberBox1.NumberFont = New System.Drawing.Font("Courier New", 8.25!)
-        Me.BxNumberBox1.NumberText = "0"
-        Me.BxNumberBox1.SelectionLength = 0
-        Me.BxNumberBox1.SelectionStart = 0
-        Me.BxNumberBox1.Size = New System.Drawing.Size(118, 20)
-        Me.BxNumberBox1.TabIndex = 55
-        Me.BxNumberBox1.Value = CType(0, ULong)
+        Me.numChipFirstAddress.AllowedBases = Bridalio.Windows.Forms.BxAllowedNumberBase.Decimal Or Bridalio.Windows.Forms.BxAllowedNumberBase.Hexadecimal
+        Me.numChipFirstAddress.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.numChipFirstAddress.BackColor = System.Drawing.SystemColors.Window
+        Me.numChipFirstAddress.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.numChipFirstAddress.Location = New System.Drawing.Point(309, 32)
+        Me.numChipFirstAddress.Maximum = CType(2147483647, ULong)
+        Me.numChipFirstAddress.MaximumSize = New System.Drawing.Size(5000, 20)
+        Me.numChipFirstAddress.MinimumSize = New System.Drawing.Size(100, 20)
+        Me.numChipFirstAddress.Name = "numChipFirstAddress"
+        Me.numChipFirstAddress.NumberFont = New System.Drawing.Font("Courier New", 8.25!)
+        Me.numChipFirstAddress.NumberText = "0"
+        Me.numChipFirstAddress.SelectionLength = 0
+        Me.numChipFirstAddress.SelectionStart = 0
+        Me.numChipFirstAddress.Size = New System.Drawing.Size(118, 20)
+        Me.numChipFirstAddress.TabIndex = 55
+        Me.numChipFirstAddress.Value = CType(0, ULong)
         '
         'pnlChipOptions
         '
@@ -303,10 +303,10 @@ Partial Class BxChipMemoryOptions
     Friend WithEvents lblChipMemoryOrganisation As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents pnlChipOptions As System.Windows.Forms.Panel
     Friend WithEvents VShifter1 As Bridalio.Windows.Forms.VShifter
-    Friend WithEvents BxNumberBox1 As Bridalio.Windows.Forms.BxNumberBox
-    Friend WithEvents BxNumberBox2 As Bridalio.Windows.Forms.BxNumberBox
-    Friend WithEvents BxNumberBox3 As Bridalio.Windows.Forms.BxNumberBox
-    Friend WithEvents BxNumberBox4 As Bridalio.Windows.Forms.BxNumberBox
+    Friend WithEvents numChipFirstAddress As Bridalio.Windows.Forms.BxNumberBox
+    Friend WithEvents numBufferFirstAddress As Bridalio.Windows.Forms.BxNumberBox
+    Friend WithEvents numChipLastAddress As Bridalio.Windows.Forms.BxNumberBox
+    Friend WithEvents numBufferLastAddress As Bridalio.Windows.Forms.BxNumberBox
 
 End Class
 End Namespace

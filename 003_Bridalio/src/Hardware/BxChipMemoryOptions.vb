@@ -31,15 +31,15 @@ Public Class BxChipMemoryOptions
         picChipMemory.Visible = Memory.MemoryInChipOptionsVisible
         chkAdjustChipMemory.Visible = Memory.MemoryInChipOptionsVisible
         lblChipMemoryOrganisation.Visible = Memory.MemoryInChipOptionsVisible
-        BxNumberBox1.Visible = Memory.MemoryInChipOptionsVisible
-        BxNumberBox3.Visible = Memory.MemoryInChipOptionsVisible
+        numChipFirstAddress.Visible = Memory.MemoryInChipOptionsVisible
+        numChipLastAddress.Visible = Memory.MemoryInChipOptionsVisible
         chkAdjustChipMemory.Enabled = Memory.MemoryInChipOptionsEditable
 
         picBuffer.Visible = Memory.BufferInChipOptionsVisible
         chkAdjustBuffer.Visible = Memory.BufferInChipOptionsVisible
         lblBufferOrganisation.Visible = Memory.BufferInChipOptionsVisible
-        BxNumberBox2.Visible = Memory.BufferInChipOptionsVisible
-        BxNumberBox4.Visible = Memory.BufferInChipOptionsVisible
+        numBufferFirstAddress.Visible = Memory.BufferInChipOptionsVisible
+        numBufferLastAddress.Visible = Memory.BufferInChipOptionsVisible
         chkAdjustBuffer.Enabled = Memory.BufferInChipOptionsEditable
 
         ' With no address rows, the options panel moves up to 3 pixels below the checkbox, and its
@@ -65,16 +65,16 @@ Public Class BxChipMemoryOptions
         chkAdjustChipMemory.Checked = Settings.UserSettings.UseSpecificChipMemoryArea
         lblChipMemoryOrganisation.Text = "x" & Settings.BitsPerAddress
         ' Limits are set before the value, so the value is taken against this memory's range and
-        ' not the designer's 0 to 2147483647. BxNumberBox2 gets no limits here.
-        BxNumberBox1.Minimum = Settings.ChipMemoryFirstWordAddress
-        BxNumberBox1.Maximum = Settings.ChipMemoryLastWordAddress
-        BxNumberBox1.LongValue = Settings.UserSettings.ChipMemoryFirstUsedWordAddress
-        BxNumberBox3.Minimum = Settings.ChipMemoryFirstWordAddress
-        BxNumberBox3.Maximum = Settings.ChipMemoryLastWordAddress
-        BxNumberBox3.LongValue = Settings.UserSettings.ChipMemoryLastUsedWordAddress
+        ' not the designer's 0 to 2147483647. numBufferFirstAddress gets no limits here.
+        numChipFirstAddress.Minimum = Settings.ChipMemoryFirstWordAddress
+        numChipFirstAddress.Maximum = Settings.ChipMemoryLastWordAddress
+        numChipFirstAddress.LongValue = Settings.UserSettings.ChipMemoryFirstUsedWordAddress
+        numChipLastAddress.Minimum = Settings.ChipMemoryFirstWordAddress
+        numChipLastAddress.Maximum = Settings.ChipMemoryLastWordAddress
+        numChipLastAddress.LongValue = Settings.UserSettings.ChipMemoryLastUsedWordAddress
         chkAdjustBuffer.Checked = Settings.UserSettings.UseSpecificBufferArea
         lblBufferOrganisation.Text = "x" & Settings.BitsPerAddress
-        BxNumberBox2.LongValue = Settings.UserSettings.BufferFirstUsedWordAddress
+        numBufferFirstAddress.LongValue = Settings.UserSettings.BufferFirstUsedWordAddress
         ' This runs again after all three inputs are loaded, whatever ValueChanged events fired
         ' while they were set.
         UpdateBufferLastUsedAddress()
@@ -715,7 +715,7 @@ Public Class BxChipMemoryOptions
     Private Sub UpdateBufferLastUsedAddress()
         ' The buffer range is kept the same length as the chip range. For chip addresses 256 to
         ' 511 and a buffer start of 8192, the buffer end is 8447.
-        BxNumberBox4.LongValue = BxNumberBox2.LongValue + BxNumberBox3.LongValue - BxNumberBox1.LongValue
+        numBufferLastAddress.LongValue = numBufferFirstAddress.LongValue + numChipLastAddress.LongValue - numChipFirstAddress.LongValue
     End Sub
 #End Region
 
@@ -723,10 +723,10 @@ Public Class BxChipMemoryOptions
     Public Function GetSettings(ByVal ForCodeSnippetProgrammer As Boolean) As BxChipMemory
         mChipMemory.UserSettings.UseChipMemory = chkUseChipMemory.Checked
         mChipMemory.UserSettings.UseSpecificChipMemoryArea = chkAdjustChipMemory.Checked
-        mChipMemory.UserSettings.SetChipMemoryFirstUsedWordAddress(BxNumberBox1.LongValue, True)
-        mChipMemory.UserSettings.SetChipMemoryLastUsedWordAddress(BxNumberBox3.LongValue, True)
+        mChipMemory.UserSettings.SetChipMemoryFirstUsedWordAddress(numChipFirstAddress.LongValue, True)
+        mChipMemory.UserSettings.SetChipMemoryLastUsedWordAddress(numChipLastAddress.LongValue, True)
         mChipMemory.UserSettings.UseSpecificBufferArea = chkAdjustBuffer.Checked
-        mChipMemory.UserSettings.BufferFirstUsedWordAddress = BxNumberBox2.LongValue
+        mChipMemory.UserSettings.BufferFirstUsedWordAddress = numBufferFirstAddress.LongValue
 
         For i As Integer = 0 To pnlChipOptions.Controls.Count - 1
             Dim mControlPanel As Panel = TryCast(pnlChipOptions.Controls(i), Panel)
@@ -825,9 +825,9 @@ Public Class BxChipMemoryOptions
     ''' Unchecking restores the standard buffer start address.
     ''' </summary>
     Private Sub chkAdjustBuffer_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAdjustBuffer.CheckedChanged
-        BxNumberBox2.Enabled = chkAdjustBuffer.Checked
+        numBufferFirstAddress.Enabled = chkAdjustBuffer.Checked
         If Not chkAdjustBuffer.Checked Then
-            BxNumberBox2.LongValue = mChipMemory.BufferStandardFirstWordAddress
+            numBufferFirstAddress.LongValue = mChipMemory.BufferStandardFirstWordAddress
         End If
     End Sub
 #End Region
@@ -838,11 +838,11 @@ Public Class BxChipMemoryOptions
     ''' Unchecking restores the full chip memory range.
     ''' </summary>
     Private Sub chkAdjustChipMemory_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAdjustChipMemory.CheckedChanged
-        BxNumberBox1.Enabled = chkAdjustChipMemory.Checked
-        BxNumberBox3.Enabled = chkAdjustChipMemory.Checked
+        numChipFirstAddress.Enabled = chkAdjustChipMemory.Checked
+        numChipLastAddress.Enabled = chkAdjustChipMemory.Checked
         If Not chkAdjustChipMemory.Checked Then
-            BxNumberBox1.LongValue = mChipMemory.ChipMemoryFirstWordAddress
-            BxNumberBox3.LongValue = mChipMemory.ChipMemoryLastWordAddress
+            numChipFirstAddress.LongValue = mChipMemory.ChipMemoryFirstWordAddress
+            numChipLastAddress.LongValue = mChipMemory.ChipMemoryLastWordAddress
         End If
     End Sub
 
@@ -894,11 +894,11 @@ Public Class BxChipMemoryOptions
     End Function
 #End Region
 
-#Region "BxNumberBox1_ValueChanged, BxNumberBox2_ValueChanged"
-    Private Sub BxNumberBox1_ValueChangedByUser(ByVal sender As Object, ByVal e As System.EventArgs) Handles BxNumberBox1.ValueChangedByUser
+#Region "numChipFirstAddress_ValueChanged, numBufferFirstAddress_ValueChanged"
+    Private Sub numChipFirstAddress_ValueChangedByUser(ByVal sender As Object, ByVal e As System.EventArgs) Handles numChipFirstAddress.ValueChangedByUser
         UpdateBufferLastUsedAddress()
     End Sub
-    Private Sub BxNumberBox2_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BxNumberBox2.ValueChanged, BxNumberBox3.ValueChanged, BxNumberBox1.ValueChanged
+    Private Sub numBufferFirstAddress_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numBufferFirstAddress.ValueChanged, numChipLastAddress.ValueChanged, numChipFirstAddress.ValueChanged
         UpdateBufferLastUsedAddress()
     End Sub
 #End Region

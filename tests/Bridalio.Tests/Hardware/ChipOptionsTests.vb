@@ -14,8 +14,8 @@ Namespace Hardware
                 Sub(dialog)
                     Dim memory = dialog.ChipOptionsPanel.Controls.OfType(Of BxChipMemoryOptions)().Single()
                     memory.chkAdjustChipMemory.Checked = True
-                    memory.BxNumberBox1.LongValue = &H100
-                    memory.BxNumberBox3.LongValue = &H1FFF
+                    memory.numChipFirstAddress.LongValue = &H100
+                    memory.numChipLastAddress.LongValue = &H1FFF
                     dialog.DialogResult = DialogResult.OK
                 End Sub)
             Dim options = BxChipOptions.ShowChipOptionForm(Flash29F010, Nothing, Nothing, ProcessControlMode.HexEditor, False)
