@@ -23,7 +23,7 @@ Partial Class ChooseChip
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.btnAutoIdentify = New Bridalio.Windows.Forms.BxGdiButton()
-        Me.BxGdiButton1 = New Bridalio.Windows.Forms.BxGdiCombobox()
+        Me.btnChooseChip = New Bridalio.Windows.Forms.BxGdiCombobox()
         Me.SuspendLayout()
         '
         'btnAutoIdentify
@@ -45,43 +45,43 @@ Partial Class ChooseChip
         Me.btnAutoIdentify.Title = Nothing
         Me.btnAutoIdentify.TitleColor = System.Drawing.SystemColors.ControlText
         '
-        'BxGdiButton1
+        'btnChooseChip
         '
-        Me.BxGdiButton1.AutoShowDropDown = False
-        Me.BxGdiButton1.AutoShowDropDownThreshold = 0
-        Me.BxGdiButton1.BackColor = System.Drawing.Color.Transparent
-        Me.BxGdiButton1.ComboBoxItemTextOffset = New System.Drawing.Point(22, 0)
-        Me.BxGdiButton1.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.BxGdiButton1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.BxGdiButton1.FakeEnabled = False
-        Me.BxGdiButton1.ForeColor = System.Drawing.Color.Teal
-        Me.BxGdiButton1.HideButtonBounds = True
-        Me.BxGdiButton1.Image = My.Resources.Resources.cpu_pe_48x48_32
-        Me.BxGdiButton1.ImageOffset = New System.Drawing.Point(22, 0)
-        Me.BxGdiButton1.Location = New System.Drawing.Point(0, 0)
-        Me.BxGdiButton1.Name = "BxGdiButton1"
-        Me.BxGdiButton1.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
-        Me.BxGdiButton1.ShowDropDownButton = True
-        Me.BxGdiButton1.Size = New System.Drawing.Size(388, 48)
-        Me.BxGdiButton1.TabIndex = 56
-        Me.BxGdiButton1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.BxGdiButton1.TextAreaPadding = New System.Windows.Forms.Padding(0, 0, 160, 0)
-        Me.BxGdiButton1.TextWithColon = False
-        Me.BxGdiButton1.Title = "Name des Chips"
-        Me.BxGdiButton1.TitleColor = System.Drawing.SystemColors.WindowText
+        Me.btnChooseChip.AutoShowDropDown = False
+        Me.btnChooseChip.AutoShowDropDownThreshold = 0
+        Me.btnChooseChip.BackColor = System.Drawing.Color.Transparent
+        Me.btnChooseChip.ComboBoxItemTextOffset = New System.Drawing.Point(22, 0)
+        Me.btnChooseChip.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.btnChooseChip.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.btnChooseChip.FakeEnabled = False
+        Me.btnChooseChip.ForeColor = System.Drawing.Color.Teal
+        Me.btnChooseChip.HideButtonBounds = True
+        Me.btnChooseChip.Image = My.Resources.Resources.cpu_pe_48x48_32
+        Me.btnChooseChip.ImageOffset = New System.Drawing.Point(22, 0)
+        Me.btnChooseChip.Location = New System.Drawing.Point(0, 0)
+        Me.btnChooseChip.Name = "btnChooseChip"
+        Me.btnChooseChip.Renderer = Bridalio.Windows.Forms.BxRenderer.ProgExpress
+        Me.btnChooseChip.ShowDropDownButton = True
+        Me.btnChooseChip.Size = New System.Drawing.Size(388, 48)
+        Me.btnChooseChip.TabIndex = 56
+        Me.btnChooseChip.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnChooseChip.TextAreaPadding = New System.Windows.Forms.Padding(0, 0, 160, 0)
+        Me.btnChooseChip.TextWithColon = False
+        Me.btnChooseChip.Title = "Name des Chips"
+        Me.btnChooseChip.TitleColor = System.Drawing.SystemColors.WindowText
         '
         'ChooseChip
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.Controls.Add(Me.btnAutoIdentify)
-        Me.Controls.Add(Me.BxGdiButton1)
+        Me.Controls.Add(Me.btnChooseChip)
         Me.Name = "ChooseChip"
         Me.Size = New System.Drawing.Size(388, 48)
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents BxGdiButton1 As Bridalio.Windows.Forms.BxGdiCombobox
+    Friend WithEvents btnChooseChip As Bridalio.Windows.Forms.BxGdiCombobox
     Private WithEvents btnAutoIdentify As Bridalio.Windows.Forms.BxGdiButton
 
 End Class

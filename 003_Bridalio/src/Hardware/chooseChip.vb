@@ -147,11 +147,11 @@ Public Class ChooseChip
     End Sub
 
     Public Sub HoverEnterInit()
-        Me.BxGdiButton1.AddObjektState(BxState.Hot)
+        Me.btnChooseChip.AddObjektState(BxState.Hot)
     End Sub
 
     Public Sub HoverLeaveStart()
-        Me.BxGdiButton1.RemoveObjectState(BxState.Hot)
+        Me.btnChooseChip.RemoveObjectState(BxState.Hot)
     End Sub
 
     Public Property AutoIdentifyButtonVisible() As Boolean
@@ -196,7 +196,7 @@ Public Class ChooseChip
             Cursor = Cursors.Default
         End Try
     End Function
-    Private Sub btnChooseChip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BxGdiButton1.ButtonClicked
+    Private Sub btnChooseChip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnChooseChip.ButtonClicked
         If (mOperatorLock) Then
             BxMsgBox.ShowDialog(Strings.Security.OperatorMode.ErrorOperatorModeIsOn)
         Else
@@ -255,23 +255,23 @@ Public Class ChooseChip
 
     'Updates the display. Call this procedure, if you changed the project.
     Private Sub RefreshDisplay()
-        If Not BxGdiButton1 Is Nothing Then
+        If Not btnChooseChip Is Nothing Then
             'SetProgrammerSpecificGuiLock
             If mProgrammerSpecificLock Then
-                BxGdiButton1.Title = Strings.Chip.Production.ChooseChipSeparately
-                BxGdiButton1.Text = " "
+                btnChooseChip.Title = Strings.Chip.Production.ChooseChipSeparately
+                btnChooseChip.Text = " "
             ElseIf ChipVariantID > BxConst.InvalidChipVariantID Then
                 Select Case ChooseChipMode
 
                     Case ChooseChipModeEnum.SourceChip
-                        BxGdiButton1.Title = StringProvider.WithColon(Strings.Chip.Common.SourceChip) & mChipVariantName
+                        btnChooseChip.Title = StringProvider.WithColon(Strings.Chip.Common.SourceChip) & mChipVariantName
                     Case ChooseChipModeEnum.DestinationChip
-                        BxGdiButton1.Title = StringProvider.WithColon(Strings.Chip.Common.DestinationChip) & mChipVariantName
+                        btnChooseChip.Title = StringProvider.WithColon(Strings.Chip.Common.DestinationChip) & mChipVariantName
 
                     Case Else ' ChooseChipModeEnum.Chip
-                        BxGdiButton1.Title = mChipVariantName
+                        btnChooseChip.Title = mChipVariantName
                 End Select
-                BxGdiButton1.Text = ""
+                btnChooseChip.Text = ""
                 Dim sAdapterName As String = ""
                 Dim sAdapter As String = ""
 
@@ -282,23 +282,23 @@ Public Class ChooseChip
                     If sAdapterName.ToLower() <> "no adapter required" Then
                         sAdapter = StringProvider.WithColon(Strings.Chip.Adapter.AdapterLabel)
                         sAdapter &= sAdapterName & Environment.NewLine
-                        BxGdiButton1.Text = sAdapter
+                        btnChooseChip.Text = sAdapter
                     End If
 
 
                 End If
 
                 'show chip memories
-                BxGdiButton1.Text &= mDb.GetChipMemoriesAndByteString(ChipVariantID)
+                btnChooseChip.Text &= mDb.GetChipMemoriesAndByteString(ChipVariantID)
 
             Else
-                BxGdiButton1.Title = Strings.Chip.Process.PleaseChooseAChip
-                BxGdiButton1.Text = " "
+                btnChooseChip.Title = Strings.Chip.Process.PleaseChooseAChip
+                btnChooseChip.Text = " "
             End If
 
             ' 160 matches the designer value: the control is 388 wide and the auto-identify button
             ' starts at x 228, so 388 - 228 = 160 keeps the text clear of the button.
-            BxGdiButton1.TextAreaPadding = New Padding(0, 0, 160, 0)
+            btnChooseChip.TextAreaPadding = New Padding(0, 0, 160, 0)
 
         End If
     End Sub
@@ -323,10 +323,10 @@ Public Class ChooseChip
 
     Private Sub UpdateLock()
         If Not mOperatorLock And Not mInUseLock And Not mProgrammerSpecificLock Then
-            BxGdiButton1.Enabled = True
+            btnChooseChip.Enabled = True
             btnAutoIdentify.Enabled = AutoIdentifyButtonEnabled
         Else
-            BxGdiButton1.Enabled = False
+            btnChooseChip.Enabled = False
             btnAutoIdentify.Enabled = False
         End If
     End Sub
@@ -336,18 +336,18 @@ Public Class ChooseChip
     ''' keep the combobox highlighted while the pointer is over the button.
     ''' </summary>
     Private Sub btnAutoIdentify_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAutoIdentify.MouseEnter
-        Me.BxGdiButton1.AddObjektState(BxState.Hot)
+        Me.btnChooseChip.AddObjektState(BxState.Hot)
     End Sub
 
     Private Sub btnAutoIdentify_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAutoIdentify.MouseHover
-        Me.BxGdiButton1.AddObjektState(BxState.Hot)
+        Me.btnChooseChip.AddObjektState(BxState.Hot)
     End Sub
 
     Private Sub btnAutoIdentify_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAutoIdentify.MouseLeave
-        Me.BxGdiButton1.RemoveObjectState(BxState.Hot)
+        Me.btnChooseChip.RemoveObjectState(BxState.Hot)
     End Sub
 
-    Private Sub BxGdiButton1_BeforeOpeningDropDown(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles BxGdiButton1.BeforeOpeningDropDown
+    Private Sub btnChooseChip_BeforeOpeningDropDown(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles btnChooseChip.BeforeOpeningDropDown
         ' Reloads the list on each opening so chips added since the last refresh show up.
         UpdateComboBoxContent()
     End Sub
@@ -356,29 +356,29 @@ Public Class ChooseChip
         Dim values() As Integer = Hardware.LastUsed.LastUsedChips.GetInstance().GetLastUsedIDs()
         Dim texts() As String = Hardware.LastUsed.LastUsedChips.GetInstance().GetLastUsedStrings()
 
-        If Not BxGdiButton1 Is Nothing Then
-            BxGdiButton1.ComboboxItems.Clear()
+        If Not btnChooseChip Is Nothing Then
+            btnChooseChip.ComboboxItems.Clear()
             ' Resetting to -1 fires no selection, because the handler ignores negative indexes.
-            BxGdiButton1.SelectedIndex = -1
+            btnChooseChip.SelectedIndex = -1
 
             ' IDs and texts are paired by index. An empty list gives an upper bound of -1, so no
             ' item is added.
             For ix As Integer = 0 To values.GetUpperBound(0)
                 Dim elem As BxRibbonButtonComboBoxItem = New BxRibbonButtonComboBoxItem("", texts(ix), values(ix), Nothing, False)
                 If Not elem Is Nothing Then
-                    BxGdiButton1.ComboboxItems.Add(elem)
+                    btnChooseChip.ComboboxItems.Add(elem)
                 End If
             Next
         End If
 
     End Sub
 
-    Private Sub BxGdiButton1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BxGdiButton1.SelectedIndexChanged
+    Private Sub btnChooseChip_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnChooseChip.SelectedIndexChanged
         'set wait cursor (GUI update may last some seconds...)
         Cursor = Cursors.WaitCursor
         Try
-            If Me.BxGdiButton1.SelectedIndex >= 0 Then
-                Dim item As BxRibbonButtonComboBoxItem = CType(Me.BxGdiButton1.ComboboxItems(Me.BxGdiButton1.SelectedIndex), BxRibbonButtonComboBoxItem)
+            If Me.btnChooseChip.SelectedIndex >= 0 Then
+                Dim item As BxRibbonButtonComboBoxItem = CType(Me.btnChooseChip.ComboboxItems(Me.btnChooseChip.SelectedIndex), BxRibbonButtonComboBoxItem)
                 SetChipVariant(item.ID, item.Text, True)
             End If
 
@@ -393,7 +393,7 @@ Public Class ChooseChip
     ''' <summary>
     ''' The button size is recomputed when its text or parent changes and when the combobox resizes.
     ''' </summary>
-    Private Sub btnAutoIdentify_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAutoIdentify.TextChanged, btnAutoIdentify.ParentChanged, BxGdiButton1.SizeChanged
+    Private Sub btnAutoIdentify_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAutoIdentify.TextChanged, btnAutoIdentify.ParentChanged, btnChooseChip.SizeChanged
         ChooseProgrammer.LanguageChangeButtonResize(btnAutoIdentify)
     End Sub
 End Class

@@ -202,7 +202,7 @@ Namespace EndToEnd
             Remote("-mode program -selectchipvariant 3")
             Dim chooser As ChooseChip = Nothing
             fx.Run(Sub(f) chooser = fx.Panel(Of ProcessControl)().ChooseDestinationChipControl)
-            WhileNextDialogShows(Sub(f) chooser.BxGdiButton1.PerformClick(),
+            WhileNextDialogShows(Sub(f) chooser.btnChooseChip.PerformClick(),
                                  Sub() fx.Run(Sub(f)
                                                   Dim tree As ChipTreeView = ChipBrowser.GetInstance().ChipTreeView
                                                   tree.FilterCombobox.ComboBox.Text = "29F010"
