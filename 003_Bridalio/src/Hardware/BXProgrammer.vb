@@ -2054,15 +2054,15 @@ Public MustInherit Class BXProgrammer
             For i As Integer = 0 To ChipWorkData.ChipData.ChipMemories.Count - 1
                 ChipWorkData.SetActivChipMemory(i)
                 Dim NotEmpty As Boolean
-                Dim SomethingTodo As Boolean = ChipWorkData.GetActivChipMemory.Name.ToUpper.Contains("REAL TIME CLOCK")
+                Dim SkipMemory As Boolean = ChipWorkData.GetActivChipMemory.Name.ToUpper.Contains("REAL TIME CLOCK")
                 Dim ReadChipMethodSupported As Boolean
                 If UsesCodeSnippets Then
                     ReadChipMethodSupported = ChipWorkData.GetActivChipMemory.ReadChipCodeSnippetMethod.MethodSupported
                 Else
                     ReadChipMethodSupported = ChipWorkData.GetActivChipMemory.ReadChipMethod.MethodSupported
                 End If
-                SomethingTodo = SomethingTodo Or Not ReadChipMethodSupported
-                If ChipWorkData.GetActivChipMemorySettings.UseChipMemory And Not SomethingTodo Then
+                SkipMemory = SkipMemory Or Not ReadChipMethodSupported
+                If ChipWorkData.GetActivChipMemorySettings.UseChipMemory And Not SkipMemory Then
                     ' verify if ReadChip method can be used as CheckChipIsEmpty method for the current ChipMemory
                     mCurrentJobMemory = ChipWorkData.GetActivChipMemory.Name
                     If Not ChipWorkData.UseCodeSnippets Then
