@@ -2119,7 +2119,7 @@ Public MustInherit Class BXProgrammer
     Private Function CheckChipIsEmptyByReadChip(ByVal ChipWorkData As BxChipWorkData, ByVal worker As BackgroundWorker, ByVal e As DoWorkEventArgs) As BxChipWorkData
         Dim myChipWorkData As BxChipWorkData = ChipWorkData.Clone
         Dim JobOK As Boolean = True
-        Dim DoRead(0) As Byte
+        Dim ReadBytes(0) As Byte
         Dim EmptyTestMask(0) As Byte
 
         myChipWorkData.JobType = BxProgrammerJob.ReadChip
@@ -2184,24 +2184,24 @@ Public MustInherit Class BXProgrammer
                     ' Converts words to bytes as words × bits / 8, rounded up. Example: 1,000
                     ' one-bit words give 125 bytes, and 1,000 16-bit words give 2,000 bytes.
                     Dim BytesToReadCount As Integer = CInt(Math.Ceiling(BytesToRead / 8 * myChipWorkData.GetActivChipMemory.BitsPerAddress))
-                    If DoRead.Length <> BytesToReadCount Then
-                        ReDim DoRead(BytesToReadCount - 1)
+                    If ReadBytes.Length <> BytesToReadCount Then
+                        ReDim ReadBytes(BytesToReadCount - 1)
                         If myChipWorkData.GetActivChipMemory.BitsPerAddress = 8 Then
                             ReDim EmptyTestMask(BytesToReadCount - 1)
                             BxArrayUtil.FillArray(EmptyTestMask, CByte(FirstAddressMask))
                         End If
                     End If
 
-                    myChipWorkData.GetDataArray(myChipWorkData.GetActivChipMemory, FirstAddress, DoRead, BytesToRead, BxChipDataDocuments.ReadDataDocument)
+                    myChipWorkData.GetDataArray(myChipWorkData.GetActivChipMemory, FirstAddress, ReadBytes, BytesToRead, BxChipDataDocuments.ReadDataDocument)
                     Select Case FirstAddressSize
                         Case 1
                             For Pointer As Integer = 0 To BytesToReadCount - 1
-                                If DoRead(Pointer) <> FirstAddressMask Then
+                                If ReadBytes(Pointer) <> FirstAddressMask Then
                                     Dim LastByte As Integer = CInt(Math.Ceiling(LastAddress / 8)) - 1
                                     If FirstAddress * 8 + Pointer = LastByte Then
                                         'bits in Lastbyte > LastAddress may be any state, only test to "LastAddress"
                                         For EndBitAddress As Integer = 0 To CInt(LastAddress Mod 8)
-                                            If (DoRead(Pointer) And CByte(2 ^ EndBitAddress)) = 0 Then
+                                            If (ReadBytes(Pointer) And CByte(2 ^ EndBitAddress)) = 0 Then
                                                 JobOK = False
                                                 Exit For
                                             End If
@@ -2214,13 +2214,13 @@ Public MustInherit Class BXProgrammer
                             Next
                         Case 8
                             ' A result of -1 from CompareArraysFast means no difference was found.
-                            If BxArrayUtil.CompareArraysFast(DoRead, EmptyTestMask, 0, DoRead.Length) <> -1 Then
+                            If BxArrayUtil.CompareArraysFast(ReadBytes, EmptyTestMask, 0, ReadBytes.Length) <> -1 Then
                                 JobOK = False
                             End If
                         Case 16
                             For Pointer As Integer = 0 To BytesToReadCount - 1 Step 2
                                 ' 16-bit words are compared low byte first.
-                                If CInt(DoRead(Pointer)) + (CInt(DoRead(Pointer + 1)) << 8) <> FirstAddressMask Then
+                                If CInt(ReadBytes(Pointer)) + (CInt(ReadBytes(Pointer + 1)) << 8) <> FirstAddressMask Then
                                     JobOK = False
                                     Exit For
                                 End If
