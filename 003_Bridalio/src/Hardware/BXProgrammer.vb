@@ -1325,12 +1325,12 @@ Public MustInherit Class BXProgrammer
             Return "Keine weiteren Daten in der FPGA FIFO."
         End If
 
-        Dim s As New StringBuilder
+        Dim HexText As New StringBuilder
         ' Shows indexes 0 to 255 at most, and "..." marks that more bytes follow.
         For i As Integer = 0 To Math.Min(255, ByteCounter - 1)
-            s.Append(Hex(DataBuffer(i)) & " ")
+            HexText.Append(Hex(DataBuffer(i)) & " ")
         Next
-        If ByteCounter > 255 Then s.Append("...")
+        If ByteCounter > 255 Then HexText.Append("...")
 
         Dim CrcString As String = ""
         Dim crc32 As New CRC32HashProvider
@@ -1338,7 +1338,7 @@ Public MustInherit Class BXProgrammer
         crc32.ContinueCalculation(DataBuffer, 0, DataBuffer.Length)
         CrcString = "(CRC32: " & BitConverter.ToString(crc32.GetChecksum()) & ")"
 
-        Return ByteCounter.ToString & " Bytes abgeholt. " & CrcString & ReturnMessage & Environment.NewLine & s.ToString
+        Return ByteCounter.ToString & " Bytes abgeholt. " & CrcString & ReturnMessage & Environment.NewLine & HexText.ToString
     End Function
 
     ''' <summary>
