@@ -1541,21 +1541,21 @@ Public MustInherit Class BXProgrammer
             End If
             Return CType(e.Result, BxChipWorkData)
         Catch ex As Exception
-            Dim s As String = ""
+            Dim ErrorMessage As String = ""
             ' A Win32Exception gets a USB communication hint in front of the message.
             If TypeOf ex Is System.ComponentModel.Win32Exception Then
-                s = StringProvider.Strings.Programmer.UsbCommErrorUnexpectedAnswer & " " &
+                ErrorMessage = StringProvider.Strings.Programmer.UsbCommErrorUnexpectedAnswer & " " &
                     StringProvider.Strings.Programmer.DisconnectDeviceAfterError & Environment.NewLine & Environment.NewLine
             End If
-            s &= ex.Message & Environment.NewLine
-            s &= ex.StackTrace
+            ErrorMessage &= ex.Message & Environment.NewLine
+            ErrorMessage &= ex.StackTrace
             If ex.InnerException IsNot Nothing Then
-                s &= Environment.NewLine & Environment.NewLine & Environment.NewLine
-                s &= ex.InnerException.Message & Environment.NewLine
-                s &= ex.InnerException.StackTrace
+                ErrorMessage &= Environment.NewLine & Environment.NewLine & Environment.NewLine
+                ErrorMessage &= ex.InnerException.Message & Environment.NewLine
+                ErrorMessage &= ex.InnerException.StackTrace
             End If
 
-            BxMsgBox.ShowDialog(s, MessageBoxButtons.OK, Nothing, MessageBoxDefaultButton.Button1, Nothing, Me.DeviceName & " (" & Me.SerialNumber & ")")
+            BxMsgBox.ShowDialog(ErrorMessage, MessageBoxButtons.OK, Nothing, MessageBoxDefaultButton.Button1, Nothing, Me.DeviceName & " (" & Me.SerialNumber & ")")
 
             ChipWorkData.JobFinishedSuccessfully = False
             ChipWorkData.ErrorOccuredWithinJob = True
