@@ -1677,8 +1677,6 @@ Public MustInherit Class BXProgrammer
     ''' count. Progress is not reported during the wait-for-chip jobs.
     ''' </summary>
     Private Function VerifyChipSignature(ByVal ChipWorkData As BxChipWorkData, ByVal worker As BackgroundWorker, ByVal e As DoWorkEventArgs) As Boolean
-        Dim PGCmd0(1) As Byte
-        Dim PGAnswer(0) As Byte
         Dim ForeignSigDat() As Integer
         If Me.DeviceSeries = BxDeviceSeries.Normal Then
             If ChipWorkData.JobType <> BxProgrammerJob.WaitForChipInserted And ChipWorkData.JobType <> BxProgrammerJob.WaitForChipRemoved _
@@ -2047,8 +2045,6 @@ Public MustInherit Class BXProgrammer
     ''' </summary>
     Private Function CheckChipIsEmpty(ByVal ChipWorkData As BxChipWorkData, ByVal worker As BackgroundWorker, ByVal e As DoWorkEventArgs) _
     As BxChipWorkData
-        Dim PGCmd0(1) As Byte
-        Dim PGAnswer(0) As Byte
         If Me.DeviceSeries = BxDeviceSeries.Normal Then
             If ChipWorkData.UseCodeSnippets = False Then Me.SetupVoltageAndPinConnect(ChipWorkData, BxVerifyVoltages.Nominal, BxPinConnectMode.Standard)
             For i As Integer = 0 To ChipWorkData.ChipData.ChipMemories.Count - 1
