@@ -53,7 +53,7 @@ Public Class BxCsUtilities
     ' Determines the value of the given operand
     ' NOTE: GetOperandType() should be called before calling GetOperandValue(), otherwise returned values might be wrong!
     Public Shared Function GetOperandValue(ByVal CsDs As BxCodeSnippetDataset, ByVal Operand As String) As Long
-        Dim i, tmpAddress, tmpValue As Long
+        Dim i, tmpNanoseconds, tmpValue As Long
 
         ' Variable, Function and PinConnect operands match no case below and return 0.
         Select Case GetOperandType(CsDs, Operand)
@@ -69,23 +69,23 @@ Public Class BxCsUtilities
                 End If
 
             Case BxCsOperandType.Frequency
-                tmpAddress = Bridalio.Shared.Number.ConvertFrequencyToPeriodTimeInToNanoseconds(Operand)
+                tmpNanoseconds = Bridalio.Shared.Number.ConvertFrequencyToPeriodTimeInToNanoseconds(Operand)
                 ' The nanosecond value is divided by 12.4 and rounded up, e.g. 100 ns gives
                 ' Ceiling(8.06) = 9. The result must fit in 32 unsigned bits.
-                If CLng(Math.Ceiling(tmpAddress / 12.4)) > &HFFFFFFFFL Then
+                If CLng(Math.Ceiling(tmpNanoseconds / 12.4)) > &HFFFFFFFFL Then
                     CsDs.SetCompilerError(BxCsCompilerErrors.ValueOverflow)
                     tmpValue = 0
                 Else
-                    tmpValue = CLng(Math.Ceiling(tmpAddress / 12.4))
+                    tmpValue = CLng(Math.Ceiling(tmpNanoseconds / 12.4))
                 End If
 
             Case BxCsOperandType.Time
-                tmpAddress = Bridalio.Shared.Number.ConvertWaitStringToNanoseconds(Operand)
-                If CLng(Math.Ceiling(tmpAddress / 12.4)) > &HFFFFFFFFL Then
+                tmpNanoseconds = Bridalio.Shared.Number.ConvertWaitStringToNanoseconds(Operand)
+                If CLng(Math.Ceiling(tmpNanoseconds / 12.4)) > &HFFFFFFFFL Then
                     CsDs.SetCompilerError(BxCsCompilerErrors.ValueOverflow)
                     tmpValue = 0
                 Else
-                    tmpValue = CLng(Math.Ceiling(tmpAddress / 12.4))
+                    tmpValue = CLng(Math.Ceiling(tmpNanoseconds / 12.4))
                 End If
 
             Case BxCsOperandType.Unknown
