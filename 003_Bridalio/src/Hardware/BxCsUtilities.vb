@@ -53,15 +53,15 @@ Public Class BxCsUtilities
     ' Determines the value of the given operand
     ' NOTE: GetOperandType() should be called before calling GetOperandValue(), otherwise returned values might be wrong!
     Public Shared Function GetOperandValue(ByVal CsDs As BxCodeSnippetDataset, ByVal Operand As String) As Long
-        Dim i, tmpNanoseconds, tmpValue As Long
+        Dim tmpNumber, tmpNanoseconds, tmpValue As Long
 
         ' Variable, Function and PinConnect operands match no case below and return 0.
         Select Case GetOperandType(CsDs, Operand)
             Case BxCsOperandType.Number
-                i = Bridalio.Shared.Number.ConvertToNumberFromHexOrDec(Operand)
+                tmpNumber = Bridalio.Shared.Number.ConvertToNumberFromHexOrDec(Operand)
                 ' Values must fit in 32 unsigned bits. A -1 from the conversion is treated as a
                 ' failed parse and is also reported as overflow.
-                If i > &HFFFFFFFFL Or i = -1 Then
+                If tmpNumber > &HFFFFFFFFL Or tmpNumber = -1 Then
                     CsDs.SetCompilerError(BxCsCompilerErrors.ValueOverflow)
                     tmpValue = 0
                 Else
