@@ -28,7 +28,7 @@ Namespace Hardware
             End If
 
             'if no pull resistor statement, default none value is added
-            If Not HasPullResistorValue Then PinStatus = PinStatus + 112
+            If Not HasPullResistorValue Then PinStatus = PinStatus + BxCsPinPulls.PULLNONE
             Return PinStatus
         End Function
 
