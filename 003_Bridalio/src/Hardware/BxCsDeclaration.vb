@@ -59,7 +59,7 @@ Public Class BxCsDeclaration
 
             'handel function declarations
             'check if function is already had been prototyped
-            Dim insertNeeded As Boolean
+            Dim alreadyDeclared As Boolean
             Dim insertFunction As BxCodeFunction
 
             ' The first time a name is seen, the function is registered with address -1. A later
@@ -70,11 +70,11 @@ Public Class BxCsDeclaration
                 insertFunction = New BxCodeFunction(tmpFunctionName, -1)
                 CsDs.CsFunctions.Add(tmpFunctionName, insertFunction)
                 'this is the first declaration of this function
-                insertNeeded = False
+                alreadyDeclared = False
             Else
                 'this was a declaration of a definition, so get the original function for later definition
                 insertFunction = CsDs.CsFunctions(tmpFunctionName)
-                insertNeeded = True
+                alreadyDeclared = True
             End If
 
             ' Only void and uint32 return types are accepted. WithReturnValue is set the first
@@ -83,7 +83,7 @@ Public Class BxCsDeclaration
 
                 Case "void"
                     'asume that function has no return type
-                    If insertNeeded = False Then
+                    If alreadyDeclared = False Then
                         insertFunction.WithReturnValue = False
                     Else
                         If insertFunction.WithReturnValue = True Then
@@ -94,7 +94,7 @@ Public Class BxCsDeclaration
 
                 Case "uint32"
                     'asume that functions return value is of the type Integer
-                    If insertNeeded = False Then
+                    If alreadyDeclared = False Then
                         insertFunction.WithReturnValue = True
                     Else
                         If insertFunction.WithReturnValue = False Then
@@ -135,7 +135,7 @@ Public Class BxCsDeclaration
 
                     ' The first time, each parameter name must be unused in scope. On later
                     ' declarations, names must match the recorded list in order.
-                    If insertNeeded = False Then
+                    If alreadyDeclared = False Then
                         'add a new function parameter
                         If CsDs.VariableExistsInScope(CsDs.Token(FunctionParameterIndex + 1)) Then
                             CsDs.SetCompilerError(BxCsCompilerErrors.VariableNameAlreadyDefined)
@@ -177,7 +177,7 @@ Public Class BxCsDeclaration
 
             ' Catches a redeclaration with fewer parameters than recorded; extra parameters are
             ' caught inside the loop.
-            If insertNeeded = True AndAlso CsDs.CsInsideFunction.ParameterList.Count <> ParameterIndex Then
+            If alreadyDeclared = True AndAlso CsDs.CsInsideFunction.ParameterList.Count <> ParameterIndex Then
                 CsDs.SetCompilerError(BxCsCompilerErrors.FunctionParameterListDiffers)
                 Exit Sub
             End If
