@@ -20,14 +20,14 @@ Namespace Hardware
             ' below for "a++ op b".
             Dim opOffset As Integer = 3
             Dim vOffset As Integer = 4
-            Dim el As String
-            Dim nei As String
+            Dim jumpIfEqualOp As String
+            Dim jumpIfNotEqualOp As String
             If (JumpIfTrue) Then
-                el = "=="
-                nei = "!="
+                jumpIfEqualOp = "=="
+                jumpIfNotEqualOp = "!="
             Else
-                el = "!="
-                nei = "=="
+                jumpIfEqualOp = "!="
+                jumpIfNotEqualOp = "=="
             End If
 
             Dim JumptCommand As BxCodesnippetCommand
@@ -67,9 +67,9 @@ Namespace Hardware
                 If (CsDs.VariableExistsInScope(CsDs.Token(vOffset))) Then
                     'Ja, auch rechte Seite ist eine Variable
                     Select Case CsDs.Token(opOffset)
-                        Case el
+                        Case jumpIfEqualOp
                             JumptCommand = CsDs.GetNewSnippetCommand(BxCsCommands.CMPJER, BxCsSpecialCommands.NONE)
-                        Case nei
+                        Case jumpIfNotEqualOp
                             JumptCommand = CsDs.GetNewSnippetCommand(BxCsCommands.CMPJNER, BxCsSpecialCommands.NONE)
                         Case Else
                             CsDs.SetCompilerError(BxCsCompilerErrors.UnknownOperator)
@@ -82,9 +82,9 @@ Namespace Hardware
                     Dim numeric As Integer = Number.ConvertToNumberFromHexOrDec(CsDs.Token(vOffset))
 
                     Select Case CsDs.Token(opOffset)
-                        Case el
+                        Case jumpIfEqualOp
                             JumptCommand = CsDs.GetNewSnippetCommand(BxCsCommands.CMPJE, BxCsSpecialCommands.NONE)
-                        Case nei
+                        Case jumpIfNotEqualOp
                             JumptCommand = CsDs.GetNewSnippetCommand(BxCsCommands.CMPJNE, BxCsSpecialCommands.NONE)
                         Case Else
                             CsDs.SetCompilerError(BxCsCompilerErrors.UnknownOperator)
@@ -176,14 +176,14 @@ Namespace Hardware
                         pinNumbers = CsDs.GetPinNumbers(CsDs.Token(2))
                     End If
                     ' In jump-if-true mode, "== 1" and "!= 0" jump on a high pin, and "== 0" and
-                    ' "!= 1" on a low one. The el/nei swap inverts this for jump-if-false mode.
-                    If ((CsDs.Token(pinOpOffset)) = el And (CsDs.Token(pinOpOffset + 1)) = "1") Then
+                    ' "!= 1" on a low one. The swap of the two operators inverts this for jump-if-false mode.
+                    If ((CsDs.Token(pinOpOffset)) = jumpIfEqualOp And (CsDs.Token(pinOpOffset + 1)) = "1") Then
                         JumptCommand = CsDs.GetNewSnippetCommand(BxCsCommands.JPHIGH, BxCsSpecialCommands.NONE)
-                    ElseIf ((CsDs.Token(pinOpOffset)) = el And (CsDs.Token(pinOpOffset + 1)) = "0") Then
+                    ElseIf ((CsDs.Token(pinOpOffset)) = jumpIfEqualOp And (CsDs.Token(pinOpOffset + 1)) = "0") Then
                         JumptCommand = CsDs.GetNewSnippetCommand(BxCsCommands.JPLOW, BxCsSpecialCommands.NONE)
-                    ElseIf ((CsDs.Token(pinOpOffset)) = nei And (CsDs.Token(pinOpOffset + 1)) = "1") Then
+                    ElseIf ((CsDs.Token(pinOpOffset)) = jumpIfNotEqualOp And (CsDs.Token(pinOpOffset + 1)) = "1") Then
                         JumptCommand = CsDs.GetNewSnippetCommand(BxCsCommands.JPLOW, BxCsSpecialCommands.NONE)
-                    ElseIf ((CsDs.Token(pinOpOffset)) = nei And (CsDs.Token(pinOpOffset + 1)) = "0") Then
+                    ElseIf ((CsDs.Token(pinOpOffset)) = jumpIfNotEqualOp And (CsDs.Token(pinOpOffset + 1)) = "0") Then
                         JumptCommand = CsDs.GetNewSnippetCommand(BxCsCommands.JPHIGH, BxCsSpecialCommands.NONE)
                     Else
                         CsDs.SetCompilerError(BxCsCompilerErrors.UnknownParameter)
