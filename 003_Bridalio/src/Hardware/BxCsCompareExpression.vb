@@ -124,25 +124,25 @@ Namespace Hardware
 
                     End If
                 ElseIf Number.IsValidNumber(CsDs.Token(2)) And Number.IsValidNumber(CsDs.Token(4)) Then
-                    Dim equal As Boolean
+                    Dim compareResult As Boolean
                     Select Case CsDs.Token(3)
                         Case "=="
-                            equal = (Number.ConvertToNumberFromHexOrDec(CsDs.Token(2)) = Number.ConvertToNumberFromHexOrDec(CsDs.Token(4)))
+                            compareResult = (Number.ConvertToNumberFromHexOrDec(CsDs.Token(2)) = Number.ConvertToNumberFromHexOrDec(CsDs.Token(4)))
                             Exit Select
                         Case "!="
-                            equal = Not (Number.ConvertToNumberFromHexOrDec(CsDs.Token(2)) = Number.ConvertToNumberFromHexOrDec(CsDs.Token(4)))
+                            compareResult = Not (Number.ConvertToNumberFromHexOrDec(CsDs.Token(2)) = Number.ConvertToNumberFromHexOrDec(CsDs.Token(4)))
                             Exit Select
                         Case ">"
-                            equal = Number.ConvertToNumberFromHexOrDec(CsDs.Token(2)) > Number.ConvertToNumberFromHexOrDec(CsDs.Token(4))
+                            compareResult = Number.ConvertToNumberFromHexOrDec(CsDs.Token(2)) > Number.ConvertToNumberFromHexOrDec(CsDs.Token(4))
                             Exit Select
                         Case ">="
-                            equal = Number.ConvertToNumberFromHexOrDec(CsDs.Token(2)) >= Number.ConvertToNumberFromHexOrDec(CsDs.Token(4))
+                            compareResult = Number.ConvertToNumberFromHexOrDec(CsDs.Token(2)) >= Number.ConvertToNumberFromHexOrDec(CsDs.Token(4))
                             Exit Select
                         Case "<"
-                            equal = Number.ConvertToNumberFromHexOrDec(CsDs.Token(2)) < Number.ConvertToNumberFromHexOrDec(CsDs.Token(4))
+                            compareResult = Number.ConvertToNumberFromHexOrDec(CsDs.Token(2)) < Number.ConvertToNumberFromHexOrDec(CsDs.Token(4))
                             Exit Select
                         Case "<="
-                            equal = Number.ConvertToNumberFromHexOrDec(CsDs.Token(2)) <= Number.ConvertToNumberFromHexOrDec(CsDs.Token(4))
+                            compareResult = Number.ConvertToNumberFromHexOrDec(CsDs.Token(2)) <= Number.ConvertToNumberFromHexOrDec(CsDs.Token(4))
                             Exit Select
                         Case Else
                             CsDs.SetCompilerError(BxCsCompilerErrors.UnknownOperator)
@@ -151,7 +151,7 @@ Namespace Hardware
 
                     ' Only a true result in jump-if-true mode emits a JUMP. Every other result
                     ' emits a NOP, tagged by CompareConstantTrue or CompareConstantFalse.
-                    If equal = True Then
+                    If compareResult = True Then
                         If JumpIfTrue = True Then
                             JumptCommand = CsDs.GetNewSnippetCommand(BxCsCommands.JUMP, BxCsSpecialCommands.NONE)
                         Else
