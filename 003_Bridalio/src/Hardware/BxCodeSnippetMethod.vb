@@ -86,7 +86,7 @@ Public Class BxCodeSnippetMethod
 
         Dim rv As DataTable = mDb.GetDataTable(sql)
 
-        Dim i As Integer
+        Dim defaultValue As Integer
         Dim value As String
         Dim userOptionParameter As BxChipMethodParameterUserSpecific = Nothing
 
@@ -104,12 +104,12 @@ Public Class BxCodeSnippetMethod
                 Select Case value
                     ' "-" stands for 0 and "default" takes the parameter's DefaultValue. Anything
                     ' else is parsed as hex or decimal.
-                    Case "-" : i = 0
-                    Case "default" : i = Bridalio.Shared.Number.ConvertToNumberFromHexOrDec(row("DefaultValue").ToString)
-                    Case Else : i = Bridalio.Shared.Number.ConvertToNumberFromHexOrDec(row("Value").ToString)
+                    Case "-" : defaultValue = 0
+                    Case "default" : defaultValue = Bridalio.Shared.Number.ConvertToNumberFromHexOrDec(row("DefaultValue").ToString)
+                    Case Else : defaultValue = Bridalio.Shared.Number.ConvertToNumberFromHexOrDec(row("Value").ToString)
                 End Select
             ElseIf row("DefaultValue").ToString <> "-" Then
-                i = Bridalio.Shared.Number.ConvertToNumberFromHexOrDec(row("DefaultValue").ToString)
+                defaultValue = Bridalio.Shared.Number.ConvertToNumberFromHexOrDec(row("DefaultValue").ToString)
             End If
 
             Dim description As String
@@ -121,7 +121,7 @@ Public Class BxCodeSnippetMethod
             End If
 
             userOptionParameter = New BxChipMethodParameterUserSpecific(
-                CType(row("ID"), Integer), row("Name").ToString(), description, 0, i)
+                CType(row("ID"), Integer), row("Name").ToString(), description, 0, defaultValue)
             ' Each parameter starts with its user value equal to its default.
             userOptionParameter.UserValue = userOptionParameter.DefaultValue
             mUserOptionMethodParameters.Add(userOptionParameter)
