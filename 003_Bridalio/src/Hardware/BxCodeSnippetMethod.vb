@@ -84,14 +84,14 @@ Public Class BxCodeSnippetMethod
         ' Ordering by ID keeps the parameter list in a fixed order.
         sql += "  ORDER BY cp.ID"
 
-        Dim rv As DataTable = mDb.GetDataTable(sql)
+        Dim parameterTable As DataTable = mDb.GetDataTable(sql)
 
         Dim defaultValue As Integer
         Dim value As String
         Dim userOptionParameter As BxChipMethodParameterUserSpecific = Nothing
 
         mUserOptionMethodParameters.Clear()
-        For Each row As DataRow In rv.Rows
+        For Each row As DataRow In parameterTable.Rows
             'If there is no value assigned in DB: Parameter is special and does not appear in dialog.
             If row("DefaultValue").ToString = "-" And IsDBNull(row("Value")) Then Continue For
 
