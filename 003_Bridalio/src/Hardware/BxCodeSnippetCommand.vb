@@ -201,11 +201,11 @@ Namespace Hardware
                     mByteCode(2) = value
                 Case BxCsCommands.CTRL
                     Select Case mByteCode(1)
-                        Case 05
+                        Case BxCsSpecialCommands.PINCON
                             mByteCode(2) = value
-                        Case 03
+                        Case BxCsSpecialCommands.BXDATA
                             mByteCode(2) = value
-                        Case 32, 34, 35, 36, 38
+                        Case BxCsSpecialCommands.VOLTAGE, BxCsSpecialCommands.VOLTAGE2, BxCsSpecialCommands.CALIBRATE, BxCsSpecialCommands.IRQ, BxCsSpecialCommands.READCHIP
                             mByteCode(2) = value
                         Case Else
                             MsgBox(String.Format("Insert 8 bit value not available at {0}.", Command.ToString))
@@ -227,7 +227,7 @@ Namespace Hardware
                     mByteCode(1) = pin
                 Case BxCsCommands.CTRL
                     Select Case mByteCode(1)
-                        Case 05, 03, 04
+                        Case BxCsSpecialCommands.PINCON, BxCsSpecialCommands.BXDATA, BxCsSpecialCommands.BXENA
                             mByteCode(3) = pin  'Port pin!
                         Case Else
                             MsgBox(String.Format("Insert pin number not available at {0} - {1}", Command.ToString, mByteCode(1)))
