@@ -81,22 +81,22 @@ Namespace Hardware
                     If name.EndsWith("[]") Then
                         ' An array value is comma-separated, e.g. "3,5,7" turns X[0], X[1], X[2]
                         ' into 3, 5, 7 and sizeof(X) into 3, ignoring letter case.
-                        Dim W() As String = value.Split(","c)
+                        Dim elementValues() As String = value.Split(","c)
                         name = name.Substring(0, Len(name) - 2)
                         ' A lone "-" leaves X[i] unreplaced and sets sizeof(X) to 0, so neither
                         ' element use nor size checks compile.
-                        If W.GetUpperBound(0) = 0 AndAlso W(0) = "-" Then
+                        If elementValues.GetUpperBound(0) = 0 AndAlso elementValues(0) = "-" Then
                             ' Array-Parameter mit unbestaetigtem Wert
                             ' Array-Size auf "0" setzen, damit weder Zuweisungen noch Abfragen der Size kompilieren
                             cs.Code = Replace(cs.Code, String.Format("sizeof({0})", name), "0", , , vbTextCompare)
 
                         Else
 
-                            For i = 0 To W.GetUpperBound(0)
-                                cs.Code = Replace(cs.Code, String.Format("{0}[{1}]", name, i), W(i), , , vbTextCompare)
+                            For i = 0 To elementValues.GetUpperBound(0)
+                                cs.Code = Replace(cs.Code, String.Format("{0}[{1}]", name, i), elementValues(i), , , vbTextCompare)
                             Next
 
-                            cs.Code = Replace(cs.Code, String.Format("sizeof({0})", name), (W.GetUpperBound(0) + 1).ToString, , , vbTextCompare)
+                            cs.Code = Replace(cs.Code, String.Format("sizeof({0})", name), (elementValues.GetUpperBound(0) + 1).ToString, , , vbTextCompare)
                         End If
                     Else
                         ' Word boundaries restrict the match to whole identifiers, so a name
