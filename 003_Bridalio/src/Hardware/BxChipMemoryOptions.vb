@@ -525,7 +525,7 @@ Public Class BxChipMemoryOptions
         End If
         ' Sector protection is offered only in method mode, when the protect method is supported
         ' and bit 0 of BlockOptions is set.
-        If Not ForCodeSnippetProgrammer AndAlso mChipMemory.ProtectChipmethod.MethodSupported AndAlso (mChipMemory.ProtectChipmethod.BlockOptions And &H1) <> 0 Then
+        If Not ForCodeSnippetProgrammer AndAlso mChipMemory.ProtectChipmethod.MethodSupported AndAlso (mChipMemory.ProtectChipmethod.BlockOptions And BxMethodBlockOptions.Blocked) <> 0 Then
             If SectorProtectionControl Is Nothing Then
                 SectorProtectionControl = New BxSectorProtectionControl
             End If
