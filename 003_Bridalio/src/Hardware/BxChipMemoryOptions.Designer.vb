@@ -40,7 +40,7 @@ Partial Class BxChipMemoryOptions
         Me.lblStartAddress = New Bridalio.Windows.Forms.BxLabel
         Me.chkAdjustBuffer = New Bridalio.Windows.Forms.BxCheckBox
         Me.chkAdjustChipMemory = New Bridalio.Windows.Forms.BxCheckBox
-        Me.VShifter1 = New Bridalio.Windows.Forms.VShifter(Me.components)
+        Me.MemoryOptionsShifter = New Bridalio.Windows.Forms.VShifter(Me.components)
         Me.grpChipMemory.SuspendLayout()
         CType(Me.picBuffer, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picChipMemory, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -271,11 +271,11 @@ Partial Class BxChipMemoryOptions
         Me.chkAdjustChipMemory.TextStringID = 1605
         Me.chkAdjustChipMemory.UseVisualStyleBackColor = True
         '
-        'VShifter1
+        'MemoryOptionsShifter
         '
-        Me.VShifter1.MaxHeight = 200
-        Me.VShifter1.MinHeight = 24
-        Me.VShifter1.TargetContainer = Me
+        Me.MemoryOptionsShifter.MaxHeight = 200
+        Me.MemoryOptionsShifter.MinHeight = 24
+        Me.MemoryOptionsShifter.TargetContainer = Me
         '
         'BxChipMemoryOptions
         '
@@ -302,7 +302,7 @@ Partial Class BxChipMemoryOptions
     Friend WithEvents lblBufferOrganisation As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents lblChipMemoryOrganisation As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents pnlChipOptions As System.Windows.Forms.Panel
-    Friend WithEvents VShifter1 As Bridalio.Windows.Forms.VShifter
+    Friend WithEvents MemoryOptionsShifter As Bridalio.Windows.Forms.VShifter
     Friend WithEvents numChipFirstAddress As Bridalio.Windows.Forms.BxNumberBox
     Friend WithEvents numBufferFirstAddress As Bridalio.Windows.Forms.BxNumberBox
     Friend WithEvents numChipLastAddress As Bridalio.Windows.Forms.BxNumberBox

@@ -87,10 +87,10 @@ Public Class BxChipMemoryOptions
         ' This runs after ShowUserSpecificOptions, which sets Me.Height. Running it earlier would
         ' have its height overwritten.
         If Not Settings.UserSettings.UseChipMemory Then
-            Me.Height = VShifter1.MinHeight
+            Me.Height = MemoryOptionsShifter.MinHeight
         End If
 
-        ' Setting the check state opens or closes VShifter1 through CheckedChanged, but only when
+        ' Setting the check state opens or closes MemoryOptionsShifter through CheckedChanged, but only when
         ' the state changes.
         chkUseChipMemory.Checked = Settings.UserSettings.UseChipMemory
         LanguageChanged(Nothing)
@@ -560,14 +560,14 @@ Public Class BxChipMemoryOptions
                 ControlHeight = Math.Max(ControlHeight, ctrl.Top + ctrl.Height)
             Next
             ' The control's height is the panel top plus the lowest child's bottom edge plus 8.
-            ' With Top 85 and a lowest bottom of 50, it is 143. VShifter1.MaxHeight follows the
+            ' With Top 85 and a lowest bottom of 50, it is 143. MemoryOptionsShifter.MaxHeight follows the
             ' result.
             Me.Height = pnlChipOptions.Top + ControlHeight + 8
         Else
             pnlChipOptions.Height = 0
             Me.Height = pnlChipOptions.Top
         End If
-        VShifter1.MaxHeight = Me.Height
+        MemoryOptionsShifter.MaxHeight = Me.Height
 
     End Sub
 #End Region
@@ -880,9 +880,9 @@ Public Class BxChipMemoryOptions
 #Region "chkUseChipMemory_CheckedChanged"
     Private Sub chkUseChipMemory_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkUseChipMemory.CheckedChanged
         If chkUseChipMemory.Checked Then
-            VShifter1.Open()
+            MemoryOptionsShifter.Open()
         Else
-            VShifter1.Close()
+            MemoryOptionsShifter.Close()
         End If
         ShowLabel()
     End Sub
