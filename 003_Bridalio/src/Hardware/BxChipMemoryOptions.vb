@@ -636,16 +636,16 @@ Public Class BxChipMemoryOptions
     ''' Returns the bits this control contributes to UserValue. Returning 0 means nothing is set.
     ''' </summary>
     Private Function GetValueFromControl(ByVal mControl As Control) As Integer
-        Dim BytePos As Integer
+        Dim BitPos As Integer
         Dim ValueToSet As Integer
         Dim IsBitOption As Boolean
         If mControl.Tag.ToString.ToUpper.StartsWith("BITMASK") Then
-            BytePos = 0
+            BitPos = 0
             ValueToSet = [Shared].Number.GetBitMaskValue(mControl.Tag.ToString.Substring(3).Replace("mask", ""))
             IsBitOption = False
         ElseIf mControl.Tag.ToString.ToUpper.StartsWith("BIT") Then
-            BytePos = CInt([Shared].Number.BxValPlus(mControl.Tag.ToString.Substring(3)))
-            ValueToSet = 2 ^ BytePos
+            BitPos = CInt([Shared].Number.BxValPlus(mControl.Tag.ToString.Substring(3)))
+            ValueToSet = 2 ^ BitPos
             IsBitOption = True
         Else
             IsBitOption = False
