@@ -582,11 +582,11 @@ Public Class BxChipMemoryOptions
         If partDescription.ToUpper.StartsWith("BITMASK") Then
             SetValue = SetValue And [Shared].Number.GetBitMaskValue(partDescription.Replace("#", ""))
         ElseIf partDescription.ToUpper.StartsWith("BIT") Then
-            Dim i As Integer = CInt([Shared].Number.BxValPlus(partDescription.Substring(3)))
+            Dim BitPos As Integer = CInt([Shared].Number.BxValPlus(partDescription.Substring(3)))
             ' The comparison yields a Boolean. Stored in the Long SetValue, True becomes -1, which
             ' the next line turns into 1. For tag BIT3 and value 12, 12 And 8 is non-zero, so the
             ' result is 1.
-            SetValue = (SetValue And CInt(2 ^ i)) <> 0
+            SetValue = (SetValue And CInt(2 ^ BitPos)) <> 0
             If SetValue = -1 Then SetValue = 1
         ElseIf Not partDescription.ToUpper.StartsWith("BYTE") AndAlso Not partDescription = "COMPLETE" Then
             If TypeOf mControl Is BxNumberBox Then
