@@ -507,7 +507,7 @@ Namespace Hardware
         End If
         ' Same position formula as the read path, so a read and a write for one chip address meet
         ' the same bytes.
-        Dim i As Long = ChipMemory.UserSettings.BufferFirstUsedByteAddress_RoundedUp + ((firstChipAddress - ChipMemory.UserSettings.ChipMemoryFirstUsedByteAddress) * bufferSplitFactor)
+        Dim bufferByteAddress As Long = ChipMemory.UserSettings.BufferFirstUsedByteAddress_RoundedUp + ((firstChipAddress - ChipMemory.UserSettings.ChipMemoryFirstUsedByteAddress) * bufferSplitFactor)
         ' Split: read the existing interleaved span, replace only this lane, and write the whole
         ' span back, so the other lanes keep their data.
         If bufferSplitFactor > 1 Then
@@ -515,8 +515,8 @@ Namespace Hardware
           ReDim dataWorkArray(byteCount - 1)
           ' If the document does not yet cover the span, the work array stays zero, so the other
           ' lanes are written as zero.
-          If binaryDocument.Length >= i + byteCount Then
-            binaryDocument.Seek(i, System.IO.SeekOrigin.Begin)
+          If binaryDocument.Length >= bufferByteAddress + byteCount Then
+            binaryDocument.Seek(bufferByteAddress, System.IO.SeekOrigin.Begin)
             binaryDocument.Read(dataWorkArray, 0, byteCount)
           End If
           ' The work array is changed in place through ByRef; the return value is not needed.
@@ -527,7 +527,7 @@ Namespace Hardware
           dataWorkArray = dataArray  ' do not split, but arraysize is set correct
         End If
         ' Write the data to the programmer document.
-        binaryDocument.Seek(i, System.IO.SeekOrigin.Begin)
+        binaryDocument.Seek(bufferByteAddress, System.IO.SeekOrigin.Begin)
         binaryDocument.Write(dataWorkArray, 0, byteCount)
       End If
     End Sub
