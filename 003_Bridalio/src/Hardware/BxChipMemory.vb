@@ -434,8 +434,8 @@ Public Class BxChipMemory
         mDataAdjustmentID = ChipMemoryRow("DataAdjustmentID")
         ' The DataAdjustment row named by the memory must exist, or Rows(0) throws.
         SQL = "SELECT * FROM DataAdjustment WHERE DataAdjustmentID = " & mDataAdjustmentID
-        Dim dtOneDesign As DataTable = mDb.GetDataTable(SQL)
-        mDataAdjustmentName = dtOneDesign.Rows(0)("Name").ToString
+        Dim dtDataAdjustment As DataTable = mDb.GetDataTable(SQL)
+        mDataAdjustmentName = dtDataAdjustment.Rows(0)("Name").ToString
 
         mDataAdjustmentID = ChipMemoryRow("DataAdjustmentID")
 
