@@ -261,7 +261,7 @@ Public Class BxChipData
    Private Function SearchG5ConfigFiles(Partnumber As String, Optional Manufacturer As String = "") As Collection(Of FileInfo)
 
       Dim G5Path As New DirectoryInfo("C:\Programme\Galep5\def\cfg\g5")
-      Dim MatchedFiles2Collection As New Collection(Of FileInfo)
+      Dim ManufacturerMatchedFilesCollection As New Collection(Of FileInfo)
       Dim MatchedFilesCollection As New Collection(Of FileInfo)
 
       For Each g5av2 As DirectoryInfo In G5Path.GetDirectories
@@ -269,7 +269,7 @@ Public Class BxChipData
             For Each SecondLayer As DirectoryInfo In FirstLayer.GetDirectories
                For Each MatchedFile As FileInfo In SecondLayer.GetFiles(Partnumber & "*.*")
                   If FirstLayer.Name = Manufacturer Then
-                     MatchedFiles2Collection.Add(MatchedFile)
+                     ManufacturerMatchedFilesCollection.Add(MatchedFile)
                   Else
                      MatchedFilesCollection.Add(MatchedFile)
                   End If
@@ -278,8 +278,8 @@ Public Class BxChipData
          Next FirstLayer
       Next g5av2
 
-      If MatchedFiles2Collection.Count > 0 Then
-         Return MatchedFiles2Collection
+      If ManufacturerMatchedFilesCollection.Count > 0 Then
+         Return ManufacturerMatchedFilesCollection
       Else
          Return MatchedFilesCollection
       End If
