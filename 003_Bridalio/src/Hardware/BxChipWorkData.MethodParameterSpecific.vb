@@ -107,23 +107,23 @@ Namespace Hardware
             ' Extract chip address from description if available
             Dim AddressIndex As Integer = description.IndexOf("@")
             Dim AddressEndIndex As Integer = description.IndexOf(":", AddressIndex + 1)
-            Dim AddressEndIndex2 As Integer
+            Dim AddressTextEnd As Integer
             If (AddressEndIndex > -1) Then
-                AddressEndIndex2 = AddressEndIndex
+                AddressTextEnd = AddressEndIndex
             Else
-                AddressEndIndex2 = description.Length
+                AddressTextEnd = description.Length
             End If
             AddressEndIndex = description.IndexOf("#", AddressIndex + 1)
             If (AddressEndIndex > -1) Then
                 ' Whichever of ":" and "#" comes first after "@" closes the address text, e.g.
                 ' "Val @12 #copy" reads "12".
-                AddressEndIndex2 = Math.Min(AddressEndIndex, AddressEndIndex2)
+                AddressTextEnd = Math.Min(AddressEndIndex, AddressTextEnd)
             End If
 
             ' Check if an address is found, and get it
 
-            If (AddressIndex > -1) AndAlso (AddressEndIndex2 > -1) Then
-                Dim NumberText As String = description.Substring(AddressIndex + 1, (AddressEndIndex2 - AddressIndex) - 1).Trim()
+            If (AddressIndex > -1) AndAlso (AddressTextEnd > -1) Then
+                Dim NumberText As String = description.Substring(AddressIndex + 1, (AddressTextEnd - AddressIndex) - 1).Trim()
 
                 ' Only a lowercase "0x" prefix selects hex. Bad hex digits throw FormatException,
                 ' and more than eight digits throw OverflowException. Eight digits with the top
