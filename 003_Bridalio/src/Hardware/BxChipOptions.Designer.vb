@@ -20,7 +20,7 @@ Partial Class BxChipOptions
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.BxGroupBox3 = New Bridalio.Windows.Forms.BxGroupBox()
+        Me.SplitOptionsGroupBox = New Bridalio.Windows.Forms.BxGroupBox()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
         Me.R_Fourth = New Bridalio.Windows.Forms.BxRadioButton()
         Me.R_Even = New Bridalio.Windows.Forms.BxRadioButton()
@@ -41,7 +41,7 @@ Partial Class BxChipOptions
         Me.btnOK = New Bridalio.Windows.Forms.BxGdiButton()
         Me.btnReset = New Bridalio.Windows.Forms.BxGdiButton()
         Me.Panel2 = New Bridalio.Windows.Forms.BxPanel()
-        Me.BxGroupBox3.SuspendLayout()
+        Me.SplitOptionsGroupBox.SuspendLayout()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -52,33 +52,33 @@ Partial Class BxChipOptions
         Me.Panel2.SuspendLayout()
         Me.SuspendLayout()
         '
-        'BxGroupBox3
+        'SplitOptionsGroupBox
         '
-        Me.BxGroupBox3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.SplitOptionsGroupBox.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
-        Me.BxGroupBox3.BackColor = System.Drawing.SystemColors.Window
-        Me.BxGroupBox3.BorderLineColor1 = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
-        Me.BxGroupBox3.BorderLineColor2 = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.BxGroupBox3.BorderStyle = Bridalio.Windows.Forms.BxGroupBox.BorderStyleEnum.Standard
-        Me.BxGroupBox3.Controls.Add(Me.PictureBox1)
-        Me.BxGroupBox3.Controls.Add(Me.R_Fourth)
-        Me.BxGroupBox3.Controls.Add(Me.R_Even)
-        Me.BxGroupBox3.Controls.Add(Me.R_Odd)
-        Me.BxGroupBox3.Controls.Add(Me.PictureBox2)
-        Me.BxGroupBox3.Controls.Add(Me.R_All)
-        Me.BxGroupBox3.Controls.Add(Me.PictureBox3)
-        Me.BxGroupBox3.Controls.Add(Me.R_First)
-        Me.BxGroupBox3.Controls.Add(Me.R_Third)
-        Me.BxGroupBox3.Controls.Add(Me.R_Second)
-        Me.BxGroupBox3.Location = New System.Drawing.Point(0, 0)
-        Me.BxGroupBox3.Name = "BxGroupBox3"
-        Me.BxGroupBox3.Size = New System.Drawing.Size(560, 317)
-        Me.BxGroupBox3.TabIndex = 11
-        Me.BxGroupBox3.TabStop = False
-        Me.BxGroupBox3.Text = "Split Optionen"
-        Me.BxGroupBox3.TextStringID = 200
-        Me.BxGroupBox3.TextWithColon = False
+        Me.SplitOptionsGroupBox.BackColor = System.Drawing.SystemColors.Window
+        Me.SplitOptionsGroupBox.BorderLineColor1 = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.SplitOptionsGroupBox.BorderLineColor2 = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.SplitOptionsGroupBox.BorderStyle = Bridalio.Windows.Forms.BxGroupBox.BorderStyleEnum.Standard
+        Me.SplitOptionsGroupBox.Controls.Add(Me.PictureBox1)
+        Me.SplitOptionsGroupBox.Controls.Add(Me.R_Fourth)
+        Me.SplitOptionsGroupBox.Controls.Add(Me.R_Even)
+        Me.SplitOptionsGroupBox.Controls.Add(Me.R_Odd)
+        Me.SplitOptionsGroupBox.Controls.Add(Me.PictureBox2)
+        Me.SplitOptionsGroupBox.Controls.Add(Me.R_All)
+        Me.SplitOptionsGroupBox.Controls.Add(Me.PictureBox3)
+        Me.SplitOptionsGroupBox.Controls.Add(Me.R_First)
+        Me.SplitOptionsGroupBox.Controls.Add(Me.R_Third)
+        Me.SplitOptionsGroupBox.Controls.Add(Me.R_Second)
+        Me.SplitOptionsGroupBox.Location = New System.Drawing.Point(0, 0)
+        Me.SplitOptionsGroupBox.Name = "SplitOptionsGroupBox"
+        Me.SplitOptionsGroupBox.Size = New System.Drawing.Size(560, 317)
+        Me.SplitOptionsGroupBox.TabIndex = 11
+        Me.SplitOptionsGroupBox.TabStop = False
+        Me.SplitOptionsGroupBox.Text = "Split Optionen"
+        Me.SplitOptionsGroupBox.TextStringID = 200
+        Me.SplitOptionsGroupBox.TextWithColon = False
         '
         'PictureBox1
         '
@@ -256,7 +256,7 @@ Partial Class BxChipOptions
         '
         'TabPageSplit
         '
-        Me.TabPageSplit.Controls.Add(Me.BxGroupBox3)
+        Me.TabPageSplit.Controls.Add(Me.SplitOptionsGroupBox)
         Me.TabPageSplit.Location = New System.Drawing.Point(4, 25)
         Me.TabPageSplit.Name = "TabPageSplit"
         Me.TabPageSplit.Padding = New System.Windows.Forms.Padding(3)
@@ -354,8 +354,8 @@ Partial Class BxChipOptions
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Chip Options"
-        Me.BxGroupBox3.ResumeLayout(False)
-        Me.BxGroupBox3.PerformLayout()
+        Me.SplitOptionsGroupBox.ResumeLayout(False)
+        Me.SplitOptionsGroupBox.PerformLayout()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
@@ -367,7 +367,7 @@ Partial Class BxChipOptions
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents BxGroupBox3 As Bridalio.Windows.Forms.BxGroupBox
+    Friend WithEvents SplitOptionsGroupBox As Bridalio.Windows.Forms.BxGroupBox
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Private WithEvents R_Fourth As Bridalio.Windows.Forms.BxRadioButton
     Private WithEvents R_Even As Bridalio.Windows.Forms.BxRadioButton
