@@ -21,13 +21,13 @@ Partial Class BxChipOptions
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.SplitOptionsGroupBox = New Bridalio.Windows.Forms.BxGroupBox()
-        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
+        Me.picSplitAll = New System.Windows.Forms.PictureBox()
         Me.R_Fourth = New Bridalio.Windows.Forms.BxRadioButton()
         Me.R_Even = New Bridalio.Windows.Forms.BxRadioButton()
         Me.R_Odd = New Bridalio.Windows.Forms.BxRadioButton()
-        Me.PictureBox2 = New System.Windows.Forms.PictureBox()
+        Me.picSplit32Bit = New System.Windows.Forms.PictureBox()
         Me.R_All = New Bridalio.Windows.Forms.BxRadioButton()
-        Me.PictureBox3 = New System.Windows.Forms.PictureBox()
+        Me.picSplit16Bit = New System.Windows.Forms.PictureBox()
         Me.R_First = New Bridalio.Windows.Forms.BxRadioButton()
         Me.R_Third = New Bridalio.Windows.Forms.BxRadioButton()
         Me.R_Second = New Bridalio.Windows.Forms.BxRadioButton()
@@ -42,9 +42,9 @@ Partial Class BxChipOptions
         Me.btnReset = New Bridalio.Windows.Forms.BxGdiButton()
         Me.Panel2 = New Bridalio.Windows.Forms.BxPanel()
         Me.SplitOptionsGroupBox.SuspendLayout()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.picSplitAll, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.picSplit32Bit, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.picSplit16Bit, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.OptionsTabControl.SuspendLayout()
         Me.TabPageChipOptions.SuspendLayout()
         Me.TabPageISP.SuspendLayout()
@@ -61,13 +61,13 @@ Partial Class BxChipOptions
         Me.SplitOptionsGroupBox.BorderLineColor1 = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
         Me.SplitOptionsGroupBox.BorderLineColor2 = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.SplitOptionsGroupBox.BorderStyle = Bridalio.Windows.Forms.BxGroupBox.BorderStyleEnum.Standard
-        Me.SplitOptionsGroupBox.Controls.Add(Me.PictureBox1)
+        Me.SplitOptionsGroupBox.Controls.Add(Me.picSplitAll)
         Me.SplitOptionsGroupBox.Controls.Add(Me.R_Fourth)
         Me.SplitOptionsGroupBox.Controls.Add(Me.R_Even)
         Me.SplitOptionsGroupBox.Controls.Add(Me.R_Odd)
-        Me.SplitOptionsGroupBox.Controls.Add(Me.PictureBox2)
+        Me.SplitOptionsGroupBox.Controls.Add(Me.picSplit32Bit)
         Me.SplitOptionsGroupBox.Controls.Add(Me.R_All)
-        Me.SplitOptionsGroupBox.Controls.Add(Me.PictureBox3)
+        Me.SplitOptionsGroupBox.Controls.Add(Me.picSplit16Bit)
         Me.SplitOptionsGroupBox.Controls.Add(Me.R_First)
         Me.SplitOptionsGroupBox.Controls.Add(Me.R_Third)
         Me.SplitOptionsGroupBox.Controls.Add(Me.R_Second)
@@ -80,14 +80,14 @@ Partial Class BxChipOptions
         Me.SplitOptionsGroupBox.TextStringID = 200
         Me.SplitOptionsGroupBox.TextWithColon = False
         '
-        'PictureBox1
+        'picSplitAll
         '
-        Me.PictureBox1.Image = My.Resources.Images.Split_All
-        Me.PictureBox1.Location = New System.Drawing.Point(6, 19)
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(108, 71)
-        Me.PictureBox1.TabIndex = 3
-        Me.PictureBox1.TabStop = False
+        Me.picSplitAll.Image = My.Resources.Images.Split_All
+        Me.picSplitAll.Location = New System.Drawing.Point(6, 19)
+        Me.picSplitAll.Name = "picSplitAll"
+        Me.picSplitAll.Size = New System.Drawing.Size(108, 71)
+        Me.picSplitAll.TabIndex = 3
+        Me.picSplitAll.TabStop = False
         '
         'R_Fourth
         '
@@ -128,14 +128,14 @@ Partial Class BxChipOptions
         Me.R_Odd.TextWithColon = False
         Me.R_Odd.UseVisualStyleBackColor = True
         '
-        'PictureBox2
+        'picSplit32Bit
         '
-        Me.PictureBox2.Image = My.Resources.Images.Split_32Bit
-        Me.PictureBox2.Location = New System.Drawing.Point(6, 173)
-        Me.PictureBox2.Name = "PictureBox2"
-        Me.PictureBox2.Size = New System.Drawing.Size(108, 71)
-        Me.PictureBox2.TabIndex = 4
-        Me.PictureBox2.TabStop = False
+        Me.picSplit32Bit.Image = My.Resources.Images.Split_32Bit
+        Me.picSplit32Bit.Location = New System.Drawing.Point(6, 173)
+        Me.picSplit32Bit.Name = "picSplit32Bit"
+        Me.picSplit32Bit.Size = New System.Drawing.Size(108, 71)
+        Me.picSplit32Bit.TabIndex = 4
+        Me.picSplit32Bit.TabStop = False
         '
         'R_All
         '
@@ -152,14 +152,14 @@ Partial Class BxChipOptions
         Me.R_All.TextWithColon = False
         Me.R_All.UseVisualStyleBackColor = True
         '
-        'PictureBox3
+        'picSplit16Bit
         '
-        Me.PictureBox3.Image = My.Resources.Images.Split_16Bit
-        Me.PictureBox3.Location = New System.Drawing.Point(6, 96)
-        Me.PictureBox3.Name = "PictureBox3"
-        Me.PictureBox3.Size = New System.Drawing.Size(108, 71)
-        Me.PictureBox3.TabIndex = 5
-        Me.PictureBox3.TabStop = False
+        Me.picSplit16Bit.Image = My.Resources.Images.Split_16Bit
+        Me.picSplit16Bit.Location = New System.Drawing.Point(6, 96)
+        Me.picSplit16Bit.Name = "picSplit16Bit"
+        Me.picSplit16Bit.Size = New System.Drawing.Size(108, 71)
+        Me.picSplit16Bit.TabIndex = 5
+        Me.picSplit16Bit.TabStop = False
         '
         'R_First
         '
@@ -356,9 +356,9 @@ Partial Class BxChipOptions
         Me.Text = "Chip Options"
         Me.SplitOptionsGroupBox.ResumeLayout(False)
         Me.SplitOptionsGroupBox.PerformLayout()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.picSplitAll, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.picSplit32Bit, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.picSplit16Bit, System.ComponentModel.ISupportInitialize).EndInit()
         Me.OptionsTabControl.ResumeLayout(False)
         Me.TabPageChipOptions.ResumeLayout(False)
         Me.TabPageISP.ResumeLayout(False)
@@ -368,13 +368,13 @@ Partial Class BxChipOptions
 
     End Sub
     Friend WithEvents SplitOptionsGroupBox As Bridalio.Windows.Forms.BxGroupBox
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents picSplitAll As System.Windows.Forms.PictureBox
     Private WithEvents R_Fourth As Bridalio.Windows.Forms.BxRadioButton
     Private WithEvents R_Even As Bridalio.Windows.Forms.BxRadioButton
     Private WithEvents R_Odd As Bridalio.Windows.Forms.BxRadioButton
-    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents picSplit32Bit As System.Windows.Forms.PictureBox
     Private WithEvents R_All As Bridalio.Windows.Forms.BxRadioButton
-    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents picSplit16Bit As System.Windows.Forms.PictureBox
     Private WithEvents R_First As Bridalio.Windows.Forms.BxRadioButton
     Private WithEvents R_Third As Bridalio.Windows.Forms.BxRadioButton
     Private WithEvents R_Second As Bridalio.Windows.Forms.BxRadioButton
