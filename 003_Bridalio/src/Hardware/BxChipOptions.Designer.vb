@@ -40,7 +40,7 @@ Partial Class BxChipOptions
         Me.btnAbort = New Bridalio.Windows.Forms.BxGdiButton()
         Me.btnOK = New Bridalio.Windows.Forms.BxGdiButton()
         Me.btnReset = New Bridalio.Windows.Forms.BxGdiButton()
-        Me.Panel2 = New Bridalio.Windows.Forms.BxPanel()
+        Me.ButtonPanel = New Bridalio.Windows.Forms.BxPanel()
         Me.SplitOptionsGroupBox.SuspendLayout()
         CType(Me.picSplitAll, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picSplit32Bit, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -49,7 +49,7 @@ Partial Class BxChipOptions
         Me.TabPageChipOptions.SuspendLayout()
         Me.TabPageISP.SuspendLayout()
         Me.TabPageSplit.SuspendLayout()
-        Me.Panel2.SuspendLayout()
+        Me.ButtonPanel.SuspendLayout()
         Me.SuspendLayout()
         '
         'SplitOptionsGroupBox
@@ -325,18 +325,18 @@ Partial Class BxChipOptions
         Me.btnReset.Title = Nothing
         Me.btnReset.TitleColor = System.Drawing.SystemColors.WindowText
         '
-        'Panel2
+        'ButtonPanel
         '
-        Me.Panel2.Controls.Add(Me.btnReset)
-        Me.Panel2.Controls.Add(Me.btnAbort)
-        Me.Panel2.Controls.Add(Me.btnOK)
-        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.Panel2.Location = New System.Drawing.Point(0, 352)
-        Me.Panel2.Name = "Panel2"
-        Me.Panel2.PaintBackgroundGradient = False
-        Me.Panel2.PaintTopBorder = True
-        Me.Panel2.Size = New System.Drawing.Size(574, 55)
-        Me.Panel2.TabIndex = 0
+        Me.ButtonPanel.Controls.Add(Me.btnReset)
+        Me.ButtonPanel.Controls.Add(Me.btnAbort)
+        Me.ButtonPanel.Controls.Add(Me.btnOK)
+        Me.ButtonPanel.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.ButtonPanel.Location = New System.Drawing.Point(0, 352)
+        Me.ButtonPanel.Name = "ButtonPanel"
+        Me.ButtonPanel.PaintBackgroundGradient = False
+        Me.ButtonPanel.PaintTopBorder = True
+        Me.ButtonPanel.Size = New System.Drawing.Size(574, 55)
+        Me.ButtonPanel.TabIndex = 0
         '
         'BxChipOptions
         '
@@ -346,7 +346,7 @@ Partial Class BxChipOptions
         Me.CancelButton = Me.btnAbort
         Me.ClientSize = New System.Drawing.Size(574, 407)
         Me.Controls.Add(Me.OptionsTabControl)
-        Me.Controls.Add(Me.Panel2)
+        Me.Controls.Add(Me.ButtonPanel)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "BxChipOptions"
@@ -363,7 +363,7 @@ Partial Class BxChipOptions
         Me.TabPageChipOptions.ResumeLayout(False)
         Me.TabPageISP.ResumeLayout(False)
         Me.TabPageSplit.ResumeLayout(False)
-        Me.Panel2.ResumeLayout(False)
+        Me.ButtonPanel.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
@@ -383,7 +383,7 @@ Partial Class BxChipOptions
     Friend WithEvents btnOK As Bridalio.Windows.Forms.BxGdiButton
     Friend WithEvents btnReset As Bridalio.Windows.Forms.BxGdiButton
     Friend WithEvents IspChipControl As BxISPControl
-    Friend WithEvents Panel2 As Bridalio.Windows.Forms.BxPanel
+    Friend WithEvents ButtonPanel As Bridalio.Windows.Forms.BxPanel
     Friend WithEvents OptionsTabControl As Bridalio.Windows.Forms.BxWinFormsTabcontrol
     Friend WithEvents TabPageChipOptions As Bridalio.Windows.Forms.BxTabPageWinForms
     Friend WithEvents TabPageISP As Bridalio.Windows.Forms.BxTabPageWinForms
