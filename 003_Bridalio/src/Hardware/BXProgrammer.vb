@@ -546,9 +546,9 @@ Public MustInherit Class BXProgrammer
                 End If
 
                 Dim AktChipWorkData As BxChipWorkData = Nothing
-                Dim CVR As Integer = 0
+                Dim RowIndex As Integer = 0
                 Do
-                    Dim CVRow As DataRow = ChipVariantsDatTable.Rows(CVR)
+                    Dim CVRow As DataRow = ChipVariantsDatTable.Rows(RowIndex)
                     If mDb.GetChipVariantIsSupportedByProgrammer(CInt(CVRow.Item("ChipVariantID")), ProgID, HardwareVersion) = True Then
                         ' Consecutive rows of the same ChipID reuse one work data object and only
                         ' switch variant.
@@ -574,9 +574,9 @@ Public MustInherit Class BXProgrammer
                             If SigsEqual = False Then
                                 ChipVariantsDatTable.Rows.Remove(CVRow)
                             Else
-                                ' CVR advances only when a row is kept. A removed row shifts the
+                                ' RowIndex advances only when a row is kept. A removed row shifts the
                                 ' next row into the same index.
-                                CVR += 1
+                                RowIndex += 1
                             End If
                         Else
                             ChipVariantsDatTable.Rows.Remove(CVRow)
@@ -586,7 +586,7 @@ Public MustInherit Class BXProgrammer
                     End If
 
                     ' The loop also ends when every row was removed, since 0 >= 0.
-                    If CVR >= ChipVariantsDatTable.Rows.Count Then Exit Do
+                    If RowIndex >= ChipVariantsDatTable.Rows.Count Then Exit Do
                 Loop
                 If ChipVariantsDatTable.Rows.Count > 0 Then
                     Dim FirstChipID As Integer = CInt(ChipVariantsDatTable.Rows(0).Item("ChipID"))
