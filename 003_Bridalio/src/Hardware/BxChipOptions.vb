@@ -106,9 +106,9 @@ Public Class BxChipOptions
                 ' ISP power settings
                 IspChipControl.chkIspPowerTargetSystemByProgrammer.Checked = ChipOptionSettings.ChipWorkDataSettings.IspPowerTargetSystemByProgrammer
                 IspChipControl.numIspPowerVoltage_mV.Value = ChipOptionSettings.ChipWorkDataSettings.IspPowerVoltage_mV
-                IspChipControl.numIspPowerUpWaitTime_us.Value = ChipOptionSettings.ChipWorkDataSettings.IspPowerUpWaitTime_ms
+                IspChipControl.numIspPowerUpWaitTime_ms.Value = ChipOptionSettings.ChipWorkDataSettings.IspPowerUpWaitTime_ms
                 IspChipControl.numIspBeforePowerDownWaitTime_ms.Value = ChipOptionSettings.ChipWorkDataSettings.IspBeforePowerDownWaitTime_ms
-                IspChipControl.numIspPowerDownWaitTime_us.Value = ChipOptionSettings.ChipWorkDataSettings.IspPowerDownWaitTime_ms
+                IspChipControl.numIspPowerDownWaitTime_ms.Value = ChipOptionSettings.ChipWorkDataSettings.IspPowerDownWaitTime_ms
                 IspChipControl.chkIspPowerTargetSystemByProgrammerRemainsAfterAccess.Checked = ChipOptionSettings.ChipWorkDataSettings.IspPowerTargetSystemByProgrammerRemainsAfterAccess
                 IspChipControl.chkIspCheckPowerBeforeAccess.Checked = ChipOptionSettings.ChipWorkDataSettings.IspCheckPowerBeforeAccess
                 IspChipControl.numIspCheckPowerVoltage_mV.Value = ChipOptionSettings.ChipWorkDataSettings.IspCheckPowerVoltage_mV
@@ -233,9 +233,9 @@ Public Class BxChipOptions
         ' ISP power settings
         ChipOptionSettings.ChipWorkDataSettings.IspPowerTargetSystemByProgrammer = IspChipControl.chkIspPowerTargetSystemByProgrammer.Checked
         ChipOptionSettings.ChipWorkDataSettings.IspPowerVoltage_mV = IspChipControl.numIspPowerVoltage_mV.Value
-        ChipOptionSettings.ChipWorkDataSettings.IspPowerUpWaitTime_ms = IspChipControl.numIspPowerUpWaitTime_us.Value
+        ChipOptionSettings.ChipWorkDataSettings.IspPowerUpWaitTime_ms = IspChipControl.numIspPowerUpWaitTime_ms.Value
         ChipOptionSettings.ChipWorkDataSettings.IspBeforePowerDownWaitTime_ms = IspChipControl.numIspBeforePowerDownWaitTime_ms.Value
-        ChipOptionSettings.ChipWorkDataSettings.IspPowerDownWaitTime_ms = IspChipControl.numIspPowerDownWaitTime_us.Value
+        ChipOptionSettings.ChipWorkDataSettings.IspPowerDownWaitTime_ms = IspChipControl.numIspPowerDownWaitTime_ms.Value
         ChipOptionSettings.ChipWorkDataSettings.IspPowerTargetSystemByProgrammerRemainsAfterAccess = IspChipControl.chkIspPowerTargetSystemByProgrammerRemainsAfterAccess.Checked
         ChipOptionSettings.ChipWorkDataSettings.IspCheckPowerBeforeAccess = IspChipControl.chkIspCheckPowerBeforeAccess.Checked
         ChipOptionSettings.ChipWorkDataSettings.IspCheckPowerVoltage_mV = IspChipControl.numIspCheckPowerVoltage_mV.Value

@@ -37,10 +37,10 @@ Partial Class BxISPControl
         Me.numIspBeforePowerDownWaitTime_ms = New System.Windows.Forms.NumericUpDown
         Me.BxLabel4 = New Bridalio.Windows.Forms.BxLabel
         Me.BxLabel5 = New Bridalio.Windows.Forms.BxLabel
-        Me.numIspPowerDownWaitTime_us = New System.Windows.Forms.NumericUpDown
+        Me.numIspPowerDownWaitTime_ms = New System.Windows.Forms.NumericUpDown
         Me.BxLabel2 = New Bridalio.Windows.Forms.BxLabel
         Me.BxLabel3 = New Bridalio.Windows.Forms.BxLabel
-        Me.numIspPowerUpWaitTime_us = New System.Windows.Forms.NumericUpDown
+        Me.numIspPowerUpWaitTime_ms = New System.Windows.Forms.NumericUpDown
         Me.BxLabel1 = New Bridalio.Windows.Forms.BxLabel
         Me.chkIspPowerTargetSystemByProgrammer = New Bridalio.Windows.Forms.BxCheckBox
         Me.lblPowerSupplyVoltage = New Bridalio.Windows.Forms.BxLabel
@@ -49,8 +49,8 @@ Partial Class BxISPControl
         CType(Me.numIspAdditionallyWaitAfterResetOn_ms, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.numIspCheckPowerVoltage_mV, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.numIspBeforePowerDownWaitTime_ms, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.numIspPowerDownWaitTime_us, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.numIspPowerUpWaitTime_us, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.numIspPowerDownWaitTime_ms, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.numIspPowerUpWaitTime_ms, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.numIspPowerVoltage_mV, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -76,10 +76,10 @@ Partial Class BxISPControl
         Me.grpBuffer.Controls.Add(Me.numIspBeforePowerDownWaitTime_ms)
         Me.grpBuffer.Controls.Add(Me.BxLabel4)
         Me.grpBuffer.Controls.Add(Me.BxLabel5)
-        Me.grpBuffer.Controls.Add(Me.numIspPowerDownWaitTime_us)
+        Me.grpBuffer.Controls.Add(Me.numIspPowerDownWaitTime_ms)
         Me.grpBuffer.Controls.Add(Me.BxLabel2)
         Me.grpBuffer.Controls.Add(Me.BxLabel3)
-        Me.grpBuffer.Controls.Add(Me.numIspPowerUpWaitTime_us)
+        Me.grpBuffer.Controls.Add(Me.numIspPowerUpWaitTime_ms)
         Me.grpBuffer.Controls.Add(Me.BxLabel1)
         Me.grpBuffer.Controls.Add(Me.chkIspPowerTargetSystemByProgrammer)
         Me.grpBuffer.Controls.Add(Me.lblPowerSupplyVoltage)
@@ -252,15 +252,15 @@ Partial Class BxISPControl
         Me.BxLabel5.Text = "Wartezeit nach dem Abschalten"
         Me.BxLabel5.TextStringID = 1864
         '
-        'numIspPowerDownWaitTime_us
+        'numIspPowerDownWaitTime_ms
         '
-        Me.numIspPowerDownWaitTime_us.Increment = New Decimal(New Integer() {10, 0, 0, 0})
-        Me.numIspPowerDownWaitTime_us.Location = New System.Drawing.Point(271, 120)
-        Me.numIspPowerDownWaitTime_us.Maximum = New Decimal(New Integer() {5000000, 0, 0, 0})
-        Me.numIspPowerDownWaitTime_us.Name = "numIspPowerDownWaitTime_us"
-        Me.numIspPowerDownWaitTime_us.Size = New System.Drawing.Size(73, 20)
-        Me.numIspPowerDownWaitTime_us.TabIndex = 44
-        Me.numIspPowerDownWaitTime_us.Value = New Decimal(New Integer() {100, 0, 0, 0})
+        Me.numIspPowerDownWaitTime_ms.Increment = New Decimal(New Integer() {10, 0, 0, 0})
+        Me.numIspPowerDownWaitTime_ms.Location = New System.Drawing.Point(271, 120)
+        Me.numIspPowerDownWaitTime_ms.Maximum = New Decimal(New Integer() {5000000, 0, 0, 0})
+        Me.numIspPowerDownWaitTime_ms.Name = "numIspPowerDownWaitTime_ms"
+        Me.numIspPowerDownWaitTime_ms.Size = New System.Drawing.Size(73, 20)
+        Me.numIspPowerDownWaitTime_ms.TabIndex = 44
+        Me.numIspPowerDownWaitTime_ms.Value = New Decimal(New Integer() {100, 0, 0, 0})
         '
         'BxLabel2
         '
@@ -289,15 +289,15 @@ Partial Class BxISPControl
         Me.BxLabel3.Text = "Wartezeit nach dem Einschalten"
         Me.BxLabel3.TextStringID = 1862
         '
-        'numIspPowerUpWaitTime_us
+        'numIspPowerUpWaitTime_ms
         '
-        Me.numIspPowerUpWaitTime_us.Increment = New Decimal(New Integer() {10, 0, 0, 0})
-        Me.numIspPowerUpWaitTime_us.Location = New System.Drawing.Point(271, 68)
-        Me.numIspPowerUpWaitTime_us.Maximum = New Decimal(New Integer() {5000000, 0, 0, 0})
-        Me.numIspPowerUpWaitTime_us.Name = "numIspPowerUpWaitTime_us"
-        Me.numIspPowerUpWaitTime_us.Size = New System.Drawing.Size(73, 20)
-        Me.numIspPowerUpWaitTime_us.TabIndex = 41
-        Me.numIspPowerUpWaitTime_us.Value = New Decimal(New Integer() {10, 0, 0, 0})
+        Me.numIspPowerUpWaitTime_ms.Increment = New Decimal(New Integer() {10, 0, 0, 0})
+        Me.numIspPowerUpWaitTime_ms.Location = New System.Drawing.Point(271, 68)
+        Me.numIspPowerUpWaitTime_ms.Maximum = New Decimal(New Integer() {5000000, 0, 0, 0})
+        Me.numIspPowerUpWaitTime_ms.Name = "numIspPowerUpWaitTime_ms"
+        Me.numIspPowerUpWaitTime_ms.Size = New System.Drawing.Size(73, 20)
+        Me.numIspPowerUpWaitTime_ms.TabIndex = 41
+        Me.numIspPowerUpWaitTime_ms.Value = New Decimal(New Integer() {10, 0, 0, 0})
         '
         'BxLabel1
         '
@@ -360,8 +360,8 @@ Partial Class BxISPControl
         CType(Me.numIspAdditionallyWaitAfterResetOn_ms, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.numIspCheckPowerVoltage_mV, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.numIspBeforePowerDownWaitTime_ms, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.numIspPowerDownWaitTime_us, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.numIspPowerUpWaitTime_us, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.numIspPowerDownWaitTime_ms, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.numIspPowerUpWaitTime_ms, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.numIspPowerVoltage_mV, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
@@ -371,12 +371,12 @@ Partial Class BxISPControl
     Friend WithEvents numIspPowerVoltage_mV As System.Windows.Forms.NumericUpDown
     Friend WithEvents BxLabel2 As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents BxLabel3 As Bridalio.Windows.Forms.BxLabel
-    Friend WithEvents numIspPowerUpWaitTime_us As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numIspPowerUpWaitTime_ms As System.Windows.Forms.NumericUpDown
     Friend WithEvents BxLabel1 As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents chkIspPowerTargetSystemByProgrammer As Bridalio.Windows.Forms.BxCheckBox
     Friend WithEvents BxLabel4 As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents BxLabel5 As Bridalio.Windows.Forms.BxLabel
-    Friend WithEvents numIspPowerDownWaitTime_us As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numIspPowerDownWaitTime_ms As System.Windows.Forms.NumericUpDown
     Friend WithEvents BxLabel6 As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents BxLabel7 As Bridalio.Windows.Forms.BxLabel
     Friend WithEvents numIspBeforePowerDownWaitTime_ms As System.Windows.Forms.NumericUpDown
