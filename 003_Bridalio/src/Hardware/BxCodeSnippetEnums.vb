@@ -1,4 +1,4 @@
-' Enums of the code-snippet compiler, written from their callers. The byte values of BxCsCommands,
+' Enums of the code-snippet compiler. The byte values of BxCsCommands,
 ' BxCsSpecialCommands and BxSnippetStatusResponse go to the programmer (byte 0 and, for CTRL, byte 1
 ' of an instruction; byte 0 of the status reply): the programmer class and the device stand-in
 ' use these same numbers.

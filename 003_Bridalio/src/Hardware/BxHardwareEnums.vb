@@ -1,4 +1,4 @@
-' Enums of the programmer, the USB layer and the chip jobs, written from their callers.
+' Enums of the programmer, the USB layer and the chip jobs.
 Namespace Hardware
 
     ''' <summary>
