@@ -36,11 +36,11 @@ Partial Public Class BxHexDataControl
         ChartOriginalValuesViewMode(BxChart3DViewMode.Standard)
     End Sub
 
-    Private Sub ChartOriginalValueTransparentButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChartOriginalValueTransparentButton2.Click, ChartOriginalValueTransparentButton.Click, ChartOriginalValueContourButton2.Click
+    Private Sub ChartOriginalValueTransparentButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChartOriginalValueTransparentButton2.Click, ChartOriginalValueTransparentButton.Click
         ChartOriginalValuesViewMode(BxChart3DViewMode.Transparent)
     End Sub
 
-    Private Sub ChartOriginalValueContourButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChartOriginalValueContourButton.Click
+    Private Sub ChartOriginalValueContourButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChartOriginalValueContourButton2.Click, ChartOriginalValueContourButton.Click
         ChartOriginalValuesViewMode(BxChart3DViewMode.Contour)
     End Sub
 

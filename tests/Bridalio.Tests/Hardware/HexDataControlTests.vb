@@ -122,6 +122,21 @@ Namespace Hardware
             End Try
         End Sub
 
+        ' The 3D chart toolbar's Contour item for the original values chooses Contour, as the menu's does.
+        <Fact>
+        Public Sub TheToolbarsOriginalValuesContourItemChoosesContour()
+            Dim control As BxHexDataControl = ShowControl(BxSoftwareProduct.ProgTuner)
+            Try
+                control.NewMenuButton.PerformClick()
+                control.Mode3DButton2.PerformClick()
+                control.ChartOriginalValueContourButton2.PerformClick()
+                Assert.True(control.ChartOriginalValueContourButton2.Checked)
+                Assert.False(control.ChartOriginalValueTransparentButton2.Checked)
+            Finally
+                CloseWindowOf(control)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub ComparingAShorterFileListsEveryByteItLacks()
             App.AppTestEnvironment.UseBuiltDatabases()
