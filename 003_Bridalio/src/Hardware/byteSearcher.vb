@@ -416,11 +416,12 @@ NextCandidate:
                 Dim startOffset As Long
                 If Not myOptions.SearchUp Then
                     startOffset = myDocument.OffsetOf(mKey, v_offset, False)
-                    If startOffsetUpper > -1 Then
+                    If startOffsetUpper > -1 AndAlso startOffset > -1 Then
                         ' Forward, the nearer of the two candidates is taken.
                         v_offset = Min(startOffset, startOffsetUpper)
                     Else
-                        v_offset = startOffset
+                        ' With at most one candidate found, Max prefers it over -1.
+                        v_offset = Max(startOffset, startOffsetUpper)
                     End If
                 Else
                     startOffset = myDocument.LastOffsetOf(mKey, v_offset, False)
@@ -437,11 +438,11 @@ NextCandidate:
                     If Not myOptions.SearchUp Then
                         v_offset = mArrayBegin
                         emergencyExit = True
-                        v_offset = myDocument.OffsetOf(mKey, v_offset, False)
+                        GoTo NextCandidate
                     Else
                         v_offset = mArrayEnd
                         emergencyExit = True
-                        v_offset = myDocument.LastOffsetOf(mKey, v_offset, False)
+                        GoTo NextCandidate
                     End If
                 End If
 

@@ -142,6 +142,20 @@ Namespace Windows
             Assert.True(hit Is Nothing OrElse Not hit.Success)
         End Sub
 
+        ' Ignoring case, a first letter that is only there in lowercase starts a match, also when the
+        ' search goes around the document's end.
+        <Fact>
+        Public Sub FindsTextIgnoringCaseWhereItsFirstLetterIsLowercase()
+            File.WriteAllBytes(mPath, System.Text.Encoding.ASCII.GetBytes("xx abc"))
+            mEditor.Load(mPath)
+            Dim searcher As New Bridalio.Hardware.ByteSearcher(mEditor.Document) With {.ArrayEnd = mEditor.Document.ByteCount - 1}
+            Dim options As New BxFindReplaceOptions() With {.SearchPattern = "ABC", .FindReplaceMethod = SearchAlgorithm.FullText, .SearchCaseSensitive = False, .BytesPerWord = 1}
+            Assert.Equal(3L, searcher.Find(options, 0).Offset)
+            Assert.Equal(3L, searcher.Find(options, 4).Offset)
+            options.SearchUp = True
+            Assert.Equal(3L, searcher.Find(options, 1).Offset)
+        End Sub
+
         <Fact>
         Public Sub FindReplaceDialogReplacesBytes()
             Dim dlg = Bridalio.Hardware.HexEditorFindReplaceForm.GetInstance(mEditor)
