@@ -341,6 +341,22 @@ Namespace Windows
             Assert.Equal(New Byte() {10, 12, 14, 16, 3, 4, &HFF, 5}, Bytes())
         End Sub
 
+        ' Counting down below the step with overflow allowed wraps within the word, not aborting the fill.
+        <Fact>
+        Public Sub FillsSelectionCountingDownPastZero()
+            mEditor.SelectionManager.Select(0, 4)
+            WhenShown(Of FillSequentialDialog)(
+                Sub(dlg)
+                    dlg.BxNumberBox1.Value = 2
+                    dlg.BxNumberBox2.Value = 4
+                    dlg.BxCheckBox1.Checked = True
+                    dlg.BxNumberBox3.Value = 3
+                    dlg.BxRibbonButton1.PerformClick()
+                End Sub)
+            mEditor.OpenFillSelectionSequentialDialog()
+            Assert.Equal(New Byte() {2, &HFE, &HFB, &HF8, 3, 4, &HFF, 5}, Bytes())
+        End Sub
+
         <Fact>
         Public Sub FillsSelectionWithRandomBytes()
             Dim before = Bytes()

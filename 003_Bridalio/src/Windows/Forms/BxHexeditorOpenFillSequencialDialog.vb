@@ -108,7 +108,7 @@ Namespace Windows.Forms
                 'clamp or sub higher val to min*o
                 If (currentValue < sequenceStep) Then
                     If (allowOverflow) Then
-                        currentValue = CType(CType(CLng(currentValue) - sequenceEnd, Long), ULong) And _maximumValueMask
+                        currentValue = BitConverter.ToUInt64(BitConverter.GetBytes(CType(CLng(currentValue) - sequenceEnd, Long)), 0) And _maximumValueMask
                     Else
                         currentValue = 0
                     End If
