@@ -499,6 +499,19 @@ Namespace Windows
             ReloadsAFileChangedOutsideWhenTheUserAgrees()
         End Sub
 
+        ' Hex digits ended by a letter that is no hex digit are told from hex text at once: the paste
+        ' asks whether to take them as text, and Cancel leaves the bytes.
+        <Fact>
+        Public Sub PastingHexDigitsEndedByAnotherLetterAsksAtOnce()
+            Clipboard.SetText(New String("A"c, 26) & "G")
+            mEditor.SelectionManager.Select(0, 0)
+            WhenShown(Of Form)(Sub(box) box.DialogResult = DialogResult.Cancel, Application.ProductName)
+            Dim watch = Stopwatch.StartNew()
+            mEditor.Paste()
+            Assert.InRange(watch.ElapsedMilliseconds, 0L, 2000L)
+            Assert.Equal(New Byte() {&HFF, &HFF, 1, 2, 3, 4, &HFF, 5}, Bytes())
+        End Sub
+
         <Fact>
         Public Sub CopiesFormattedTextAndSaves()
             mEditor.SelectionManager.Select(2, 2)

@@ -15,7 +15,7 @@ Namespace Windows.Forms
         ''' empty or blank text fails.
         ''' </summary>
         Private Function IsHexadecimalLetterSequence(ByVal aTestImput As String) As Boolean
-            Return System.Text.RegularExpressions.Regex.IsMatch(aTestImput, "^\s*([0-9ABCDEF]+\s*)+$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+            Return System.Text.RegularExpressions.Regex.IsMatch(aTestImput, "^\s*[0-9ABCDEF][0-9ABCDEF\s]*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         End Function
 
 
