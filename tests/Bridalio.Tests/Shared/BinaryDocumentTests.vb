@@ -62,5 +62,24 @@ Namespace [Shared]
             End Try
         End Sub
 
+        <Fact>
+        Public Sub InsertAtTheStartIsSavedOverTheLoadedFile()
+            ' Over 20 MiB, so the document reads the file instead of holding it in memory, and longer
+            ' than the 10 MiB copy buffer of SaveAs.
+            Dim path As String = IO.Path.GetTempFileName()
+            Try
+                Dim data(21 * 1024 * 1024 - 1) As Byte
+                Call New Random(1).NextBytes(data)
+                IO.File.WriteAllBytes(path, data)
+                Using doc As New BxBinaryDocument(path)
+                    doc.Insert({7}, 0, 1)
+                    doc.SaveAs(path)
+                End Using
+                Assert.True({CByte(7)}.Concat(data).SequenceEqual(IO.File.ReadAllBytes(path)))
+            Finally
+                IO.File.Delete(path)
+            End Try
+        End Sub
+
     End Class
 End Namespace

@@ -718,11 +718,13 @@ Public Class BxBinaryDocument
                             Dim myDeltaRemainingCacheOffset As Long = myDelta.Value.OffsetInFile
                             Dim oldAddress As Long = myDelta.Key
                             If (myDeltaRemainingCacheOffset <> oldAddress) Then
-                                originalStream.Seek(myDeltaRemainingCacheOffset, SeekOrigin.Begin)
-                                safeStream.Seek(oldAddress, SeekOrigin.Begin)
-
+                                ' The target lies above the source, so the chunks are copied from the
+                                ' end back to the start; a chunk written never covers unread source.
                                 Do While (myRemainingLength > 0)
-                                    readLength = originalStream.Read(buffer, 0, CInt(Math.Min(buffer.Length, myRemainingLength)))
+                                    readLength = Math.Min(buffer.Length, myRemainingLength)
+                                    originalStream.Seek(myDeltaRemainingCacheOffset + myRemainingLength - readLength, SeekOrigin.Begin)
+                                    safeStream.Seek(oldAddress + myRemainingLength - readLength, SeekOrigin.Begin)
+                                    readLength = originalStream.Read(buffer, 0, CInt(readLength))
                                     safeStream.Write(buffer, 0, CInt(readLength))
                                     myRemainingLength -= readLength
                                 Loop
