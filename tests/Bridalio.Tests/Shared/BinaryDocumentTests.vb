@@ -65,7 +65,7 @@ Namespace [Shared]
         <Fact>
         Public Sub InsertAtTheStartIsSavedOverTheLoadedFile()
             ' Over 20 MiB, so the document reads the file instead of holding it in memory, and longer
-            ' than the 10 MiB copy buffer of SaveAs.
+            ' than the copy buffers of both saves: 10 MiB in SaveAs, 64 KiB in the background.
             Dim path As String = IO.Path.GetTempFileName()
             Try
                 Dim data(21 * 1024 * 1024 - 1) As Byte
@@ -76,6 +76,15 @@ Namespace [Shared]
                     doc.SaveAs(path)
                 End Using
                 Assert.True({CByte(7)}.Concat(data).SequenceEqual(IO.File.ReadAllBytes(path)))
+
+                Using doc As New BxBinaryDocument(path)
+                    Dim done As New Threading.ManualResetEvent(False)
+                    AddHandler doc.SaveBinaryCompleted, Sub(sender, e) done.Set()
+                    doc.Insert(8, 100000)   ' moves the file by more than 64 KiB
+                    doc.SaveAsBinaryAsync(path)
+                    Assert.True(done.WaitOne(60000))
+                End Using
+                Assert.True(Enumerable.Repeat(CByte(8), 100000).Concat({CByte(7)}).Concat(data).SequenceEqual(IO.File.ReadAllBytes(path)))
             Finally
                 IO.File.Delete(path)
             End Try

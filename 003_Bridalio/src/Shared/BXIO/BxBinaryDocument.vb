@@ -1234,12 +1234,13 @@ Public Class BxBinaryDocument
                             ' different target file every original segment has to be copied.
                             If ((myDeltaRemainingCacheOffset <> oldAddress) OrElse
                                 newFile) Then
-                                originalStream.Seek(myDeltaRemainingCacheOffset, SeekOrigin.Begin)
-                                saveStream.Seek(oldAddress, SeekOrigin.Begin)
-
+                                ' Chunks go from the end of the segment back to its start, so over
+                                ' the loaded file no chunk written covers source not yet read.
                                 Do While (myRemainingLength > 0)
-                                    readLength = originalStream.Read(buffer, 0, CInt(Math.Min(buffer.Length,
-                                                                                                 myRemainingLength)))
+                                    readLength = Math.Min(buffer.Length, myRemainingLength)
+                                    originalStream.Seek(myDeltaRemainingCacheOffset + myRemainingLength - readLength, SeekOrigin.Begin)
+                                    saveStream.Seek(oldAddress + myRemainingLength - readLength, SeekOrigin.Begin)
+                                    readLength = originalStream.Read(buffer, 0, CInt(readLength))
                                     saveStream.Write(buffer, 0, CInt(readLength))
                                     myRemainingLength -= readLength
                                     currentCount += readLength
