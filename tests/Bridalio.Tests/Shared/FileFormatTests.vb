@@ -112,6 +112,10 @@ Namespace [Shared]
                 Using doc As BxBinaryDocument = BxFileIO.LoadFile(path, HexFileFormat.Unknown)
                     Assert.Equal(New Byte() {0, 1, 2, &HFF}, doc.ReadAll())
                 End Using
+                ' With MONO_IOMAP=all a name in other case opens, but File.Exists does not see it.
+                Dim buffer() As Byte = {}
+                BxFileIO.LoadFile(IO.Path.Combine(IO.Path.GetDirectoryName(path), IO.Path.GetFileName(path).ToUpperInvariant()), HexFileFormat.Auto, buffer)
+                Assert.Equal(New Byte() {0, 1, 2, &HFF}, buffer)
             Finally
                 IO.File.Delete(path)
             End Try

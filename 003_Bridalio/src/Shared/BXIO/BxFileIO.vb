@@ -62,6 +62,8 @@ Namespace [Shared].BXIO
           Select Case format
             Case HexFileFormat.Auto, HexFileFormat.Unknown
               Dim type = BxFileFormatDetection.GetHexFileFormat(filename)
+              ' An unrecognised file falls back to Binary, as in the document LoadFile below.
+              If type = HexFileFormat.Unknown Then type = HexFileFormat.Binary
               LoadFile(filename, type, databuffer, useroffset, preserve, InitValue, DatabufferByteCount, BufferOverSize)
             Case HexFileFormat.Binary
               BxInOutBinary.LoadBinaryFile(filename, databuffer, useroffset, preserve, DatabufferByteCount, BufferOverSize)
