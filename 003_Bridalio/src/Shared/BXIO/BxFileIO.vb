@@ -270,7 +270,12 @@ Namespace [Shared].BXIO
     Public Shared Function ImageFromFile(aFileName As String) As Image
       If aFileName Is Nothing Then Throw New ArgumentNullException("aFileName")
       Using fs As New IO.FileStream(aFileName, FileMode.Open, FileAccess.Read)
-        Return Image.FromStream(fs)
+        ' GDI+ reads the image's stream for as long as the image lives, so it gets a copy in
+        ' memory that stays open; the file itself is closed.
+        Dim ms As New MemoryStream()
+        fs.CopyTo(ms)
+        ms.Position = 0
+        Return Image.FromStream(ms)
       End Using
     End Function
 
