@@ -35,6 +35,9 @@ Namespace [Shared]
             crc.ContinueCalculation(CheckString, 0, 4)
             crc.ContinueCalculation(CheckString, 4, 5)
             Assert.Equal("CB-F4-39-26", BitConverter.ToString(crc.GetChecksum()))
+            ' EPT1 of a range hashes that range alone, as the engine tuner's checksum search asks.
+            Assert.Equal(ChecksumProvider.CalculateChecksum(Algorithm.EPT1CRC16, data.Skip(5).Take(100).ToArray()),
+                         ChecksumProvider.CalculateChecksum(Algorithm.EPT1CRC16, data, 5, 100))
         End Sub
 
     End Class

@@ -47,12 +47,12 @@ Public Class EPT1CRC16HashProvider
 
 			For i As Integer = 0 To _Ept1ArrayBlockLength - 1
 				If ArrayBlockRest Then
-					If (StartCounter + i) > (array.Length - 1) Then
+					If (StartCounter + i) > (cbSize - 1) Then
 						Exit For
 					End If
 				End If
 
-				Dim data As UInt16 = (_CRC16 << 8) Or (array(StartCounter + i))
+				Dim data As UInt16 = (_CRC16 << 8) Or (array(ibStart + StartCounter + i))
 				_CRC16 = (_CRC16 >> 8)
 				_CRC16 = data Xor _Table(_CRC16)
 			Next i
