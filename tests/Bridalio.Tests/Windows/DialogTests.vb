@@ -103,6 +103,23 @@ Namespace Windows
         End Sub
 
         <Fact>
+        Public Sub FolderChooserOpensItsDialogForABlankTypedPath()
+            Dim opened As Boolean = False
+            HexEditorTests.WhenShown(Of Form)(
+                Sub(dlg)
+                    opened = True
+                    dlg.Close()
+                End Sub, "Browse For Folder")
+            Using f As New Form(), chooser As New BxFileChooser() With {.Style = BxFileChooserStyle.ChooseFolder}
+                f.Controls.Add(chooser)
+                f.Show()
+                chooser.SelectedPath = "   "
+                Find(Of BxGdiButton)(chooser, "ExtraBtn").PerformClick()
+            End Using
+            Assert.True(opened)
+        End Sub
+
+        <Fact>
         Public Sub FileAssociationIsWrittenToAndRemovedFromTheRegistry()
             Dim association As New BxFileAssociation(".bxtest", False, "BridalioTest", "/opt/prog/Prog-Express.exe", "/opt/prog/icon.ico", "")
             Using f As New Form(), control As New BxFileAssociationControl()

@@ -139,8 +139,12 @@ Namespace Windows.Forms
           ElseIf Not String.IsNullOrEmpty(SelectedPath) Then
             Dim tmpPath = System.Environment.ExpandEnvironmentVariables(SelectedPath)
             ' A relative path resolves against the current working directory. It is preselected
-            ' only if that folder exists.
-            tmpPath = IO.Path.GetFullPath(tmpPath)
+            ' only if that folder exists; a path that is not of a legal form preselects nothing.
+            Try
+              tmpPath = IO.Path.GetFullPath(tmpPath)
+            Catch ex As ArgumentException
+            Catch ex As NotSupportedException
+            End Try
             If IO.Directory.Exists(tmpPath) Then
               fbd.SelectedPath = tmpPath
             End If
