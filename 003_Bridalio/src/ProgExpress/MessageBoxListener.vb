@@ -5,8 +5,9 @@ Imports Bridalio
 Namespace Global.ProgExpress
 Public Class MessageBoxListener : Inherits System.Diagnostics.TraceListener
   Private Sub PoorManMessage(ByVal msg As String, ByVal ParamArray args As Object())
-    ' Trace text is run through String.Format, so literal braces in it must be doubled.
-    MsgBox(String.Format(msg & ControlChars.CrLf & "OK to continue", args),
+    ' Trace text is run through String.Format only when args are given, so braces in a plain
+    ' message are shown as written.
+    MsgBox(If(args.Length = 0, msg, String.Format(msg, args)) & ControlChars.CrLf & "OK to continue",
            MsgBoxStyle.Information,
            My.Application.Info.ProductName)
   End Sub

@@ -172,6 +172,14 @@ Namespace ProgExpressTests
         End Sub
 
         <Fact>
+        Public Sub TraceMessageWithBracesIsShown()
+            Using listener As New MessageBoxListener()
+                fx.Run(Sub(f) listener.WriteLine("{""chip"": ""AT28C256""}"))
+            End Using
+            Assert.Contains("{""chip"": ""AT28C256""}", fx.Dialogs.Last())
+        End Sub
+
+        <Fact>
         Public Sub OperatorLockNeedsTheRightPasswordToOpen()
             SettingsProject.LockByPasswordActiv = True
             SettingsProject.LockModeSelection = True
