@@ -56,6 +56,26 @@ Namespace App
         End Sub
 
         <Fact>
+        Public Sub QualityCheckReportsALevelWhenTheResultCountReachesIt()
+            AppTestEnvironment.UseBuiltDatabases()
+            Dim db As SqLiteDb = SqLiteDb.GetInstance(DataBaseEnum.ChipDb)
+            Dim original As String = db.DatabaseFilePath
+            Dim copy As String = Path.Combine(Path.GetTempPath(), "chipdb-" & Guid.NewGuid().ToString("N") & ".db3")
+            File.Copy(original, copy)
+            db.SetDatabaseFilePath(copy)
+            Try
+                db.ExecuteSqlStatement("CREATE TABLE DbQualityCheck (Name TEXT, SqlQuery TEXT, StopDisplayAtResultNumber INTEGER, IsWarningIfResultNumberReaches INTEGER, IsErrorIfResultNumberReaches INTEGER)")
+                db.ExecuteSqlStatement("INSERT INTO DbQualityCheck VALUES ('One chip', 'SELECT 1', 50, 0, 1)")
+                db.ExecuteSqlStatement("INSERT INTO DbQualityCheck VALUES ('Two chips', 'SELECT 1 UNION ALL SELECT 2', 50, 2, 0)")
+                Dim report As String = Global.Bridalio.Windows.Forms.DatabaseControls.DbQualityCheck.RunCheck()
+                Assert.Contains("One chip: Error!", report)
+                Assert.Contains("Two chips: Warning!", report)
+            Finally
+                db.SetDatabaseFilePath(original)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub AMissingDatabaseIsReportedAsNotFound()
             Assert.Equal(SqLiteDb.DbFileState.NotFound, SqLiteDb.GetDbFileState(DataBaseEnum.ProductionDb))
             Assert.Equal("", SqLiteDb.GetDatabaseFilename(DataBaseEnum.ProductionDb, False))

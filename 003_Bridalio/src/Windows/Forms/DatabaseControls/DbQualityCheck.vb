@@ -80,11 +80,11 @@ Public Class DbQualityCheck
                     Exit For
                 End If
             Next
-            ' A level applies only when the total row count exceeds its limit; a limit of 0 or
+            ' A level applies when the total row count reaches its limit; a limit of 0 or
             ' less disables it, and Error takes precedence over Warning.
-            If CInt(rw("IsErrorIfResultNumberReaches")) > 0 AndAlso result.Rows.Count > CInt(rw("IsErrorIfResultNumberReaches")) Then
+            If CInt(rw("IsErrorIfResultNumberReaches")) > 0 AndAlso result.Rows.Count >= CInt(rw("IsErrorIfResultNumberReaches")) Then
                 sb.AppendLine(rw("Name").ToString & ": Error!")
-            ElseIf CInt(rw("IsWarningIfResultNumberReaches")) > 0 AndAlso result.Rows.Count > CInt(rw("IsWarningIfResultNumberReaches")) Then
+            ElseIf CInt(rw("IsWarningIfResultNumberReaches")) > 0 AndAlso result.Rows.Count >= CInt(rw("IsWarningIfResultNumberReaches")) Then
                 sb.AppendLine(rw("Name").ToString & ": Warning!")
             Else
                 sb.AppendLine(rw("Name").ToString & ": OK!")
