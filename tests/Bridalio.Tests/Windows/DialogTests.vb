@@ -103,6 +103,14 @@ Namespace Windows
         End Sub
 
         <Fact>
+        Public Sub BgaPackageGetsItsGridOfFourByFourPins()
+            Using configurator As New BxPinConfigurator()
+                configurator.PackageType = BxPackageType.Bga
+                Assert.Equal(16, configurator.PinCount)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub FolderChooserOpensItsDialogForABlankTypedPath()
             Dim opened As Boolean = False
             HexEditorTests.WhenShown(Of Form)(

@@ -226,6 +226,8 @@ Public Class BxBGAChip
 
     Public Sub New(ByVal host As IBxUIHost, ByVal origin As Point, ByVal xPins As Integer, ByVal ypins As Integer)
         MyBase.New(host, origin, 20)
+        Me.HorizontalPinCount = xPins
+        Me.VerticalPinCount = ypins
         Me.Setup()
     End Sub
 
