@@ -138,11 +138,14 @@ public partial class MainWindow : Gtk.Window
     private string GetFirmwareFolder(FirmwareUpdateGUI.BxDeviceModel model, Version hardwareVersion)
     {
         // Example: model BX32P with hardware 2.6 gives <startup>/firmware/BX32P/V2. The minor
-        // hardware number is ignored. A missing folder throws NotSupportedException out of the
-        // refresh.
+        // hardware number is ignored. A missing folder is shown to the user as a warning and gives
+        // null, so the device has no firmware to choose.
         var firmwareDirectory = StartupDiretory + "/firmware/" + Enum.GetName(typeof(FirmwareUpdateGUI.BxDeviceModel), model) + "/V" + hardwareVersion.Major;
         if (!Directory.Exists(firmwareDirectory))
-            throw new NotSupportedException("Firmware Directory doesn't exists: " + firmwareDirectory);
+        {
+            util.ShowWarning("Firmware Directory doesn't exists: " + firmwareDirectory);
+            return null;
+        }
 
         return firmwareDirectory;
     }
@@ -191,7 +194,7 @@ public partial class MainWindow : Gtk.Window
             var d = devices[deviceIndex];
             var firmwareDirectory = GetFirmwareFolder(d.Model, d.HardwareVersion);
 
-            var files = Directory.GetFiles(firmwareDirectory, "*.bin");
+            var files = firmwareDirectory == null ? new string[0] : Directory.GetFiles(firmwareDirectory, "*.bin");
             // Example: "Bx32Pv106ek.bin" gives major 1 and minor 06, so version 1.6. Only one
             // major digit is read. The pattern is unanchored, so it can also match inside a longer
             // name.

@@ -28,10 +28,10 @@ public class DeviceJobsTests
     }
 
     /// <summary>
-    /// Opens the window on the helper beside the tests, and answers every message box at once,
-    /// noting its text in shown.
+    /// Opens the window on the helper beside the tests (firmware/ under firmwareRoot if given), and
+    /// answers every message box at once, noting its text in shown.
     /// </summary>
-    static MainWindow OpenWindow(List<string> shown, out uint answering)
+    static MainWindow OpenWindow(List<string> shown, out uint answering, string firmwareRoot = null)
     {
         Gtk.Application.Init();
         answering = GLib.Timeout.Add(50, () =>
@@ -49,7 +49,7 @@ public class DeviceJobsTests
         });
         var window = new MainWindow();
         var dir = Path.GetDirectoryName(new Uri(typeof(DeviceJobsTests).Assembly.CodeBase).LocalPath);
-        FieldInfo("StartupDiretory").SetValue(window, dir);
+        FieldInfo("StartupDiretory").SetValue(window, firmwareRoot ?? dir);
         FieldInfo("firmwareToolPath").SetValue(window, Path.Combine(dir, "bxusb.exe"));
         Field<Button>(window, "BtnRefresh").Click();
         return window;
@@ -97,6 +97,32 @@ public class DeviceJobsTests
         }
         finally
         {
+            GLib.Source.Remove(answering);
+            window.Destroy();
+        }
+    }
+
+    [Fact]
+    public void RefreshWarnsOfAMissingFirmwareFolderAndKeepsFlashDisabled()
+    {
+        // The programmer's model and hardware version have no folder under firmware/.
+        var thrown = new List<object>();
+        GLib.UnhandledExceptionHandler keep = args => { thrown.Add(args.ExceptionObject); args.ExitApplication = false; };
+        GLib.ExceptionManager.UnhandledException += keep;
+        var shown = new List<string>();
+        uint answering;
+        var window = OpenWindow(shown, out answering, Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName);
+        try
+        {
+            Assert.Empty(thrown);
+            Assert.Single(Field<List<FirmwareUpdateGUI.BxDevice>>(window, "devices"));
+            Assert.Empty(Field<List<FirmwareUpdateGUI.BxFirmware>>(window, "firmwaresForActiveDevice"));
+            Assert.StartsWith("Firmware Directory doesn't exists", shown[0]);
+            Assert.False(Field<Button>(window, "BtnFlash").Sensitive);
+        }
+        finally
+        {
+            GLib.ExceptionManager.UnhandledException -= keep;
             GLib.Source.Remove(answering);
             window.Destroy();
         }
