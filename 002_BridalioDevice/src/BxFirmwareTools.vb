@@ -309,9 +309,9 @@ Public Class BxFirmwareTools
         Return Nothing
     End Function
 
-    Private Sub FlashBx3240(ByVal handle As MonoUsbDeviceHandle, ByVal firmwarePath As String, Optional ByVal newSerial As String = "")
+    Private Function FlashBx3240(ByVal handle As MonoUsbDeviceHandle, ByVal firmwarePath As String, Optional ByVal newSerial As String = "") As Boolean
         Dim rawFirmware() As Byte = LoadBx3240Firmware(handle, firmwarePath, newSerial)
-        If (rawFirmware Is Nothing) Then Return
+        If (rawFirmware Is Nothing) Then Return False
 
         PrintProgressMessage(StrRunBootloader, 0)
         Dim bytesWritten As Integer
@@ -334,7 +334,7 @@ Public Class BxFirmwareTools
             End Select
         Else
             BxUtil.LogUsbError("Checking Software Security failed")
-            Return
+            Return False
         End If
 
         PrintProgressMessage("Hardware Security Check", 0)
@@ -346,7 +346,7 @@ Public Class BxFirmwareTools
             End If
         Else
             BxUtil.LogUsbError("FAILED Hardware Security Check")
-            Return
+            Return False
         End If
 
         ' Flash the Atmel MCU
@@ -404,6 +404,7 @@ Public Class BxFirmwareTools
         ' Restore the SSB pseudo factory programmed state
         If Not BxDfu.WriteConfigurationByte(handle, DfuConfigByte.SSB, &HFC) Then
             BxUtil.LogUsbError("Failed to set SSB")
+            success = False
         End If
 
         PrintProgressMessage("Software Security Check", 0)
@@ -416,7 +417,7 @@ Public Class BxFirmwareTools
             End Select
         Else
             BxUtil.LogUsbError("Checking Software Security failed")
-            Return
+            Return False
         End If
 
 
@@ -429,7 +430,7 @@ Public Class BxFirmwareTools
             End If
         Else
             BxUtil.LogUsbError("FAILED Hardware Security Check")
-            Return
+            Return False
         End If
 
         PrintProgressMessage("Programmer Restart", 0)
@@ -441,8 +442,11 @@ Public Class BxFirmwareTools
             PrintOKMessage("Programmer Restart")
         Else
             BxUtil.LogUsbError("Programmer Restart")
+            success = False
         End If
-    End Sub
+
+        Return success
+    End Function
 
     Private Function FlashBx3240Device(ByVal targetUsbProfile As MonoUsbProfile, ByVal firmwarePath As String, Optional ByVal newSerial As String = "") As Boolean
         Dim result As Boolean
@@ -479,7 +483,7 @@ Public Class BxFirmwareTools
             If (errUsb = 0) Then
                 PrintOKMessage("Claim Interface")
 
-                FlashBx3240(handle, firmwarePath, newSerial)
+                result = FlashBx3240(handle, firmwarePath, newSerial)
 
                 If (MonoUsbApi.ReleaseInterface(handle, 0) = 0) Then
                     PrintOKMessage("Released Interface(0)")
@@ -494,6 +498,7 @@ Public Class BxFirmwareTools
             PrintOKMessage("Closed Device Handle")
         End Using
 
+        If (Not result) Then GoTo Lbl_FlashBx3240DeviceExit
         PrintOKMessage("Firmware update successfull")
         Console.ForegroundColor = ConsoleColor.Red
         Console.WriteLine("Please unplug and reconnect the usb device to finish the update!")
@@ -505,7 +510,7 @@ Lbl_FlashBx3240DeviceExit:
         Return result
     End Function
 
-    Private Sub UpdateCypressCY7C68013A(ByVal busnumber As Integer, ByVal devicenumber As Integer, firmwareBox As Bx48FirmwareContainer, ByVal newSerial As String)
+    Private Function UpdateCypressCY7C68013A(ByVal busnumber As Integer, ByVal devicenumber As Integer, firmwareBox As Bx48FirmwareContainer, ByVal newSerial As String) As Boolean
         Dim cmdfxload As String
         Dim devicepath As String
         Dim fxloadpath As String
@@ -535,19 +540,19 @@ Lbl_FlashBx3240DeviceExit:
         fxloadpath = Path.Combine(rootdirectory, Path.Combine("sbin", "bxfxload"))
         If (Not File.Exists(fxloadpath)) Then
             BxUtil.LogUsbError("bundled fxload not found error: " & fxloadpath)
-            Exit Sub
+            Return False
         End If
 
         fxloadSecondStageFirmwarePath = Path.Combine(assemblyPathParentDirectory, Path.Combine("firmware", Path.Combine(".CYFX", "Vend_Ax.hex")))
         If (Not File.Exists(fxloadSecondStageFirmwarePath)) Then
             BxUtil.LogUsbError("second stage loader not found error")
-            Exit Sub
+            Return False
         End If
 
         devicepath = $"/dev/bus/usb/{busnumber:D3}/{devicenumber:D3}"
         If (Not File.Exists(devicepath)) Then
             BxUtil.LogUsbError("device file doesn't exist error")
-            Exit Sub
+            Return False
         End If
 
         tmpFirmwarePath = Path.GetTempFileName()
@@ -570,7 +575,8 @@ Lbl_FlashBx3240DeviceExit:
         End If
 
         File.Delete(tmpFirmwarePath)
-    End Sub
+        Return (fxloadProcess.ExitCode = 0)
+    End Function
 
     Private Function BX48MainMCandFPGAPowerDown(handle As MonoUsbDeviceHandle) As Boolean
         BX48MainMCandFPGAPowerDown = False
@@ -701,8 +707,8 @@ Lbl_FlashBx3240DeviceExit:
             Dim bytesRead As Integer
             If (MonoUsbApi.BulkTransfer(handle, BX48HardwareDataOut, cmdbuf, cmdbuf.Length, bytesRead, 1000) = 0) Then
                 readOk = (MonoUsbApi.BulkTransfer(handle, Bx48HardwareDataIn, readbuf, readbuf.Length, bytesRead, 1000) = 0)
-                If readOk AndAlso bytesRead <> 2 Then Exit Do
-                If (readbuf(0) <> &HE2) Or (readbuf(1) <> &H5A) Then Exit Do 'Es geht nur bei erfolg weiter!
+                If readOk AndAlso bytesRead <> 2 Then done = True : Exit Do
+                If (readbuf(0) <> &HE2) Or (readbuf(1) <> &H5A) Then done = True : Exit Do 'Es geht nur bei erfolg weiter!
             End If
             percent = CInt(offset / byteCount * 100)
 
@@ -958,7 +964,7 @@ Lbl_FlashBx3240DeviceExit:
 
         If (programSuccess) Then
             ' Disconnect MCU afterwards Bootvorgangs ausführen.
-            UpdateCypressCY7C68013A(profile.BusNumber, profile.DeviceAddress, firmwareBox, newserial)
+            programSuccess = UpdateCypressCY7C68013A(profile.BusNumber, profile.DeviceAddress, firmwareBox, newserial)
         End If
 
         sw.Stop()

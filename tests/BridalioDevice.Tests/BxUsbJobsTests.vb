@@ -75,6 +75,20 @@ Public Class BxUsbJobsTests
     End Sub
 
     <Fact>
+    Public Sub FlashOfAProgrammerLeftInItsBootloaderReportsNoSuccess()
+        ' A flash that stopped half way leaves the programmer in its bootloader, which cannot hand out its key.
+        Device.InBootloader = True
+        Try
+            Dim out As String = "", err As String = ""
+            Assert.NotEqual(0, Run(out, err, "flash", DeviceId, FirmwarePath))
+            Assert.Contains("FAILED Loading Firmware", err)
+            Assert.DoesNotContain("Firmware update successfull", out)
+        Finally
+            Device.InBootloader = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Bx48FlashWithoutItsFirmwareFileFailsWithANonZeroExitCode()
         ' A BX48 (product 19) beside the BX40 on the simulated bus
         Dim bx48 As New SimulatedProgrammer(1, 10, 19, "48150617", "01.00", "01.01", Device.CryptKey)
