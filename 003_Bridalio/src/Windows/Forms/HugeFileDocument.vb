@@ -406,10 +406,13 @@ Namespace Windows.Forms
         ''' <returns></returns>
         ''' <remarks></remarks>
         Public Function CreateEmptyWord() As Byte()
-            ReDim CreateEmptyWord(Me.Hexeditor.BytesPerWord - 1)
-            For i As Integer = 0 To CreateEmptyWord.Length - 1
-                CreateEmptyWord(i) = Me.mInitValue
+            ' A local array: inside the function, CreateEmptyWord(i) would call the function again
+            ' instead of indexing its result.
+            Dim emptyWord(Me.Hexeditor.BytesPerWord - 1) As Byte
+            For i As Integer = 0 To emptyWord.Length - 1
+                emptyWord(i) = Me.mInitValue
             Next
+            Return emptyWord
         End Function
 
         Default Public Property Item(ByVal offset As Long) As Byte
