@@ -58,5 +58,39 @@ Namespace Windows
             mEditor.RightEditor.ProcessKeyPress(New KeyPressEventArgs("A"c))
             Assert.Equal(New Byte() {&H41}, Bytes())
         End Sub
+
+        <Fact>
+        Public Sub UndoOfAReplacementPutsBackTheReplacedBytes()
+            File.WriteAllBytes(mPath, New Byte() {&HFF, &HFF, 1, 2, 3, 4, &HFF, 5})
+            mEditor.Load(mPath)
+            Dim dlg = Bridalio.Hardware.HexEditorFindReplaceForm.GetInstance(mEditor)
+            dlg.Show()
+            Try
+                dlg.txtSearch.Text = "02 03"
+                dlg.txtReplaceWith.Text = "AA BB"
+                HexEditorTests.WhenShown(Of BxForm)(Sub(box) box.AcceptButton.PerformClick(), Application.ProductName)
+                dlg.btnReplaceAll.PerformClick()
+            Finally
+                dlg.Close()
+            End Try
+            Assert.Equal(New Byte() {&HFF, &HFF, 1, &HAA, &HBB, 4, &HFF, 5}, Bytes())
+            mEditor.Undo()
+            Assert.Equal(New Byte() {&HFF, &HFF, 1, 2, 3, 4, &HFF, 5}, Bytes())
+        End Sub
+
+        ' Over 10 MiB the deleted bytes are not kept: the user is told so, and no undo is offered.
+        <Fact>
+        Public Sub DeletingALargeSelectionAsksAndOffersNoUndo()
+            ' As a save does, so the file observer does not ask to reload the rewritten file while it loads.
+            BxFileChangeObserver.StartFileOperation()
+            File.WriteAllBytes(mPath, New Byte(10485761) {})
+            mEditor.Load(mPath)
+            mEditor.SelectionManager.Select(0, 10485762)
+            Dim asked = AnswerNextBox(DialogResult.Yes)
+            mEditor.SendCmdKey(Keys.Delete)
+            Assert.Equal(Application.ProductName, asked())
+            Assert.Equal(0L, mEditor.Document.ByteCount)
+            Assert.False(mEditor.CanUndo)
+        End Sub
     End Class
 End Namespace

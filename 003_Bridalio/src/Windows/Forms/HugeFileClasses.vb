@@ -227,7 +227,8 @@ Public Class BxHexeditorModificationClass
 
         Me.m_OldLineColumn = oldlineColumn
         Me.m_NewLineColumn = newLineColumn
-        Me.m_CanUndo = True
+        ' The deleted bytes are not kept, so only a modification that deletes nothing can be undone.
+        Me.m_CanUndo = (deletionLength = 0)
     End Sub
 
     Friend Sub New(ByVal document As HugeFileDocument, ByVal deletionLength As Long, ByVal insertData() As Byte, ByVal startOffset As Long, ByVal name As String, modificationType As BxHexeditorDocumentModificationType, ByVal oldlineColumn As [Shared].BxTypes.BxPosition, ByVal newLineColumn As [Shared].BxTypes.BxPosition)
@@ -248,7 +249,7 @@ Public Class BxHexeditorModificationClass
 
         Me.m_OldLineColumn = oldlineColumn
         Me.m_NewLineColumn = newLineColumn
-        Me.m_CanUndo = True
+        Me.m_CanUndo = (deletionLength = 0)
     End Sub
 
     ''' <summary>

@@ -688,8 +688,11 @@ Namespace Windows.Forms
             Dim TempBuffer(length - 1) As Byte
             ' Copied so the recorded modification keeps its own bytes independent of buf.
             Buffer.BlockCopy(buf, bufOffset, TempBuffer, 0, TempBuffer.Length)
+            ' The bytes to be deleted are kept too, so that undo puts them back.
+            Dim DeletedBuffer(CInt(deleteCount) - 1) As Byte
+            Me.Read(seekStart, DeletedBuffer, 0, DeletedBuffer.Length)
             Dim modi As BxHexeditorModificationClass
-            modi = New BxHexeditorModificationClass(Me, deleteCount, TempBuffer, seekStart, "Custom Edit", BxHexeditorDocumentModificationType.Custom, cursorOldPosition, cursorNewPosition)
+            modi = New BxHexeditorModificationClass(Me, DeletedBuffer, TempBuffer, seekStart, "Custom Edit", BxHexeditorDocumentModificationType.Custom, cursorOldPosition, cursorNewPosition)
             Me.AddAndExecute(modi)
         End Sub
         ''' <summary>
