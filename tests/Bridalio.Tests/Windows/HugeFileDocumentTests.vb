@@ -92,5 +92,13 @@ Namespace Windows
             Assert.Equal(0L, mEditor.Document.ByteCount)
             Assert.False(mEditor.CanUndo)
         End Sub
+
+        <Fact>
+        Public Sub LoadingAMissingBinaryFileSaysSo()
+            File.Delete(mPath)
+            Dim shown = AnswerNextBox(DialogResult.OK)
+            mEditor.Open(mPath, HexFileFormat.Binary)
+            Assert.NotNull(shown())
+        End Sub
     End Class
 End Namespace

@@ -816,7 +816,7 @@ Namespace Windows.Forms
                         LoadBinaryFile(aFilePath, useroffset, preserve)
                         myOriginalDocument = New BxBinaryDocument(Me.FileName)
                     Catch ex As Exception
-
+                        MsgBox(Messages.ErrorWhileOpeningFile & Environment.NewLine & Environment.NewLine & " - " & ex.Message)
                     End Try
                 ElseIf format = HexFileFormat.Intel Then
                     Dim dataDocument As BxBinaryDocument = Nothing
