@@ -128,6 +128,7 @@ Namespace Windows
 
         <Fact>
         Public Sub FindsAndReplacesText()
+            BxFileChangeObserver.StartFileOperation()
             File.WriteAllBytes(mPath, System.Text.Encoding.ASCII.GetBytes("one two one"))
             mEditor.Load(mPath)
             mEditor.SelectionManager.Select(0, 0)
@@ -146,6 +147,7 @@ Namespace Windows
         ' search goes around the document's end.
         <Fact>
         Public Sub FindsTextIgnoringCaseWhereItsFirstLetterIsLowercase()
+            BxFileChangeObserver.StartFileOperation()
             File.WriteAllBytes(mPath, System.Text.Encoding.ASCII.GetBytes("xx abc"))
             mEditor.Load(mPath)
             Dim searcher As New Bridalio.Hardware.ByteSearcher(mEditor.Document) With {.ArrayEnd = mEditor.Document.ByteCount - 1}
@@ -217,6 +219,7 @@ Namespace Windows
         ' The text view shows one char per word, or one per byte in the hex view's byte order.
         <Fact>
         Public Sub TextViewDecodesLittleEndianWords()
+            BxFileChangeObserver.StartFileOperation()
             File.WriteAllBytes(mPath, System.Text.Encoding.Unicode.GetBytes("AB"))
             mEditor.Load(mPath)
             mEditor.SetBytesPerWordButSmart(2)
@@ -251,6 +254,7 @@ Namespace Windows
 
         <Fact>
         Public Sub EnlargingTheWindowKeepsTheLastPageFull()
+            BxFileChangeObserver.StartFileOperation()
             File.WriteAllBytes(mPath, New Byte(4095) {})
             mEditor.Load(mPath)
             mEditor.TopLine = mEditor.Document.LineCount
@@ -274,6 +278,7 @@ Namespace Windows
         ' Shift+PageUp undoes Shift+PageDown as Shift+Up undoes Shift+Down: the caret's word stays selected.
         <Fact>
         Public Sub ShiftPageUpFlipsAPageLongSelection()
+            BxFileChangeObserver.StartFileOperation()
             File.WriteAllBytes(mPath, New Byte(4095) {})
             mEditor.Load(mPath)
             mEditor.SelectionManager.Select(0, 0)
