@@ -226,7 +226,7 @@ Public Class BxProgrammerUtilities
         If ByteCount = -1 Then ByteCount = ByteArray.GetUpperBound(0) + 1
         If ByteOrder = Bridalio.Shared.BxTypes.BxByteOrder.BigEndian Then
             ' Most Significant Byte first
-            For i = (ByteCount - 1) To 0 Step -1
+            For i = 0 To (ByteCount - 1)
                 ' Bits shifted past the top are dropped. With more than four bytes only the last
                 ' four processed remain, and four bytes can give a negative result. Adding a byte
                 ' cannot overflow, because the shift leaves the low eight bits zero.
@@ -236,7 +236,7 @@ Public Class BxProgrammerUtilities
             Next i
         Else
             ' Least Significant Byte first
-            For i = 0 To (ByteCount - 1)
+            For i = (ByteCount - 1) To 0 Step -1
                 If Not FirstPass Then Ret <<= 8
                 Ret += ByteArray(i)
                 FirstPass = False

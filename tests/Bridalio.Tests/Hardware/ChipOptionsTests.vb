@@ -39,5 +39,13 @@ Namespace Hardware
             Assert.Equal({1, 0, 0, 1, 0, 0, 0, 0}, options.ChipMemories(0).UserSettings.SectorProtection)
         End Sub
 
+        ''' <summary>A two-byte option is written low byte first, and read back so.</summary>
+        <Fact>
+        Public Sub TwoByteOptionsReadTheirByteOrder()
+            App.AppTestEnvironment.UseBuiltDatabases()
+            Assert.Equal(&H1234, BxProgrammerUtilities.GetIntegerFromByteArray({&H34, &H12, 0, 0}, 2, Global.Bridalio.Shared.BxTypes.BxByteOrder.LittleEndian))
+            Assert.Equal(&H1234, BxProgrammerUtilities.GetIntegerFromByteArray({&H12, &H34}, 2, Global.Bridalio.Shared.BxTypes.BxByteOrder.BigEndian))
+        End Sub
+
     End Class
 End Namespace
