@@ -860,6 +860,9 @@ Public Class BxProgrammerUtilities
                             ' GetMemoryOptionsFromData can then skip the file next time, as long
                             ' as its name and write time are unchanged.
                             LastDataSourceFileInfo = New System.IO.FileInfo(Source.ToString) ' We want it later one
+                            ' Takes the write time now. FileInfo reads it only when first asked, which would
+                            ' be at the next comparison, where it would always match.
+                            LastDataSourceFileInfo.Refresh()
 
                         End If
 

@@ -39,6 +39,31 @@ Namespace Hardware
             Assert.Equal({1, 0, 0, 1, 0, 0, 0, 0}, options.ChipMemories(0).UserSettings.SectorProtection)
         End Sub
 
+        ''' <summary>Options read from a file are read again once the file has changed.</summary>
+        <Fact>
+        Public Sub OptionsAreReadAgainFromAChangedFile()
+            App.AppTestEnvironment.UseBuiltDatabases()
+            Dim settings As New BxChipOptionSettings(Flash29F010)
+            Dim parameter As New BxChipMethodParameterUserSpecific(512, "Option", "Option @16", 0, 0)
+            settings.ChipMemories(0).ChipMemoryMethods(0).UserOptionMethodParameters.Add(parameter)
+            Dim file As String = IO.Path.GetTempFileName()
+            Dim data(31) As Byte
+            data(16) = &H11
+            IO.File.WriteAllBytes(file, data)
+            IO.File.SetLastWriteTime(file, Now.AddMinutes(-1))
+            Dim loaded As IO.FileInfo = Nothing
+            Try
+                BxProgrammerUtilities.GetMemoryOptionsFromData(file, 0, settings.ChipMemories, loaded, ProcessControlMode.ChipProgramming, False)
+                Assert.Equal(&H11, parameter.UserValue)
+                data(16) = &H22
+                IO.File.WriteAllBytes(file, data)
+                BxProgrammerUtilities.GetMemoryOptionsFromData(file, 0, settings.ChipMemories, loaded, ProcessControlMode.ChipProgramming, False)
+                Assert.Equal(&H22, parameter.UserValue)
+            Finally
+                IO.File.Delete(file)
+            End Try
+        End Sub
+
         ''' <summary>A two-byte option is written low byte first, and read back so.</summary>
         <Fact>
         Public Sub TwoByteOptionsReadTheirByteOrder()
