@@ -628,8 +628,8 @@ Public Class JobLogView
                 ' clicking.
                 .tnProcessStep.Expanded = True
 
-                ' Each failed step adds one to FailCounter. A failed process adds one more in
-                ' LogFinishProcess.
+                ' Each failed step adds one to FailCounter. LogFinishProcess adds none for the
+                ' failed process, so a device whose run has one failed step counts once.
                 FailCounter += 1
             End If
 
@@ -786,10 +786,9 @@ Public Class JobLogView
     ''' <remarks></remarks>
     Friend Sub LogFinishProcess(ByVal Programmer As BXProgrammer, ByVal ResultOK As Boolean)
         If GlobalProgrammerSettings.UpdateLog = False Then
+            ' A failed run was counted by its failed step in LogFinishProcessStep.
             If ResultOK Then
                 PassCounter += 1
-            Else
-                FailCounter += 1
             End If
 
             Exit Sub
@@ -816,8 +815,7 @@ Public Class JobLogView
                     DirectCast(.MainRow(0), FastTextCell).ImageKey = "fail"
                     Dim tn As New FastRow(Strings.Chip.Process.ProcessFailed, "fail")
                     .MainRow.SubRows.Add(tn)
-
-                    FailCounter += 1
+                    ' The failed step has counted the run in LogFinishProcessStep.
                 End If
                 .MainRow.Grid.EndUpdate()
 
