@@ -23,8 +23,9 @@ Partial Public Class BxHardwareTestGui
         Do Until MyFileStream.EndOfStream
 
             ' Each line has the form "header: content". The header is the text before the first
-            ' colon, so every line must contain a colon.
+            ' colon. An empty line or one without a colon holds no header and is skipped.
             Dim MyLine As String = MyFileStream.ReadLine.Trim
+            If MyLine.IndexOf(":") = -1 Then Continue Do
 
             ' Kopfzeile abtrennen
             Dim MyHead As String = MyLine.Substring(0, MyLine.IndexOf(":"))
