@@ -334,6 +334,7 @@ Partial Public Class MainForm
                                             ' the previous value is kept.
                                             If aActualProcessControlSettings.FileName <> "" AndAlso System.IO.File.Exists(aActualProcessControlSettings.FileName) Then
                                                 aActualChipOptionSettings.LastDataSourceFileInfo = New System.IO.FileInfo(aActualProcessControlSettings.FileName)
+                                                aActualChipOptionSettings.LastDataSourceFileInfo.Refresh()
                                             End If
                                         End If
                                     ' Same value layout as "memory method parameter", but applied
@@ -370,6 +371,7 @@ Partial Public Class MainForm
                                         If aActualProcessControlSettings IsNot Nothing Then
                                             If aActualProcessControlSettings.FileName <> "" AndAlso System.IO.File.Exists(aActualProcessControlSettings.FileName) Then
                                                 aActualChipOptionSettings.LastDataSourceFileInfo = New System.IO.FileInfo(aActualProcessControlSettings.FileName)
+                                                aActualChipOptionSettings.LastDataSourceFileInfo.Refresh()
                                             End If
                                         End If
                                     Case "buffer offset"
