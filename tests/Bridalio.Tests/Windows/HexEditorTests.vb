@@ -517,6 +517,62 @@ Namespace Windows
             Assert.Equal(New Byte() {&HFF, &HFF, 1, 2, 3, 4, &HFF, 5}, Bytes())
         End Sub
 
+        ' At the document end the typed char is appended as a new word.
+        <Fact>
+        Public Sub TypingIntoTheTextColumnAtTheEndAppendsTheChar()
+            mEditor.SelectionManager.Select(8, 0)
+            mEditor.RightEditor.ProcessKeyPress(New KeyPressEventArgs("A"c))
+            Assert.Equal(New Byte() {&HFF, &HFF, 1, 2, 3, 4, &HFF, 5, &H41}, Bytes())
+        End Sub
+
+        <Fact>
+        Public Sub UndoOfAReplacementPutsBackTheReplacedBytes()
+            Dim dlg = Bridalio.Hardware.HexEditorFindReplaceForm.GetInstance(mEditor)
+            dlg.Show()
+            Try
+                dlg.txtSearch.Text = "02 03"
+                dlg.txtReplaceWith.Text = "AA BB"
+                WhenShown(Of BxForm)(Sub(box) box.AcceptButton.PerformClick(), Application.ProductName)
+                dlg.btnReplaceAll.PerformClick()
+            Finally
+                dlg.Close()
+            End Try
+            Assert.Equal(New Byte() {&HFF, &HFF, 1, &HAA, &HBB, 4, &HFF, 5}, Bytes())
+            mEditor.Undo()
+            Assert.Equal(New Byte() {&HFF, &HFF, 1, 2, 3, 4, &HFF, 5}, Bytes())
+        End Sub
+
+        ' Over 10 MiB the deleted bytes are not kept: the user is told so, and no undo is offered.
+        <Fact>
+        Public Sub DeletingALargeSelectionAsksAndOffersNoUndo()
+            BxFileChangeObserver.StartFileOperation()
+            File.WriteAllBytes(mPath, New Byte(10485761) {})
+            mEditor.Load(mPath)
+            mEditor.SelectionManager.Select(0, 10485762)
+            Dim asked As Boolean = False
+            WhenShown(Of Form)(Sub(box)
+                                   asked = True
+                                   box.DialogResult = DialogResult.Yes
+                               End Sub, Application.ProductName)
+            mEditor.SendCmdKey(Keys.Delete)
+            Assert.True(asked)
+            Assert.Equal(0L, mEditor.Document.ByteCount)
+            Assert.False(mEditor.CanUndo)
+        End Sub
+
+        <Fact>
+        Public Sub LoadingAMissingBinaryFileSaysSo()
+            ' Hidden, so the message box is the one shown window that is answered.
+            mForm.Hide()
+            Dim shown As Boolean = False
+            WhenShown(Of Form)(Sub(box)
+                                   shown = True
+                                   box.DialogResult = DialogResult.OK
+                               End Sub)
+            mEditor.Open(mPath & ".missing", HexFileFormat.Binary)
+            Assert.True(shown)
+        End Sub
+
         <Fact>
         Public Sub CopiesFormattedTextAndSaves()
             mEditor.SelectionManager.Select(2, 2)
