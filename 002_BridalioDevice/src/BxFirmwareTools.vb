@@ -707,8 +707,10 @@ Lbl_FlashBx3240DeviceExit:
             Dim bytesRead As Integer
             If (MonoUsbApi.BulkTransfer(handle, BX48HardwareDataOut, cmdbuf, cmdbuf.Length, bytesRead, 1000) = 0) Then
                 readOk = (MonoUsbApi.BulkTransfer(handle, Bx48HardwareDataIn, readbuf, readbuf.Length, bytesRead, 1000) = 0)
-                If readOk AndAlso bytesRead <> 2 Then done = True : Exit Do
+                If (Not readOk) OrElse bytesRead <> 2 Then done = True : Exit Do
                 If (readbuf(0) <> &HE2) Or (readbuf(1) <> &H5A) Then done = True : Exit Do 'Es geht nur bei erfolg weiter!
+            Else
+                done = True : Exit Do
             End If
             percent = CInt(offset / byteCount * 100)
 
@@ -721,7 +723,7 @@ Lbl_FlashBx3240DeviceExit:
         Loop While (offset < byteCount)
 
         sw.Stop()
-        PrintOKMessage("Programming FPGA", sw.Elapsed)
+        If (Not done) Then PrintOKMessage("Programming FPGA", sw.Elapsed)
 
         BX48StartPowerUpSequence(handle)
 

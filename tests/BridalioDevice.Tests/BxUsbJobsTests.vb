@@ -103,6 +103,26 @@ Public Class BxUsbJobsTests
     End Sub
 
     <Fact>
+    Public Sub Bx48FpgaProgrammingWhoseFramesTheDeviceRefusesReportsFailure()
+        ' A BX48 beside the BX40; the stand-in stalls the FPGA frame command, so every frame transfer fails.
+        Dim bx48 As New SimulatedProgrammer(1, 10, 19, "48150617", "01.00", "01.01", Device.CryptKey)
+        SimulatedProgrammer.Connected.Add(bx48)
+        Dim oldOut As TextWriter = Console.Out, capturedOut As New StringWriter()
+        Console.SetOut(capturedOut)
+        Try
+            Dim profiles As New Profile.MonoUsbProfileList()
+            profiles.Refresh(New MonoUsbSessionHandle())
+            Using handle As MonoUsbDeviceHandle = profiles.Single(Function(p) p.DeviceAddress = 10).OpenDeviceHandle()
+                Assert.False(New BxFirmwareTools().ProgramAlteraFPGAConfiguration(handle, New Byte(63) {}, 0, 64))
+            End Using
+            Assert.DoesNotContain("DONE Programming FPGA", capturedOut.ToString())
+        Finally
+            Console.SetOut(oldOut)
+            SimulatedProgrammer.Connected.Remove(bx48)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Bx48FirmwarePackageUnpacksIntoItsThreeParts()
         Dim dir As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(dir)
