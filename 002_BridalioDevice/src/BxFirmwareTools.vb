@@ -664,8 +664,13 @@ Lbl_FlashBx3240DeviceExit:
                                 Exit Do
                         End Select
                     End If
+                Else
+                    done = True
+                    Exit Do
                 End If
             Loop
+        Else
+            done = True
         End If
 
         If (Not BX48StartPowerUpSequence(handle)) Then
