@@ -529,8 +529,8 @@ Partial Public Class BxFirmwareUpdate
                         BxMsgBox.ShowDialog(Localizer.StringProvider.Strings.Programmer.ProgrammerReplug)
 
                         ' Polls every 500 ms and lifts the collection block only around each
-                        ' refresh. The replug message repeats every 30 tries, roughly 15 s, and
-                        ' this loop has no upper limit.
+                        ' refresh. The replug message comes again after 30 tries, roughly 15 s,
+                        ' and after 60 tries, roughly 30 s, the update fails.
                         Dim counter As Integer
                         Do
                             System.Threading.Thread.Sleep(500)
@@ -546,7 +546,15 @@ Partial Public Class BxFirmwareUpdate
                             counter += 1
                             If counter = 30 Then
                                 BxMsgBox.ShowDialog(Localizer.StringProvider.Strings.Programmer.ProgrammerReplug)
-                                counter = 0
+                            ElseIf counter = 60 Then
+                                BxMsgBox.ShowDialog(Localizer.StringProvider.Strings.Programmer.Firmware.FirmwareUpdateFail)
+                                File.Delete(NewFirmwarePath)
+                                If Progressbar IsNot Nothing Then
+                                    Progressbar.Visible = False
+                                    Progressbar.Value = 0
+                                End If
+                                UpdateInWork = False
+                                Return False
                             End If
                         Loop Until Programmer IsNot Nothing
 
