@@ -573,6 +573,21 @@ Namespace Windows
             Assert.True(shown)
         End Sub
 
+        ' Saved as S-records, the file is loaded again in that format, and its bytes become the
+        ' original ones in place of those of the binary file loaded before.
+        <Fact>
+        Public Sub SavingAsSRecordsMakesTheSavedBytesTheOriginal()
+            mEditor.SelectionManager.Select(2, 0)
+            Type("AA")
+            Dim target As String = mPath & ".s19"
+            mEditor.Save(target)
+            WaitUntil(Function() mEditor.Enabled)
+            Dim original(7) As Byte
+            mEditor.Document.ReadFromOriginal(original, 0, 0, original.Length)
+            Assert.Equal(New Byte() {&HFF, &HFF, &HAA, 2, 3, 4, &HFF, 5}, original)
+            File.Delete(target)
+        End Sub
+
         <Fact>
         Public Sub CopiesFormattedTextAndSaves()
             mEditor.SelectionManager.Select(2, 2)

@@ -806,9 +806,11 @@ Namespace Windows.Forms
                 format = BxFileFormatDetection.GetHexFileFormat(aFilePath)
             End If
             If myOriginalDocument IsNot Nothing Then
-                ' The previous original is released before loading; each branch below creates a
-                ' new one.
+                ' The previous original is released before loading and dropped; the binary and
+                ' Intel branches below create a new one, while an import or a failed load leaves
+                ' none, so ReadFromOriginal reads the current content.
                 myOriginalDocument.Dispose()
+                myOriginalDocument = Nothing
             End If
             Try
                 If format = HexFileFormat.Binary OrElse format = HexFileFormat.Unknown Then
