@@ -1246,8 +1246,11 @@ Namespace Windows.Forms
             If Not Me.disposedValue Then
                 If disposing Then
 
-                    ' Only the working document is released here.
+                    ' The working document and the original are released here.
                     Me.myBinaryDocument.Dispose()
+                    If Me.myOriginalDocument IsNot Nothing Then
+                        Me.myOriginalDocument.Dispose()
+                    End If
 
                 End If
 
