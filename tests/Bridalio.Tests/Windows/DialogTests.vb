@@ -202,5 +202,14 @@ Namespace Windows
             Assert.False(licence.IsActivated)
             Assert.True(licence.IsUseable)
         End Sub
+
+        <Fact>
+        Public Sub VistaHeaderPaintsInTheDisabledState()
+            Using bmp As New System.Drawing.Bitmap(40, 20), g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bmp)
+                Dim bounds As New System.Drawing.Rectangle(0, 0, 39, 19)
+                VistaRenderer.GetRenderer().PaintHeaderBackground(New PaintEventArgs(g, bounds), bounds, BxState.Disabled, BxBorder.All)
+                Assert.Equal(System.Drawing.Color.White.ToArgb(), bmp.GetPixel(10, 2).ToArgb())
+            End Using
+        End Sub
     End Class
 End Namespace

@@ -112,9 +112,9 @@ Namespace Windows.Forms
                         theReturnValue = ButtonBackgroundColorsNormal
                     End If
                 Case BxRenderElement.HeaderBackground
-                    ' With Disabled set, both header cases leave the result Nothing. PaintBorder,
-                    ' PaintVistaBackground and PaintHeaderBackground index it directly, so they
-                    ' need a state without Disabled.
+                    ' A disabled header gets the normal set, whatever other flags it has, as a
+                    ' disabled list item does. PaintBorder, PaintVistaBackground and
+                    ' PaintHeaderBackground index the result directly.
                     If ((aState And BxState.Disabled) <> BxState.Disabled) Then
                         If ((aState And BxState.Pressed) = BxState.Pressed) Then
                             theReturnValue = HeaderGradientBackgroundColorPressed
@@ -123,6 +123,8 @@ Namespace Windows.Forms
                         Else
                             theReturnValue = HeaderGradientBackgroundColorNormal
                         End If
+                    Else
+                        theReturnValue = HeaderGradientBackgroundColorNormal
                     End If
                 Case BxRenderElement.HeaderBorder
                     If ((aState And BxState.Disabled) <> BxState.Disabled) Then
@@ -133,6 +135,8 @@ Namespace Windows.Forms
                         Else
                             theReturnValue = HeaderBorderColorNormal
                         End If
+                    Else
+                        theReturnValue = HeaderBorderColorNormal
                     End If
                 Case BxRenderElement.ListItemBackgound
                     ' A disabled item gets the plain white set. Selected is checked before
