@@ -211,5 +211,15 @@ Namespace Windows
                 Assert.Equal(System.Drawing.Color.White.ToArgb(), bmp.GetPixel(10, 2).ToArgb())
             End Using
         End Sub
+
+        <Fact>
+        Public Sub CheckBoxCellReportsItsNewValue()
+            Dim cell As New Cells.FastCheckBoxCell()
+            Dim values As New List(Of Integer)
+            AddHandler cell.ValueChanged, Sub(sender, e) values.Add(e.Value)
+            cell.Value = True
+            cell.Value = False
+            Assert.Equal({1, 0}, values)
+        End Sub
     End Class
 End Namespace

@@ -94,12 +94,12 @@ Namespace Windows.Forms.Cells
 				Return mValue
 			End Get
 			Set(ByVal value As Boolean)
-				' Only a real change redraws the cell and raises the events. ValueChanged is sent
-				' with Nothing as its args, then the row is notified.
+				' Only a real change redraws the cell and raises the events. ValueChanged carries
+				' the new value as 1 or 0 and no integer cell, then the row is notified.
 				If mValue <> value Then
 					mValue = value
 					Draw()
-					RaiseEvent ValueChanged(Me, Nothing)
+					RaiseEvent ValueChanged(Me, New FastBinCellValueChangedEventArgs(Nothing, If(value, 1, 0)))
 					RaiseCellValueChangedEvent()
 				End If
 			End Set
