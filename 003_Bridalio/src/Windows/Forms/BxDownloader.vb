@@ -71,8 +71,8 @@ Namespace Windows.Forms
 
     Public Sub DownloadWebUrlToFile(ByVal Url As String, ByVal FileName As String, ByVal UserToken As String)
         If Not CheckForInternetConnectionToBriviTo() Then Exit Sub
+        Dim oWebClient As New WebClient
         Try
-            Dim oWebClient As New WebClient
             AddHandler oWebClient.DownloadProgressChanged, AddressOf DownloadProgressChanged
             AddHandler oWebClient.DownloadFileCompleted, AddressOf DownloadFileCompleted
             WebClientCollection.Add(oWebClient)
@@ -81,7 +81,9 @@ Namespace Windows.Forms
             ' way to tell parallel file downloads apart.
             oWebClient.DownloadFileAsync(New Uri(Url), FileName, UserToken)
         Catch ex As Exception
-
+            ' A malformed URL or a file name of Nothing throws before the download starts. It is
+            ' reported as a completed download with that error, which also drops the client.
+            DownloadFileCompleted(oWebClient, New System.ComponentModel.AsyncCompletedEventArgs(ex, False, UserToken))
         End Try
     End Sub
 
