@@ -343,7 +343,7 @@ Namespace Windows
                     dlg.BxRibbonButton1.PerformClick()
                 End Sub)
             mEditor.OpenFillSelectionSequentialDialog()
-            Assert.Equal(New Byte() {10, 12, 14, 16, 3, 4, &HFF, 5}, Bytes())
+            Assert.Equal(New Byte() {10, 11, 12, 13, 3, 4, &HFF, 5}, Bytes())
         End Sub
 
         ' Counting down below the step with overflow allowed wraps within the word, not aborting the fill.
@@ -360,6 +360,20 @@ Namespace Windows
                 End Sub)
             mEditor.OpenFillSelectionSequentialDialog()
             Assert.Equal(New Byte() {2, &HFE, &HFB, &HF8, 3, 4, &HFF, 5}, Bytes())
+        End Sub
+
+        ' An end below the start wraps over the top of the word and starts again after the end.
+        <Fact>
+        Public Sub FillsSelectionWrappingOverTheTopOfTheWord()
+            mEditor.SelectionManager.Select(0, 6)
+            WhenShown(Of FillSequentialDialog)(
+                Sub(dlg)
+                    dlg.BxNumberBox1.Value = &HFE
+                    dlg.BxNumberBox2.Value = 1
+                    dlg.BxRibbonButton1.PerformClick()
+                End Sub)
+            mEditor.OpenFillSelectionSequentialDialog()
+            Assert.Equal(New Byte() {&HFE, &HFF, 0, 1, &HFE, &HFF, &HFF, 5}, Bytes())
         End Sub
 
         <Fact>

@@ -124,7 +124,7 @@ Namespace Windows.Forms
                 ' end + step.
                 If (sequenceEnd < sequenceStart) Then
                     Dim overflow As ULong = (sequenceEnd + sequenceStep) And _maximumValueMask
-                    currentValue = (currentValue + sequenceStep) And _maximumValueMask
+                    currentValue = currentValue And _maximumValueMask
                     If (currentValue = overflow) Then
                         currentValue = sequenceStart
                     End If
