@@ -376,6 +376,31 @@ Namespace Windows
             Assert.Equal(New Byte() {&HFE, &HFF, 0, 1, &HFE, &HFF, &HFF, 5}, Bytes())
         End Sub
 
+        ' Over 10 MiB the sequence is written in blocks; each goes on where the last ended, as in a small
+        ' selection, also with the end equal to or below the start.
+        <Fact>
+        Public Sub FillsALargeSelectionWithTheSequenceGoingOn()
+            BxFileChangeObserver.StartFileOperation()
+            File.WriteAllBytes(mPath, New Byte(10485767) {})
+            mEditor.Load(mPath)
+            For Each fill In {Tuple.Create(0UL, 10UL, New Func(Of Integer, Integer)(Function(k) k Mod 11)),
+                              Tuple.Create(5UL, 5UL, New Func(Of Integer, Integer)(Function(k) If(k = 0, 5, (k - 1) Mod 6))),
+                              Tuple.Create(&HFEUL, 1UL, New Func(Of Integer, Integer)(Function(k) {&HFE, &HFF, 0, 1}(k Mod 4)))}
+                mEditor.SelectionManager.SelectAll()
+                WhenShown(Of FillSequentialDialog)(
+                    Sub(dlg)
+                        dlg.BxNumberBox1.Value = fill.Item1
+                        dlg.BxNumberBox2.Value = fill.Item2
+                        dlg.BxRibbonButton1.PerformClick()
+                    End Sub)
+                WhenShown(Of Form)(Sub(box) box.DialogResult = DialogResult.Yes, Application.ProductName)
+                mEditor.OpenFillSelectionSequentialDialog()
+                For Each offset In Enumerable.Range(65520, 40).Concat(Enumerable.Range(10485750, 18))
+                    Assert.Equal(CByte(fill.Item3(offset)), mEditor.Document(offset))
+                Next
+            Next
+        End Sub
+
         <Fact>
         Public Sub FillsSelectionWithRandomBytes()
             Dim before = Bytes()

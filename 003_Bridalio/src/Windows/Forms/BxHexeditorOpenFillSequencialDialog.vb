@@ -173,7 +173,7 @@ Namespace Windows.Forms
             If (Hexeditor.SelectionManager.SelectedSpanOffsetBased.AbsLength > 10485760) Then
                 ' Any answer other than No continues with the fill that cannot be undone.
                 If (MsgBox(StringProvider.Strings.HexEditor.Messages.UnableToUndoOperation, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Application.Info.ProductName) <> MsgBoxResult.No) Then
-                    'create and fill buffer with values
+                    'create the buffer that takes the values of each block
                     Dim buff() As Byte = New Byte(&HFFFF) {}
                     'backup important variables which get overwritten
                     Dim oldText As String = StringProvider.Strings.HexEditor.FillSelectionSequential
@@ -189,16 +189,18 @@ Namespace Windows.Forms
                         Dim watch As New BxStopWatch()
                         watch.Start()
 
-                        'write number and increase sequence value
-                        For i As Integer = 0 To buff.Length - 1 Step wordLen
-                            Dim newValData As Byte() = ConvertNumberToByteArray(sequenceVal, wordLen, Hexeditor.ByteOrder)
-                            Buffer.BlockCopy(newValData, 0, buff, i, Math.Min(newValData.Length, buff.Length - i))
-                            sequenceVal = GetNextSequenceValue(sequenceVal, sequenceStart, sequenceEnd, minusStep, sequenceStep, allowOverflow)
-                        Next
-                        Dim over = CInt(buff.Length Mod ((sequenceEnd - sequenceStart) * wordLen))
-                        ReDim Preserve buff(buff.Length - over)
+                        ' The buffer holds whole words, and each block is filled where the last ended, so
+                        ' the blocks give the same sequence as a small selection.
+                        Dim over = CInt(buff.Length Mod wordLen)
+                        ReDim Preserve buff(buff.Length - over - 1)
 
                         While Not selectionlen <= 0
+                            'write number and increase sequence value
+                            For i As Integer = 0 To buff.Length - 1 Step wordLen
+                                Dim newValData As Byte() = ConvertNumberToByteArray(sequenceVal, wordLen, Hexeditor.ByteOrder)
+                                Buffer.BlockCopy(newValData, 0, buff, i, Math.Min(newValData.Length, buff.Length - i))
+                                sequenceVal = GetNextSequenceValue(sequenceVal, sequenceStart, sequenceEnd, minusStep, sequenceStep, allowOverflow)
+                            Next
                             ' Full blocks are written while more than one block remains. The last
                             ' write is cut to the remaining length.
                             If selectionlen > buff.Length Then
