@@ -376,6 +376,22 @@ Namespace Windows
             Assert.Equal(New Byte() {&HFE, &HFF, 0, 1, &HFE, &HFF, &HFF, 5}, Bytes())
         End Sub
 
+        ' With 3 bytes per word a value past the end wraps within the word, not to 0.
+        <Fact>
+        Public Sub FillsThreeByteWordsWrappingPastTheEnd()
+            WhenShown(Of Form)(Sub(box) box.DialogResult = DialogResult.Yes, Application.ProductName)
+            mEditor.SetBytesPerWordButSmart(3)
+            mEditor.SelectionManager.Select(0, 3)
+            WhenShown(Of FillSequentialDialog)(
+                Sub(dlg)
+                    dlg.BxNumberBox2.Value = 2
+                    dlg.BxNumberBox3.Value = 2
+                    dlg.BxRibbonButton1.PerformClick()
+                End Sub)
+            mEditor.OpenFillSelectionSequentialDialog()
+            Assert.Equal(New Byte() {0, 0, 0, 2, 0, 0, 1, 0, 0}, Bytes())
+        End Sub
+
         ' Over 10 MiB the sequence is written in blocks; each goes on where the last ended, as in a small
         ' selection, also with the end equal to or below the start.
         <Fact>

@@ -144,13 +144,14 @@ Namespace Windows.Forms
         End Function
 
         ''' <summary>
-        ''' Word lengths other than 1, 2, 4 and 8 leave the mask unchanged. On first use that mask
-        ''' is 0.
+        ''' Word lengths other than 1, 2, 3, 4 and 8 leave the mask unchanged. On first use that
+        ''' mask is 0.
         ''' </summary>
         Private Sub SetupMaxValBitmask(ByVal wordLen As Integer)
             Select Case wordLen
                 Case 1 : _maximumValueMask = &HFFUL
                 Case 2 : _maximumValueMask = &HFFFFUL
+                Case 3 : _maximumValueMask = &HFFFFFFUL
                 Case 4 : _maximumValueMask = &HFFFFFFFFUL
                 Case 8 : _maximumValueMask = &HFFFFFFFFFFFFFFFFUL
             End Select
