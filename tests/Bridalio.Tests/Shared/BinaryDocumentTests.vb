@@ -63,7 +63,7 @@ Namespace [Shared]
         End Sub
 
         <Fact>
-        Public Sub InsertAtTheStartIsSavedOverTheLoadedFile()
+        Public Sub InsertAndDeleteAtTheStartAreSavedOverTheLoadedFile()
             ' Over 20 MiB, so the document reads the file instead of holding it in memory, and longer
             ' than the copy buffers of both saves: 10 MiB in SaveAs, 64 KiB in the background.
             Dim path As String = IO.Path.GetTempFileName()
@@ -85,6 +85,22 @@ Namespace [Shared]
                     Assert.True(done.WaitOne(60000))
                 End Using
                 Assert.True(Enumerable.Repeat(CByte(8), 100000).Concat({CByte(7)}).Concat(data).SequenceEqual(IO.File.ReadAllBytes(path)))
+
+                ' Deleting at the start moves the file down, and the background save divides its
+                ' progress by the bytes it counts to copy. A byte deleted in each KiB more makes the
+                ' copy outlast the 100 ms between progress reports.
+                Using doc As New BxBinaryDocument(path)
+                    Dim done As New Threading.ManualResetEvent(False)
+                    AddHandler doc.SaveBinaryCompleted, Sub(sender, e) done.Set()
+                    doc.Remove(100001)
+                    For position As Long = data.Length - 1024 To 0 Step -1024
+                        doc.Position = position
+                        doc.Remove(1)
+                    Next
+                    doc.SaveAsBinaryAsync(path)
+                    Assert.True(done.WaitOne(60000))
+                End Using
+                Assert.True(data.Where(Function(b, i) i Mod 1024 <> 0).SequenceEqual(IO.File.ReadAllBytes(path)))
             Finally
                 IO.File.Delete(path)
             End Try

@@ -150,7 +150,7 @@ Public Class BxBinaryDocument
         Public Function CalculateTotalCount(ByVal createNewFile As Boolean) As Long
             ' Total bytes this save will copy, used only as the denominator for progress
             ' percentages. Ups and Others always count. A Down counts when the target is a new
-            ' file or when lastAddress differs from its entry address.
+            ' file or when its offset in the file differs from its entry address.
             Dim totalCount As Long = 0
             Dim lastAddress As Long = 0
             For Each entry In Ups
@@ -160,7 +160,7 @@ Public Class BxBinaryDocument
             Next
             For Each entry In Downs
                 Dim deltaSize As Long = entry.Delta.Length
-                If (createNewFile OrElse lastAddress <> entry.Address) Then
+                If (createNewFile OrElse entry.Delta.OffsetInFile <> entry.Address) Then
                     totalCount += deltaSize
                 End If
                 lastAddress += deltaSize
