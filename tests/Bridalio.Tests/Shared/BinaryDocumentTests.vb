@@ -106,5 +106,28 @@ Namespace [Shared]
             End Try
         End Sub
 
+        <Fact>
+        Public Sub SaveAsToANewFileKeepsTheUnmovedParts()
+            ' Over 20 MiB, so the document reads the file; one byte overwritten leaves the parts
+            ' before and after it at their own offsets.
+            Dim source As String = IO.Path.GetTempFileName()
+            Dim target As String = IO.Path.GetTempFileName()
+            Try
+                Dim data(21 * 1024 * 1024 - 1) As Byte
+                Call New Random(2).NextBytes(data)
+                IO.File.WriteAllBytes(source, data)
+                Using doc As New BxBinaryDocument(source)
+                    doc.Position = 10
+                    doc.Write({7}, 0, 1)
+                    doc.SaveAs(target)
+                End Using
+                data(10) = 7
+                Assert.True(data.SequenceEqual(IO.File.ReadAllBytes(target)))
+            Finally
+                IO.File.Delete(source)
+                IO.File.Delete(target)
+            End Try
+        End Sub
+
     End Class
 End Namespace

@@ -706,6 +706,8 @@ Public Class BxBinaryDocument
 
                         Dim myIndex As Integer
                         Dim myDelta As KeyValuePair(Of Long, BxBinaryDocumentOriginalFileDelta)
+                        ' A segment at its own offset is already in place only in the loaded file.
+                        Dim otherFile As Boolean = Not System.IO.Path.GetFullPath(path).Equals(Me.FileInformation.FullName, StringComparison.OrdinalIgnoreCase)
 
                         ' Last to first, for the same reason as the Ups in the background save.
                         For myIndex = originalDeltas.Count - 1 To 0 Step -1
@@ -747,7 +749,7 @@ Public Class BxBinaryDocument
                             Dim readLength As Long = 0
                             Dim myDeltaRemainingCacheOffset As Long = myDelta.Value.OffsetInFile
                             Dim oldAddress As Long = myDelta.Key
-                            If (myDeltaRemainingCacheOffset <> oldAddress) Then
+                            If (myDeltaRemainingCacheOffset <> oldAddress) OrElse otherFile Then
                                 Do While (myRemainingLength > 0)
                                     originalStream.Seek(myDeltaRemainingCacheOffset, SeekOrigin.Begin)
                                     readLength = originalStream.Read(buffer, 0, CInt(Math.Min(4096, myRemainingLength)))
