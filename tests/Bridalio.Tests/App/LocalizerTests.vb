@@ -61,6 +61,28 @@ Namespace App
         End Sub
 
         <Fact>
+        Public Sub EditorMenuCopiesTheIntelliSenseSource()
+            UseBuiltDatabases()
+            Clipboard.Clear()
+            ' The message that reports the copy is closed when it shows.
+            Dim closer As New Timer With {.Interval = 50}
+            AddHandler closer.Tick, Sub()
+                                        For Each f As Form In Application.OpenForms
+                                            If f.Visible AndAlso f.GetType().Name = "MessageBoxForm" Then f.Close() : Return
+                                        Next
+                                    End Sub
+            closer.Start()
+            Try
+                Using editor As New Global.Bridalio.Windows.Forms.LocalizerEditor.Editor()
+                    editor.MenuButtonItem2.HostItem.PerformClick()
+                End Using
+            Finally
+                closer.Dispose()
+            End Try
+            Assert.StartsWith("Partial Class StringProvider", Clipboard.GetText())
+        End Sub
+
+        <Fact>
         Public Sub EveryStringsPropertyAndOfferedLanguageHasItsRow()
             UseBuiltDatabases()
             Dim db As SqLiteDb = SqLiteDb.GetInstance(DataBaseEnum.LocalizationDb)

@@ -75,7 +75,7 @@ Public Class Editor
         DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
-    Private Sub ExportIntelliSenseSourcecodeToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ExportIntelliSenseSourcecodeToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuButtonItem2.Activate
         Cursor = Cursors.WaitCursor
         LocalizerEditorIntellisenseExport.GetInstance().ExportIntellisenceToClipboard()
         Cursor = Cursors.Default
