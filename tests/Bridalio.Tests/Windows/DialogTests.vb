@@ -44,6 +44,17 @@ Namespace Windows
         End Sub
 
         <Fact>
+        Public Sub MessageBoxLettersPressYesAndNo()
+            ' N answers No beside Cancel, and Y answers Yes where No is the default button.
+            Dim press = Sub(key As Keys) HexEditorTests.WhenShown(Of BxForm)(
+                Sub(box) GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyEventArgs(key)}), "Keys test")
+            press(Keys.N)
+            Assert.Equal(DialogResult.No, BxMsgBox.ShowDialog("Save?", MessageBoxButtons.YesNoCancel, title:="Keys test"))
+            press(Keys.Y)
+            Assert.Equal(DialogResult.Yes, BxMsgBox.ShowDialog("Save?", MessageBoxButtons.YesNo, defaultButton:=MessageBoxDefaultButton.Button2, title:="Keys test"))
+        End Sub
+
+        <Fact>
         Public Sub PasswordDialogTakesOnlyNonBlankPasswords()
             Dim okEnabledWhenBlank As Boolean = True
             HexEditorTests.WhenShown(Of BxPasswordDialog)(

@@ -281,8 +281,8 @@ Namespace Windows.Forms
             ' With one button, Button1 becomes 3 (bi). A value with no matching case keeps the
             ' accept button chosen above.
             defaultBtnNo += 3 - numOfButtons
-            ' The default button also becomes AcceptButton, so Enter, J and Y press it instead of
-            ' the button set for the style.
+            ' The default button also becomes AcceptButton, so Enter presses it instead of the
+            ' button set for the style, and so do J and Y when there is no Yes button.
             Select Case defaultBtnNo
                 Case 1
                     If cc IsNot Nothing Then
@@ -515,8 +515,9 @@ Namespace Windows.Forms
         End Sub
 
         ''' <summary>
-        ''' J and Y click AcceptButton, and N clicks CancelButton. After the default-button step,
-        ''' AcceptButton may be any of the buttons. In AbortRetryIgnore, N presses Abort.
+        ''' J and Y click the Yes button and N the No button. Without one, J and Y click AcceptButton,
+        ''' which after the default-button step may be any of the buttons, and N clicks CancelButton;
+        ''' in AbortRetryIgnore, N presses Abort.
         ''' </summary>
         Private Shared Sub Form_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
             Dim f As BxForm = TryCast(sender, BxForm)
@@ -525,10 +526,12 @@ Namespace Windows.Forms
 
             Select Case e.KeyCode
                 Case Keys.J, Keys.Y
-                    If f.AcceptButton IsNot Nothing Then f.AcceptButton.PerformClick()
+                    Dim yesButton As IButtonControl = If(f.Controls.OfType(Of BxGdiButton)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes), f.AcceptButton)
+                    If yesButton IsNot Nothing Then yesButton.PerformClick()
 
                 Case Keys.N
-                    If f.CancelButton IsNot Nothing Then f.CancelButton.PerformClick()
+                    Dim noButton As IButtonControl = If(f.Controls.OfType(Of BxGdiButton)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.No), f.CancelButton)
+                    If noButton IsNot Nothing Then noButton.PerformClick()
 
                     Exit Select
 
