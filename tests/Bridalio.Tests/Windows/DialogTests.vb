@@ -55,6 +55,23 @@ Namespace Windows
         End Sub
 
         <Fact>
+        Public Sub RichTextReplaceAllKeepsTheFormatting()
+            Using f As New Form(), editor As New BxRichtexteditor()
+                f.Controls.Add(editor)
+                f.Show()
+                editor.Text = "Hello World, hello world"
+                editor.SelectText(0, 5)
+                editor.SelectionFont = New System.Drawing.Font(editor.SelectionFont, System.Drawing.FontStyle.Bold)
+                editor.SelectionColor = System.Drawing.Color.Red
+                Assert.Equal(2, editor.ReplaceAll(New BxFindReplaceOptions With {.SearchPattern = "world", .ReplacePattern = "There", .FindReplaceMethod = SearchAlgorithm.FullText}))
+                Assert.Equal("Hello There, hello There", editor.Text)
+                editor.SelectText(0, 5)
+                Assert.True(editor.SelectionFont.Bold)
+                Assert.Equal(System.Drawing.Color.Red.ToArgb(), editor.SelectionColor.ToArgb())
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub PasswordDialogTakesOnlyNonBlankPasswords()
             Dim okEnabledWhenBlank As Boolean = True
             HexEditorTests.WhenShown(Of BxPasswordDialog)(

@@ -374,9 +374,15 @@ Namespace Windows.Forms
 
             ReplaceAll = genericTextSearcher.ReplaceAll(options)
 
-            ' Assigning Text raises TextChanged, so the modified flag is updated against the saved
-            ' text.
-            EditorTextBox.Text = genericTextSearcher.Text
+            ' The searcher gives the count. The box itself replaces each match through the
+            ' selection, the last one first so the offsets of the others stay valid, which keeps
+            ' the formatting of the rest of the document. Each replacement raises TextChanged, so
+            ' the modified flag is updated against the saved text.
+            Dim replacepattern As String = BxTextSearcher.GetRegExReplacePattern(options)
+            For Each m In BxTextSearcher.GetRegEx(options).Matches(EditorTextBox.Text).Cast(Of System.Text.RegularExpressions.Match)().OrderByDescending(Function(x) x.Index)
+                EditorTextBox.Select(m.Index, m.Length)
+                EditorTextBox.SelectedText = m.Result(replacepattern)
+            Next
 
         End Function
 
