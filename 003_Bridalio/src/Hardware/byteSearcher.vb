@@ -504,7 +504,7 @@ NextCandidate:
                             If mArrayIndex = mArray.Length - 1 Then
                                 ' complete match
 
-                                Dim alignedMatchOffset As Integer = va - mArrayIndex + 1
+                                Dim alignedMatchOffset As Integer = va - mArrayIndex
                                 Dim cText As String = System.Text.Encoding.Default.GetString(wordArray, alignedMatchOffset, mArray.Length)
                                 ' True when the search reaches the candidate of the first hit
                                 ' again.
@@ -516,11 +516,17 @@ NextCandidate:
                                 End If
 
                                 ' Correct the offset to real offset
-                                Dim realOffset As Long = (v_offset + va - mArrayIndex)
+                                Dim realOffset As Long = (wordStartOffset + va - mArrayIndex)
+                                If myOptions.BytesPerWord > 1 AndAlso myOptions.ByteOrder = BxTypes.BxByteOrder.LittleEndian Then
+                                    ' The words were swapped, so the match start goes back to its
+                                    ' byte in the file: with 2 bytes per word, a word's first
+                                    ' index is its byte 1.
+                                    realOffset += myOptions.BytesPerWord - 1 - 2 * (alignedMatchOffset Mod myOptions.BytesPerWord)
+                                End If
                                 ' Finished
                                 mFindReplaceLastResult = New BxFindReplaceResult(realOffset, cText, findreplacedoc)
                                 ' realOffset adds va - mArrayIndex, the bytes passed before the
-                                ' match began, to the candidate offset.
+                                ' match began, to the start of the candidate's word.
                                 FindFunction = mFindReplaceLastResult
                                 Return FindFunction
                             Else

@@ -47,4 +47,36 @@ Namespace [Shared]
         End Sub
 
     End Class
+
+    ' The hex editor's byte-wise search, on words of two bytes.
+    <Collection("Windows forms")>
+    Public Class ByteSearcherTests
+
+        Private Shared Function FindIn(ByVal data As String, ByVal order As BxTypes.BxByteOrder) As BxFindReplaceResult
+            App.AppTestEnvironment.UseBuiltDatabases()
+            Dim path As String = IO.Path.GetTempFileName()
+            Using editor As New Bridalio.Windows.Forms.BxHexeditor()
+                IO.File.WriteAllBytes(path, System.Text.Encoding.ASCII.GetBytes(data))
+                editor.Load(path)
+                Dim options As New BxFindReplaceOptions With {.SearchPattern = "AB", .FindReplaceMethod = SearchAlgorithm.FullText,
+                                                              .SearchCaseSensitive = True, .BytesPerWord = 2, .ByteOrder = order}
+                Dim hit = New Bridalio.Hardware.ByteSearcher(editor.Document).Find(options, 0)
+                IO.File.Delete(path)
+                Return hit
+            End Using
+        End Function
+
+        <Fact>
+        Public Sub FindsTextInWordsAtItsOwnOffset()
+            ' The match starts in the middle of a word: its offset is that of its "A".
+            Dim hit = FindIn("xABy", BxTypes.BxByteOrder.BigEndian)
+            Assert.Equal(1L, hit.Offset)
+            Assert.Equal("AB", hit.Text)
+            ' Little endian the file bytes "AzyB" show as "zA" "By": the match starts at the "A", byte 0.
+            hit = FindIn("AzyB", BxTypes.BxByteOrder.LittleEndian)
+            Assert.Equal(0L, hit.Offset)
+            Assert.Equal("AB", hit.Text)
+        End Sub
+
+    End Class
 End Namespace
