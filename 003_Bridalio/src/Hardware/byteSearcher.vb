@@ -493,7 +493,8 @@ NextCandidate:
                                     GoTo NextCandidate
                                 Else
                                     ' Enough bytes remain, so matching restarts at the first
-                                    ' pattern byte.
+                                    ' pattern byte, one byte after where the failed match began.
+                                    va -= mArrayIndex
                                     mArrayIndex = 0
                                 End If
                             End If

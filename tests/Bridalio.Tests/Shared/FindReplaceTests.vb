@@ -78,5 +78,11 @@ Namespace [Shared]
             Assert.Equal("AB", hit.Text)
         End Sub
 
+        <Fact>
+        Public Sub FindsTextAfterAPartMatch()
+            ' The try from the first "A" fails at the second, where "AB" starts.
+            Assert.Equal(1L, FindIn("AABx", BxTypes.BxByteOrder.BigEndian).Offset)
+        End Sub
+
     End Class
 End Namespace
