@@ -35,6 +35,11 @@ Namespace [Shared]
             crc.ContinueCalculation(CheckString, 0, 4)
             crc.ContinueCalculation(CheckString, 4, 5)
             Assert.Equal("CB-F4-39-26", BitConverter.ToString(crc.GetChecksum()))
+            ' CRC16 fed in two blocks gives the check value of the whole string, BB3D.
+            Dim crc16 As New CRC16HashProvider()
+            crc16.TransformBlock(CheckString, 0, 4, Nothing, 0)
+            crc16.TransformFinalBlock(CheckString, 4, 5)
+            Assert.Equal("BB-3D", BitConverter.ToString(crc16.Hash))
             ' EPT1 of a range hashes that range alone, as the engine tuner's checksum search asks.
             Assert.Equal(ChecksumProvider.CalculateChecksum(Algorithm.EPT1CRC16, data.Skip(5).Take(100).ToArray()),
                          ChecksumProvider.CalculateChecksum(Algorithm.EPT1CRC16, data, 5, 100))

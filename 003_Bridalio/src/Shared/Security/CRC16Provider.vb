@@ -154,7 +154,6 @@ Public Class CRC16HashProvider
     Protected Overrides Sub HashCore(ByVal array() As Byte, _
                                     ByVal ibStart As Integer, _
                                     ByVal cbSize As Integer)
-        crc_result = 0
         For i As Integer = ibStart To ibStart + cbSize - 1
             crc_result = CalcCRC16(crc_result, array(i), &HA001)
         Next i
@@ -167,6 +166,7 @@ Public Class CRC16HashProvider
     End Function
 
     Public Overrides Sub Initialize()
+        crc_result = 0
     End Sub
 
 End Class
