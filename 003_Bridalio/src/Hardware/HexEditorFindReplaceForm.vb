@@ -262,6 +262,8 @@ Public Class HexEditorFindReplaceForm
                             isMatch = False
                             Exit For
                         Else
+                            ' The next try starts one byte after where this one began.
+                            docidx -= findBytesIdx
                             findBytesIdx = 0
                         End If
                     Next

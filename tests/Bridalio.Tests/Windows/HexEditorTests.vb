@@ -185,6 +185,14 @@ Namespace Windows
                 WhenShown(Of BxForm)(Sub(box) box.AcceptButton.PerformClick(), Application.ProductName)
                 dlg.btnReplaceAll.PerformClick()
                 Assert.Equal(New Byte() {&HFF, &HFF, 1, &HAA, &HBB, 4, &HFF, &H41}, Bytes())
+                ' Two-byte words: the found words FF FF 01 AA hold the match after a part match.
+                mEditor.SetBytesPerWordButSmart(2)
+                mEditor.ByteOrder = BxTypes.BxByteOrder.BigEndian
+                dlg.txtSearch.Text = ChrW(&HFF) & ChrW(1)
+                dlg.txtReplaceWith.Text = "CD"
+                WhenShown(Of BxForm)(Sub(box) box.AcceptButton.PerformClick(), Application.ProductName)
+                dlg.btnReplaceAll.PerformClick()
+                Assert.Equal(New Byte() {&HFF, &H43, &H44, &HAA, &HBB, 4, &HFF, &H41}, Bytes())
             Finally
                 dlg.Close()
             End Try
