@@ -820,9 +820,9 @@ Public Class BxProgrammerUtilities
                     Case BxDataSourceAndTarget.DataBuffer
                         If CalledFromProcessControlMode <> ProcessControlMode.ChipRead Then
                             ' AndAlso binds tighter than OrElse, so this is true for Nothing or
-                            ' for an empty string. A missing source shows a message and stops the
-                            ' remaining parameters, except in ChipRead mode, where no source is
-                            ' required.
+                            ' for an empty string. A missing source shows a message once and stops
+                            ' the remaining parameters and memories, except in ChipRead mode, where
+                            ' no source is required.
                             If (Source Is Nothing) OrElse (TypeOf (Source) Is [String]) AndAlso (Source.ToString = "") Then
                                 If CalledFromProcessControlMode = ProcessControlMode.HexEditor Then
                                     BxMsgBox.ShowDialog(Strings.Chip.Process.ChipSpecialMemoryOptions & " " & Strings.Chip.Process.PleaseOpenHexEditorBeforeChipOptions)
@@ -897,6 +897,8 @@ Public Class BxProgrammerUtilities
 
         Next
 
+        Return True
+
     End Function
 
     ''' <summary>
@@ -934,14 +936,14 @@ Public Class BxProgrammerUtilities
             If ForCodeSnippetProgrammer Then
 
                 For Each CodeSnippetMethod As BxCodeSnippetMethod In ChipMemory.ChipCodeSnippetMethods
-                    GetParameterFromData(Source, ByteOffsetAtByteArraySource, ChipMemory, LastDataSourceFileInfo, CalledFromProcessControlMode, CodeSnippetMethod.UserOptionMethodParameters, ForCodeSnippetProgrammer)
+                    If Not GetParameterFromData(Source, ByteOffsetAtByteArraySource, ChipMemory, LastDataSourceFileInfo, CalledFromProcessControlMode, CodeSnippetMethod.UserOptionMethodParameters, ForCodeSnippetProgrammer) Then Return False
                 Next
 
                 Continue For
             End If
 
             For Each ChipMemoryMethod As BxMethod In ChipMemory.ChipMemoryMethods
-                GetParameterFromData(Source, ByteOffsetAtByteArraySource, ChipMemory, LastDataSourceFileInfo, CalledFromProcessControlMode, ChipMemoryMethod.UserOptionMethodParameters, ForCodeSnippetProgrammer)
+                If Not GetParameterFromData(Source, ByteOffsetAtByteArraySource, ChipMemory, LastDataSourceFileInfo, CalledFromProcessControlMode, ChipMemoryMethod.UserOptionMethodParameters, ForCodeSnippetProgrammer) Then Return False
             Next
 
         Next

@@ -64,6 +64,35 @@ Namespace Hardware
             End Try
         End Sub
 
+        ''' <summary>
+        ''' Options kept in the data buffer need a file: without one the user is asked once for it, and
+        ''' the reading fails, so the options are not offered as if they had been read from the file.
+        ''' </summary>
+        <Fact>
+        Public Sub OptionsInTheBufferWithoutAFileAskForItOnceAndFail()
+            App.AppTestEnvironment.UseBuiltDatabases()
+            Dim settings As New BxChipOptionSettings(Flash29F010)
+            Dim memory As BxChipMemory = settings.ChipMemories(0)
+            GetType(BxChipMemory).GetField("mDataSourceAndTarget", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(memory, BxDataSourceAndTarget.DataBuffer)
+            For Each method As BxMethod In memory.ChipMemoryMethods.Take(2)
+                method.UserOptionMethodParameters.Add(New BxChipMethodParameterUserSpecific(512, "Option", "Option @16", 0, 0))
+            Next
+            Dim asked As Integer = 0
+            Dim loaded As IO.FileInfo = Nothing
+            Using closer As New Timer With {.Interval = 50}
+                AddHandler closer.Tick,
+                    Sub()
+                        For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.Modal).ToList()
+                            asked += 1
+                            box.DialogResult = DialogResult.OK
+                        Next
+                    End Sub
+                closer.Start()
+                Assert.False(BxProgrammerUtilities.GetMemoryOptionsFromData(Nothing, 0, settings.ChipMemories, loaded, ProcessControlMode.ChipProgramming, False))
+            End Using
+            Assert.Equal(1, asked)
+        End Sub
+
         ''' <summary>A two-byte option is written low byte first, and read back so.</summary>
         <Fact>
         Public Sub TwoByteOptionsReadTheirByteOrder()
