@@ -58,6 +58,8 @@ Public Class BxCsUtilities
         ' Variable, Function and PinConnect operands match no case below and return 0.
         Select Case GetOperandType(CsDs, Operand)
             Case BxCsOperandType.Number
+                ' A global constant is reported as Number too; its value is the constant's own.
+                If CsDs.CsGlobalConstants.ContainsKey(Operand) Then Return CsDs.CsGlobalConstants(Operand)
                 tmpNumber = Bridalio.Shared.Number.ConvertToNumberFromHexOrDec(Operand)
                 ' Values must fit in 32 unsigned bits. A -1 from the conversion is treated as a
                 ' failed parse and is also reported as overflow.

@@ -93,6 +93,22 @@ Namespace Hardware
             Assert.Equal(1, asked)
         End Sub
 
+        ''' <summary>
+        ''' A code snippet's global constants (TRUE, FALSE) stand for their values, as numbers do.
+        ''' </summary>
+        <Fact>
+        Public Sub SnippetConstantsGiveTheirValue()
+            App.AppTestEnvironment.UseBuiltDatabases()
+            Dim snippet As New BxCodeSnippetDataset()
+            Dim code = DirectCast(Activator.CreateInstance(GetType(BxIncludedCodeSnippet), True), BxIncludedCodeSnippet)
+            code.Code = "ACC = TRUE;" & Environment.NewLine
+            snippet.InitCompiler()
+            snippet.Tokenize(code)
+            Assert.Equal(1L, BxCsUtilities.GetOperandValue(snippet, "TRUE"))
+            Assert.Equal(0L, BxCsUtilities.GetOperandValue(snippet, "FALSE"))
+            Assert.Equal(BxCsCompilerErrors.None, snippet.CompilerError)
+        End Sub
+
         ''' <summary>A two-byte option is written low byte first, and read back so.</summary>
         <Fact>
         Public Sub TwoByteOptionsReadTheirByteOrder()
