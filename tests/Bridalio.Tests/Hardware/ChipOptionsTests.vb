@@ -94,6 +94,18 @@ Namespace Hardware
         End Sub
 
         ''' <summary>
+        ''' A chip programmed from a buffer just above a power of two in size needs one address bit
+        ''' more than that power, so the mirrored buffer starts again only past all of its bytes.
+        ''' </summary>
+        <Fact>
+        Public Sub AddressBitsCoverEveryByteOfTheBuffer()
+            Assert.Equal(CByte(10), Global.Bridalio.Shared.Number.GetNumberOfAddressBits(1024))
+            Assert.Equal(CByte(11), Global.Bridalio.Shared.Number.GetNumberOfAddressBits(1100))
+            Assert.Equal(CByte(11), Global.Bridalio.Shared.Number.GetNumberOfAddressBits(1100L))
+            Assert.Equal(CByte(29), Global.Bridalio.Shared.Number.GetNumberOfAddressBits(1L << 29))
+        End Sub
+
+        ''' <summary>
         ''' A code snippet's global constants (TRUE, FALSE) stand for their values, as numbers do.
         ''' </summary>
         <Fact>
