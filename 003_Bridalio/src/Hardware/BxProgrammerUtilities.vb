@@ -80,8 +80,9 @@ Public Class BxProgrammerUtilities
         If String.IsNullOrEmpty(hardwareVersion) Then hardwareVersion = "1.0"
         Dim HwVersion As Version
         ' A string that fails the pattern falls back to 1.0 and does not reach the Version
-        ' constructor.
-        If Not System.Text.RegularExpressions.Regex.Match(hardwareVersion, "^\d+(.\d+)*$").Success Then
+        ' constructor. The pattern asks for two to four numbers joined by dots, as that
+        ' constructor does, so "2" or "02-06" falls back too.
+        If Not System.Text.RegularExpressions.Regex.Match(hardwareVersion, "^\d+(\.\d+){1,3}$").Success Then
             HwVersion = New Version(1, 0)
         Else
             HwVersion = New Version(hardwareVersion)

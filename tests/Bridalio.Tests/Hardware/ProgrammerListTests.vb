@@ -73,5 +73,17 @@ Namespace Hardware
             End Try
         End Sub
 
+        ''' <summary>
+        ''' A programmer's name follows its hardware version; a version the Version type cannot read
+        ''' (one number, or another separator) names the first hardware generation.
+        ''' </summary>
+        <Fact>
+        Public Sub NameFromModelReadsTheHardwareVersionOrFallsBackToTheFirst()
+            App.AppTestEnvironment.UseBuiltDatabases()
+            Assert.Equal("BX40 Bagero II", BxProgrammerUtilities.GetBxProgrammerNameFromModel(BxDeviceModel.BX40, "02.06"))
+            Assert.Equal("BX40 Bagero", BxProgrammerUtilities.GetBxProgrammerNameFromModel(BxDeviceModel.BX40, "2"))
+            Assert.Equal("BX48 Batego", BxProgrammerUtilities.GetBxProgrammerNameFromModel(BxDeviceModel.BX48, "02-06"))
+        End Sub
+
     End Class
 End Namespace
