@@ -50,8 +50,9 @@ Public Class BxChipOptions
             ChipOptionSettings = New BxChipOptionSettings(ChipVariantID)
         End If
 
-        ' When the data holds no memory options, the dialog is skipped and the settings return
-        ' unchanged. The only exception is the hex editor mode.
+        ' When the options cannot be read from the data, because a memory needs a file or the hex
+        ' editor and none is given, the dialog is skipped and the settings return unchanged. The
+        ' only exception is the hex editor mode.
         Dim MemoryOptionsFoundInData As Boolean = BxProgrammerUtilities.GetMemoryOptionsFromData(DataSource, 0, ChipOptionSettings.ChipMemories, ChipOptionSettings.LastDataSourceFileInfo, CalledFromProcessControlMode, ForCodeSnippetProgrammer)
         If Not MemoryOptionsFoundInData Then
             If CalledFromProcessControlMode <> ProcessControlMode.HexEditor Then
