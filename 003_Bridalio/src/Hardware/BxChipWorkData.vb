@@ -363,12 +363,14 @@ Namespace Hardware
           Dim SecondNumberOfAddressBits As Integer = [Shared].Number.GetNumberOfAddressBits(binaryDocument.Length)
 
           ' Only when the chip needs one to three more address bits than the data. The address is
-          ' then folded into the data range by subtracting the data's power-of-two size.
+          ' then folded into the data's power-of-two size by subtracting that size; an address
+          ' past the data's end within that size reads the fill value.
           If FirstNumberOfAddressBits > SecondNumberOfAddressBits And FirstNumberOfAddressBits - SecondNumberOfAddressBits <= 3 And SecondNumberOfAddressBits > 0 Then
             'Falls der Adressbereich größer die Datengröße ist (bis zu 3 Addresspinnen), dann wird der Bereich unterteilt
-            While (firstChipAddress >= binaryDocument.Length)
+            While (firstChipAddress >= 2 ^ SecondNumberOfAddressBits)
               ' Example: document length 8192 and 13 data address bits: address 20000 becomes
-              ' 11808, then 3616.
+              ' 11808, then 3616. With length 17000 and 15 bits, address 52768 becomes 20000,
+              ' past the data's end.
               firstChipAddress -= CInt(2 ^ SecondNumberOfAddressBits)
             End While
           End If

@@ -88,6 +88,28 @@ Namespace Chip
             Assert.False(Run(p, BxProgrammerJob.ProgramChip))
         End Sub
 
+        ''' <summary>
+        ''' With the buffer mirrored on the higher address lines, a 17000-byte buffer starts again at
+        ''' each 32 KiB of the flash, and the rest of each 32 KiB keeps the fill value.
+        ''' </summary>
+        <Fact>
+        Public Sub ProgramMirrorsABufferOfNoPowerOfTwoSizeInto32KiBBlocks()
+            Dim p As BXProgrammer = Programmer("29F010", Flash29F010)
+            Dim data As Byte() = Pattern(17000)
+            SetProgramData(p, data)
+            GlobalProgrammerSettings.MirrorBufferDataOnHigherChipAddressLines = True
+            Try
+                Assert.True(Run(p, BxProgrammerJob.ProgramChip))
+                Assert.True(Run(p, BxProgrammerJob.VerifyChip))
+            Finally
+                GlobalProgrammerSettings.MirrorBufferDataOnHigherChipAddressLines = False
+            End Try
+            For Each block As Integer In {0, &H8000, &H18000}
+                Assert.Equal(data, Device.Socket.Memory.Skip(block).Take(data.Length).ToArray())
+                Assert.True(Device.Socket.Memory.Skip(block + data.Length).Take(&H8000 - data.Length).All(Function(b) b = &HFF))
+            Next
+        End Sub
+
         <Fact>
         Public Sub ReadReturnsTheChipMemory()
             Dim p As BXProgrammer = Programmer("29F010", Flash29F010)
