@@ -85,19 +85,16 @@ Public Class Number
 
     Public Shared Function GetNumberOfAddressBits(Value As Integer) As Byte
 
-        If Value = 0 Then Return 0
-        ' The logarithm is rounded, and one bit is added where that is too few to address every
-        ' entry, so 1000 gives 10, 1024 gives 10, 1100 gives 11 and 1500 gives 11. Rounding first
-        ' keeps exact powers of two, whose logarithm can come out slightly above the whole number.
-        Dim Bits As Byte = CByte(Math.Round(Math.Log(Value) / Math.Log(2)))
-        If (1L << Bits) < Value Then Bits += 1
-        Return Bits
+        Return GetNumberOfAddressBits(CLng(Value))
 
     End Function
 
     Public Shared Function GetNumberOfAddressBits(Value As Long) As Byte
 
         If Value = 0 Then Return 0
+        ' The logarithm is rounded, and one bit is added where that is too few to address every
+        ' entry, so 1000 gives 10, 1024 gives 10, 1100 gives 11 and 1500 gives 11. Rounding first
+        ' keeps exact powers of two, whose logarithm can come out slightly above the whole number.
         Dim Bits As Byte = CByte(Math.Round(Math.Log(Value) / Math.Log(2)))
         If (1L << Bits) < Value Then Bits += 1
         Return Bits

@@ -152,10 +152,8 @@ Public Class BxBinaryDocument
             ' percentages. Ups and Others always count. A Down counts when the target is a new
             ' file or when its offset in the file differs from its entry address.
             Dim totalCount As Long = 0
-            Dim lastAddress As Long = 0
             For Each entry In Ups
                 Dim deltaSize As Long = entry.Delta.Length
-                lastAddress += deltaSize
                 totalCount += deltaSize
             Next
             For Each entry In Downs
@@ -163,11 +161,9 @@ Public Class BxBinaryDocument
                 If (createNewFile OrElse entry.Delta.OffsetInFile <> entry.Address) Then
                     totalCount += deltaSize
                 End If
-                lastAddress += deltaSize
             Next
             For Each entry In Others
                 Dim deltaSize As Long = entry.Delta.Length
-                lastAddress += deltaSize
                 totalCount += deltaSize
             Next
             Return totalCount
