@@ -656,7 +656,12 @@ Namespace Hardware
                         CancelJobQueueByFault(True)
                         Exit Sub
                     End If
-                    mBxProgrammer.ChipWorkData.ReadDataBinaryDocument.Save()
+                    ' SaveAs has shown why a save failed; the run ends as failed.
+                    Try
+                        mBxProgrammer.ChipWorkData.ReadDataBinaryDocument.Save()
+                    Catch ex As Exception
+                        CancelJobQueueByFault(True) : Exit Sub
+                    End Try
                     If SourceChipVariantID <> DestinationChipVariantID Then
                         DataToCopy = mBxProgrammer.ChipWorkData.ReadDataBinaryDocument
                     End If
@@ -681,14 +686,19 @@ Namespace Hardware
                     SetProgressBar(progressBar, True, 100)
                     DoNextJob()
                     Return
-                ' Binary and Auto targets are saved by the document itself. Other formats are read
-                ' fully into memory and written through BxFileIO with the Auto format.
+                ' Binary and Auto targets are saved by the document itself, which shows why a save
+                ' failed, and the run ends as failed. Other formats are read fully into memory and
+                ' written through BxFileIO with the Auto format.
                 Case BxProcessJob.SaveBufferToFile
                     ' delayed saving file
                     Dim fileFormat As [Shared].HexFileFormat = BxFileFormatDetection.GetFileFormatByExtension(BxProgrammer.ChipWorkData.ReadDataBinaryDocument.FileName)
                     Select Case fileFormat
                         Case HexFileFormat.Binary, HexFileFormat.Auto
-                            BxProgrammer.ChipWorkData.ReadDataBinaryDocument.Save()
+                            Try
+                                BxProgrammer.ChipWorkData.ReadDataBinaryDocument.Save()
+                            Catch ex As Exception
+                                CancelJobQueueByFault(True) : Exit Sub
+                            End Try
                         Case Else
                             Dim data As Byte() = mBxProgrammer.ChipWorkData.ReadDataBinaryDocument.ReadAll
                             SetProgressBar(progressBar, True, 50)

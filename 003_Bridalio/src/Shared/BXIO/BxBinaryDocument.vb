@@ -653,8 +653,8 @@ Public Class BxBinaryDocument
         If (String.IsNullOrEmpty(path)) Then Throw New ArgumentNullException("path")
         ' IsReadonly refers to the loaded file, so a read-only source blocks SaveAs to any path.
         If Me.IsReadonly Then Throw New NotSupportedException("Document is readonly.")
-        ' Returns without notice when the target is not writable.
-        If (Not BxFileInfo.IsWriteable(path, True)) Then Exit Sub
+        ' A target that is not writable is reported by IsWriteable and passed on to the caller.
+        If (Not BxFileInfo.IsWriteable(path, True)) Then Throw New IOException("The file '" & path & "' is not writeable.")
 
         Try
             Dim originalDeltas As New List(Of KeyValuePair(Of Long, BxBinaryDocumentOriginalFileDelta))
@@ -810,9 +810,10 @@ Public Class BxBinaryDocument
             End If
 
         Catch ex As Exception
-            ' Errors are shown in a message box and swallowed. The caller gets no exception, and
-            ' part of the target may already be written.
+            ' Errors are shown in a message box and passed on to the caller. Part of the target
+            ' may already be written.
             MsgBox(ex.Message)
+            Throw
         End Try
     End Sub
 
