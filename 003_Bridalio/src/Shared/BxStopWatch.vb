@@ -31,12 +31,13 @@ Namespace [Shared]
 #Region " Methods "
 
         Public Sub [Stop]()
-            ' Only Start and Continue change State, so it stays Running after Stop or Pause.
             myInternalStopwatch.Stop()
+            myState = BxStopWatchState.Stopped
         End Sub
 
         Public Sub Pause()
             myInternalStopwatch.Stop()
+            myState = BxStopWatchState.Stopped
 
         End Sub
 
