@@ -741,7 +741,9 @@ Namespace Windows.Forms
                 Me.myBinaryDocument.Write(fileContents, 0, fileContents.Length)
             Else
                 myOriginalFilePath = aFilePath
+                Dim lastDocument As BxBinaryDocument = myBinaryDocument
                 myBinaryDocument = New BxBinaryDocument(aFilePath)
+                lastDocument.Dispose()
                 If useroffset <> 0 Then
                     Me.myBinaryDocument.Seek(0, SeekOrigin.Begin)
                     ' Without preserve, useroffset bytes of InitValue are inserted in front of the
@@ -787,6 +789,7 @@ Namespace Windows.Forms
             ' for saving.
             System.IO.File.WriteAllBytes(myOriginalFilePath, temp_data)
 
+            myBinaryDocument.Dispose()
             myBinaryDocument = New BxBinaryDocument(myOriginalFilePath)
             m_OriginalByteCount = myBinaryDocument.Length
             myBaseStream = New BxBufferedStream(New BxByteStream(myBinaryDocument))
