@@ -24,6 +24,22 @@ Namespace App
             GetType(BxRuntimeAccess).GetField("_SettingsLookup", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
         End Sub
 
+        ''' <summary>Runs the action while each message box that shows is closed.</summary>
+        Friend Sub ClosingMessageBoxes(ByVal action As Action)
+            Dim closer As New Global.System.Windows.Forms.Timer With {.Interval = 50}
+            AddHandler closer.Tick, Sub()
+                                        For Each f As Global.System.Windows.Forms.Form In Global.System.Windows.Forms.Application.OpenForms
+                                            If f.Visible AndAlso f.GetType().Name = "MessageBoxForm" Then f.Close() : Return
+                                        Next
+                                    End Sub
+            closer.Start()
+            Try
+                action()
+            Finally
+                closer.Dispose()
+            End Try
+        End Sub
+
         Friend ReadOnly Property SettingsFile As String
             Get
                 Return Path.Combine(New DirectoryInfo(Global.System.Windows.Forms.Application.LocalUserAppDataPath).Parent.FullName, "settings.db3")

@@ -65,20 +65,11 @@ Namespace App
             UseBuiltDatabases()
             Clipboard.Clear()
             ' The message that reports the copy is closed when it shows.
-            Dim closer As New Timer With {.Interval = 50}
-            AddHandler closer.Tick, Sub()
-                                        For Each f As Form In Application.OpenForms
-                                            If f.Visible AndAlso f.GetType().Name = "MessageBoxForm" Then f.Close() : Return
-                                        Next
-                                    End Sub
-            closer.Start()
-            Try
-                Using editor As New Global.Bridalio.Windows.Forms.LocalizerEditor.Editor()
-                    editor.MenuButtonItem2.HostItem.PerformClick()
-                End Using
-            Finally
-                closer.Dispose()
-            End Try
+            ClosingMessageBoxes(Sub()
+                                    Using editor As New Global.Bridalio.Windows.Forms.LocalizerEditor.Editor()
+                                        editor.MenuButtonItem2.HostItem.PerformClick()
+                                    End Using
+                                End Sub)
             Assert.StartsWith("Partial Class StringProvider", Clipboard.GetText())
         End Sub
 

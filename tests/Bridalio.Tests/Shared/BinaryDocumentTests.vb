@@ -133,21 +133,12 @@ Namespace [Shared]
         Public Sub SaveAsToAFullDiskTellsTheCaller()
             ' /dev/full opens for writing and then refuses to be written, as a full disk does.
             ' The message that says why is closed when it shows.
-            Dim closer As New System.Windows.Forms.Timer With {.Interval = 50}
-            AddHandler closer.Tick, Sub()
-                                        For Each f As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
-                                            If f.Visible AndAlso f.GetType().Name = "MessageBoxForm" Then f.Close() : Return
-                                        Next
-                                    End Sub
-            closer.Start()
-            Try
-                Using doc As New BxBinaryDocument()
-                    doc.Write({1, 2, 3}, 0, 3)
-                    Assert.ThrowsAny(Of Exception)(Sub() doc.SaveAs("/dev/full"))
-                End Using
-            Finally
-                closer.Dispose()
-            End Try
+            App.ClosingMessageBoxes(Sub()
+                                        Using doc As New BxBinaryDocument()
+                                            doc.Write({1, 2, 3}, 0, 3)
+                                            Assert.ThrowsAny(Of Exception)(Sub() doc.SaveAs("/dev/full"))
+                                        End Using
+                                    End Sub)
         End Sub
 
     End Class
