@@ -131,6 +131,7 @@ Namespace ProgExpressTests
             Dim port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
             free.Stop()
             Dim info As New ProcessStartInfo("mono", $"""{Path.Combine(Root(), "stubs", "BugReportServer", "bin", "Debug", "BugReportServer.exe")}"" ""{folder}"" {port}") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            Dim answer = fx.Answer
             Using server = Process.Start(info)
                 Try
                     ' It listens once it has said so.
@@ -140,23 +141,29 @@ Namespace ProgExpressTests
                     Global.Bridalio.My.MySettings.Default("BugReportUrl") = $"http://127.0.0.1:{port}/bug/index.php"
                     Directory.CreateDirectory(lockFolder)
                     Dim sent As String = Nothing
-                    Global.Bridalio.Tests.Windows.HexEditorTests.WhenShown(Of Bridalio.Windows.Forms.BxBugReportDialog)(
-                        Sub(dialog)
-                            ' A failed post says so and leaves the dialog open: both are closed, so that the test fails.
-                            Global.Bridalio.Tests.Windows.HexEditorTests.WhenShown(Of Form)(Sub(box) box.Close(), "Commit failed!")
-                            dialog.SubjectTextbox.Text = "Chip not found"
-                            dialog.AttachmentsListBox.Items.Add(attachment)
-                            CType(dialog.Controls.Find("SubmitBugBtn", True).Single(), Button).PerformClick()
-                            sent = dialog.LastReportGuid
-                            dialog.Close()
-                        End Sub)
-                    MainEntryPoint.Main({})
+                    ' Started on the window's thread, the program's only one with windows: Mono's caret, one for the whole
+                    ' process, breaks when windows on two threads take it. The fixture leaves this dialog to the test.
+                    fx.Answer = DialogResult.None
+                    fx.Run(Sub(f)
+                               Global.Bridalio.Tests.Windows.HexEditorTests.WhenShown(Of Bridalio.Windows.Forms.BxBugReportDialog)(
+                                   Sub(dialog)
+                                       ' A failed post says so and leaves the dialog open: both are closed, so that the test fails.
+                                       Global.Bridalio.Tests.Windows.HexEditorTests.WhenShown(Of Form)(Sub(box) box.Close(), "Commit failed!")
+                                       dialog.SubjectTextbox.Text = "Chip not found"
+                                       dialog.AttachmentsListBox.Items.Add(attachment)
+                                       CType(dialog.Controls.Find("SubmitBugBtn", True).Single(), Button).PerformClick()
+                                       sent = dialog.LastReportGuid
+                                       dialog.Close()
+                                   End Sub)
+                               MainEntryPoint.Main({})
+                           End Sub)
                     Assert.True(sent IsNot Nothing, String.Join(" | ", fx.Dialogs))
                     Dim report = Path.Combine(folder, sent)
                     Assert.Contains("Bug_Summary=Chip not found", File.ReadAllLines(Path.Combine(report, "report.txt")))
                     Assert.Equal("read error at 0x0100", File.ReadAllText(Path.Combine(report, "attachments", "board.log")))
                     Assert.True(File.Exists(Path.Combine(report, "notification.txt")))
                 Finally
+                    fx.Answer = answer
                     server.Kill()
                     Directory.Delete(lockFolder)
                     Global.Bridalio.My.MySettings.Default.Reload()
